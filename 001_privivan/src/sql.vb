@@ -1,0 +1,4 @@
+Public MustInherit Class sql
+    Inherits System.Web.UI.Page
+
+End Class

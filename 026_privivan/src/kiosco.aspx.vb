@@ -1,0 +1,4 @@
+Partial Public Class kiosco
+    Inherits System.Web.UI.Page
+
+End Class

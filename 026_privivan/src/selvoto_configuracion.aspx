@@ -1,0 +1,191 @@
+<%@ Page Language="vb" AutoEventWireup="false" AspCompat="true" Inherits="privivan.selvoto_configuracion" CodeFile="selvoto_configuracion.aspx.vb" %>
+<%@ Import Namespace="System.Data.SqlClient" %>
+<!--#include virtual = "/privivan/comunes/sql.aspx"-->
+<%
+	Dim Usuario As String = Session("idenvalidar")
+	Dim conn As SqlConnection = Nothing
+	Dim cmd As SqlCommand = New SqlCommand
+	Dim rdr As SqlDataReader = Nothing
+	Dim Connection As String = Application("Conexion")
+	Dim Sentencia As String
+	Dim ms As String
+	Sentencia = ""
+	ms = ""
+
+	'-- banderas para los diferentes privilegios
+	Dim opc24_boo, facturacion_boo, turno_boo, opc36_boo, opc37_boo As Boolean
+	Dim opc38_boo, opc39_boo, opc107_boo, opc106_boo, opc53_boo As Boolean
+	Dim opc54_boo, opc91_boo, opc92_boo, opc105_boo, opc103_boo As Boolean
+	Dim opc104_boo, buscarcentroscreditos As Boolean
+
+	opc24_boo = False
+	facturacion_boo = False
+	turno_boo = False
+	opc36_boo = False
+	opc37_boo = False
+	opc38_boo = False
+	opc39_boo = False
+	opc107_boo = False
+	opc106_boo = False
+	opc53_boo = False
+	opc54_boo = False
+	opc91_boo = False
+	opc92_boo = False
+	opc105_boo = False
+	opc103_boo = False
+	opc104_boo = False
+	buscarcentroscreditos = False
+
+	conn = New SqlConnection(Connection)
+	conn.Open()
+	cmd.Connection = conn
+	Sentencia = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusuario=TopcionesAut.numusuario where identificador=@identificador"
+	cmd.CommandText = Sentencia
+	cmd.Parameters.AddWithValue("@identificador", If(Usuario, ""))
+	rdr = cmd.ExecuteReader()
+
+	While rdr.Read()
+		Select Case rdr("opcion")
+			Case "12"
+				opc24_boo = True
+			Case "69"
+				buscarcentroscreditos = True
+			Case "95"
+				facturacion_boo = True
+			Case "91"
+				opc107_boo = True
+			Case "111"
+				opc36_boo = True
+			Case "112"
+				opc37_boo = True
+			Case "113"
+				opc38_boo = True
+			Case "114"
+				opc39_boo = True
+			Case "57"
+				opc53_boo = True
+			Case "59"
+				opc54_boo = True
+			Case "61"
+				opc91_boo = True
+			Case "63"
+				opc92_boo = True
+			Case "137"
+				opc105_boo = True
+			Case "130"
+				opc103_boo = True
+			Case "131"
+				opc104_boo = True
+			Case "107"
+				opc106_boo = True
+		End Select
+	End While
+	rdr.Close()
+	conn.Close()
+%>
+		<html><head><title>Selvoto Flotillas</title> 
+		<meta http-equiv="Content-Language" content="es-mx">
+		<meta http-equiv="Content-Type" content="text/html; charset=windows-1252">
+		<script language="JavaScript" src="/privivan/comunes/obliga.aspx"></script>	
+		<script language="javascript" src="/privivan/vales_impresos/qrcode.js"></script>	
+		<script language="JavaScript" src="/privivan/comunes/scw.js"></script>
+		<script language="JavaScript" src="/privivan/comunes/block.aspx"></script>
+		<script language="JavaScript" src="/privivan/comunes/validaciones.aspx"></script>
+		<script type="text/javascript" src="/privivan/comunes/javascripts_prueba/validaciones1.js"></script>
+		<script language="JavaScript" src="/privivan/comunes/ajax.js"></script> 
+		<script language="JavaScript" src="/privivan/comunes/menu.asp"></script>
+		<style type="text/css">
+body {margin-left:-10px;}
+</style>
+		<script language="JavaScript">
+aI("image=/privivan/design/menu1/detallesuser.gif","text=Detalles del Usuario","url=/privivan/usuarios/detalles/detalle_usuario.aspx")
+
+aI("showmenu=***** CONFIGURACIONES *****;text=***** CONFIGURACIONES *****;")
+<%If opc107_boo Then%>
+aI("image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;");
+<%End If%>
+<%If opc92_boo Then%>
+aI("showmenu=Reportes;text=Reportes;");
+<%End If%>
+aI("showmenu=Centros Selvoto;text=Centros Selvoto;");
+<%If opc107_boo Then%>
+aI("showmenu=Facturacion;text=Facturacion;");
+<%End If%>
+<%If opc105_boo Then%>
+aI("showmenu=Vales;text=Vales;");
+<%End If%>
+
+aI("text=Accesos para Centros Selvoto;text=Accesos para Centros Selvoto;url=/privivan/usuarios/usuarios_rastreo_forzoso/usuarios_rastreo_forzoso.aspx")
+
+<%If opc38_boo Then%>
+aI("image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx;");
+<%End If%>
+<%If opc36_boo Then%>
+aI("image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=111;");
+<%End If%>
+<%If opc39_boo Then%>
+aI("image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=114;");
+<%End If%>
+<%If opc38_boo Then%>
+aI("image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=113;");
+<%End If%>
+<%If opc38_boo Or opc36_boo Or opc39_boo Then%>
+aI("text=Usuarios Remotos;url=/privivan/usuarios/usuarioscentro/alta_usuario_centro.aspx;");
+<%End If%>
+
+aI("showmenu=SVASE;text=PVADE;")
+
+aI("submenu=SVASE;image=/privivan/design/menu1/detallesuser.gif;text=Listado de Facturas Entregadas;url=/privivan/usuarios/auditoria/listar_auditoria.aspx")
+
+<%If facturacion_boo Then%>
+aI("text=Transferir Departamento a otra Empresa;url=/privivan/gasolinera/administracion/transfieredepto/transfiere_depto.aspx;");
+<%End If%>
+<%If opc24_boo Then%>
+aI("text=Importar Empresas;url=/privivan/gasolinera/administracion/importarempresas/importar_empresas.aspx;");
+<%End If%>
+<%If opc37_boo Then%>
+aI("submenu=mantenimiento;text=Solicitar Reactivacion;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=112;")
+<%End If%>
+<%If opc107_boo Then%>
+aI("submenu=SIASIS;text=Configuraión de Generar SIAS;url=/privivan/administracion/sias_generar_configuracion/alta_configuracion_sia.aspx")
+<%End If%>
+<%If opc106_boo Then%>
+aI("text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;");
+aI("text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;");
+<%End If%>
+
+</script>
+	</head>
+	<body>
+		<%If Request("mensaje") = "1" Then%><script language="javascript"> 
+	var direccion,pag;
+ 	var xMax = screen.width, yMax = screen.height;
+ 	var xOffset = (xMax - 400)/2, yOffset = (yMax - 300)/2; 	
+      direccion="mensaje1=<%=Session("mensaje1")%>&mensaje2=<%=Session("mensaje2")%>&mensaje3=<%=Session("mensaje3")%>&mensaje4=<%=Session("mensaje4")%>";
+      pag=window.showModalDialog('/privivan/comunes/mensajes.asp?'+direccion,'message','dialogHeight: 290px; dialogWidth: 350px; dialogTop: 150px; dialogLeft: 150px; edge: Sunken; center: Yes; help: No; resizable: No; status: No;'); 
+</script><%
+			Session("mensaje1") = ""
+			Session("mensaje2") = ""
+			Session("mensaje3") = ""
+			Session("mensaje4") = ""
+		End If
+		If Request("acercade") = "1" Then%>
+		<script language="javascript" type="text/javascript">
+			var xMax = screen.width, yMax = screen.height;
+			var xOffset = (xMax - 410)/2, yOffset = (yMax - 300)/2; 
+			pag=window.showModelessDialog("/privivan/comunes/acercade.asp","message","dialogHeight:220px;dialogWidth:400px;dialogTop:"+yOffset+"px;dialogLeft:"+xOffset+"px;edge:Raised;center:yes;help:no;resizable:yes;status:no");
+		</script>
+<%End If%><form id="forma" name="forma" runat="server">
+			<input type="hidden" id="idenvalidar" name="idenvalidar" runat="server">
+<input type="hidden" id="idenvalidar2" name="idenvalidar2" runat="server">
+<input type="hidden" id="adaptador" name="adaptador" runat="server">
+<input type="hidden" id="opcion" name="opcion" runat="server">
+			<table width="100%" height="100%">
+				<tr>
+					<td align="middle"><img src="/privivan/design//SelvotoFlotillas.png" width="339"><br />
+						<font size="5" color="#000099"><strong>Configuracion</strong></font></td>
+				</tr>
+			</table>
+		</form>
+	</body>
+</html>

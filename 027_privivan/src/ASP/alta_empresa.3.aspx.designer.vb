@@ -1,0 +1,1171 @@
+Option Strict On
+Option Explicit On
+
+
+Imports privivan
+Namespace Global.ASP
+Partial Public Class empresas_alta_empresa_aspx
+    Inherits privivan.alta_empresa
+
+    '''<summary>
+    '''M119 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents M119 As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox
+
+    '''<summary>
+    '''M120 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents M120 As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox
+
+    '''<summary>
+    '''M121 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents M121 As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox
+
+    '''<summary>
+    '''M122 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents M122 As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox
+
+    '''<summary>
+    '''M123 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents M123 As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox
+
+    '''<summary>
+    '''M124 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents M124 As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox
+
+    '''<summary>
+    '''M125 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents M125 As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox
+
+    '''<summary>
+    '''M126 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents M126 As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox
+
+    '''<summary>
+    '''M127 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents M127 As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox
+
+    '''<summary>
+    '''M128 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents M128 As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox
+
+    '''<summary>
+    '''M129 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents M129 As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox
+
+    '''<summary>
+    '''M130 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents M130 As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox
+
+    '''<summary>
+    '''M131 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents M131 As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox
+
+    '''<summary>
+    '''Deptos control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents Deptos As Global.System.Web.UI.HtmlControls.HtmlSelect
+
+    '''<summary>
+    '''IDBandasMagneticas control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents IDBandasMagneticas As Global.System.Web.UI.HtmlControls.HtmlSelect
+
+    '''<summary>
+    '''CDefinible1 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CDefinible1 As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''CTipoPago control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CTipoPago As Global.System.Web.UI.WebControls.DropDownList
+
+    '''<summary>
+    '''CDefinible2 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CDefinible2 As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''txtNumCtaPago control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents txtNumCtaPago As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''RegularExpressionValidator2 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents RegularExpressionValidator2 As Global.System.Web.UI.WebControls.RegularExpressionValidator
+
+    '''<summary>
+    '''CDefinible3 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CDefinible3 As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''COpcion1 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents COpcion1 As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''COpcion3 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents COpcion3 As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''COpcion5 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents COpcion5 As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''COpcion7 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents COpcion7 As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''COpcion10 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents COpcion10 As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''COpcion2 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents COpcion2 As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''COpcion4 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents COpcion4 As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''COpcion6 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents COpcion6 As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''COpcion8 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents COpcion8 As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''COpcion9 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents COpcion9 As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''CSecDespCond control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CSecDespCond As Global.System.Web.UI.WebControls.DropDownList
+
+    '''<summary>
+    '''CTipoPeriodo control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CTipoPeriodo As Global.System.Web.UI.WebControls.DropDownList
+
+    '''<summary>
+    '''CCargaMaxPeriodo control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CCargaMaxPeriodo As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''RCargaMaxPeriodo control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents RCargaMaxPeriodo As Global.System.Web.UI.WebControls.RequiredFieldValidator
+
+    '''<summary>
+    '''CUnidadDeSaldo control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CUnidadDeSaldo As Global.System.Web.UI.WebControls.DropDownList
+
+    '''<summary>
+    '''VCargaMaxPeriodo control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents VCargaMaxPeriodo As Global.System.Web.UI.WebControls.RangeValidator
+
+    '''<summary>
+    '''CSecDespVehi control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CSecDespVehi As Global.System.Web.UI.WebControls.DropDownList
+
+    '''<summary>
+    '''CTipoSaldo control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CTipoSaldo As Global.System.Web.UI.WebControls.DropDownList
+
+    '''<summary>
+    '''CFechaCaducidad control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CFechaCaducidad As Global.System.Web.UI.HtmlControls.HtmlInputText
+
+    '''<summary>
+    '''RFechaCaducidad control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents RFechaCaducidad As Global.System.Web.UI.WebControls.RequiredFieldValidator
+
+    '''<summary>
+    '''VFechaCaducidad control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents VFechaCaducidad As Global.System.Web.UI.WebControls.CompareValidator
+
+    '''<summary>
+    '''CCargaMaxpVenta control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CCargaMaxpVenta As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''RCargaMaxpVenta control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents RCargaMaxpVenta As Global.System.Web.UI.WebControls.RequiredFieldValidator
+
+    '''<summary>
+    '''CUnidadSald control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CUnidadSald As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''VCargaMaxpVenta control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents VCargaMaxpVenta As Global.System.Web.UI.WebControls.RangeValidator
+
+    '''<summary>
+    '''COpcion1Cond control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents COpcion1Cond As Global.System.Web.UI.HtmlControls.HtmlInputText
+
+    '''<summary>
+    '''COpcion3Cond control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents COpcion3Cond As Global.System.Web.UI.HtmlControls.HtmlInputText
+
+    '''<summary>
+    '''COpcion5Cond control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents COpcion5Cond As Global.System.Web.UI.HtmlControls.HtmlInputText
+
+    '''<summary>
+    '''COpcion7Cond control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents COpcion7Cond As Global.System.Web.UI.HtmlControls.HtmlInputText
+
+    '''<summary>
+    '''COpcion9Cond control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents COpcion9Cond As Global.System.Web.UI.HtmlControls.HtmlInputText
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlM119() As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
+        M119 = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "checkbox")
+        ctrl.Value = "3"
+        ctrl.Name = "M119"
+        ctrl.ID = "M119"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlM120() As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
+        M120 = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "checkbox")
+        ctrl.Value = "3"
+        ctrl.Name = "M120"
+        ctrl.ID = "M120"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlM121() As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
+        M121 = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "checkbox")
+        ctrl.Value = "3"
+        ctrl.Name = "M121"
+        ctrl.ID = "M121"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlM122() As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
+        M122 = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "checkbox")
+        ctrl.Value = "3"
+        ctrl.Name = "M122"
+        ctrl.ID = "M122"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlM123() As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
+        M123 = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "checkbox")
+        ctrl.Value = "3"
+        ctrl.Name = "M123"
+        ctrl.ID = "M123"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlM124() As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
+        M124 = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "checkbox")
+        ctrl.Value = "3"
+        ctrl.Name = "M124"
+        ctrl.ID = "M124"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlM125() As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
+        M125 = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "checkbox")
+        ctrl.Value = "3"
+        ctrl.Name = "M125"
+        ctrl.ID = "M125"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlM126() As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
+        M126 = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "checkbox")
+        ctrl.Value = "3"
+        ctrl.Name = "M126"
+        ctrl.ID = "M126"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlM127() As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
+        M127 = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "checkbox")
+        ctrl.Value = "3"
+        ctrl.Name = "M127"
+        ctrl.ID = "M127"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlM128() As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
+        M128 = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "checkbox")
+        ctrl.Value = "3"
+        ctrl.Name = "M128"
+        ctrl.ID = "M128"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlM129() As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
+        M129 = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "checkbox")
+        ctrl.Value = "3"
+        ctrl.Name = "M129"
+        ctrl.ID = "M129"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlM130() As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
+        M130 = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "checkbox")
+        ctrl.Value = "3"
+        ctrl.Name = "M130"
+        ctrl.ID = "M130"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlM131() As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
+        M131 = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "checkbox")
+        ctrl.Value = "3"
+        ctrl.Name = "M131"
+        ctrl.ID = "M131"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlDeptos() As System.Web.UI.HtmlControls.HtmlSelect
+        Dim result As System.Web.UI.HtmlControls.HtmlSelect
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlSelect()
+        Deptos = ctrl
+        ctrl.ID = "Deptos"
+        ctrl.Multiple = True
+        ctrl.Size = 6
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlIDBandasMagneticas() As System.Web.UI.HtmlControls.HtmlSelect
+        Dim result As System.Web.UI.HtmlControls.HtmlSelect
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlSelect()
+        IDBandasMagneticas = ctrl
+        ctrl.ID = "IDBandasMagneticas"
+        ctrl.Multiple = True
+        ctrl.Size = 6
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCDefinible1() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        CDefinible1 = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("style", "Z-INDEX: 0")
+        ctrl.ID = "CDefinible1"
+        ctrl.Columns = 20
+        ctrl.MaxLength = 50
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCTipoPago() As System.Web.UI.WebControls.DropDownList
+        Dim result As System.Web.UI.WebControls.DropDownList
+        Dim ctrl As New System.Web.UI.WebControls.DropDownList()
+        CTipoPago = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "CTipoPago"
+        ctrl.DataTextField = "Descripcion"
+        ctrl.DataValueField = "TipoPago"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCDefinible2() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        CDefinible2 = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("style", "Z-INDEX: 0")
+        ctrl.ID = "CDefinible2"
+        ctrl.Columns = 20
+        ctrl.MaxLength = 50
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControltxtNumCtaPago() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        txtNumCtaPago = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "txtNumCtaPago"
+        ctrl.Columns = 10
+        ctrl.MaxLength = 4
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlRegularExpressionValidator2() As System.Web.UI.WebControls.RegularExpressionValidator
+        Dim result As System.Web.UI.WebControls.RegularExpressionValidator
+        Dim ctrl As New System.Web.UI.WebControls.RegularExpressionValidator()
+        RegularExpressionValidator2 = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "RegularExpressionValidator2"
+        ctrl.ControlToValidate = "txtNumCtaPago"
+        ctrl.Display = System.Web.UI.WebControls.ValidatorDisplay.Dynamic
+        ctrl.ErrorMessage = "*"
+        ctrl.ValidationExpression = "[A-Za-z0-9&amp;]{4}"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCDefinible3() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        CDefinible3 = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("style", "Z-INDEX: 0")
+        ctrl.ID = "CDefinible3"
+        ctrl.Columns = 20
+        ctrl.MaxLength = 50
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCOpcion1() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        COpcion1 = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "COpcion1"
+        ctrl.Columns = 2
+        ctrl.MaxLength = 1
+        ctrl.Text = "0"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCOpcion3() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        COpcion3 = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "COpcion3"
+        ctrl.Columns = 2
+        ctrl.MaxLength = 1
+        ctrl.Text = "0"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCOpcion5() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        COpcion5 = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "COpcion5"
+        ctrl.Columns = 2
+        ctrl.MaxLength = 1
+        ctrl.Text = "0"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCOpcion7() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        COpcion7 = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "COpcion7"
+        ctrl.Columns = 2
+        ctrl.MaxLength = 1
+        ctrl.Text = "0"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCOpcion10() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        COpcion10 = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "COpcion10"
+        ctrl.Columns = 2
+        ctrl.MaxLength = 1
+        ctrl.Text = "0"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCOpcion2() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        COpcion2 = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "COpcion2"
+        ctrl.Columns = 2
+        ctrl.MaxLength = 1
+        ctrl.Text = "0"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCOpcion4() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        COpcion4 = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "COpcion4"
+        ctrl.Columns = 2
+        ctrl.MaxLength = 1
+        ctrl.Text = "0"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCOpcion6() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        COpcion6 = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "COpcion6"
+        ctrl.Columns = 2
+        ctrl.MaxLength = 1
+        ctrl.Text = "0"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCOpcion8() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        COpcion8 = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "COpcion8"
+        ctrl.Columns = 2
+        ctrl.MaxLength = 1
+        ctrl.Text = "0"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCOpcion9() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        COpcion9 = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "COpcion9"
+        ctrl.Columns = 2
+        ctrl.MaxLength = 1
+        ctrl.Text = "0"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCSecDespCond() As System.Web.UI.WebControls.DropDownList
+        Dim result As System.Web.UI.WebControls.DropDownList
+        Dim ctrl As New System.Web.UI.WebControls.DropDownList()
+        CSecDespCond = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "CSecDespCond"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCTipoPeriodo() As System.Web.UI.WebControls.DropDownList
+        Dim result As System.Web.UI.WebControls.DropDownList
+        Dim ctrl As New System.Web.UI.WebControls.DropDownList()
+        CTipoPeriodo = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "CTipoPeriodo"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCCargaMaxPeriodo() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        CCargaMaxPeriodo = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "CCargaMaxPeriodo"
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("style", "TEXT-ALIGN: right")
+        ctrl.Columns = 8
+        ctrl.MaxLength = 10
+        ctrl.Text = "100"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlRCargaMaxPeriodo() As System.Web.UI.WebControls.RequiredFieldValidator
+        Dim result As System.Web.UI.WebControls.RequiredFieldValidator
+        Dim ctrl As New System.Web.UI.WebControls.RequiredFieldValidator()
+        RCargaMaxPeriodo = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "RCargaMaxPeriodo"
+        ctrl.ControlToValidate = "CCargaMaxPeriodo"
+        ctrl.ErrorMessage = "*"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCUnidadDeSaldo() As System.Web.UI.WebControls.DropDownList
+        Dim result As System.Web.UI.WebControls.DropDownList
+        Dim ctrl As New System.Web.UI.WebControls.DropDownList()
+        CUnidadDeSaldo = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "CUnidadDeSaldo"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlVCargaMaxPeriodo() As System.Web.UI.WebControls.RangeValidator
+        Dim result As System.Web.UI.WebControls.RangeValidator
+        Dim ctrl As New System.Web.UI.WebControls.RangeValidator()
+        VCargaMaxPeriodo = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "VCargaMaxPeriodo"
+        ctrl.ControlToValidate = "CCargaMaxPeriodo"
+        ctrl.ErrorMessage = "5600.99"
+        ctrl.Type = System.Web.UI.WebControls.ValidationDataType.Double
+        ctrl.MinimumValue = "0"
+        ctrl.MaximumValue = "922337203685477.5807"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCSecDespVehi() As System.Web.UI.WebControls.DropDownList
+        Dim result As System.Web.UI.WebControls.DropDownList
+        Dim ctrl As New System.Web.UI.WebControls.DropDownList()
+        CSecDespVehi = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "CSecDespVehi"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCTipoSaldo() As System.Web.UI.WebControls.DropDownList
+        Dim result As System.Web.UI.WebControls.DropDownList
+        Dim ctrl As New System.Web.UI.WebControls.DropDownList()
+        CTipoSaldo = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "CTipoSaldo"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCFechaCaducidad() As System.Web.UI.HtmlControls.HtmlInputText
+        Dim result As System.Web.UI.HtmlControls.HtmlInputText
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputText()
+        CFechaCaducidad = ctrl
+        ctrl.ID = "CFechaCaducidad"
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("title", "DD-MM-YYYY")
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "displayCalendar(this);")
+        ctrl.Size = 10
+        ctrl.Name = "CFechaCaducidad"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlRFechaCaducidad() As System.Web.UI.WebControls.RequiredFieldValidator
+        Dim result As System.Web.UI.WebControls.RequiredFieldValidator
+        Dim ctrl As New System.Web.UI.WebControls.RequiredFieldValidator()
+        RFechaCaducidad = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "RFechaCaducidad"
+        ctrl.ControlToValidate = "CFechaCaducidad"
+        ctrl.ErrorMessage = "*"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlVFechaCaducidad() As System.Web.UI.WebControls.CompareValidator
+        Dim result As System.Web.UI.WebControls.CompareValidator
+        Dim ctrl As New System.Web.UI.WebControls.CompareValidator()
+        VFechaCaducidad = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "VFechaCaducidad"
+        ctrl.ControlToValidate = "CFechaCaducidad"
+        ctrl.ErrorMessage = "dd-mm-aaaa"
+        ctrl.Type = System.Web.UI.WebControls.ValidationDataType.Date
+        ctrl.ValueToCompare = "01-01-2003"
+        ctrl.Operator = System.Web.UI.WebControls.ValidationCompareOperator.GreaterThan
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCCargaMaxpVenta() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        CCargaMaxpVenta = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "CCargaMaxpVenta"
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("style", "TEXT-ALIGN: right")
+        ctrl.Columns = 8
+        ctrl.MaxLength = 10
+        ctrl.Text = "100"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlRCargaMaxpVenta() As System.Web.UI.WebControls.RequiredFieldValidator
+        Dim result As System.Web.UI.WebControls.RequiredFieldValidator
+        Dim ctrl As New System.Web.UI.WebControls.RequiredFieldValidator()
+        RCargaMaxpVenta = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "RCargaMaxpVenta"
+        ctrl.ControlToValidate = "CCargaMaxpVenta"
+        ctrl.ErrorMessage = "*"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCUnidadSald() As System.Web.UI.WebControls.TextBox
+        Dim result As System.Web.UI.WebControls.TextBox
+        Dim ctrl As New System.Web.UI.WebControls.TextBox()
+        CUnidadSald = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "CUnidadSald"
+        ctrl.Columns = 5
+        ctrl.ReadOnly = True
+        ctrl.Text = "Litros"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlVCargaMaxpVenta() As System.Web.UI.WebControls.RangeValidator
+        Dim result As System.Web.UI.WebControls.RangeValidator
+        Dim ctrl As New System.Web.UI.WebControls.RangeValidator()
+        VCargaMaxpVenta = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "VCargaMaxpVenta"
+        ctrl.ErrorMessage = "5600.99"
+        ctrl.ControlToValidate = "CCargaMaxpVenta"
+        ctrl.MaximumValue = "922337203685477.5807"
+        ctrl.MinimumValue = "0"
+        ctrl.Type = System.Web.UI.WebControls.ValidationDataType.Double
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCOpcion1Cond() As System.Web.UI.HtmlControls.HtmlInputText
+        Dim result As System.Web.UI.HtmlControls.HtmlInputText
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputText()
+        COpcion1Cond = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "text")
+        ctrl.Value = "0"
+        ctrl.MaxLength = 1
+        ctrl.Size = 1
+        ctrl.ID = "COpcion1Cond"
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("readonly", "readonly")
+        ctrl.Disabled = True
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCOpcion3Cond() As System.Web.UI.HtmlControls.HtmlInputText
+        Dim result As System.Web.UI.HtmlControls.HtmlInputText
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputText()
+        COpcion3Cond = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "text")
+        ctrl.Value = "0"
+        ctrl.MaxLength = 1
+        ctrl.Size = 1
+        ctrl.ID = "COpcion3Cond"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCOpcion5Cond() As System.Web.UI.HtmlControls.HtmlInputText
+        Dim result As System.Web.UI.HtmlControls.HtmlInputText
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputText()
+        COpcion5Cond = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "text")
+        ctrl.Value = "0"
+        ctrl.MaxLength = 1
+        ctrl.Size = 1
+        ctrl.ID = "COpcion5Cond"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCOpcion7Cond() As System.Web.UI.HtmlControls.HtmlInputText
+        Dim result As System.Web.UI.HtmlControls.HtmlInputText
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputText()
+        COpcion7Cond = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "text")
+        ctrl.Value = "0"
+        ctrl.MaxLength = 1
+        ctrl.Size = 1
+        ctrl.ID = "COpcion7Cond"
+        result = ctrl
+        Return result
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Private Function __BuildControlCOpcion9Cond() As System.Web.UI.HtmlControls.HtmlInputText
+        Dim result As System.Web.UI.HtmlControls.HtmlInputText
+        Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputText()
+        COpcion9Cond = ctrl
+        DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "text")
+        ctrl.Value = "0"
+        ctrl.MaxLength = 1
+        ctrl.Size = 1
+        ctrl.ID = "COpcion9Cond"
+        result = ctrl
+        Return result
+    End Function
+
+End Class
+End Namespace

@@ -1,0 +1,1282 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.Data.SqlClient
+Imports System.Web.UI
+Imports System.Web.UI.HtmlControls
+Imports System.Web.UI.WebControls
+
+Namespace ASP
+
+    <System.Runtime.CompilerServices.CompilerGlobalScope()>
+    Public Class gasolinera_operacion_puntoventa_punto_venta_aceites_aspx
+        Inherits Global.gasolinera_operacion_puntoventa_punto_venta_aceites
+        Implements System.Web.IHttpAsyncHandler
+
+        Private Shared __initialized As Boolean
+        Private Shared __stringResource As Object
+        Private Shared __fileDependencies As Object
+
+        <DebuggerNonUserCode()>
+        Public Sub New()
+            Me.AppRelativeVirtualPath = "~/gasolinera/operacion/puntoventa/punto_venta_aceites.aspx"
+            If Not __initialized Then
+                __stringResource = Me.ReadStringResource()
+                Dim dependencies() As String = New String(6) {}
+                dependencies(0) = "~/gasolinera/operacion/puntoventa/punto_venta_aceites.aspx"
+                dependencies(1) = "~/gasolinera/operacion/puntoventa/punto_venta_aceites.aspx.vb"
+                dependencies(2) = "~/controles/busquedaAJAX.ascx"
+                dependencies(3) = "~/controles/busquedaAJAX.ascx.vb"
+                dependencies(4) = "~/comunes/menu_arriba_operacion.aspx"
+                dependencies(5) = "~/comunes/cuadro_mensaje.asp"
+                dependencies(6) = "~/comunes/idents.asp"
+                __fileDependencies = Me.GetWrappedFileDependencies(dependencies)
+                __initialized = True
+            End If
+            Me.Server.ScriptTimeout = 30000000
+            Me.AspCompatMode = True
+        End Sub
+
+        Protected Overrides ReadOnly Property SupportAutoEvents() As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlMensaje() As BunnyBear.msgBox
+            Dim __ctrl As New BunnyBear.msgBox()
+            Me.Mensaje = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "Mensaje"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlidenvalidar() As HtmlInputHidden
+            Dim __ctrl As New HtmlInputHidden()
+            Me.idenvalidar = __ctrl
+            CType(__ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
+            __ctrl.ID = "idenvalidar"
+            __ctrl.Name = "idenvalidar"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlidenvalidar2() As HtmlInputHidden
+            Dim __ctrl As New HtmlInputHidden()
+            Me.idenvalidar2 = __ctrl
+            CType(__ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
+            __ctrl.ID = "idenvalidar2"
+            __ctrl.Name = "idenvalidar2"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControladaptador() As HtmlInputHidden
+            Dim __ctrl As New HtmlInputHidden()
+            Me.adaptador = __ctrl
+            CType(__ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
+            __ctrl.ID = "adaptador"
+            __ctrl.Name = "adaptador"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlopcion() As HtmlInputHidden
+            Dim __ctrl As New HtmlInputHidden()
+            Me.opcion = __ctrl
+            CType(__ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
+            __ctrl.ID = "opcion"
+            __ctrl.Name = "opcion"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlToolkitScriptManager1() As AjaxControlToolkit.ToolkitScriptManager
+            Dim __ctrl As New AjaxControlToolkit.ToolkitScriptManager()
+            Me.ToolkitScriptManager1 = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "ToolkitScriptManager1"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlTitulo() As Label
+            Dim __ctrl As New Label()
+            Me.Titulo = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "Titulo"
+            Dim parser As IParserAccessor = __ctrl
+            parser.AddParsedSubObject(New LiteralControl("Punto de Venta"))
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlCTotal() As TextBox
+            Dim __ctrl As New TextBox()
+            Me.CTotal = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "CTotal"
+            __ctrl.Columns = 1
+            __ctrl.Visible = False
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlCCantidad() As TextBox
+            Dim __ctrl As New TextBox()
+            Me.CCantidad = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "CCantidad"
+            __ctrl.Columns = 1
+            __ctrl.Visible = False
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlCDescripcion() As TextBox
+            Dim __ctrl As New TextBox()
+            Me.CDescripcion = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "CDescripcion"
+            __ctrl.Columns = 1
+            __ctrl.Visible = False
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlCPrecio() As TextBox
+            Dim __ctrl As New TextBox()
+            Me.CPrecio = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "CPrecio"
+            __ctrl.Columns = 1
+            __ctrl.Visible = False
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlCImporte() As TextBox
+            Dim __ctrl As New TextBox()
+            Me.CImporte = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "CImporte"
+            __ctrl.Columns = 1
+            __ctrl.Visible = False
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlCTipo() As TextBox
+            Dim __ctrl As New TextBox()
+            Me.CTipo = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "CTipo"
+            __ctrl.Columns = 1
+            __ctrl.Visible = False
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlCCodigo() As TextBox
+            Dim __ctrl As New TextBox()
+            Me.CCodigo = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "CCodigo"
+            __ctrl.Columns = 1
+            __ctrl.Visible = False
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlCNumMov() As TextBox
+            Dim __ctrl As New TextBox()
+            Me.CNumMov = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "CNumMov"
+            __ctrl.Columns = 1
+            __ctrl.Visible = False
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlCProducto() As TextBox
+            Dim __ctrl As New TextBox()
+            Me.CProducto = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "CProducto"
+            __ctrl.Columns = 1
+            __ctrl.Visible = False
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlCNumExhibidorProductos() As TextBox
+            Dim __ctrl As New TextBox()
+            Me.CNumExhibidorProductos = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "CNumExhibidorProductos"
+            __ctrl.Columns = 1
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlCNumUsuario() As TextBox
+            Dim __ctrl As New TextBox()
+            Me.CNumUsuario = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "CNumUsuario"
+            __ctrl.Columns = 1
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlCNumDespachador() As TextBox
+            Dim __ctrl As New TextBox()
+            Me.CNumDespachador = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "CNumDespachador"
+            __ctrl.Columns = 1
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlCNumEs() As TextBox
+            Dim __ctrl As New TextBox()
+            Me.CNumEs = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "CNumEs"
+            __ctrl.Columns = 1
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlCNumImpresora() As TextBox
+            Dim __ctrl As New TextBox()
+            Me.CNumImpresora = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "CNumImpresora"
+            __ctrl.Columns = 1
+            __ctrl.Width = New Unit(16.0R, UnitType.Pixel)
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlCDisponibles() As TextBox
+            Dim __ctrl As New TextBox()
+            Me.CDisponibles = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "CDisponibles"
+            __ctrl.Columns = 1
+            __ctrl.Width = New Unit(16.0R, UnitType.Pixel)
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlLUsuario() As Label
+            Dim __ctrl As New Label()
+            Me.LUsuario = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "LUsuario"
+            __ctrl.CssClass = "Labels"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControllblDespachador() As Label
+            Dim __ctrl As New Label()
+            Me.lblDespachador = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "lblDespachador"
+            __ctrl.Text = "Despachador"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControltxtDespachador() As TextBox
+            Dim __ctrl As New TextBox()
+            Me.txtDespachador = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "txtDespachador"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlbtnBuscarDespachador() As Button
+            Dim __ctrl As New Button()
+            Me.btnBuscarDespachador = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "btnBuscarDespachador"
+            __ctrl.Text = "Leer"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlLNombre() As Label
+            Dim __ctrl As New Label()
+            Me.LNombre = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "LNombre"
+            __ctrl.Font.Bold = True
+            __ctrl.CssClass = "Labels"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlLSobreNombre() As Label
+            Dim __ctrl As New Label()
+            Me.LSobreNombre = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "LSobreNombre"
+            __ctrl.Font.Bold = True
+            __ctrl.CssClass = "Labels"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControllblExhibidor() As Label
+            Dim __ctrl As New Label()
+            Me.lblExhibidor = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.Font.Bold = True
+            __ctrl.ID = "lblExhibidor"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlLNingun() As Label
+            Dim __ctrl As New Label()
+            Me.LNingun = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "LNingun"
+            __ctrl.Font.Names = New String() {"Tahoma"}
+            __ctrl.Font.Size = FontUnit.XXLarge
+            Dim parser As IParserAccessor = __ctrl
+            parser.AddParsedSubObject(New LiteralControl("Ningún Producto Agregado"))
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Sub __BuildControl__control2(ByVal __ctrl As TableItemStyle)
+            __ctrl.Wrap = False
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Private Sub __BuildControl__control3(ByVal __ctrl As TableItemStyle)
+            __ctrl.Font.Size = FontUnit.Larger
+            __ctrl.Font.Names = New String() {"Tahoma"}
+            __ctrl.Font.Bold = True
+            __ctrl.Wrap = False
+            __ctrl.HorizontalAlign = HorizontalAlign.Center
+            __ctrl.ForeColor = System.Drawing.Color.White
+            __ctrl.BackColor = System.Drawing.Color.FromArgb(0, 0, 153)
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Private Sub __BuildControl__control4(ByVal __ctrl As TableItemStyle)
+            __ctrl.Font.Size = FontUnit.XLarge
+            __ctrl.Font.Names = New String() {"Tahoma"}
+            __ctrl.Font.Bold = True
+            __ctrl.HorizontalAlign = HorizontalAlign.Right
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControl__control6() As BoundColumn
+            Dim __ctrl As New BoundColumn()
+            __ctrl.Visible = False
+            __ctrl.DataField = "Codigo"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Sub __BuildControl__control8(ByVal __ctrl As TableItemStyle)
+            __ctrl.Width = New Unit(15.0R, UnitType.Percentage)
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Private Sub __BuildControl__control9(ByVal __ctrl As TableItemStyle)
+            __ctrl.Font.Size = FontUnit.Larger
+            __ctrl.Font.Names = New String() {"Tahoma"}
+            __ctrl.Font.Bold = True
+            __ctrl.HorizontalAlign = HorizontalAlign.Right
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControl__control7() As BoundColumn
+            Dim __ctrl As New BoundColumn()
+            __ctrl.DataField = "Cantidad"
+            __ctrl.HeaderText = "Cantidad"
+            Me.__BuildControl__control8(__ctrl.HeaderStyle)
+            Me.__BuildControl__control9(__ctrl.ItemStyle)
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Sub __BuildControl__control11(ByVal __ctrl As TableItemStyle)
+            __ctrl.Width = New Unit(40.0R, UnitType.Percentage)
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Private Sub __BuildControl__control12(ByVal __ctrl As TableItemStyle)
+            __ctrl.Font.Size = FontUnit.Larger
+            __ctrl.Font.Names = New String() {"Tahoma"}
+            __ctrl.Font.Bold = True
+            __ctrl.HorizontalAlign = HorizontalAlign.Center
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControl__control10() As BoundColumn
+            Dim __ctrl As New BoundColumn()
+            __ctrl.DataField = "Descripcion"
+            __ctrl.HeaderText = "Descripcion"
+            Me.__BuildControl__control11(__ctrl.HeaderStyle)
+            Me.__BuildControl__control12(__ctrl.ItemStyle)
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Sub __BuildControl__control14(ByVal __ctrl As TableItemStyle)
+            __ctrl.Width = New Unit(15.0R, UnitType.Percentage)
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Private Sub __BuildControl__control15(ByVal __ctrl As TableItemStyle)
+            __ctrl.Font.Size = FontUnit.Larger
+            __ctrl.Font.Names = New String() {"Tahoma"}
+            __ctrl.Font.Bold = True
+            __ctrl.HorizontalAlign = HorizontalAlign.Right
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControl__control13() As BoundColumn
+            Dim __ctrl As New BoundColumn()
+            __ctrl.DataField = "Precio"
+            __ctrl.HeaderText = "Precio"
+            Me.__BuildControl__control14(__ctrl.HeaderStyle)
+            Me.__BuildControl__control15(__ctrl.ItemStyle)
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Sub __BuildControl__control17(ByVal __ctrl As TableItemStyle)
+            __ctrl.Width = New Unit(20.0R, UnitType.Percentage)
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Private Sub __BuildControl__control18(ByVal __ctrl As TableItemStyle)
+            __ctrl.Font.Size = FontUnit.Larger
+            __ctrl.Font.Names = New String() {"Tahoma"}
+            __ctrl.Font.Bold = True
+            __ctrl.HorizontalAlign = HorizontalAlign.Right
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControl__control16() As BoundColumn
+            Dim __ctrl As New BoundColumn()
+            __ctrl.DataField = "Importe"
+            __ctrl.HeaderText = "Importe"
+            Me.__BuildControl__control17(__ctrl.HeaderStyle)
+            Me.__BuildControl__control18(__ctrl.ItemStyle)
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControl__control21() As Button
+            Dim __ctrl As New Button()
+            __ctrl.TemplateControl = Me
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "Button1"
+            __ctrl.Font.Names = New String() {"Tahoma"}
+            __ctrl.Font.Size = FontUnit.Larger
+            __ctrl.Text = "Eliminar"
+            __ctrl.Font.Bold = True
+            __ctrl.Width = New Unit(100.0R, UnitType.Pixel)
+            __ctrl.Height = New Unit(40.0R, UnitType.Pixel)
+            __ctrl.CausesValidation = False
+            __ctrl.CommandName = "Delete"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Sub __BuildControl__control20(ByVal __ctrl As Control)
+            Dim eliminarButton As Button
+            Dim parser As IParserAccessor = __ctrl
+            parser.AddParsedSubObject(New LiteralControl(vbCrLf & StrDup(16, vbTab)))
+            eliminarButton = Me.__BuildControl__control21()
+            parser.AddParsedSubObject(eliminarButton)
+            parser.AddParsedSubObject(New LiteralControl(vbCrLf & StrDup(15, vbTab)))
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Private Sub __BuildControl__control22(ByVal __ctrl As TableItemStyle)
+            __ctrl.Width = New Unit(10.0R, UnitType.Percentage)
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Private Sub __BuildControl__control23(ByVal __ctrl As TableItemStyle)
+            __ctrl.HorizontalAlign = HorizontalAlign.Center
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControl__control19() As TemplateColumn
+            Dim __ctrl As New TemplateColumn()
+            __ctrl.ItemTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf Me.__BuildControl__control20))
+            Me.__BuildControl__control22(__ctrl.HeaderStyle)
+            Me.__BuildControl__control23(__ctrl.ItemStyle)
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControl__control24() As BoundColumn
+            Dim __ctrl As New BoundColumn()
+            __ctrl.Visible = False
+            __ctrl.DataField = "Producto"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControl__control25() As BoundColumn
+            Dim __ctrl As New BoundColumn()
+            __ctrl.Visible = False
+            __ctrl.DataField = "NumMov"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Sub __BuildControl__control5(ByVal __ctrl As DataGridColumnCollection)
+            Dim codigoColumn As BoundColumn = Me.__BuildControl__control6()
+            __ctrl.Add(codigoColumn)
+            Dim cantidadColumn As BoundColumn = Me.__BuildControl__control7()
+            __ctrl.Add(cantidadColumn)
+            Dim descripcionColumn As BoundColumn = Me.__BuildControl__control10()
+            __ctrl.Add(descripcionColumn)
+            Dim precioColumn As BoundColumn = Me.__BuildControl__control13()
+            __ctrl.Add(precioColumn)
+            Dim importeColumn As BoundColumn = Me.__BuildControl__control16()
+            __ctrl.Add(importeColumn)
+            Dim eliminarColumn As TemplateColumn = Me.__BuildControl__control19()
+            __ctrl.Add(eliminarColumn)
+            Dim productoColumn As BoundColumn = Me.__BuildControl__control24()
+            __ctrl.Add(productoColumn)
+            Dim numMovColumn As BoundColumn = Me.__BuildControl__control25()
+            __ctrl.Add(numMovColumn)
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlDatosProductos() As DataGrid
+            Dim __ctrl As New DataGrid()
+            Me.DatosProductos = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "DatosProductos"
+            __ctrl.Font.Names = New String() {"Verdana"}
+            __ctrl.Font.Size = FontUnit.XSmall
+            __ctrl.BackColor = System.Drawing.Color.White
+            __ctrl.AutoGenerateColumns = False
+            __ctrl.Width = New Unit(100.0R, UnitType.Percentage)
+            __ctrl.ShowFooter = True
+            __ctrl.HorizontalAlign = HorizontalAlign.Center
+            Me.__BuildControl__control2(__ctrl.ItemStyle)
+            Me.__BuildControl__control3(__ctrl.HeaderStyle)
+            Me.__BuildControl__control4(__ctrl.FooterStyle)
+            Me.__BuildControl__control5(__ctrl.Columns)
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlBusquedaProducto() As controles_busquedaajax_ascx
+            Dim __ctrl As New controles_busquedaajax_ascx()
+            Me.BusquedaProducto = __ctrl
+            __ctrl.InitializeAsUserControl(Me.Page)
+            __ctrl.ID = "BusquedaProducto"
+            __ctrl.Buscando = "Producto"
+            __ctrl.MetodoServicio = "BuscarProducto"
+            __ctrl.AnchoTXT = "300"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlBtnBuscar() As Button
+            Dim __ctrl As New Button()
+            Me.BtnBuscar = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            CType(__ctrl, IAttributeAccessor).SetAttribute("style", "visibility:hidden")
+            __ctrl.ID = "BtnBuscar"
+            __ctrl.Text = "Buscar Producto"
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControllblMensaje() As Label
+            Dim __ctrl As New Label()
+            Me.lblMensaje = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "lblMensaje"
+            __ctrl.ForeColor = System.Drawing.Color.Red
+            __ctrl.Font.Bold = True
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlBtnFinalizarVenta() As BtnVELLARO.BotonEnviar
+            Dim __ctrl As New BtnVELLARO.BotonEnviar()
+            Me.BtnFinalizarVenta = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "BtnFinalizarVenta"
+            __ctrl.Text = "Finalizar Venta"
+            __ctrl.TextoEnviando = "ESPERE..."
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlchkImprimirTicket() As CheckBox
+            Dim __ctrl As New CheckBox()
+            Me.chkImprimirTicket = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "chkImprimirTicket"
+            __ctrl.Text = "Imprimir Ticket"
+            __ctrl.Checked = True
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlpnlX() As Panel
+            Dim __ctrl As New Panel()
+            Me.pnlX = __ctrl
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "pnlX"
+            __ctrl.DefaultButton = "BtnBuscar"
+            Dim ctrlBusquedaProducto As controles_busquedaajax_ascx
+            Dim ctrlBtnBuscar As Button
+            Dim ctrlLblMensaje As Label
+            Dim ctrlBtnFinalizarVenta As BtnVELLARO.BotonEnviar
+            Dim ctrlChkImprimirTicket As CheckBox
+            Dim parser As IParserAccessor = __ctrl
+            parser.AddParsedSubObject(New LiteralControl(vbCrLf & StrDup(12, vbTab) & "            <table>" & vbCrLf & StrDup(13, vbTab) & "<tr>" & vbCrLf & StrDup(14, vbTab) & "<td align=""middle""><strong>PRODUCTO</strong></td>" & vbCrLf & StrDup(13, vbTab) & "</tr>" & vbCrLf & StrDup(13, vbTab) & "<tr>" & vbCrLf & StrDup(14, vbTab) & "<td vAlign=""center"" align=""middle"">"))
+            ctrlBusquedaProducto = Me.__BuildControlBusquedaProducto()
+            parser.AddParsedSubObject(ctrlBusquedaProducto)
+            ctrlBtnBuscar = Me.__BuildControlBtnBuscar()
+            parser.AddParsedSubObject(ctrlBtnBuscar)
+            parser.AddParsedSubObject(New LiteralControl("</td>" & vbCrLf & StrDup(13, vbTab) & "</tr>" & vbCrLf & StrDup(13, vbTab) & "<tr>" & vbCrLf & StrDup(13, vbTab) & "    <td valign=""center"" align=""center"">"))
+            ctrlLblMensaje = Me.__BuildControllblMensaje()
+            parser.AddParsedSubObject(ctrlLblMensaje)
+            parser.AddParsedSubObject(New LiteralControl("</td>" & vbCrLf & StrDup(13, vbTab) & "</tr>" & vbCrLf & StrDup(13, vbTab) & "<tr>" & vbCrLf & StrDup(14, vbTab) & "<td align=""middle""><font face=""Tahoma"" size=""1""><strong>Codigo de Barras</strong></font></td>" & vbCrLf & StrDup(13, vbTab) & "</tr>" & vbCrLf & StrDup(13, vbTab) & "<tr>" & vbCrLf & StrDup(14, vbTab) & "<td align=""middle"">"))
+            ctrlBtnFinalizarVenta = Me.__BuildControlBtnFinalizarVenta()
+            parser.AddParsedSubObject(ctrlBtnFinalizarVenta)
+            parser.AddParsedSubObject(New LiteralControl(vbCrLf & StrDup(14, vbTab) & "</td>" & vbCrLf & StrDup(13, vbTab) & "</tr>" & vbCrLf & StrDup(13, vbTab) & "<tr>" & vbCrLf & StrDup(14, vbTab) & "<td align=""middle"">"))
+            ctrlChkImprimirTicket = Me.__BuildControlchkImprimirTicket()
+            parser.AddParsedSubObject(ctrlChkImprimirTicket)
+            parser.AddParsedSubObject(New LiteralControl("</td>" & vbCrLf & StrDup(13, vbTab) & "</tr>" & vbCrLf & StrDup(12, vbTab) & "</table>" & vbCrLf & Space(63)))
+            Return __ctrl
+        End Function
+
+        <DebuggerNonUserCode()>
+        Private Function __BuildControlforma() As HtmlForm
+            Dim __ctrl As New HtmlForm()
+            Me.forma = __ctrl
+            __ctrl.ID = "forma"
+            __ctrl.Name = "forma"
+            CType(__ctrl, IAttributeAccessor).SetAttribute("onsubmit", "subm();")
+            __ctrl.Method = "post"
+            Dim ctrlIdenvalidar As HtmlInputHidden = Me.__BuildControlidenvalidar()
+            Dim parser As IParserAccessor = __ctrl
+            parser.AddParsedSubObject(ctrlIdenvalidar)
+            Dim ctrlIdenvalidar2 As HtmlInputHidden = Me.__BuildControlidenvalidar2()
+            parser.AddParsedSubObject(ctrlIdenvalidar2)
+            Dim ctrlAdaptador As HtmlInputHidden = Me.__BuildControladaptador()
+            parser.AddParsedSubObject(ctrlAdaptador)
+            Dim ctrlOpcion As HtmlInputHidden = Me.__BuildControlopcion()
+            parser.AddParsedSubObject(ctrlOpcion)
+            Dim ctrlScriptManager As AjaxControlToolkit.ToolkitScriptManager = Me.__BuildControlToolkitScriptManager1()
+            parser.AddParsedSubObject(ctrlScriptManager)
+            Dim ctrlTitulo As Label = Me.__BuildControlTitulo()
+            parser.AddParsedSubObject(ctrlTitulo)
+            Dim ctrlCTotal As TextBox = Me.__BuildControlCTotal()
+            parser.AddParsedSubObject(ctrlCTotal)
+            Dim ctrlCCantidad As TextBox = Me.__BuildControlCCantidad()
+            parser.AddParsedSubObject(ctrlCCantidad)
+            Dim ctrlCDescripcion As TextBox = Me.__BuildControlCDescripcion()
+            parser.AddParsedSubObject(ctrlCDescripcion)
+            Dim ctrlCPrecio As TextBox = Me.__BuildControlCPrecio()
+            parser.AddParsedSubObject(ctrlCPrecio)
+            Dim ctrlCImporte As TextBox = Me.__BuildControlCImporte()
+            parser.AddParsedSubObject(ctrlCImporte)
+            Dim ctrlCTipo As TextBox = Me.__BuildControlCTipo()
+            parser.AddParsedSubObject(ctrlCTipo)
+            Dim ctrlCCodigo As TextBox = Me.__BuildControlCCodigo()
+            parser.AddParsedSubObject(ctrlCCodigo)
+            Dim ctrlCNumMov As TextBox = Me.__BuildControlCNumMov()
+            parser.AddParsedSubObject(ctrlCNumMov)
+            Dim ctrlCProducto As TextBox = Me.__BuildControlCProducto()
+            parser.AddParsedSubObject(ctrlCProducto)
+            Dim ctrlCNumExhibidorProductos As TextBox = Me.__BuildControlCNumExhibidorProductos()
+            parser.AddParsedSubObject(ctrlCNumExhibidorProductos)
+            Dim ctrlCNumUsuario As TextBox = Me.__BuildControlCNumUsuario()
+            parser.AddParsedSubObject(ctrlCNumUsuario)
+            Dim ctrlCNumDespachador As TextBox = Me.__BuildControlCNumDespachador()
+            parser.AddParsedSubObject(ctrlCNumDespachador)
+            Dim ctrlCNumEs As TextBox = Me.__BuildControlCNumEs()
+            parser.AddParsedSubObject(ctrlCNumEs)
+            Dim ctrlCNumImpresora As TextBox = Me.__BuildControlCNumImpresora()
+            parser.AddParsedSubObject(ctrlCNumImpresora)
+            Dim ctrlCDisponibles As TextBox = Me.__BuildControlCDisponibles()
+            parser.AddParsedSubObject(ctrlCDisponibles)
+            Dim ctrlLUsuario As Label = Me.__BuildControlLUsuario()
+            parser.AddParsedSubObject(ctrlLUsuario)
+            Dim ctrlLblDespachador As Label = Me.__BuildControllblDespachador()
+            parser.AddParsedSubObject(ctrlLblDespachador)
+            Dim ctrlTxtDespachador As TextBox = Me.__BuildControltxtDespachador()
+            parser.AddParsedSubObject(ctrlTxtDespachador)
+            Dim ctrlBtnBuscarDespachador As Button = Me.__BuildControlbtnBuscarDespachador()
+            parser.AddParsedSubObject(ctrlBtnBuscarDespachador)
+            Dim ctrlLNombre As Label = Me.__BuildControlLNombre()
+            parser.AddParsedSubObject(ctrlLNombre)
+            Dim ctrlLSobreNombre As Label = Me.__BuildControlLSobreNombre()
+            parser.AddParsedSubObject(ctrlLSobreNombre)
+            Dim ctrlLblExhibidor As Label = Me.__BuildControllblExhibidor()
+            parser.AddParsedSubObject(ctrlLblExhibidor)
+            Dim ctrlLNingun As Label = Me.__BuildControlLNingun()
+            parser.AddParsedSubObject(ctrlLNingun)
+            Dim ctrlDatosProductos As DataGrid = Me.__BuildControlDatosProductos()
+            parser.AddParsedSubObject(ctrlDatosProductos)
+            Dim ctrlPnlX As Panel = Me.__BuildControlpnlX()
+            parser.AddParsedSubObject(ctrlPnlX)
+            __ctrl.SetRenderMethodDelegate(New RenderMethod(AddressOf Me.__Renderforma))
+            Return __ctrl
+        End Function
+
+        Private Sub __Renderforma(ByVal __w As HtmlTextWriter, ByVal parameterContainer As Control)
+            __w.Write(vbCrLf & vbTab & vbTab & vbCrLf & StrDup(3, vbTab))
+            If Session("mensaje") = "1" Then
+                __w.Write("<script language=""javascript""> " & vbCrLf & vbTab & "var direccion,pag;" & vbCrLf & " " & vbTab & "var xMax = screen.width, yMax = screen.height;" & vbCrLf & " " & vbTab & "var xOffset = (xMax - 400)/2, yOffset = (yMax - 300)/2; " & vbTab & vbCrLf & "      direccion=""mensaje1=")
+                __w.Write(Session("mensaje1"))
+                __w.Write("&mensaje2=")
+                __w.Write(Session("mensaje2"))
+                __w.Write("&mensaje3=")
+                __w.Write(Session("mensaje3"))
+                __w.Write("&mensaje4=")
+                __w.Write(Session("mensaje4"))
+                __w.Write(""";" & vbCrLf & "      pag=window.showModalDialog('/privivan/comunes/mensajes.asp?'+direccion,'message','dialogHeight: 290px; dialogWidth: 350px; dialogTop: 150px; dialogLeft: 150px; edge: Sunken; center: Yes; help: No; resizable: No; status: No;'); " & vbCrLf & "</script>")
+                Session("mensaje") = ""
+                Session("mensaje1") = ""
+                Session("mensaje2") = ""
+                Session("mensaje3") = ""
+                Session("mensaje4") = ""
+            End If
+            parameterContainer.Controls(0).RenderControl(__w)
+            __w.Write(vbCrLf)
+            parameterContainer.Controls(1).RenderControl(__w)
+            __w.Write(vbCrLf)
+            parameterContainer.Controls(2).RenderControl(__w)
+            __w.Write(vbCrLf)
+            parameterContainer.Controls(3).RenderControl(__w)
+            Me.WriteUTF8ResourceString(__w, 0, 1003, True)
+            parameterContainer.Controls(4).RenderControl(__w)
+            __w.Write("    " & vbCrLf & StrDup(3, vbTab) & "<table width=""100%"" align=""center"">" & vbCrLf & StrDup(4, vbTab) & "<tr>" & vbCrLf & StrDup(5, vbTab) & "<td align=""center"">")
+            parameterContainer.Controls(5).RenderControl(__w)
+            __w.Write("</td>" & vbCrLf & StrDup(4, vbTab) & "</tr>" & vbCrLf & StrDup(4, vbTab) & "<tr>" & vbCrLf & StrDup(5, vbTab) & "<td vAlign=""top"" align=""middle"">" & vbCrLf & StrDup(6, vbTab) & "<!--Empieza el Contenido-->" & vbCrLf & StrDup(6, vbTab) & "<table class=""TablaAncha"">" & vbCrLf & StrDup(7, vbTab) & "<tr style=""DISPLAY: none"">" & vbCrLf & StrDup(8, vbTab) & "<td>")
+            parameterContainer.Controls(6).RenderControl(__w)
+            __w.Write("<br />" & vbCrLf & StrDup(9, vbTab))
+            parameterContainer.Controls(7).RenderControl(__w)
+            parameterContainer.Controls(8).RenderControl(__w)
+            parameterContainer.Controls(9).RenderControl(__w)
+            parameterContainer.Controls(10).RenderControl(__w)
+            parameterContainer.Controls(11).RenderControl(__w)
+            parameterContainer.Controls(12).RenderControl(__w)
+            parameterContainer.Controls(13).RenderControl(__w)
+            parameterContainer.Controls(14).RenderControl(__w)
+            __w.Write(vbCrLf & StrDup(9, vbTab))
+            parameterContainer.Controls(15).RenderControl(__w)
+            parameterContainer.Controls(16).RenderControl(__w)
+            parameterContainer.Controls(17).RenderControl(__w)
+            __w.Write(vbCrLf & StrDup(9, vbTab))
+            parameterContainer.Controls(18).RenderControl(__w)
+            __w.Write(vbCrLf & StrDup(9, vbTab))
+            parameterContainer.Controls(19).RenderControl(__w)
+            __w.Write(vbCrLf & StrDup(9, vbTab))
+            parameterContainer.Controls(20).RenderControl(__w)
+            Me.WriteUTF8ResourceString(__w, 1003, 363, True)
+            parameterContainer.Controls(21).RenderControl(__w)
+            __w.Write("</font></td>" & vbCrLf & StrDup(10, vbTab) & "</tr>" & vbCrLf & StrDup(10, vbTab) & "<tr>" & vbCrLf & StrDup(11, vbTab) & "<td colspan=""2"">" & vbCrLf & StrDup(12, vbTab) & "<table class=""TablaAngosta"">" & vbCrLf & StrDup(13, vbTab) & "<tr>" & vbCrLf & StrDup(14, vbTab) & "<td height=""19"">")
+            parameterContainer.Controls(22).RenderControl(__w)
+            __w.Write("</td>" & vbCrLf & StrDup(14, vbTab) & "<td height=""19"">")
+            parameterContainer.Controls(23).RenderControl(__w)
+            __w.Write("&nbsp;")
+            parameterContainer.Controls(24).RenderControl(__w)
+            __w.Write("</td>" & vbCrLf & StrDup(14, vbTab) & "<td></td>" & vbCrLf & StrDup(14, vbTab) & "<td></td>" & vbCrLf & StrDup(13, vbTab) & "</tr>" & vbCrLf & StrDup(13, vbTab) & "<tr>" & vbCrLf & StrDup(14, vbTab) & "<td colspan=""2"">")
+            parameterContainer.Controls(25).RenderControl(__w)
+            __w.Write("&nbsp;")
+            parameterContainer.Controls(26).RenderControl(__w)
+            __w.Write("</td>" & vbCrLf & StrDup(14, vbTab) & "<td >&nbsp;</td>" & vbCrLf & StrDup(14, vbTab) & "<td>")
+            parameterContainer.Controls(27).RenderControl(__w)
+            Me.WriteUTF8ResourceString(__w, 1366, 341, True)
+            parameterContainer.Controls(28).RenderControl(__w)
+            parameterContainer.Controls(29).RenderControl(__w)
+            Me.WriteUTF8ResourceString(__w, 1707, 418, True)
+            parameterContainer.Controls(30).RenderControl(__w)
+            __w.Write(" " & vbCrLf & StrDup(12, vbTab) & "        </td>" & vbCrLf & StrDup(12, vbTab) & "    </tr>" & vbCrLf & StrDup(12, vbTab) & "</table>" & vbCrLf & StrDup(8, vbTab) & "</td>" & vbCrLf & StrDup(7, vbTab) & "</tr>" & vbCrLf & StrDup(6, vbTab) & "</table>" & vbCrLf & StrDup(6, vbTab) & "<!--Termina el Contenido--></td>" & vbCrLf & StrDup(4, vbTab) & "</tr>" & vbCrLf & StrDup(3, vbTab) & "</table>" & vbCrLf & vbTab & vbTab)
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Private Sub __BuildControlTree(ByVal __ctrl As gasolinera_operacion_puntoventa_punto_venta_aceites_aspx)
+            Me.InitializeCulture()
+            Dim ctrlMensaje As BunnyBear.msgBox = Me.__BuildControlMensaje()
+            Dim ctrlForma As HtmlForm
+            Dim parser As IParserAccessor = __ctrl
+            parser.AddParsedSubObject(ctrlMensaje)
+            ctrlForma = Me.__BuildControlforma()
+            parser.AddParsedSubObject(ctrlForma)
+            __ctrl.SetRenderMethodDelegate(New RenderMethod(AddressOf Me.__Render__control1))
+        End Sub
+
+        Private Sub __Render__control1(ByVal __w As HtmlTextWriter, ByVal parameterContainer As Control)
+            Me.WriteUTF8ResourceString(__w, 2125, 445, True)
+            Dim idenvalidar As String = CStr(Session("idenvalidar"))
+            Dim conex As SqlConnection = Nothing
+            Dim cmd As New SqlCommand()
+            Dim rs As SqlDataReader = Nothing
+            Dim tempor As String = CStr(Application("Conexion"))
+            Dim query As String
+            Dim cortecademo As String
+            Dim menu_centros As String
+            Dim bandfacturacion, bandempresas, bandmodificafact, bandconsumos, bandbuscar As Boolean
+            Dim bandhojaretiro, bandcancelahojaretiro, bandimpresora, bandcancelayretira, bandcartas As Boolean
+            Dim bandgillete, bandrevision, bandpuntoventa, bandpagocuenta, bandcancpagocuenta As Boolean
+            Dim bandmodificacartas, bandclientes, bandparrilleros, bandarmado, bandrepgasolinera As Boolean
+            Dim bandconsultacobranza, bandcorte, bandasignar, bandautorizacobr, bandranetmex As Boolean
+            Dim bandmodifconsumos, bandcancelacion, bandfactempresa, bandrepfactempresa, bandcortespv As Boolean
+            Dim bandauditorias, bandrecuperacosto, bandrepmovcliente, bandconsultarifas, bandelaboraciondeproductos As Boolean
+            Dim bandfacturacion_snmx, bandfacturacion_enlance, bandrecepbonos, bandrecepcionbonos, bandfacturacion_universal As Boolean
+            Dim bandreimppv, bandimportar, bandcambprec, bandbonos, bandfacturassinimpuesto As Boolean
+            Dim bandrentafacturacion, bandcancfactl, bandfacturacionl, bandrepfacturasl, bandautoservicio As Boolean
+            Dim bandadmonestaciones, bandconsultas, bandconsultafacturas, bandfacturacion_pvmex As Boolean
+            Dim really_centrosradec, centros, puedeimprimir As Boolean
+
+            query = ""
+            cortecademo = ""
+            bandfacturacion = False
+            bandempresas = False
+            bandmodificafact = False
+            bandconsumos = False
+            bandbuscar = False
+            bandhojaretiro = False
+            bandcancelahojaretiro = False
+            bandimpresora = False
+            bandcancelayretira = False
+            bandcartas = False
+            bandgillete = False
+            bandrevision = False
+            bandpuntoventa = False
+            bandpagocuenta = False
+            bandcancpagocuenta = False
+            bandmodificacartas = False
+            bandclientes = False
+            bandparrilleros = False
+            bandarmado = False
+            bandconsultacobranza = False
+            bandcorte = False
+            really_centrosradec = False
+            puedeimprimir = False
+            bandfactempresa = False
+            bandrepfactempresa = False
+            bandcortespv = False
+            bandauditorias = False
+            bandasignar = False
+            bandautorizacobr = False
+            bandranetmex = False
+            bandmodifconsumos = False
+            bandcancelacion = False
+            bandfacturacion_pvmex = False
+            bandrecuperacosto = False
+            bandrepmovcliente = False
+            bandconsultarifas = False
+            bandelaboraciondeproductos = False
+            bandfacturacion_snmx = False
+            bandfacturacion_enlance = False
+            bandrecepbonos = False
+            bandrecepcionbonos = False
+            bandbonos = False
+            bandfacturacion_universal = False
+            bandfacturassinimpuesto = False
+            bandrentafacturacion = False
+            bandcancfactl = False
+            bandfacturacionl = False
+            bandrepfacturasl = False
+            bandautoservicio = False
+            bandreimppv = False
+            bandimportar = False
+            bandcambprec = False
+            bandrepgasolinera = False
+            centros = False
+            bandadmonestaciones = False
+            bandconsultas = False
+            bandconsultafacturas = False
+
+            conex = New SqlConnection(tempor)
+            conex.Open()
+            cmd.Connection = conex
+            query = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusuario=TopcionesAut.numusuario where identificador=@identificador"
+            cmd.CommandText = query
+            cmd.Parameters.AddWithValue("@identificador", If(idenvalidar, ""))
+            rs = cmd.ExecuteReader()
+
+            While rs.Read()
+                Select Case rs("opcion")
+                    Case "11"
+                        bandfacturacion = True
+                    Case "12"
+                        bandempresas = True
+                    Case "13"
+                        bandmodificafact = True
+                    Case "14"
+                        bandconsumos = True
+                    Case "15"
+                        bandbuscar = True
+                    Case "31"
+                        bandhojaretiro = True
+                    Case "32"
+                        bandcancelahojaretiro = True
+                    Case "93"
+                        bandimpresora = True
+                    Case "33"
+                        bandcancelayretira = True
+                    Case "34"
+                        bandcartas = True
+                    Case "21"
+                        bandgillete = True
+                    Case "22"
+                        bandrevision = True
+                    Case "23"
+                        bandpuntoventa = True
+                    Case "24"
+                        bandpagocuenta = True
+                    Case "25"
+                        bandcancpagocuenta = True
+                    Case "41"
+                        bandmodificacartas = True
+                    Case "42"
+                        bandclientes = True
+                    Case "43"
+                        bandparrilleros = True
+                    Case "44"
+                        bandarmado = True
+                    Case "69"
+                        bandrepgasolinera = True
+                    Case "95"
+                        bandconsultacobranza = True
+                    Case "53"
+                        bandcorte = True
+                    Case "91"
+                        bandasignar = True
+                    Case "101"
+                        bandautorizacobr = True
+                    Case "139"
+                        bandranetmex = True
+                    Case "65"
+                        bandmodifconsumos = True
+                    Case "67"
+                        bandcancelacion = True
+                    Case "111"
+                        bandfactempresa = True
+                    Case "112"
+                        bandrepfactempresa = True
+                    Case "113"
+                        bandcortespv = True
+                    Case "114"
+                        bandauditorias = True
+                    Case "57"
+                        bandrecuperacosto = True
+                    Case "59"
+                        bandrepmovcliente = True
+                    Case "61"
+                        bandconsultarifas = True
+                    Case "63"
+                        bandelaboraciondeproductos = True
+                    Case "73"
+                        bandfacturacion_snmx = True
+                    Case "75"
+                        bandfacturacion_enlance = True
+                    Case "77"
+                        bandrecepbonos = True
+                    Case "79"
+                        bandrecepcionbonos = True
+                    Case "133"
+                        bandfacturacion_universal = True
+                    Case "131"
+                        bandreimppv = True
+                    Case "135"
+                        bandimportar = True
+                    Case "137"
+                        bandcambprec = True
+                    Case "99"
+                        bandbonos = True
+                    Case "81"
+                        bandfacturassinimpuesto = True
+                    Case "83"
+                        bandrentafacturacion = True
+                    Case "85"
+                        bandcancfactl = True
+                    Case "87"
+                        bandfacturacionl = True
+                    Case "89"
+                        bandrepfacturasl = True
+                    Case "130"
+                        bandautoservicio = True
+                    Case "127"
+                        bandadmonestaciones = True
+                    Case "129"
+                        bandconsultas = True
+                    Case "150"
+                        bandconsultafacturas = True
+                    Case "107"
+                        bandfacturacion_pvmex = True
+                End Select
+            End While
+            rs.Close()
+
+            'Abrimos el TEstaciones y obtenemos el campo OpcionesEstacion para conocer si es cortes por PC'
+            query = "Select Top 1 Opcion = SUBSTRING(OpcionesEstacion, 5, 1) From TEstaciones Where NumEs > 0"
+            cmd.CommandText = query
+            rs = cmd.ExecuteReader()
+            While rs.Read()
+                If rs("Opcion") = "1" Then
+                    cortecademo = "1"
+                    'Guardamos en la sessio
+                    Session("cortesPC") = "1"
+                Else
+                    cortecademo = "0"
+                    Session("cortesPC") = "0"
+                End If
+            End While
+            rs.Close()
+
+            'Abrimos el TEstaciones y obtenemos el campo OpcionesEstacion para conocer si se factura manual o el boton de avanzar'
+            query = "Select Top 1 Opcion = SUBSTRING(OpcionesEstacion, 7, 1) From TEstaciones Where NumEs > 0"
+            query = "Select Top 1 FE     = SUBSTRING(Valor           ,13, 1) From TConfiguracion Where Variable = 'CodigoProducto'"
+            Session("FacturacionElectronica") = "0"
+            cmd.CommandText = query
+            rs = cmd.ExecuteReader()
+            While rs.Read()
+                If rs("FE") = "1" Or rs("FE") = "2" Then
+                    Session("FacturacionElectronica") = "1"
+                    If rs("FE") = "1" Then
+                        Session("MetodoFacturacionE") = "BUZONFISCAL"
+                    Else
+                        Session("MetodoFacturacionE") = "" '>PAC Adicional
+                    End If
+                Else
+                    Session("FacturacionElectronica") = "0"
+                    Session("MetodoFacturacionE") = "" '>PAC Adicional
+                End If
+            End While
+            rs.Close()
+
+            query = "Select ModoDeDespacho = LTrim(RTrim(Valor)) From TConfiguracion Where LTrim(RTrim(Variable)) = 'ModoDeDespacho'"
+            cmd.CommandText = query
+            rs = cmd.ExecuteReader()
+            While rs.Read()
+                If rs("ModoDeDespacho") = "0" Then
+                    really_centrosradec = False
+                Else
+                    really_centrosradec = True
+                End If
+            End While
+            rs.Close()
+
+            menu_centros = ""
+            query = "Select Descripcion, IPClientes, NumCentro from TCentrosSelvoto Where NumCentro > 0 and Descripcion <> 'BORRADO.'"
+            cmd.CommandText = query
+            rs = cmd.ExecuteReader()
+            'Este cliclo es para obtener los centros existentes en el Concentrador
+            While rs.Read()
+                menu_centros = menu_centros & "aI(""text=" & Trim(CStr(rs("Descripcion"))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(CStr(rs("NumCentro"))) & ";"");"
+                centros = True
+            End While
+
+            puedeimprimir = True
+            If Not bandrepgasolinera And Not bandconsultacobranza And bandempresas And Not bandcorte And bandauditorias Then
+                puedeimprimir = False
+            End If
+
+            rs.Close()
+            conex.Close()
+
+            Me.WriteUTF8ResourceString(__w, 2570, 2127, False)
+            If bandconsultas Then
+                __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
+            End If
+            __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/reportes.gif;showmenu=Reportes;text=Reportes;"");" & vbCrLf)
+            If bandconsultafacturas Or bandfacturacion_snmx Or bandrecepcionbonos Or bandbonos Or bandfacturacion_universal Or bandfacturassinimpuesto Or bandrentafacturacion Or bandcancfactl Or bandfacturacionl Or bandrepfacturasl Then
+                __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/facturacion.gif;showmenu=Facturacion;text=Facturación;"");" & vbCrLf)
+            End If
+            If bandfacturacion_snmx Or bandfacturacion_enlance Or bandrecepbonos Or bandrecepcionbonos Or bandfacturassinimpuesto Or bandrentafacturacion Or bandcancfactl Or bandfacturacionl Or bandrepfacturasl Then
+                __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/facturacionempresas.gif;showmenu=Facturacion Empresas;text=Facturación Empresas;"");" & vbCrLf)
+            End If
+            __w.Write(vbCrLf & "aI(""showmenu=Vales;text=Vales;"");" & vbCrLf & "aI(""showmenu=Modulos;text=Modulos;"");" & vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Operacion"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
+            If bandmodificafact Then
+                __w.Write(vbCrLf & "aI(""text=Ventas Basadas en Ticket;url=/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets.aspx;"");" & vbCrLf)
+                If centros Then
+                    __w.Write(vbCrLf & "aI(""text=Ventas Basadas en Ticket a Centros;url=/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1;"");" & vbCrLf)
+                End If
+                __w.Write(vbCrLf & "aI(""text=Ventas Manuales;url=/privivan/gasolinera/operacion/ventascombustibles/ventas_combustibles.aspx;"");" & vbCrLf)
+                If centros Then
+                    __w.Write(vbCrLf & "aI(""text=Ventas Manuales a Centros;url=/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1&M=1;"");" & vbCrLf)
+                End If
+                __w.Write(vbCrLf & "aI(""text=Abonos Masivos;url=/privivan/gasolinera/operacion/ventascombustibles/abonos_masivos.aspx;"");" & vbCrLf)
+            End If
+            If bandfacturacionl Then
+                __w.Write(vbCrLf & "aI(""text=Pagos a la Cuenta;url=/privivan/gasolinera/operacion/pagocuenta/pagos_cuenta.aspx;"");" & vbCrLf)
+            End If
+            If bandcancfactl Then
+                __w.Write(vbCrLf & "aI(""text=Canc. de Pagos a la Cuenta;url=/privivan/gasolinera/operacion/pagocuenta/canc_pagos_cuenta.aspx;"");" & vbCrLf)
+            End If
+            If bandfacturacion_pvmex Then
+                Me.WriteUTF8ResourceString(__w, 4697, 384, True)
+            End If
+            If bandpuntoventa Then
+                Me.WriteUTF8ResourceString(__w, 5081, 350, True)
+            End If
+            If bandcorte And cortecademo = "0" Then
+                Me.WriteUTF8ResourceString(__w, 5431, 340, True)
+            End If
+            If bandcorte And cortecademo = "1" Then
+                Me.WriteUTF8ResourceString(__w, 5771, 680, True)
+            End If
+            If bandautorizacobr Then
+                __w.Write(vbCrLf & "aI(""text=ReImpresion Tickets;url=/privivan/gasolinera/operacion/reimpresion_tickets/reimpresion_tickets.aspx;"");" & vbCrLf)
+            End If
+            If bandranetmex Then
+                __w.Write(vbCrLf & "aI(""text=Transaccion de Pago Electronico;url=/privivan/gasolinera/operacion/transaccionespagoelectronico/estatus_transacciones_pagoelectronico.aspx;"");" & vbCrLf)
+            End If
+            If bandadmonestaciones Then
+                Me.WriteUTF8ResourceString(__w, 6451, 333, True)
+            End If
+            If bandmodifconsumos Then
+                __w.Write(vbCrLf & "aI(""text=Finalizar Manualmente una Venta;url=/privivan/gasolinera/operacion/manualmente/manualmente.aspx;"");" & vbCrLf)
+            End If
+            If bandcorte And really_centrosradec Then
+                __w.Write(vbCrLf & "aI(""text=Despachadores en Posiciones de Carga;url=/privivan/gasolinera/operacion/despachadoresenPC/despachadoresenPC.aspx;"");" & vbCrLf)
+            End If
+            If bandcancelacion And Not bandcancelacion Then
+                __w.Write(vbCrLf & "aI(""text=Autoservicio;url=/privivan/gasolinera/operacion/autoservicio/autoservicio.aspx?idenvalidar=")
+                __w.Write(Session("idenvalidar"))
+                __w.Write(";"");" & vbCrLf)
+            End If
+            Me.WriteUTF8ResourceString(__w, 6784, 1038, True)
+            If bandrecuperacosto Then
+                __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/empresas2.gif;text=Empresa;url=/privivan/reportes/repempresas/listar_empresas.aspx;"");" & vbCrLf)
+            End If
+            If bandrepmovcliente Then
+                __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/estacion2.gif;text=Gasolinera;url=/privivan/reportes/repgasolinera/reportes_gasolinera.aspx;"");" & vbCrLf & "aI(""text=Credito y Debito;url=/privivan/reportes/repgasolinera/reportes_general_empresas.aspx;"");" & vbCrLf)
+                __w.Write(menu_centros)
+                __w.Write(vbCrLf & "aI(""text=Personalizados;url=/privivan/reportes/reportespersonalizados/reportes_personalizados.aspx;"");" & vbCrLf & "aI(""text=Especiales;url=/privivan/reportes/reportesespeciales/reportes_especiales.aspx;"");" & vbCrLf)
+            End If
+            If bandconsultarifas Then
+                __w.Write(vbCrLf & "aI(""text=Listados;url=/privivan/reportes/listados/listados.aspx;"");" & vbCrLf)
+            End If
+            If bandcambprec Then
+                __w.Write(vbCrLf & "aI(""text=Vales;url=/privivan/reportes/repvales/reportes_vales.aspx;"");" & vbCrLf)
+            End If
+            If bandelaboraciondeproductos Then
+            End If
+            If bandrepfacturasl Then
+                __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/facturas.gif;text=Facturas;url=/privivan/reportes/facturas/reportes_facturas.aspx;"");" & vbCrLf)
+            End If
+            __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Facturacion"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
+            If bandrecepcionbonos Then
+                __w.Write(vbCrLf & "aI(""text=Factura Rapida;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=4;"");" & vbCrLf)
+            End If
+            If bandbonos Then
+                __w.Write(vbCrLf & "aI(""text=Factura Tickets;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=5;"");" & vbCrLf)
+            End If
+            If bandconsultafacturas Then
+                __w.Write(vbCrLf & "aI(""text=Factura PV;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=8;"");" & vbCrLf)
+            End If
+            If bandrepmovcliente Then
+                __w.Write(vbCrLf & "aI(""text=Reporte para Factura Mensual;url=/privivan/facturacion/factura_mensual/factura_mensual.aspx;"");" & vbCrLf)
+            End If
+            If bandrentafacturacion Then
+                __w.Write(vbCrLf & "aI(""text=ReImpresion Facturas;url=/privivan/facturacion/reimpresion/reimpresion.aspx;"");" & vbCrLf)
+            End If
+            If bandfacturacionl Then
+                __w.Write(vbCrLf & vbTab & "aI(""text=Pagos a Facturas;url=/privivan/facturacion/pagosfacturas/pagos_facturas.aspx;"");" & vbCrLf)
+            End If
+            If bandfacturacion_snmx Or bandfacturacion_enlance Or bandrecepbonos Or bandrecepcionbonos Or bandbonos Or bandfacturassinimpuesto Or bandrentafacturacion Or bandcancfactl Or bandfacturacionl Or bandrepfacturasl Then
+                Me.WriteUTF8ResourceString(__w, 7822, 456, True)
+            End If
+            If bandfacturassinimpuesto Then
+                __w.Write(vbCrLf & "aI(""text=Modificar Facturas;url=/privivan/facturacion/modifica_facturas/modifica_facturas.aspx;"");" & vbCrLf)
+            End If
+            __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Facturacion Empresas"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
+            If bandrecepbonos Then
+                Me.WriteUTF8ResourceString(__w, 8278, 289, True)
+            End If
+            If bandfacturacion_enlance Then
+                __w.Write(vbCrLf & "aI(""text=Factura Deposito;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=2;"");" & vbCrLf & "aI(""text=Factura Debito PrePagada;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=7;"");" & vbCrLf)
+            End If
+            If bandfacturacion_snmx Then
+                __w.Write(vbCrLf & "aI(""text=Factura Contado;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=1;"");" & vbCrLf)
+            End If
+            If bandfacturacion_snmx Or bandrecepbonos Then
+                __w.Write(vbCrLf & "aI(""text=Facturación Automatica;url=/privivan/facturacion/factura_automatica/factura_automatica.aspx;"");" & vbCrLf)
+            End If
+            __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Vales"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
+            If bandreimppv Or bandfacturacion_universal Or bandimportar Or bandcambprec Then
+                __w.Write(vbCrLf & "aI(""text=Consultar Vales;url=/privivan/vales/consultar_vales.aspx;"");" & vbCrLf)
+            End If
+            If bandreimppv Then
+                __w.Write(vbCrLf & "aI(""text=Crear Vales;url=/privivan/vales/crear_vales.aspx;"");" & vbCrLf)
+            End If
+            If bandreimppv Then
+                __w.Write(vbCrLf & "aI(""text=Imprimir Vales;url=/privivan/vales/imprimir_vales.aspx;"");" & vbCrLf)
+            End If
+            If bandfacturacion_universal Then
+                __w.Write(vbCrLf & "aI(""text=Factura Vales;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=9;"");" & vbCrLf)
+            End If
+            If bandimportar Then
+                __w.Write(vbCrLf & "aI(""text=Cambiar Estado de Vales;url=/privivan/vales/estado_vales.aspx;"");" & vbCrLf)
+            End If
+            If bandcambprec Then
+                __w.Write(vbCrLf & "aI(""text=Caducar Vales;url=/privivan/vales/caducar_vales.aspx;"");" & vbCrLf)
+            End If
+            If bandcambprec Then
+                __w.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
+            End If
+            Me.WriteUTF8ResourceString(__w, 8567, 1305, False)
+            Me.WriteUTF8ResourceString(__w, 9872, 929, True)
+            parameterContainer.Controls(0).RenderControl(__w)
+            __w.Write("<br />" & vbCrLf & vbTab & vbTab & "<br />" & vbCrLf & vbTab & vbTab)
+            parameterContainer.Controls(1).RenderControl(__w)
+            __w.Write(vbCrLf & vbTab & vbTab & "<script>" & vbCrLf & vbTab & vbTab & vbCrLf & vbTab & vbTab & "</script>" & vbCrLf & vbTab & "</body>" & vbCrLf & "</HTML>")
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Protected Overrides Sub FrameworkInitialize()
+            MyBase.FrameworkInitialize()
+            Me.SetStringResourcePointer(__stringResource, 0)
+            Me.__BuildControlTree(Me)
+            Me.AddWrappedFileDependencies(__fileDependencies)
+            Me.Request.ValidateInput()
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Public Overrides Function GetTypeHashCode() As Integer
+            Return 467632572
+        End Function
+
+        <DebuggerNonUserCode()>
+        Public Overridable Function BeginProcessRequest(ByVal context As System.Web.HttpContext, ByVal cb As System.AsyncCallback, ByVal data As Object) As System.IAsyncResult Implements System.Web.IHttpAsyncHandler.BeginProcessRequest
+            Return Me.AspCompatBeginProcessRequest(context, cb, data)
+        End Function
+
+        <DebuggerNonUserCode()>
+        Public Overridable Sub EndProcessRequest(ByVal ar As System.IAsyncResult) Implements System.Web.IHttpAsyncHandler.EndProcessRequest
+            Me.AspCompatEndProcessRequest(ar)
+        End Sub
+
+        <DebuggerNonUserCode()>
+        Public Overrides Sub ProcessRequest(ByVal context As System.Web.HttpContext)
+            MyBase.ProcessRequest(context)
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,131 @@
+Option Strict On
+Option Explicit On
+
+Partial Public Class listar_exhibidores
+
+    '''<summary>
+    '''idenvalidar control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents idenvalidar As Global.System.Web.UI.HtmlControls.HtmlInputHidden
+
+    '''<summary>
+    '''idenvalidar2 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents idenvalidar2 As Global.System.Web.UI.HtmlControls.HtmlInputHidden
+
+    '''<summary>
+    '''adaptador control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents adaptador As Global.System.Web.UI.HtmlControls.HtmlInputHidden
+
+    '''<summary>
+    '''opcion control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents opcion As Global.System.Web.UI.HtmlControls.HtmlInputHidden
+
+    '''<summary>
+    '''Mensaje control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents Mensaje As Global.BunnyBear.msgBox
+
+    '''<summary>
+    '''Titulo control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents Titulo As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''CNumExhibidorProducto control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CNumExhibidorProducto As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''CDescripcion control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CDescripcion As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''CNumUsuario control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CNumUsuario As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''CNumEs control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents CNumEs As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''LUsuario control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents LUsuario As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''DatosExhibidor control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents DatosExhibidor As Global.System.Web.UI.WebControls.DataGrid
+
+    '''<summary>
+    '''BtnAlta control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents BtnAlta As Global.System.Web.UI.WebControls.Button
+
+    '''<summary>
+    '''forma control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents forma As Global.System.Web.UI.HtmlControls.HtmlForm
+End Class

@@ -1,0 +1,8 @@
+Partial Class consulta_empresa_remoto 
+    Inherits remoto.selvoto_remoto
+
+#Region " Código generado por el Diseñador de Web Forms "
+
+#End Region
+
+End Class

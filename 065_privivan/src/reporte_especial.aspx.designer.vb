@@ -1,0 +1,7 @@
+Option Strict On
+Option Explicit On
+
+
+Partial Public Class reporte_especial
+
+End Class

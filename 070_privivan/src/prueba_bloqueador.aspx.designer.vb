@@ -1,0 +1,14 @@
+Option Strict On
+Option Explicit On
+
+Partial Public Class prueba_bloqueador
+
+    '''<summary>
+    '''Control Form1.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents Form1 As Global.System.Web.UI.HtmlControls.HtmlForm
+End Class
