@@ -24,7 +24,7 @@ Public Module Codificar
         Return Resultado
     End Function
 
-    Public Function QuitarCambioDeLinea(ByVal Cadena As String, ByVal Sql As String) As String
+    Public Function QuitarCambioDeLinea(ByVal Cadena As String, Optional ByVal Sql As String = "") As String
         Dim Resultado As String = Replace(Cadena, Chr(10), " ") & "&sql=" & Sql
         Resultado = Resultado.Replace("<", "[").Replace(">", "]").Replace("#", "-")
         Return Resultado

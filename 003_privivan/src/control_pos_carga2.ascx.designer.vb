@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 
-Partial Class controles_control_pos_carga2
+Partial Public Class controles_control_pos_carga2
 
     '''<summary>
     '''Control lblNow.

@@ -3,7 +3,6 @@ Imports System.Web.UI.WebControls
 Imports System.Web.UI.HtmlControls
 Imports System.Convert
 Imports System.Math
-Imports System.String
 Imports System.Web.HttpContext
 
 Partial Public Class factura_vales
@@ -91,7 +90,7 @@ Partial Public Class factura_vales
         Try
             MiSQL = "Select NumEs, IVA=(Select IVA From TEstaciones Where NumEs = TEstacionesTrabajo.NumEs) From TEstacionesTrabajo " _
                 & "Where Identificador = '" & Session("adaptador") & "'"
-            CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+            CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             CMDLocal.CommandText = MiSQL
             RsLocal = CMDLocal.ExecuteReader()
             RsLocal.Read()
@@ -108,7 +107,7 @@ Partial Public Class factura_vales
             Dim Ds As New DataSet
             Try
                 MiSQL = "Select TiposProductos From TUsuarios Where NumUsuario = @NumUsuario"
-                CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+                CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 CMDLocal.CommandText = MiSQL
                 CMDLocal.Parameters.Clear()
                 CMDLocal.Parameters.AddWithValue("@NumUsuario", CNumUsuario.Text)
@@ -143,7 +142,7 @@ Partial Public Class factura_vales
 
             Try
                 MiSQL = "Select Comentario From TComentarios Where  NumComentario = 3 and Cancelado = 0"
-                CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+                CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 CMDLocal.CommandText = MiSQL
                 RsLocal = CMDLocal.ExecuteReader()
                 RsLocal.Read()
@@ -169,7 +168,7 @@ Partial Public Class factura_vales
                 MiSQL = "Select NumEmpresa, RazonSocial, Siglas, RFC, FechaUltFact, TipoPagoDefault, NumCtaPagoDefault, TipoEmpresa," _
                     & "Direccion=LTrim(RTrim(Direccion))+' '+LTrim(RTrim(Colonia))+', '+Ciudad+' '+(Select Descripcion From TEstados Where Estado = TEmpresas.Estado) From TEmpresas " _
                      & "Where NumEmpresa = @NumEmpresa"
-                CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+                CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 CMDLocal.CommandText = MiSQL
                 CMDLocal.Parameters.Clear()
                 CMDLocal.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
@@ -200,7 +199,7 @@ Partial Public Class factura_vales
                     & "NumSerie = (Select NumSerie2 From TEstacionesTrabajo Where Identificador = '" & Session("adaptador") & "')) and " _
                     & "NumSerie > 0 and " _
                     & "(SerieElectronica = 0 or (SerieElectronica = " & Session("FacturacionElectronica").ToString & " and MetodoFacturacionE like '%" & Session("MetodoFacturacionE") & "%'))"
-                CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+                CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 CMDLocal.CommandText = MiSQL
                 RsLocal = CMDLocal.ExecuteReader()
                 DropNumSerie.DataTextField = "Descripcion"
@@ -251,7 +250,7 @@ Partial Public Class factura_vales
             'Obtiene el ValeInicial
             Try
                 MiSQL = "Select isnull(Max(NumVale), 0) as ValeInicial From TVales Where estadovale>=4 and	TipoVale = " & CType(Me.DatosFactura.Items(Me.DatosFactura.Items.Count - 1).FindControl("CProducto"), DropDownList).SelectedItem.Value.ToString.Split("#"c)(0)
-                CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+                CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 CMDLocal.CommandText = MiSQL
                 RsLocal = CMDLocal.ExecuteReader()
                 RsLocal.Read()
@@ -311,7 +310,7 @@ Partial Public Class factura_vales
         Try
             MiSQL = "Select NumSerie, Descripcion, NumFacturaSerie From TSeriesFact " _
                 & "Where NumSerie = " & Session("NumSerie1")
-            CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+            CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             CMDLocal.CommandText = MiSQL
             RsLocal = CMDLocal.ExecuteReader()
             RsLocal.Read()
@@ -330,7 +329,7 @@ Partial Public Class factura_vales
             'Obtiene el ValeInicial
             Try
                 MiSQL = "Select isnull(Max(NumVale), 0) as ValeInicial From TVales Where estadovale>=4 and	TipoVale = " & CType(Me.DatosFactura.Items(Me.DatosFactura.Items.Count - 1).FindControl("CProducto"), DropDownList).SelectedItem.Value.ToString.Split("#"c)(0)
-                CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+                CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 CMDLocal.CommandText = MiSQL
                 RsLocal = CMDLocal.ExecuteReader()
                 RsLocal.Read()
@@ -419,7 +418,7 @@ Partial Public Class factura_vales
 
         Try
             MiSQL = "Select Saldo, TipoEmpresa From TEmpresas Where NumEmpresa = @NumEmpresa"
-            CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+            CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             CMDLocal.CommandText = MiSQL
             CMDLocal.Parameters.Clear()
             CMDLocal.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
@@ -463,7 +462,7 @@ Partial Public Class factura_vales
             Try
                 MiSQL = "Update TEmpresas Set TipoPagoDefault = " & CTipoPago.SelectedItem.Value.ToString & _
                     ", NumCtaPagoDefault = @NumCtaPago Where NumEmpresa = @NumEmpresa"
-                CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+                CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 CMDLocal.CommandText = MiSQL
                 CMDLocal.Parameters.Clear()
                 CMDLocal.Parameters.AddWithValue("@NumCtaPago", txtNumCtaPago.Text.Trim)
@@ -491,7 +490,7 @@ Partial Public Class factura_vales
             Try
                 MiSQL = "Select Count(*) as Cuantos From TVales Where EstadoVale = 3 and TipoVale = " & Me.DatosFactura.Items(Counter).Cells(8).Text & _
                     " and NumVale Between " & nValeinicial.ToString & " and " & nValeFinal.ToString
-                CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+                CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 CMDLocal.CommandText = MiSQL
                 RsLocal = CMDLocal.ExecuteReader()
                 RsLocal.Read()
@@ -528,7 +527,7 @@ Partial Public Class factura_vales
                     MiSQL = "Insert Into TArticulosFactura (NumFactura, NumSerie, Volumen, Descripcion, Precio, Monto, IEPS, TotalIEPS, TotalIVA) " _
                         & "Values (@NumFactura, @NumSerie," & Cantidad.ToString & ",@Descripcion," _
                         & Precio & "," & Monto.ToString & ", " & IEPS.ToString & ", " & ImporteDesglosado.ToString & ", " & IVADesglosado.ToString & ")"
-                    CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+                    CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                     CMDLocal.CommandText = MiSQL
                     CMDLocal.Parameters.Clear()
                     CMDLocal.Parameters.AddWithValue("@NumFactura", CNumFactura.Text)
@@ -552,7 +551,7 @@ Partial Public Class factura_vales
 
                 Try
                     If MiSQL <> "" Then
-                        CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+                        CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                         CMDLocal.CommandText = MiSQL
                         CMDLocal.ExecuteNonQuery()
                     End If
@@ -585,7 +584,7 @@ Partial Public Class factura_vales
                     & "@NumFactura," _
                     & "@NumSerie, " _
                     & IEPS.ToString & ")"
-                CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+                CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 CMDLocal.CommandText = MiSQL
                 CMDLocal.Parameters.Clear()
                 CMDLocal.Parameters.AddWithValue("@NumEs", CNumEs.Text)
@@ -605,7 +604,7 @@ Partial Public Class factura_vales
                     ", EstadoVale = 4 , FechaTransito = GetDate() Where NumVale Between " & nValeinicial.ToString & " and " & nValeFinal.ToString & _
                     " and TipoVale = " & Me.DatosFactura.Items(Counter).Cells(8).Text
 
-                CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+                CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 CMDLocal.CommandText = MiSQL
                 CMDLocal.Parameters.Clear()
                 CMDLocal.Parameters.AddWithValue("@NumFactura", CNumFactura.Text)
@@ -624,7 +623,7 @@ Partial Public Class factura_vales
                 MiSQL = "Insert Into TArticulosFactura (NumFactura, NumSerie, Descripcion, Monto, TotalIVA) " _
                       & "Values (@NumFactura, @NumSerie,@Descripcion," _
                       & "@Total, " & (CDbl(CTotal.Text) / (1 + CIVA.Text / 100) * (CIVA.Text / 100)).ToString & ")"
-                CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+                CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 CMDLocal.CommandText = MiSQL
                 CMDLocal.Parameters.Clear()
                 CMDLocal.Parameters.AddWithValue("@NumFactura", CNumFactura.Text)
@@ -642,7 +641,7 @@ Partial Public Class factura_vales
         If CDbl(CMonto.Text) < CDbl(CTotal.Text) Then
             MiSQL = "Update TEmpresas Set Saldo = " & SaldoAnterior.ToString & " Where NumEmpresa = @NumEmpresa"
             Try
-                CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+                CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 CMDLocal.CommandText = MiSQL
                 CMDLocal.Parameters.Clear()
                 CMDLocal.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
@@ -663,7 +662,7 @@ Partial Public Class factura_vales
                     " Where NumFactura = @NumFactura and NumSerie = @NumSerie"
             End If
 
-            CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+            CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             CMDLocal.CommandText = MiSQL
             CMDLocal.Parameters.Clear()
             CMDLocal.Parameters.AddWithValue("@NumEs", CNumEs.Text)
@@ -1021,7 +1020,7 @@ FilaVacia:
         'Obtiene el ValeInicial
         Try
             MiSQL = "Select isnull(Max(NumVale), 0) as ValeInicial From TVales Where Estadovale>=4 and	TipoVale = " & CType(Me.DatosFactura.Items(Me.DatosFactura.Items.Count - 1).FindControl("CProducto"), DropDownList).SelectedItem.Value.ToString.Split("#"c)(0)
-            CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+            CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             CMDLocal.CommandText = MiSQL
             RsLocal = CMDLocal.ExecuteReader()
             RsLocal.Read()
@@ -1060,7 +1059,7 @@ FilaVacia:
         Try
             MiSQL = "Select Existencia From TExistenciasProductos Where Producto = " & NumProducto.ToString & " and NumExhibidorProductos = 1 " _
                 & " and NumEs = @NumEs"
-            CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+            CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             CMDLocal.CommandText = MiSQL
             CMDLocal.Parameters.Clear()
             CMDLocal.Parameters.AddWithValue("@NumEs", CNumEs.Text)
@@ -1112,7 +1111,7 @@ FilaVacia:
         'Obtiene el ValeInicial
         Try
             MiSQL = "Select isnull(Max(NumVale), 0) as ValeInicial From TVales Where estadovale>=0 and	TipoVale = " & CType(Me.DatosFactura.Items(Me.DatosFactura.Items.Count - 1).FindControl("CProducto"), DropDownList).SelectedItem.Value.ToString.Split("#"c)(0)
-            CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+            CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             CMDLocal.CommandText = MiSQL
             RsLocal = CMDLocal.ExecuteReader()
             RsLocal.Read()
@@ -1176,7 +1175,7 @@ FilaVacia:
         'Obtiene el ValeInicial
         Try
             MiSQL = "Select isnull(Max(NumVale), 0) as ValeInicial From TVales Where estadovale>=4 and	TipoVale = " & CType(Me.DatosFactura.Items(Me.DatosFactura.Items.Count - 1).FindControl("CProducto"), DropDownList).SelectedItem.Value.ToString.Split("#"c)(0)
-            CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+            CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             CMDLocal.CommandText = MiSQL
             RsLocal = CMDLocal.ExecuteReader()
             RsLocal.Read()
@@ -1209,7 +1208,7 @@ FilaVacia:
 
         Try
             MiSQL = "Select SerieElectronica From TSeriesFact Where NumSerie = " & DropNumSerie.SelectedItem.Value.ToString
-            CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+            CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             CMDLocal.CommandText = MiSQL
             RsLocal = CMDLocal.ExecuteReader()
             RsLocal.Read()
@@ -1257,7 +1256,7 @@ FilaVacia:
             End Try
             Try
                 MiSQL = "Select Comentarios From TTPago Where Tipopago = " & CTipoPago.SelectedItem.Value.ToString()
-                CMDLocal.CommandTimeout = Global.Variables.TimeOutCommand
+                CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 CMDLocal.CommandText = MiSQL
                 RsLocal = CMDLocal.ExecuteReader()
                 If RsLocal.Read() = True Then

@@ -85,7 +85,7 @@ Partial Public Class movimientos_visual
 
             Try
                 Sql = "Select NumPosCarga, Descripcion From TPosCarga Where NumPosCarga > 0 Order By NumPosCarga "
-                ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+                ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 ComJMovs.CommandText = Sql
                 JMovs = ComJMovs.ExecuteReader
 
@@ -99,7 +99,7 @@ Partial Public Class movimientos_visual
 
             Try
                 Sql = "Select NumDesp, SobreNombre From TDespachadores Where NumDesp > 0 and       SobreNombre <> 'BORRADO.' Order By SobreNombre "
-                ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+                ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 ComJMovs.CommandText = Sql
                 JMovs = ComJMovs.ExecuteReader
 
@@ -114,7 +114,7 @@ Partial Public Class movimientos_visual
 
             Try
                 Sql = "Select NumUsuario, SobreNombre From TUsuarios Where NumUsuario > 0 and       SobreNombre <> 'BORRADO.' Order By SobreNombre "
-                ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+                ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 ComJMovs.CommandText = Sql
                 JMovs = ComJMovs.ExecuteReader
 
@@ -149,7 +149,7 @@ Partial Public Class movimientos_visual
         End Try
 
         Try
-            comando.CommandTimeout = Global.Variables.TimeOutCommand
+            comando.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             comando.CommandText = Sql
             comando.ExecuteNonQuery()
         Catch
@@ -320,7 +320,7 @@ Partial Public Class movimientos_visual
                   "RazonSocial = (Select RazonSocial From TEmpresas Where " & _
                   "NumEmpresa = TMovs.NumEmpresa) " & _
                   "From TMovs Where TMovs.NumMov = " & NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
@@ -376,7 +376,7 @@ Partial Public Class movimientos_visual
                   "RazonSocial = (Select RazonSocial From TEmpresas Where " & _
                   "NumEmpresa = TMovs.NumEmpresa) " & _
                   "From TMovs Where TMovs.NumMov = " & NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
@@ -431,7 +431,7 @@ Partial Public Class movimientos_visual
                   "Despachador = (Select SobreNombre From TDespachadores Where " & _
                   "NumDesp = TMovs.NumDespachador) " & _
                   "From TMovs Where TMovs.NumMov = " & NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
@@ -487,7 +487,7 @@ Partial Public Class movimientos_visual
                   "Despachador = (Select SobreNombre From TDespachadores Where " & _
                   "NumDesp = TMovs.NumDespachador) " & _
                   "From TMovs Where TMovs.NumMov = " & NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
@@ -555,7 +555,7 @@ Partial Public Class movimientos_visual
                     "NumMovAsignado = isnull((Select NumMov From TMovs as TM Where TM.NumMovFact = dbo.TMovsConsulta.NumMov), 0), " & _
                     "EmpresaReasignado = (Select RazonSocial From TEmpresas Where NumEmpresa = (Select NumEmpresa From TMovs as TM Where TM.NumMovFact = dbo.TMovsConsulta.NumMov)) " & _
                     "From dbo.TMovsConsulta Where NumMov = " & NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
@@ -655,7 +655,7 @@ Partial Public Class movimientos_visual
                   "NumMovAsignado = isnull((Select NumMov From TMovs as TM Where TM.NumMovFact = TMovs.NumMov), 0), " & _
                   "EmpresaReasignado = (Select RazonSocial From TEmpresas Where NumEmpresa = (Select NumEmpresa From TMovs as TM Where TM.NumMovFact = TMovs.NumMov)) " & _
                   "From TMovs Where NumMov = " & NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
@@ -749,7 +749,7 @@ Partial Public Class movimientos_visual
                   "TipoFactura = (Select Descripcion From TTFactura Where TipoFactura = TFacturas.TipoFactura) " & _
                   "From TFacturas, TMovs Where TFacturas.NumFactura = TMovs.NumFactura and TFacturas.NumSerie = TMovs.NumSerie " & _
                   "and TMovs.NumMov = " & NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
@@ -834,7 +834,7 @@ Partial Public Class movimientos_visual
                   "TipoFactura = (Select Descripcion From TTFactura Where TipoFactura = TFacturas.TipoFactura) " & _
                   "From TFacturas, TMovs Where TFacturas.NumFactura = TMovs.NumFactura and TFacturas.NumSerie = TMovs.NumSerie " & _
                   "and TMovs.NumMov = " & NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
@@ -917,7 +917,7 @@ Partial Public Class movimientos_visual
                   "TipoFactura = (Select Descripcion From TTFactura Where TipoFactura = TFacturas.TipoFactura) " & _
                   "From TFacturas, TMovs Where TFacturas.NumFactura = TMovs.NumFactura and TFacturas.NumSerie = TMovs.NumSerie " & _
                   "and TMovs.NumMov = " & NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
@@ -993,7 +993,7 @@ Partial Public Class movimientos_visual
                   "RazonSocial = (Select RazonSocial From TEmpresas Where " & _
                   "NumEmpresa = TMovs.NumEmpresa) " & _
                   "From TMovs Where TMovs.NumMov = " & NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
@@ -1046,7 +1046,7 @@ Partial Public Class movimientos_visual
                   "RazonSocial = (Select RazonSocial From TEmpresas Where " & _
                   "NumEmpresa = TMovs.NumEmpresa) " & _
                   "From TMovs Where TMovs.NumMov = " & NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
@@ -1114,7 +1114,7 @@ Partial Public Class movimientos_visual
                   "Vehiculo = (Select Placas From TVehiculos Where " & _
                   "NumVehiculo = dbo.TMovsConsulta.NumVehiculo) " & _
                   "From dbo.TMovsConsulta Where NumMov = " & NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
@@ -1208,7 +1208,7 @@ Partial Public Class movimientos_visual
                   "Conductor = (Select SobreNombre From TConductores Where " & _
                   "NumConductor = dbo.TMovsConsulta.NumConductor) " & _
                   "From dbo.TMovsConsulta Where NumMov = " & NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
@@ -1303,7 +1303,7 @@ Partial Public Class movimientos_visual
                     "Usuario = (Select SobreNombre From TUsuarios Where " & _
                     "NumUsuario = dbo.TMovsConsulta.NumUsuario) " & _
                     "From dbo.TMovsConsulta Where NumMov = " & NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
@@ -1397,7 +1397,7 @@ Partial Public Class movimientos_visual
                     "Despachador = (Select SobreNombre From TDespachadores Where " & _
                     "NumDesp = dbo.TMovsConsulta.NumDespachador) " & _
                     "From dbo.TMovsConsulta Where NumMov = " & NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
@@ -1486,7 +1486,7 @@ Partial Public Class movimientos_visual
                     "VentaDebito, VentaContado, Monto = TMovs.Monto, Saldo = TMovs.Saldo From TMovs, TCortesTurno Where " & vbTab & "TMovs.NumCorteTurno = TCortesTurno.NumCorteTurno and " & _
                     "NumMov = " & _
                     NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
@@ -1547,7 +1547,7 @@ Partial Public Class movimientos_visual
         Try
             Sql = "Select " & vbTab & "Fecha, Despachador = (Select SobreNombre From TDespachadores Where NumDesp = TMovs.NumDespachador), Usuario = (Select SobreNombre From TUsuarios Where NumUsuario = TMovs.NumUsuario), Monto, Saldo From TMovs Where " & vbTab & "NumMov = " & _
                     NumMov.ToString
-            ComJMovs.CommandTimeout = Global.Variables.TimeOutCommand
+            ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()

@@ -84,8 +84,8 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
         Dim SQLCmd As New SqlCommand
         Dim SQLdr As SqlDataReader = Nothing
 
-        Dim SQLexec As WS_DatosBasicos.WS_DatosBasicos
-        Dim RespuestaWS As WS_DatosBasicos.RespuestaWS
+        Dim SQLexec As WS_DatosBasicos_Namespace.WS_DatosBasicos
+        Dim RespuestaWS As WS_DatosBasicos_Namespace.RespuestaWS
 
         Dim strCon As String = Application("Conexion")
         Dim strSQL As String = ""
@@ -127,7 +127,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
         SQLConn.Close() : SQLConn = Nothing
 
         ' Inicio_Proceso: Cargar DropDownList CProducto
-        SQLexec = New WS_DatosBasicos.WS_DatosBasicos
+        SQLexec = New WS_DatosBasicos_Namespace.WS_DatosBasicos
         SQLexec.Url = "http://" & CIPCentro.Text & "/centro/ws/WS_DatosBasicos.asmx"
 
         Try
@@ -177,10 +177,10 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
 #Region "Sub rutinas Genericas"
 
     Protected Sub DoDataBind()
-        Dim SQLexec As New WS_DatosBasicos.WS_DatosBasicos
+        Dim SQLexec As New WS_DatosBasicos_Namespace.WS_DatosBasicos
         SQLexec.Url = "http://" & CIPCentro.Text & "/centro/ws/WS_DatosBasicos.asmx"
 
-        Dim RespuestaWS As WS_DatosBasicos.RespuestaWS
+        Dim RespuestaWS As WS_DatosBasicos_Namespace.RespuestaWS
         Try
             Dim Busqueda As String = Replace(CStr(Session("CBusqueda")), "'", "''")
             Dim strSQL As String = "Select Top 3 NumEmpresa, Siglas, RazonSocial, RFC, Round(Saldo,2) as Saldo, EstadoOper, EstadoOperEmp=(Select Descripcion From TTEstadoOperEmpresas Where EstadoOperEmpresas = TEmpresas.EstadoOper) From TEmpresas Where TipoEmpresa in (1,2) and NumEmpresa > 0 and (Select Count(*) From TDeptos Where NumEmpresa = TEmpresas.NumEmpresa) > 0 and RazonSocial <> 'BORRADO.' and " & _
@@ -221,10 +221,10 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
         Dim strWhere As String
         Dim sColumnas() As String
 
-        Dim SQLexec As New WS_DatosBasicos.WS_DatosBasicos
+        Dim SQLexec As New WS_DatosBasicos_Namespace.WS_DatosBasicos
         SQLexec.Url = "http://" & CIPCentro.Text & "/centro/ws/WS_DatosBasicos.asmx"
 
-        Dim RespuestaWS As WS_DatosBasicos.RespuestaWS
+        Dim RespuestaWS As WS_DatosBasicos_Namespace.RespuestaWS
 
         ' Inicio_Proceso: Cargar Departamentos
         If Not NumDeptoChanged Then

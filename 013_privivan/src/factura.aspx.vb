@@ -170,7 +170,7 @@ Public Class factura
         LFecha_Pago.Text = FormatDateTime(rstDatos("Fecha_Pago"), DateFormat.ShortDate) & " " & FormatDateTime(rstDatos("Fecha_Pago"), DateFormat.ShortTime)
       Else
         LFecha_Pago.Text = "Factura no Pagada"
-        LFecha_Pago.ForeColor = Color.Red
+        LFecha_Pago.ForeColor = System.Drawing.Color.Red
       End If
 
       LConcepto.Text = rstDatos("Concepto")

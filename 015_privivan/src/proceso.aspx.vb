@@ -102,7 +102,7 @@ Public Class proceso
                 "From TProcesos Where NumProceso = @NumProceso"
 
             cmdGetTipposUsuario.Parameters.AddWithValue("@NumProceso", Me.CNumProceso.Text)
-            cmdGetTipposUsuario.CommandTimeout = Global.Variables.TimeOutCommand
+            cmdGetTipposUsuario.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             cmdGetTipposUsuario.CommandText = Consulta
             Leer = cmdGetTipposUsuario.ExecuteReader()
             ' The result of Read is not checked. If no row matches, the first field access throws
@@ -197,7 +197,7 @@ Public Class proceso
             cmdEstacion.Parameters.AddWithValue("@Programa", Me.CPrograma.SelectedItem.Value.ToString)
             cmdEstacion.Parameters.AddWithValue("@IntervaloRep", Me.CIntervaloRep.Text)
             cmdEstacion.Parameters.AddWithValue("@NumProceso", Me.CNumProceso.Text)
-            cmdEstacion.CommandTimeout = Global.Variables.TimeOutCommand
+            cmdEstacion.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             cmdEstacion.CommandText = Consulta
             cmdEstacion.ExecuteNonQuery()
         Catch
@@ -215,7 +215,7 @@ Public Class proceso
             cmdEstacion.Parameters.Clear()
             cmdEstacion.Parameters.AddWithValue("@NumUsuario", Me.CNumUsuario.Text)
             cmdEstacion.Parameters.AddWithValue("@Descripcion", "Modif Proceso: " & Left(Me.CProceso.Text, 100))
-            cmdEstacion.CommandTimeout = Global.Variables.TimeOutCommand
+            cmdEstacion.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             cmdEstacion.CommandText = Consulta
             cmdEstacion.ExecuteNonQuery()
 
@@ -288,7 +288,7 @@ Public Class proceso
 
             cmdEstacion.Parameters.Clear()
             cmdEstacion.Parameters.AddWithValue("@NumProceso", Me.CNumProceso.Text)
-            cmdEstacion.CommandTimeout = Global.Variables.TimeOutCommand
+            cmdEstacion.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             cmdEstacion.CommandText = Consulta
             cmdEstacion.ExecuteNonQuery()
         Catch
@@ -306,7 +306,7 @@ Public Class proceso
             ' The log says "Canc." for reactivations as well, because the text is the same in both
             ' branches.
             cmdEstacion.Parameters.AddWithValue("@Descripcion", "Canc. Proceso: " & Left(Me.CProceso.Text, 100))
-            cmdEstacion.CommandTimeout = Global.Variables.TimeOutCommand
+            cmdEstacion.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             cmdEstacion.CommandText = Consulta
             cmdEstacion.ExecuteNonQuery()
 

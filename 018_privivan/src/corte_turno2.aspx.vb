@@ -181,7 +181,7 @@ Partial Class corte_turno2
                     myCommand.Parameters.Clear()
                     myCommand.Parameters.AddWithValue("@Identificador", Session("adaptador").ToString())
 
-                    myCommand.CommandTimeout = Global.Variables.TimeOutCommand
+                    myCommand.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                     myCommand.CommandText = SQL
                     myDataReader = myCommand.ExecuteReader
 
@@ -206,7 +206,7 @@ Partial Class corte_turno2
                     myCommand.Parameters.AddWithValue("@Cantidad", CDec(CType(e.Item.FindControl("Cantidad"), TextBox).Text))
                     myCommand.Parameters.AddWithValue("@Descripcion", CType(e.Item.FindControl("Descripcion"), TextBox).Text)
 
-                    myCommand.CommandTimeout = Global.Variables.TimeOutCommand
+                    myCommand.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                     myCommand.CommandText = SQL
                     myCommand.ExecuteNonQuery()
                 Catch
@@ -275,7 +275,7 @@ Partial Class corte_turno2
             myCommand.Parameters.Clear()
             myCommand.Parameters.AddWithValue("@Identificador", Session("adaptador").ToString())
 
-            myCommand.CommandTimeout = Global.Variables.TimeOutCommand
+            myCommand.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             myCommand.CommandText = SQL
             myDataReader = myCommand.ExecuteReader
 
@@ -294,7 +294,7 @@ Partial Class corte_turno2
             SQL = "Set DateFormat dmy Select Min(FechaUltCorte) as FechaUltCorte From TDespachadores Where NumDesp in (" & ListaNumeros(NumDesp) & ")"
             myCommand.Parameters.Clear()
 
-            myCommand.CommandTimeout = Global.Variables.TimeOutCommand
+            myCommand.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             myCommand.CommandText = SQL
             myDataReader = myCommand.ExecuteReader
 
@@ -351,7 +351,7 @@ Partial Class corte_turno2
             myCommand.Parameters.Clear()
             myCommand.Parameters.AddWithValue("@Identificador", Session("adaptador").ToString())
 
-            myCommand.CommandTimeout = Global.Variables.TimeOutCommand
+            myCommand.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             myCommand.CommandText = SQL
             myDataReader = myCommand.ExecuteReader
 

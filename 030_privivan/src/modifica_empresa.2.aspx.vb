@@ -220,7 +220,7 @@ Partial Public Class modifica_empresa
                   "Definible3 = isnull(Definible3, ''), " & _
                   "Opciones, OpcionesCond, OpcionesVehi, Email, TipoPagoDefault, NumCtaPagoDefault " & _
                   " From TEmpresas Where NumEmpresa = " & NumEmpresa.ToString
-                Cmd.CommandTimeout = Global.Variables.TimeOutCommand
+                Cmd.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 Cmd.CommandText = Consulta
                 ConsRegEmpresa = Cmd.ExecuteReader()
                 ' When no company matches, Read returns False. The first field access below then

@@ -103,7 +103,7 @@ Public Class ventas_basadas_tickets_centro
             If Request("NumCentro") <> "" Then
                 Try
                     Consult = "Select Siglas From TCentrosSelvoto, TEmpresas Where TCentrosSelvoto.NumEmpresa = TEmpresas.NumEmpresa and NumCentro = @NumCentro"
-                    Comm.CommandTimeout = Global.Variables.TimeOutCommand
+                    Comm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                     Comm.CommandText = Consult
                     Comm.Parameters.Clear()
                     Comm.Parameters.AddWithValue("@NumCentro", CStr(Request("NumCentro")))
@@ -119,7 +119,7 @@ Public Class ventas_basadas_tickets_centro
             Try
                 Consult = "Select NumEs, Siglas=(Select Siglas From TEstaciones Where NumEs = TEstacionesTrabajo.NumEs) From TEstacionesTrabajo " & _
                     "Where Identificador = @Identificador"
-                Comm.CommandTimeout = Global.Variables.TimeOutCommand
+                Comm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 Comm.CommandText = Consult
                 Comm.Parameters.Clear()
                 Comm.Parameters.AddWithValue("@Identificador", Convert.ToString(Session("adaptador")))
@@ -330,7 +330,7 @@ Public Class ventas_basadas_tickets_centro
 
             Try
                 Consult = "Select NumDepto, Descripcion From TDeptos Where NumEmpresa = @NumEmpresa"
-                Comm.CommandTimeout = Global.Variables.TimeOutCommand
+                Comm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 Comm.CommandText = Consult
                 Comm.Parameters.Clear()
                 Comm.Parameters.AddWithValue("@NumEmpresa", e.Item.Cells(0).Text)
@@ -348,7 +348,7 @@ Public Class ventas_basadas_tickets_centro
             Try
                 Consult = "Select NumConductor, SobreNombre From TConductores Where NumEmpresa in (@NumEmpresa" & _
                             ",0) and NumDepto in (@NumDepto,0) Order By SobreNombre"
-                Comm.CommandTimeout = Global.Variables.TimeOutCommand
+                Comm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 Comm.CommandText = Consult
                 Comm.Parameters.Clear()
                 Comm.Parameters.AddWithValue("@NumEmpresa", e.Item.Cells(0).Text)
@@ -367,7 +367,7 @@ Public Class ventas_basadas_tickets_centro
             Try
                 Consult = "Select NumVehiculo, Placas From TVehiculos Where NumEmpresa in (@NumEmpresa" & _
                            ",0) and NumDepto in (@NumDepto,0) Order By Placas"
-                Comm.CommandTimeout = Global.Variables.TimeOutCommand
+                Comm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 Comm.CommandText = Consult
                 Comm.Parameters.Clear()
                 Comm.Parameters.AddWithValue("@NumEmpresa", e.Item.Cells(0).Text)
@@ -427,7 +427,7 @@ Public Class ventas_basadas_tickets_centro
         Try
             Consult = "Select NumEs From TEstaciones " & _
                            "Where NumEs = (Select NumEs From TEstacionesTrabajo Where Identificador = @Identificador)"
-            Comm.CommandTimeout = Global.Variables.TimeOutCommand
+            Comm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             Comm.CommandText = Consult
             Comm.Parameters.Clear()
             Comm.Parameters.AddWithValue("@Identificador", Convert.ToString(Session("adaptador")))
@@ -447,7 +447,7 @@ Public Class ventas_basadas_tickets_centro
         Try
             Consult = "Set DateFormat dmy Exec VentaManualTicket @Folio, @NumEmpresa, @NumDepto" & _
                       ", @NumConductor, @NumVehiculo, @NumUsuario, @FechaConHora, @Descripcion, @Monto"
-            Comm.CommandTimeout = Global.Variables.TimeOutCommand
+            Comm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             Comm.CommandText = Consult
             Comm.Parameters.Clear()
             Comm.Parameters.AddWithValue("@Folio", CFolio.Text)
@@ -466,7 +466,7 @@ Public Class ventas_basadas_tickets_centro
         End Try
 
         Try
-            Comm.CommandTimeout = Global.Variables.TimeOutCommand
+            Comm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             Comm.CommandText = "Select @@IDENTITY as ident"
             LeerReader = Comm.ExecuteReader()
             LeerReader.Read()
@@ -478,7 +478,7 @@ Public Class ventas_basadas_tickets_centro
         Dim IPCentro As String = ""
         Try
             Consult = "Select IPClientes From TCentrosSelvoto Where NumEmpresa = @NumEmpresa and NumCentro = @NumCentro"
-            Comm.CommandTimeout = Global.Variables.TimeOutCommand
+            Comm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             Comm.CommandText = Consult
             Comm.Parameters.Clear()
             Comm.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
@@ -564,7 +564,7 @@ Public Class ventas_basadas_tickets_centro
         Try
             Consult = "Select NumConductor, SobreNombre From TConductores Where NumEmpresa in (@NumEmpresa" & _
                        ", 0) and NumDepto in (@NumDepto, 0) Order By SobreNombre"
-            Comm.CommandTimeout = Global.Variables.TimeOutCommand
+            Comm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             Comm.CommandText = Consult
             Comm.Parameters.Clear()
             Comm.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
@@ -583,7 +583,7 @@ Public Class ventas_basadas_tickets_centro
         Try
             Consult = "Select NumVehiculo, Placas From TVehiculos Where NumEmpresa in (@NumEmpresa" & _
                   ", 0) and NumDepto in (@NumDepto, 0) Order By Placas"
-            Comm.CommandTimeout = Global.Variables.TimeOutCommand
+            Comm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             Comm.CommandText = Consult
             Comm.Parameters.Clear()
             Comm.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
@@ -626,7 +626,7 @@ Public Class ventas_basadas_tickets_centro
             Consult = "Select Monto, Volumen, Fecha, Producto, NumPosCarga, Precio, DescProducto=(Select Descripcion From TProductos Where Producto = TMovs.Producto), Codigo=(Select Codigo From TProductos Where Producto = TMovs.Producto) From TMovs " & _
             "Where NumMov = @NumMov and NumFactura = 0 and TipoMov = 2 and NumPosCarga > 0 and NumEmpresa = 0 "
 
-            Comm.CommandTimeout = Global.Variables.TimeOutCommand
+            Comm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             Comm.CommandText = Consult
             Comm.Parameters.AddWithValue("@NumMov", CFolio.Text)
             LeerReader = Comm.ExecuteReader()

@@ -17,9 +17,9 @@ Partial Public Class remoto_comunesremoto_menu_arriba_aspx
     '''<summary>
     '''Propiedad ApplicationInstance.
     '''</summary>
-    Protected ReadOnly Property ApplicationInstance() As Global.global_asax
+    Protected ReadOnly Property ApplicationInstance() As Global.ASP.global_asax
         Get
-            Return CType(Context.ApplicationInstance, Global.global_asax)
+            Return CType(Context.ApplicationInstance, Global.ASP.global_asax)
         End Get
     End Property
 End Class

@@ -103,7 +103,7 @@ Partial Public Class pagos_facturas
             Try
                 strsql = "Select NumEs From TEstacionesTrabajo Where Identificador = @Identificador"
                 cmdTmp.Parameters.AddWithValue("@Identificador", CStr(Session("adaptador")))
-                cmdTmp.CommandTimeout = Global.Variables.TimeOutCommand
+                cmdTmp.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 cmdTmp.CommandText = strsql
                 Dr = cmdTmp.ExecuteReader
                 Dr.Read()
@@ -249,7 +249,7 @@ Partial Public Class pagos_facturas
             cmdTmp.Parameters.AddWithValue("@MontoAPagar", MontoAPagar)
             cmdTmp.Parameters.AddWithValue("@Descripcion", Left(Descripcion, 30))
             cmdTmp.Parameters.AddWithValue("@Fecha", Fecha)
-            cmdTmp.CommandTimeout = Global.Variables.TimeOutCommand
+            cmdTmp.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             cmdTmp.CommandText = strsql
             cmdTmp.ExecuteNonQuery()
         Catch
@@ -261,7 +261,7 @@ Partial Public Class pagos_facturas
             cmdTmp.Parameters.Clear()
             cmdTmp.Parameters.AddWithValue("@NumUsuario", CNumUsuario.Text)
             cmdTmp.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
-            cmdTmp.CommandTimeout = Global.Variables.TimeOutCommand
+            cmdTmp.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             cmdTmp.CommandText = strsql
             cmdTmp.ExecuteNonQuery()
         Catch
@@ -301,7 +301,7 @@ Partial Public Class pagos_facturas
         '///Obtener el numero de la Estacion
         Try
             strsql = "Select NumEs From TEstaciones Where NumEs > 0"
-            cmdTmp.CommandTimeout = Global.Variables.TimeOutCommand
+            cmdTmp.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             cmdTmp.CommandText = strsql
             Dr = cmdTmp.ExecuteReader
             Dr.Read()
@@ -319,12 +319,12 @@ Partial Public Class pagos_facturas
             cmdTmp.Parameters.AddWithValue("@NumUsuario", CNumUsuario.Text)
             cmdTmp.Parameters.AddWithValue("@Monto", Monto)
             cmdTmp.Parameters.AddWithValue("@Fecha", Fecha)
-            cmdTmp.CommandTimeout = Global.Variables.TimeOutCommand
+            cmdTmp.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             cmdTmp.CommandText = strsql
             cmdTmp.ExecuteNonQuery()
             '//Obteniendo la Ultima Factura Ligada
             cmdTmp.Parameters.Clear()
-            cmdTmp.CommandTimeout = Global.Variables.TimeOutCommand
+            cmdTmp.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             cmdTmp.CommandText = "Select @@IDENTITY as ident"
             Dr = cmdTmp.ExecuteReader
             Dr.Read()
@@ -456,7 +456,7 @@ Partial Public Class pagos_facturas
                 "Monto > MontoPagado + 1 " &
                 "Order By Fecha_Emision"
             cmdTmp.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
-            cmdTmp.CommandTimeout = Global.Variables.TimeOutCommand
+            cmdTmp.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             cmdTmp.CommandText = strsql
             Dr = cmdTmp.ExecuteReader
             DatosFacturasPorPagos.DataSource = Dr

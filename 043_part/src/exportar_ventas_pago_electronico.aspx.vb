@@ -212,14 +212,14 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
 
                 ' The central server is queried by the dependency's display text, not its value.
                 ' The second call fills the department list.
-                Resultado = LecturaCentro.InfoEmpresa(ddDependenciaSiggo.SelectedItem.Text.Trim, Buscando.Empresa)
+                Resultado = LecturaCentro.InfoEmpresa(ddDependenciaSiggo.SelectedItem.Text.Trim, Buscando.Empresas)
                 If Resultado.NumError = 0 Then
                     If Resultado.DS.Tables(0).Rows.Count > 0 Then
                         lblRazonSocialEmpCentro.Text = Resultado.DS.Tables(0).Rows(0).Item("RazonSocial")
                         lblSiglasEmpCentro.Text = Resultado.DS.Tables(0).Rows(0).Item("Siglas")
                     End If
                 End If
-                Resultado = LecturaCentro.InfoEmpresa(ddDependenciaSiggo.SelectedItem.Text.Trim, Buscando.Depto)
+                Resultado = LecturaCentro.InfoEmpresa(ddDependenciaSiggo.SelectedItem.Text.Trim, Buscando.Deptos)
                 If Resultado.NumError = 0 Then
                     ddNumDepto.DataSource = Resultado.DS
                     ddNumDepto.DataBind()

@@ -197,7 +197,7 @@ Public Class factura_automatica
             ' Fin de Tipos de Pago
 
             LDiaFacturacionMensual.Text = DateAndTime.Day(Now)
-            LDiaFacturacionSemanal.Text = WeekdayName(Weekday(Now), False, FirstDayOfWeek.System)
+            LDiaFacturacionSemanal.Text = WeekdayName(Weekday(Now), False, Microsoft.VisualBasic.FirstDayOfWeek.System)
 
             If Session("FechaEmision") = "" Then
                 CFechaEmision.Value = FormatDateTime(Now, DateFormat.ShortDate)
@@ -225,7 +225,7 @@ Public Class factura_automatica
 
     Private Sub BtnBuscarFacturas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBuscarFacturas.Click
         LDiaFacturacionMensual.Text = DateAndTime.Day(CFechaFinal.Value)
-        LDiaFacturacionSemanal.Text = WeekdayName(Weekday(CFechaFinal.Value), False, FirstDayOfWeek.System)
+        LDiaFacturacionSemanal.Text = WeekdayName(Weekday(CFechaFinal.Value), False, Microsoft.VisualBasic.FirstDayOfWeek.System)
 
         DatosFacturas.DataSource = CreateDataSource()
         DatosFacturas.DataBind()
@@ -715,7 +715,7 @@ DateAndTime.Month(CFechaFinal.Value) And DateAndTime.Day(CFechaFinal.Value) <> 3
             strFiltro0 = strFiltro0 + "(SubString (DiasdeCorte, " & (DateAndTime.Day(CFechaFinal.Value) + i).ToString & ", 1)= '1')"
         Next
 
-        strFiltro1 = "(SubString (DiasdeCorteSem, " & Weekday(CFechaFinal.Value, FirstDayOfWeek.Sunday).ToString & ", 1)= '1')"
+        strFiltro1 = "(SubString (DiasdeCorteSem, " & Weekday(CFechaFinal.Value, Microsoft.VisualBasic.FirstDayOfWeek.Sunday).ToString & ", 1)= '1')"
         Select Case CTipoEmpresa.SelectedItem.Value
             Case 0
                 TipoMov = "2"

@@ -141,7 +141,7 @@ namespace privivan
                     SqlEjecutar = "Select\tNombre, Formato From TFormatosRepTexto Where NumFormato = @NumFormato";
                     ComConcadenas.Parameters.AddWithValue("@NumFormato", CNumFormato.Text);
 
-                    ComConcadenas.CommandTimeout = global::Variables.TimeOutCommand;
+                    ComConcadenas.CommandTimeout = global::privivan.Variables.TimeOutCommand;
                     ComConcadenas.CommandText = SqlEjecutar;
 
                     RUsuarios = ComConcadenas.ExecuteReader();
@@ -242,12 +242,12 @@ namespace privivan
             #endregion
             try
             {
-                ComConcadenas.CommandTimeout = global::Variables.TimeOutCommand;
+                ComConcadenas.CommandTimeout = global::privivan.Variables.TimeOutCommand;
                 ComConcadenas.CommandText = SqlEjecutar;
                 ComConcadenas.ExecuteNonQuery();
                 if (Microsoft.VisualBasic.Strings.StrComp(CNumFormato.Text, "", Microsoft.VisualBasic.CompareMethod.Binary) == 0)
                 {
-                    ComConcadenas.CommandTimeout = global::Variables.TimeOutCommand;
+                    ComConcadenas.CommandTimeout = global::privivan.Variables.TimeOutCommand;
                     ComConcadenas.CommandText = "Select @@IDENTITY as ident";
                     RRegistros = ComConcadenas.ExecuteReader();
                     RRegistros.Read();
@@ -263,7 +263,7 @@ namespace privivan
             }
             try
             {
-                ComConcadenas.CommandTimeout = global::Variables.TimeOutCommand;
+                ComConcadenas.CommandTimeout = global::privivan.Variables.TimeOutCommand;
                 ComConcadenas.CommandText = SqlEjecutarBit;
                 ComConcadenas.ExecuteNonQuery();
             }

@@ -155,7 +155,7 @@ Partial Public Class reportes_personalizados
                     cm.Parameters.AddWithValue("@Identificador", Session("adaptador").ToString)
                 End If
 
-                cm.CommandTimeout = Global.Variables.TimeOutCommand
+                cm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 cm.CommandText = Instruccion
                 dr = cm.ExecuteReader
 
@@ -215,7 +215,7 @@ Partial Public Class reportes_personalizados
             Instruccion = "Select NumFormatoReporte, Descripcion From TFormatosReportes Where NumFormatoReporte > 0 and RepGas = 1 and TipoOpcion in (0,@RepSimplificados,@RepCompletos) Order by Descripcion"
             cm.Parameters.AddWithValue("@RepSimplificados", RepSimplificados.Text)
             cm.Parameters.AddWithValue("@RepCompletos", RepCompletos.Text)
-            cm.CommandTimeout = Global.Variables.TimeOutCommand
+            cm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             cm.CommandText = Instruccion
             dr = cm.ExecuteReader
             TipoReporte.DataTextField = "Descripcion"
@@ -326,7 +326,7 @@ Partial Public Class reportes_personalizados
         Try
             Instruccion = "Select TipoReporte, Procedimiento, RPT, NumCentroWS, UrlWS, CentroUrlWS = (Select 'http://'+LTrim(RTrim(IPClientes))+'/centro/WS/WS_ReportesPersonalizados.asmx' From TCentrosSelvoto Where NumCentro = TFormatosReportes.NumCentroWS) From TFormatosReportes Where NumFormatoReporte = @NumFormatoReporte"
             cm.Parameters.AddWithValue("@NumFormatoReporte", TipoReporte.SelectedItem.Value.ToString)
-            cm.CommandTimeout = Global.Variables.TimeOutCommand
+            cm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             cm.CommandText = Instruccion
             dr = cm.ExecuteReader
             dr.Read()
@@ -373,7 +373,7 @@ Partial Public Class reportes_personalizados
                 ' query above is removed before @Procedimiento is added.
                 cm.Parameters.Clear()
                 cm.Parameters.AddWithValue("@Procedimiento", Procedimiento)
-                cm.CommandTimeout = Global.Variables.TimeOutCommand
+                cm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 cm.CommandText = Instruccion
                 dr = cm.ExecuteReader
 
@@ -594,7 +594,7 @@ Partial Public Class reportes_personalizados
                 ' is shared.
                 cm.Parameters.Clear()
                 cm.Parameters.AddWithValue("@NumFormatoReporte", TipoReporte.SelectedItem.Value.ToString)
-                cm.CommandTimeout = Global.Variables.TimeOutCommand
+                cm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 cm.CommandText = Instruccion
                 dr = cm.ExecuteReader
                 While dr.Read

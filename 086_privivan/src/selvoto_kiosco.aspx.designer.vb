@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Partial Public Class kiosco
+Partial Public Class selvoto_kiosco
 
     '''<summary>
     '''Control idenvalidar.

@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-Partial Class kiosco
+Partial Class selvoto_kiosco
     Inherits System.Web.UI.Page
 
 #Region " Código generado por el Diseñador de Web Forms "

@@ -79,7 +79,7 @@ Partial Class entradas_salidas
             'Obteniendo Informacion del Producto
             Try
                 Sqlst = "Select Producto, Codigo, Descripcion, Precio, PrecioFact, Disponibles From TProductos Where Producto= @Producto"
-                Cmd.CommandTimeout = Global.Variables.TimeOutCommand
+                Cmd.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 Cmd.CommandText = Sqlst
                 Cmd.Parameters.Clear()
                 Cmd.Parameters.AddWithValue("@Producto", CProducto.Text)
@@ -98,7 +98,7 @@ Partial Class entradas_salidas
             'Obteniendo Estacion de trabajo
             Try
                 Sqlst = "Select NumEs, RazonSocial From TEstaciones Where NumEs = (Select NumEs From TEstacionesTrabajo Where Identificador = @Identificador )"
-                Cmd.CommandTimeout = Global.Variables.TimeOutCommand
+                Cmd.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 Cmd.CommandText = Sqlst
                 Cmd.Parameters.Clear()
                 Cmd.Parameters.AddWithValue("@Identificador", Session("adaptador").ToString)
@@ -118,7 +118,7 @@ Partial Class entradas_salidas
                         "Where 	TExhibidoresProductos.NumExhibidorProductos = TExistenciasProductos.NumExhibidorProductos " & _
                         "and TExhibidoresProductos.NumEs = TExistenciasProductos.NumEs " & _
                         "and TExhibidoresProductos.NumEs = @NumEs and TExistenciasProductos.Producto = @Producto"
-                Cmd.CommandTimeout = Global.Variables.TimeOutCommand
+                Cmd.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 Cmd.CommandText = Sqlst
                 Cmd.Parameters.Clear()
                 Cmd.Parameters.AddWithValue("@NumEs", CNumEs.Text)
@@ -162,7 +162,7 @@ Partial Class entradas_salidas
         'Obteniendo Informacion del Producto
         Try
             Sqlst = "Select Disponibles From TProductos Where Producto = @Producto"
-            Cmd.CommandTimeout = Global.Variables.TimeOutCommand
+            Cmd.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             Cmd.CommandText = Sqlst
             Cmd.Parameters.Clear()
             Cmd.Parameters.AddWithValue("@Producto", CProducto.Text)
@@ -191,7 +191,7 @@ Partial Class entradas_salidas
         Try
             Sqlst = "Insert Into TEntradasSalidas (Producto, Cantidad, InventarioInicial, InventarioFinal, NumUsuario, TipoEntradaSalida, Descripcion) " & _
                     "Values (@Producto, @Cantidad, @InventarioInicial, @InventarioFinal, @NumUsuario, @TipoEntradaSalida, @Descripcion)"
-            Cmd.CommandTimeout = Global.Variables.TimeOutCommand
+            Cmd.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             Cmd.CommandText = Sqlst
             Cmd.Parameters.Clear()
             Cmd.Parameters.AddWithValue("@Producto", CProducto.Text)
@@ -209,7 +209,7 @@ Partial Class entradas_salidas
 
         Try
             Sqlst = "Update TProductos Set Disponibles = @Disponibles Where Producto = @Producto"
-            Cmd.CommandTimeout = Global.Variables.TimeOutCommand
+            Cmd.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             Cmd.CommandText = Sqlst
             Cmd.Parameters.Clear()
             Cmd.Parameters.AddWithValue("@Disponibles", InventarioNuevo)
@@ -274,7 +274,7 @@ Partial Class entradas_salidas
                 Item = New ListItem("Almacen Gral", "-1")
                 Sqlst = "Select NumExhibidorProductos, Descripcion From TExhibidoresProductos " & _
                         "Where NumEs = @NumEs and NumExhibidorProductos not in (@NumExhibidorProductos)"
-                Cmd.CommandTimeout = Global.Variables.TimeOutCommand
+                Cmd.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                 Cmd.CommandText = Sqlst
                 Cmd.Parameters.Clear()
                 Cmd.Parameters.AddWithValue("@NumEs", CNumEs.Text)

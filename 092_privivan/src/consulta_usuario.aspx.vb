@@ -107,7 +107,7 @@ Public Class consulta_usuario
                           "FechaCadMovs," & _
                           " EstadoOper=(Select Descripcion From TTEstadoOper Where EstadoOper = TUsuarios.EstadoOper)" & _
                           " From TUsuarios Where NumUsuario = @NumUsuario"
-            Co.CommandTimeout = Global.Variables.TimeOutCommand
+            Co.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             Co.CommandText = instruccion
             Reader = Co.ExecuteReader()
             ' If no user matches, the column reads below throw and the catch redirects with error
@@ -154,7 +154,7 @@ Public Class consulta_usuario
 
         Try
             instruccion = "Select Descripcion, Nivel From TOpciones Where Opcion in (Select Opcion From TOpcionesAut Where NumUsuario = @NumUsuario )"
-            Co.CommandTimeout = Global.Variables.TimeOutCommand
+            Co.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             Co.CommandText = instruccion
             Reader = Co.ExecuteReader()
             ' A user with no authorized options leaves the list empty.

@@ -129,7 +129,7 @@ Partial Public Class factura_rapida
                 Cmd.CommandText = sSql
                 Rs = Cmd.ExecuteReader
                 Rs.Read()
-                REFechaEmision.ValueToCompare = FechaSola(DateAdd(DateInterval.Minute, -DateDiff(DateInterval.Minute, CType("28-01-1979", Date), Rs("FechaCadMovs"), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1), Now))
+                REFechaEmision.ValueToCompare = FechaSola(DateAdd(DateInterval.Minute, -DateDiff(DateInterval.Minute, CType("28-01-1979", Date), Rs("FechaCadMovs"), Microsoft.VisualBasic.FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1), Now))
                 REFechaEmision.ErrorMessage = "Solo hasta el " & REFechaEmision.ValueToCompare
                 REFechaEmision2.ValueToCompare = FormatDateTime(Now, DateFormat.ShortDate)
                 TipoProducto = Trim(Rs("TiposProductos"))

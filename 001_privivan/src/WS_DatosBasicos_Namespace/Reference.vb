@@ -154,6 +154,7 @@ Public Enum Buscando
     Productos
 End Enum
 
+Namespace Global.WS_DatosBasicos_Namespace
 '''<remarks/>
 <System.CodeDom.Compiler.GeneratedCodeAttribute("wsdl", "2.0.50727.3038"),  _
  System.Serializable(),  _
@@ -253,6 +254,7 @@ Public Enum SqlDbType
     '''<remarks/>
     DateTimeOffset
 End Enum
+End Namespace
 
 '''<remarks/>
 <System.CodeDom.Compiler.GeneratedCodeAttribute("wsdl", "2.0.50727.3038")>  _

@@ -9,7 +9,7 @@ Imports AjaxControlToolkit
 
 Namespace Global.ASP
 Public Class controles_control_pos_carga_ascx
-    Inherits Global.controles_control_pos_carga
+    Inherits Global.privivan.controles_control_pos_carga
 
     Private Const DigitImageUrl As String = "/privivan/design/imagenes/numeros/Blanco.jpg"
     Private Const DotImage As String = "<img width='5' src='/privivan/design/imagenes/numeros/Punto.jpg'>"

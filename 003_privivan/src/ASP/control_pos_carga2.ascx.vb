@@ -6,7 +6,7 @@ Imports System.Web.UI.WebControls
 Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class controles_control_pos_carga2_ascx
-        Inherits Global.controles_control_pos_carga2
+        Inherits Global.privivan.controles_control_pos_carga2
 
         Private Shared __initialized As Boolean
 

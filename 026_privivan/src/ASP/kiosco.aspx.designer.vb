@@ -7,7 +7,7 @@ Namespace Global.ASP
 
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class kiosco_aspx
-        Inherits Global.kiosco
+        Inherits Global.privivan.kiosco
 
         Private Shared __initialized As Boolean
 

@@ -3,7 +3,7 @@ Namespace Global.ASP
 
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class prbajax_aspx
-        Inherits Global.prbAJAX
+        Inherits Global.privivan.prbAJAX
 
         ''' <summary>
         ''' Shared fields are filled once, by the first instance's constructor, and reused by every

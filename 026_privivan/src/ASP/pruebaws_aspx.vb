@@ -5,7 +5,7 @@ Imports System.Web.UI.WebControls
 
 Namespace Global.ASP
     Public Class pruebaws_aspx
-        Inherits Global.pruebaWS
+        Inherits Global.privivan.pruebaWS
 
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/pruebaWS.aspx"

@@ -202,7 +202,7 @@ Public Class facturacion_mantenimiento_facturas_nota_credito_aspx
         ' The value is formatted with the current culture, so a decimal such as 1234.5 prints with
         ' that culture's separator. Client script that parses this text must use the same
         ' convention. A DBNull or Nothing value becomes an empty string.
-        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "TotalIVA"), Globalization.CultureInfo.CurrentCulture)
+        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "TotalIVA"), System.Globalization.CultureInfo.CurrentCulture)
     End Sub
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
@@ -250,7 +250,7 @@ Public Class facturacion_mantenimiento_facturas_nota_credito_aspx
         Dim item As DataGridItem = CType(target.BindingContainer, DataGridItem)
         ' DataBinder.Eval throws if the bound data has no field with this exact name. The field
         ' name must match the data source column.
-        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "Cantidad"), Globalization.CultureInfo.CurrentCulture)
+        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "Cantidad"), System.Globalization.CultureInfo.CurrentCulture)
     End Sub
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
@@ -294,7 +294,7 @@ Public Class facturacion_mantenimiento_facturas_nota_credito_aspx
     Public Sub __DataBinding__control18(ByVal sender As Object, ByVal e As EventArgs)
         Dim target As Label = CType(sender, Label)
         Dim item As DataGridItem = CType(target.BindingContainer, DataGridItem)
-        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "IEPS"), Globalization.CultureInfo.CurrentCulture)
+        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "IEPS"), System.Globalization.CultureInfo.CurrentCulture)
     End Sub
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
@@ -337,7 +337,7 @@ Public Class facturacion_mantenimiento_facturas_nota_credito_aspx
     Public Sub __DataBinding__control22(ByVal sender As Object, ByVal e As EventArgs)
         Dim target As Label = CType(sender, Label)
         Dim item As DataGridItem = CType(target.BindingContainer, DataGridItem)
-        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "Descripcion"), Globalization.CultureInfo.CurrentCulture)
+        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "Descripcion"), System.Globalization.CultureInfo.CurrentCulture)
     End Sub
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
@@ -384,7 +384,7 @@ Public Class facturacion_mantenimiento_facturas_nota_credito_aspx
     Public Sub __DataBinding__control26(ByVal sender As Object, ByVal e As EventArgs)
         Dim target As Label = CType(sender, Label)
         Dim item As DataGridItem = CType(target.BindingContainer, DataGridItem)
-        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "TotalIEPS"), Globalization.CultureInfo.CurrentCulture)
+        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "TotalIEPS"), System.Globalization.CultureInfo.CurrentCulture)
     End Sub
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
@@ -427,7 +427,7 @@ Public Class facturacion_mantenimiento_facturas_nota_credito_aspx
     Public Sub __DataBinding__control30(ByVal sender As Object, ByVal e As EventArgs)
         Dim target As Label = CType(sender, Label)
         Dim item As DataGridItem = CType(target.BindingContainer, DataGridItem)
-        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "Precio"), Globalization.CultureInfo.CurrentCulture)
+        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "Precio"), System.Globalization.CultureInfo.CurrentCulture)
     End Sub
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
@@ -471,7 +471,7 @@ Public Class facturacion_mantenimiento_facturas_nota_credito_aspx
     Public Sub __DataBinding__control34(ByVal sender As Object, ByVal e As EventArgs)
         Dim target As Label = CType(sender, Label)
         Dim item As DataGridItem = CType(target.BindingContainer, DataGridItem)
-        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "PrecioReal"), Globalization.CultureInfo.CurrentCulture)
+        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "PrecioReal"), System.Globalization.CultureInfo.CurrentCulture)
     End Sub
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
@@ -515,7 +515,7 @@ Public Class facturacion_mantenimiento_facturas_nota_credito_aspx
     Public Sub __DataBinding__control38(ByVal sender As Object, ByVal e As EventArgs)
         Dim target As Label = CType(sender, Label)
         Dim item As DataGridItem = CType(target.BindingContainer, DataGridItem)
-        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "ImporteSR"), Globalization.CultureInfo.CurrentCulture)
+        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "ImporteSR"), System.Globalization.CultureInfo.CurrentCulture)
     End Sub
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
@@ -558,7 +558,7 @@ Public Class facturacion_mantenimiento_facturas_nota_credito_aspx
     Public Sub __DataBinding__control42(ByVal sender As Object, ByVal e As EventArgs)
         Dim target As Label = CType(sender, Label)
         Dim item As DataGridItem = CType(target.BindingContainer, DataGridItem)
-        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "Importe"), Globalization.CultureInfo.CurrentCulture)
+        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "Importe"), System.Globalization.CultureInfo.CurrentCulture)
     End Sub
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
@@ -602,7 +602,7 @@ Public Class facturacion_mantenimiento_facturas_nota_credito_aspx
     Public Sub __DataBinding__control46(ByVal sender As Object, ByVal e As EventArgs)
         Dim target As Label = CType(sender, Label)
         Dim item As DataGridItem = CType(target.BindingContainer, DataGridItem)
-        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "ImporteReal"), Globalization.CultureInfo.CurrentCulture)
+        target.Text = Convert.ToString(DataBinder.Eval(item.DataItem, "ImporteReal"), System.Globalization.CultureInfo.CurrentCulture)
     End Sub
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _

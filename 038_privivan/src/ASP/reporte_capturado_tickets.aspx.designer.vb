@@ -6,7 +6,7 @@ Imports System.Web.UI.HtmlControls
 
 Namespace Global.ASP
     Public Class gasolinera_operacion_ventascombustibles_reporte_capturado_tickets_aspx
-        Inherits Global.gasolinera_operacion_ventascombustibles_reporte_capturado_tickets
+        Inherits Global.privivan.gasolinera_operacion_ventascombustibles_reporte_capturado_tickets
 
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/gasolinera/operacion/ventascombustibles/reporte_capturado_tickets.aspx"

@@ -2,7 +2,7 @@ Imports privivan
 Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class gasolinera_administracion_corteturno_reporte_inicial_aspx
-        Inherits Global.gasolinera_administracion_corteturno_reporte_inicial
+        Inherits Global.privivan.gasolinera_administracion_corteturno_reporte_inicial
 
         Private Shared __initialized As Boolean
         Private Shared __stringResource As Object

@@ -12,7 +12,7 @@ Namespace Global.ASP
     ''' </summary>
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class comunes_subir_vellaro0_aspx
-        Inherits Global.comunes_subir_vellaro0
+        Inherits Global.privivan.comunes_subir_vellaro0
         Implements System.Web.IHttpAsyncHandler
 
         ''' <summary>

@@ -48,9 +48,9 @@ Public Class comunes_menu_arriba_aspx
         End Get
     End Property
 
-    Protected ReadOnly Property ApplicationInstance() As Global.global_asax
+    Protected ReadOnly Property ApplicationInstance() As Global.ASP.global_asax
         Get
-            Return CType(Context.ApplicationInstance, Global.global_asax)
+            Return CType(Context.ApplicationInstance, Global.ASP.global_asax)
         End Get
     End Property
 

@@ -5,7 +5,7 @@ Imports System.Web.UI.WebControls
 
 Namespace Global.ASP
     Public Class reportes_reportespersonalizados_reporte_personalizado_g_aspx
-        Inherits Global.reportes_reportespersonalizados_reporte_personalizado_g
+        Inherits Global.privivan.reportes_reportespersonalizados_reporte_personalizado_g
 
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/reportes/reportespersonalizados/reporte_personalizado_g.aspx"

@@ -641,7 +641,7 @@ Namespace Global.ASP
         Public Sub BindCantidadProductos(ByVal sender As Object, ByVal e As EventArgs)
             Dim target As TextBox = CType(sender, TextBox)
             Dim container As DataGridItem = CType(target.BindingContainer, DataGridItem)
-            target.Text = Convert.ToString(DataBinder.Eval(container, "DataItem.Volumen"), Globalization.CultureInfo.CurrentCulture)
+            target.Text = Convert.ToString(DataBinder.Eval(container, "DataItem.Volumen"), System.Globalization.CultureInfo.CurrentCulture)
         End Sub
 
         Private Function BuildValidadorCantidad() As RangeValidator
@@ -693,7 +693,7 @@ Namespace Global.ASP
         Public Sub BindPrecio(ByVal sender As Object, ByVal e As EventArgs)
             Dim target As TextBox = CType(sender, TextBox)
             Dim container As DataGridItem = CType(target.BindingContainer, DataGridItem)
-            target.Text = Convert.ToString(DataBinder.Eval(container, "DataItem.Precio"), Globalization.CultureInfo.CurrentCulture)
+            target.Text = Convert.ToString(DataBinder.Eval(container, "DataItem.Precio"), System.Globalization.CultureInfo.CurrentCulture)
         End Sub
 
         Private Sub BuildPrecioTemplate(ByVal container As Control)
@@ -731,7 +731,7 @@ Namespace Global.ASP
         Public Sub BindMonto(ByVal sender As Object, ByVal e As EventArgs)
             Dim target As TextBox = CType(sender, TextBox)
             Dim container As DataGridItem = CType(target.BindingContainer, DataGridItem)
-            target.Text = Convert.ToString(DataBinder.Eval(container, "DataItem.Monto"), Globalization.CultureInfo.CurrentCulture)
+            target.Text = Convert.ToString(DataBinder.Eval(container, "DataItem.Monto"), System.Globalization.CultureInfo.CurrentCulture)
         End Sub
 
         Private Sub BuildMontoTemplate(ByVal container As Control)
@@ -864,7 +864,7 @@ Namespace Global.ASP
         Public Sub BindCantidadDinero(ByVal sender As Object, ByVal e As EventArgs)
             Dim target As TextBox = CType(sender, TextBox)
             Dim container As DataGridItem = CType(target.BindingContainer, DataGridItem)
-            target.Text = Convert.ToString(DataBinder.Eval(container, "DataItem.Monto"), Globalization.CultureInfo.CurrentCulture)
+            target.Text = Convert.ToString(DataBinder.Eval(container, "DataItem.Monto"), System.Globalization.CultureInfo.CurrentCulture)
         End Sub
 
         Private Function BuildValidadorMonto() As RangeValidator
@@ -1104,7 +1104,7 @@ Namespace Global.ASP
         Public Sub BindCantidadProductos2(ByVal sender As Object, ByVal e As EventArgs)
             Dim target As TextBox = CType(sender, TextBox)
             Dim container As DataGridItem = CType(target.BindingContainer, DataGridItem)
-            target.Text = Convert.ToString(DataBinder.Eval(container, "DataItem.Volumen"), Globalization.CultureInfo.CurrentCulture)
+            target.Text = Convert.ToString(DataBinder.Eval(container, "DataItem.Volumen"), System.Globalization.CultureInfo.CurrentCulture)
         End Sub
 
         Private Sub BuildCantidad2Template(ByVal container As Control)
@@ -1142,7 +1142,7 @@ Namespace Global.ASP
         Public Sub BindPrecio2(ByVal sender As Object, ByVal e As EventArgs)
             Dim target As TextBox = CType(sender, TextBox)
             Dim container As DataGridItem = CType(target.BindingContainer, DataGridItem)
-            target.Text = Convert.ToString(DataBinder.Eval(container, "DataItem.Precio"), Globalization.CultureInfo.CurrentCulture)
+            target.Text = Convert.ToString(DataBinder.Eval(container, "DataItem.Precio"), System.Globalization.CultureInfo.CurrentCulture)
         End Sub
 
         Private Sub BuildPrecio2Template(ByVal container As Control)
@@ -1180,7 +1180,7 @@ Namespace Global.ASP
         Public Sub BindMonto2(ByVal sender As Object, ByVal e As EventArgs)
             Dim target As TextBox = CType(sender, TextBox)
             Dim container As DataGridItem = CType(target.BindingContainer, DataGridItem)
-            target.Text = Convert.ToString(DataBinder.Eval(container, "DataItem.Monto"), Globalization.CultureInfo.CurrentCulture)
+            target.Text = Convert.ToString(DataBinder.Eval(container, "DataItem.Monto"), System.Globalization.CultureInfo.CurrentCulture)
         End Sub
 
         Private Sub BuildMonto2Template(ByVal container As Control)
@@ -1283,7 +1283,7 @@ Namespace Global.ASP
         Public Sub BindCantidadDinero2(ByVal sender As Object, ByVal e As EventArgs)
             Dim target As TextBox = CType(sender, TextBox)
             Dim container As DataGridItem = CType(target.BindingContainer, DataGridItem)
-            target.Text = Convert.ToString(DataBinder.Eval(container, "DataItem.Monto"), Globalization.CultureInfo.CurrentCulture)
+            target.Text = Convert.ToString(DataBinder.Eval(container, "DataItem.Monto"), System.Globalization.CultureInfo.CurrentCulture)
         End Sub
 
         Private Sub BuildCantidadDinero2Template(ByVal container As Control)
