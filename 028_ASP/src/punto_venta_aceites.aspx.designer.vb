@@ -21,7 +21,7 @@ Namespace ASP
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/gasolinera/operacion/puntoventa/punto_venta_aceites.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies() As String = New String(6) {}
                 dependencies(0) = "~/gasolinera/operacion/puntoventa/punto_venta_aceites.aspx"
                 dependencies(1) = "~/gasolinera/operacion/puntoventa/punto_venta_aceites.aspx.vb"

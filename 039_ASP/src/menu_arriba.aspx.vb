@@ -18,7 +18,7 @@ Partial Public Class remoto_comunesremoto_menu_arriba_aspx
         ' The shared resource and dependencies are loaded once per type, and later instances reuse
         ' them.
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             Dim dependencias(0) As String
             dependencias(0) = "~/remoto/comunesremoto/menu_arriba.aspx"
             __fileDependencies = GetWrappedFileDependencies(dependencias)

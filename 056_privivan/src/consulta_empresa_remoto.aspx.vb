@@ -1,4 +1,4 @@
-Partial Class consulta_empresa_remoto 
+Partial Public Class consulta_empresa_remoto 
     Inherits remoto.selvoto_remoto
 
 #Region " Código generado por el Diseñador de Web Forms "

@@ -29,7 +29,7 @@ namespace ASP {
             // domain and shared by all instances through these static fields. Later instances only
             // reuse them.
             if ((ASP.remoto_vehiculosremoto_presupuesto_vehiculo_remoto_aspx.__initialized == false)) {
-                ASP.remoto_vehiculosremoto_presupuesto_vehiculo_remoto_aspx.__stringResource = this.ReadStringResource();
+                ASP.remoto_vehiculosremoto_presupuesto_vehiculo_remoto_aspx.__stringResource = null;
                 // Changing any of these eleven files makes the page rebuild. The array size must
                 // match the number of entries.
                 dependencies = new string[11];

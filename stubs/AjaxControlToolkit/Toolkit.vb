@@ -178,7 +178,6 @@ Namespace AjaxControlToolkit
                 {"target", target.ClientID}, {"url", path & "/" & ServiceMethod},
                 {"min", Math.Max(1, MinimumPrefixLength)}, {"interval", Math.Max(0, CompletionInterval)},
                 {"count", CompletionSetCount}, {"cache", EnableCaching}}
-            If TypeOf target Is WebControl Then CType(target, WebControl).Attributes("autocomplete") = "off"
             Return "ACTK.auto(" & Js(o) & ");"
         End Function
     End Class

@@ -72,7 +72,7 @@ Namespace ASP
             ' The resource and dependency list are Shared. They are loaded by the first instance
             ' in the application domain and reused by every later request.
             If Not initialized Then
-                stringResource = Me.ReadStringResource()
+                stringResource = Nothing
                 ' A bound of 3 gives four elements, indexes 0 to 3. Adding a dependency means
                 ' raising the bound.
                 Dim dependencias(3) As String

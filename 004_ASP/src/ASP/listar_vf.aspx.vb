@@ -27,7 +27,7 @@ Partial Public Class gasolinera_configuracion_vf_listar_vf_aspx
         ' domain. Two simultaneous first requests may both run it, each storing the same resource
         ' and dependency list.
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             ' The bound 3 gives four slots, indices 0 to 3. An added dependency needs a larger
             ' bound.
             Dim dependencias(3) As String

@@ -63,7 +63,7 @@ Namespace ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/gasolinera/configuracion/vf/terminal_vf.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies As String() = New String(3) {}
                 dependencies(0) = "~/gasolinera/configuracion/vf/terminal_vf.aspx"
                 dependencies(1) = "~/gasolinera/configuracion/vf/terminal_vf.aspx.vb"

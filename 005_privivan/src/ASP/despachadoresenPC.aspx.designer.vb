@@ -139,7 +139,7 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
         MyBase.New()
         Me.AppRelativeVirtualPath = "~/gasolinera/operacion/despachadoresenPC/despachadoresenPC.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             Dim dependencies As String() = New String(4) {}
             dependencies(0) = "~/gasolinera/operacion/despachadoresenPC/despachadoresenPC.aspx"
             dependencies(1) = "~/gasolinera/operacion/despachadoresenPC/despachadoresenPC.aspx.vb"

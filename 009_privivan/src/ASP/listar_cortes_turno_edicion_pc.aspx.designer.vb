@@ -21,7 +21,7 @@ Public Class gasolinera_administracion_corteturno_listar_cortes_turno_edicion_pc
     Public Sub New()
         Me.AppRelativeVirtualPath = "~/gasolinera/administracion/corteturno/listar_cortes_turno_edicion_pc.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             Dim dependencias(6) As String
             dependencias(0) = "~/gasolinera/administracion/corteturno/listar_cortes_turno_edicion_pc.aspx"
             dependencias(1) = "~/comunes/sql.aspx"

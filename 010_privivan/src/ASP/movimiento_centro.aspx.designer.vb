@@ -13,7 +13,7 @@ Namespace Global.ASP
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/gasolinera/consultas/movimientos/movimiento_centro.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies(3) As String
                 dependencies(0) = "~/gasolinera/consultas/movimientos/movimiento_centro.aspx"
                 dependencies(1) = "~/comunes/sql.aspx"

@@ -20,7 +20,7 @@ Public Class vales_caducar_vales_aspx
     Public Sub New()
         Me.AppRelativeVirtualPath = "~/vales/caducar_vales.aspx"
         If Not _initialized Then
-            _stringResource = Me.ReadStringResource()
+            _stringResource = Nothing
             Dim dependencies(4) As String
             dependencies(0) = "~/vales/caducar_vales.aspx"
             dependencies(1) = "~/vales/caducar_vales.aspx.vb"

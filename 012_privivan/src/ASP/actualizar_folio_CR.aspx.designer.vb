@@ -12,7 +12,7 @@ Public Class gasolinera_operacion_ventascombustibles_actualizar_folio_cr_aspx
     Public Sub New()
         Me.AppRelativeVirtualPath = "~/gasolinera/operacion/ventascombustibles/actualizar_folio_CR.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             Dim dependencies(1) As String
             dependencies(0) = "~/gasolinera/operacion/ventascombustibles/actualizar_folio_CR.aspx"
             dependencies(1) = "~/gasolinera/operacion/ventascombustibles/actualizar_folio_CR.aspx.vb"

@@ -12,7 +12,7 @@ Public Class gasolinera_operacion_ventascombustibles_consultar_mov_aspx
     Public Sub New()
         Me.AppRelativeVirtualPath = "~/gasolinera/operacion/ventascombustibles/consultar_mov.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             Dim dependencies(3) As String
             dependencies(0) = "~/gasolinera/operacion/ventascombustibles/consultar_mov.aspx"
             dependencies(1) = "~/comunes/sql.aspx"

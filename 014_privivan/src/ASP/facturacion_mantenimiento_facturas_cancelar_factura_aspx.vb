@@ -12,7 +12,7 @@ Namespace Global.ASP
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/facturacion/mantenimiento_facturas/Cancelar_Factura.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies(8) As String
                 dependencies(0) = "~/facturacion/mantenimiento_facturas/factura.aspx.vb"
                 dependencies(1) = "~/facturacion/mantenimiento_facturas/factura.aspx"

@@ -19,7 +19,7 @@ Public Class facturacion_mantenimiento_facturas_reimpresion_factura_aspx
     Public Sub New()
         Me.AppRelativeVirtualPath = "~/facturacion/mantenimiento_facturas/reimpresion_factura.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             Dim dependencies As String() = New String(8) {}
             dependencies(0) = "~/facturacion/mantenimiento_facturas/reimpresion_factura.aspx"
             dependencies(1) = "~/facturacion/mantenimiento_facturas/factura.aspx.vb"

@@ -19,7 +19,7 @@ Namespace Global.ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/gasolinera/configuracion/procesos/proceso.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies(6) As String
                 dependencies(0) = "~/gasolinera/configuracion/procesos/proceso.aspx"
                 dependencies(1) = "~/comunes/sql.aspx"

@@ -21,7 +21,7 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
         ' These shared fields are filled by the first instance only and then reused by every later
         ' request for this page in the application domain.
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             ' An upper bound of 6 gives seven slots, 0 through 6, one per file. A change to any
             ' listed file invalidates this page.
             Dim dependencies(6) As String

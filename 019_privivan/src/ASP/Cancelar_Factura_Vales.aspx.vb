@@ -27,7 +27,7 @@ Namespace Global.ASP
             ' The string resource and the dependency list are loaded on the first construction
             ' only and then shared by every instance of this page type.
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 ' VB array bounds are inclusive, so New String(4) holds five entries, indexes 0 to
                 ' 4. Adding a dependency means raising this bound.
                 Dim dependencies As String() = New String(4) {}

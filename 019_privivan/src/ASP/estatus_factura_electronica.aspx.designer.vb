@@ -8,7 +8,7 @@ Imports System.Web.UI.WebControls
 Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class facturacion_mantenimiento_facturas_estatus_factura_electronica_aspx
-        Inherits Global.facturacion_mantenimiento_facturas_estatus_factura_electronica
+        Inherits Global.privivan.facturacion_mantenimiento_facturas_estatus_factura_electronica
         Implements System.Web.IHttpAsyncHandler
 
         Private Shared __initialized As Boolean
@@ -19,7 +19,7 @@ Namespace Global.ASP
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/facturacion/mantenimiento_facturas/estatus_factura_electronica.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencias(4) As String
                 dependencias(0) = "~/facturacion/mantenimiento_facturas/estatus_factura_electronica.aspx"
                 dependencias(1) = "~/facturacion/mantenimiento_facturas/estatus_factura_electronica.aspx.vb"

@@ -28,7 +28,7 @@ Namespace Global.ASP
             ' and wraps the dependency list, and later instances skip this block once
             ' __initialized is True.
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 ' A VB array bound of 3 gives four slots, 0 through 3. To add a fifth dependency,
                 ' raise the bound as well, or the extra assignment throws
                 ' IndexOutOfRangeException.

@@ -22,7 +22,7 @@ Namespace Global.ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/kiosco.aspx"
             If Not kiosco_aspx.__initialized Then
-                kiosco_aspx.__stringResource = Me.ReadStringResource()
+                kiosco_aspx.__stringResource = Nothing
                 Dim dependencies(1) As String
                 dependencies(0) = "~/kiosco.aspx"
                 dependencies(1) = "~/kiosco.aspx.vb"

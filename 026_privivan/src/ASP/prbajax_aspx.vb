@@ -25,7 +25,7 @@ Namespace Global.ASP
             ' Only the first construction reads the string resource and builds the dependency
             ' list.
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 ' Upper bound 1 gives two slots, indexes 0 and 1.
                 Dim dependencies(1) As String
                 dependencies(0) = "~/prbAJAX.aspx"

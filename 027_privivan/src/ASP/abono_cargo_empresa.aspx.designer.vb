@@ -19,7 +19,7 @@ Namespace Global.ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/empresas/abono_cargo_empresa.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies(4) As String
                 dependencies(0) = "~/empresas/abono_cargo_empresa.aspx"
                 dependencies(1) = "~/empresas/abono_cargo_empresa.aspx.vb"

@@ -115,7 +115,7 @@ Partial Public Class empresas_alta_empresa_aspx
         MyBase.New()
         Me.AppRelativeVirtualPath = "~/empresas/alta_empresa.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             Dim dependencies(15) As String
             dependencies(0) = "~/comunes/mes2.htm"
             dependencies(1) = "~/comunes/semana1.htm"

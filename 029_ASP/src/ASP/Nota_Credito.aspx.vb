@@ -22,7 +22,7 @@ Public Class facturacion_mantenimiento_facturas_nota_credito_aspx
         MyBase.New()
         Me.AppRelativeVirtualPath = "~/facturacion/mantenimiento_facturas/Nota_Credito.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             ' Upper bound 2 gives three elements, one per watched file.
             Dim dependencies(2) As String
             dependencies(0) = "~/facturacion/mantenimiento_facturas/Nota_Credito.aspx"

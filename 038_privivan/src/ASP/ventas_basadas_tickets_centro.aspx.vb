@@ -31,7 +31,7 @@ Public Class gasolinera_operacion_ventascombustibles_ventas_basadas_tickets_cent
         MyBase.new()
         Me.AppRelativeVirtualPath = "~/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets_centro.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             ' Dim dependencies(4) gives an upper bound of 4, so there are five slots, indices 0 to
             ' 4. Adding a sixth file means raising the bound, or the next assignment throws
             ' IndexOutOfRangeException.

@@ -21,7 +21,7 @@ Public Class gasolinera_operacion_ventascombustibles_ventas_manuales_contado_asp
         ' The shared fields are filled once per application domain. The flag is not locked, so
         ' requests that arrive together before it is set may each run this block.
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             ' The upper bound is 4, so the array holds five paths. Adding a dependency means
             ' raising the bound.
             Dim dependencies(4) As String

@@ -20,7 +20,7 @@ Namespace Global.ASP
             ' The string resource and file dependencies are read once per process into shared
             ' fields and then reused by every later page instance.
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 ' New String(2) makes three slots, one per file below. A change to any of these
                 ' files invalidates the compiled page.
                 Dim dependencies() As String = New String(2) {}

@@ -12,7 +12,7 @@ Namespace Global.ASP
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/gasolinera/administracion/corteturno/reporte_inicial.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies(1) As String
                 dependencies(0) = "~/gasolinera/administracion/corteturno/reporte_inicial.aspx"
                 dependencies(1) = "~/gasolinera/administracion/corteturno/reporte_inicial.aspx.vb"

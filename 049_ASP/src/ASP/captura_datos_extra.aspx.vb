@@ -25,7 +25,7 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
         ' The shared fields are filled once per application domain and reused by every later
         ' instance of this page.
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             ' Dim dependencies(6) declares seven elements, indexes 0 to 6. Adding a file means
             ' raising the bound as well.
             Dim dependencies(6) As String

@@ -29,7 +29,7 @@ Namespace Global.ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/gasolinera/administracion/productos/alta_producto.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 ' The array bound is the last index, so this array holds seven entries. Adding a
                 ' dependency means raising the bound.
                 Dim dependencies(6) As String

@@ -24,7 +24,7 @@ Public Class gasolinera_administracion_productos_consulta_productos_aspx
         MyBase.New()
         Me.AppRelativeVirtualPath = "~/gasolinera/administracion/productos/consulta_productos.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             Dim dependencies(6) As String
             dependencies(0) = "~/gasolinera/administracion/productos/consulta_productos.aspx"
             dependencies(1) = "~/comunes/sql.aspx"

@@ -18,7 +18,7 @@ Namespace Global.ASP
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/gasolinera/administracion/productos/entrada_salida_exhibidor.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies(6) As String
                 dependencies(0) = "~/gasolinera/administracion/productos/entrada_salida_exhibidor.aspx"
                 dependencies(1) = "~/comunes/sql.aspx"

@@ -29,7 +29,7 @@ Namespace Global.ASP
             Me.AppRelativeVirtualPath = "~/gasolinera/configuracion/exhibidoresproductos/exhibidor_productos.aspx"
             ' Only the first instance fills the shared fields; later instances reuse them.
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 ' A VB array with upper bound 5 has six slots, 0 through 5, one per dependency.
                 ' Adding a file means raising the bound.
                 Dim dependencias(5) As String

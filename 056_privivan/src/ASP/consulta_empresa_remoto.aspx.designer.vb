@@ -22,7 +22,7 @@ Namespace Global.ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/remoto/empresasremoto/consulta_empresa_remoto.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies(15) As String
                 dependencies(0) = "~/remoto/comunesremoto/arriba.asp"
                 dependencies(1) = "~/comunes/semana1.htm"

@@ -32,7 +32,7 @@ Namespace Global.ASP
             ' The string resource and the dependency list are read only on the first construction;
             ' later instances skip this block.
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 ' dependencies(4) declares upper bound 4, so the array has five slots, indices 0
                 ' to 4.
                 Dim dependencies(4) As String

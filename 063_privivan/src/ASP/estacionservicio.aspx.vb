@@ -27,7 +27,7 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
         ' The shared resource and dependency list are filled by the first instance. Every later
         ' instance reuses them.
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             ' An upper bound of 6 gives seven slots, 0 to 6. Adding another file means raising the
             ' bound as well as adding the assignment.
             Dim dependencias(6) As String

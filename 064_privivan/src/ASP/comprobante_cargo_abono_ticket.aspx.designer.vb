@@ -22,7 +22,7 @@ Namespace Global.ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/comunes/comprobante_cargo_abono_ticket.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies(3) As String
                 dependencies(0) = "~/comunes/comprobante_cargo_abono_ticket.aspx"
                 dependencies(1) = "~/comunes/sql.aspx"

@@ -19,7 +19,7 @@ Public Class comunes_error_aspx
     Public Sub New()
         Me.AppRelativeVirtualPath = "~/comunes/error.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             Dim dependencies As String() = New String(3) {}
             dependencies(0) = "~/comunes/error.aspx"
             dependencies(1) = "~/comunes/sql.aspx"

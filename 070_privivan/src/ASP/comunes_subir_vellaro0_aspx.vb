@@ -27,7 +27,7 @@ Namespace Global.ASP
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/comunes/subir_vellaro0.aspx"
             If Not initialized Then
-                stringResource = Me.ReadStringResource()
+                stringResource = Nothing
                 ' Dim dependencies(4) makes five slots, indexes 0 to 4, one for each file listed.
                 Dim dependencies(4) As String
                 dependencies(0) = "~/comunes/subir_vellaro0.aspx"

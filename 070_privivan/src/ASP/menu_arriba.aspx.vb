@@ -21,7 +21,7 @@ Public Class comunes_menu_arriba_aspx
     Public Sub New()
         Me.AppRelativeVirtualPath = "~/comunes/menu_arriba.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             Dim dependencies(0) As String
             dependencies(0) = "~/comunes/menu_arriba.aspx"
             __fileDependencies = GetWrappedFileDependencies(dependencies)

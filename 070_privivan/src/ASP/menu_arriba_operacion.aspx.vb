@@ -29,7 +29,7 @@ Namespace Global.ASP
             ' Only the first instance reads the string resource and the file dependencies. Later
             ' instances reuse the shared values.
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies(0) As String
                 dependencies(0) = "~/comunes/menu_arriba_operacion.aspx"
                 __fileDependencies = GetWrappedFileDependencies(dependencies)

@@ -20,7 +20,7 @@ Public Class gasolinera_configuracion_estaciontrabajo_alta_estacion_trabajo_aspx
 	Public Sub New()
 		Me.AppRelativeVirtualPath = "~/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx"
 		If Not initialized Then
-			stringResource = Me.ReadStringResource()
+			stringResource = Nothing
 			Dim dependencias As String() = New String() { _
 				"~/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx", _
 				"~/comunes/sql.aspx", _

@@ -59,7 +59,7 @@ Public Class gasolinera_operacion_kilometraje_kilometraje_manual_aspx
         ' These fields are Shared, so the resource and dependency list are loaded by the first
         ' instance in the application domain. Later requests reuse them.
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             ' Dim dependencies(9) gives ten slots, 0 through 9. A new dependency needs the upper
             ' bound raised as well as a new assignment.
             Dim dependencies(9) As String

@@ -18,7 +18,7 @@ Namespace Global.ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/reportes/reportespersonalizados/sincronziar_reportes_bd.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies(6) As String
                 dependencies(0) = "~/reportes/reportespersonalizados/sincronziar_reportes_bd.aspx"
                 dependencies(1) = "~/comunes/sql.aspx"

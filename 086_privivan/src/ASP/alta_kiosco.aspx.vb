@@ -29,7 +29,7 @@ Namespace Global.ASP
             ' dependency list below.
             Me.AppRelativeVirtualPath = "~/gasolinera/configuracion/kioscos/alta_kiosco.aspx"
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 ' Four entries, indexes 0 to 3. An edit to any of these files marks the page out
                 ' of date, so it is rebuilt on the next request.
                 Dim dependencias As String() = New String(3) {}

@@ -22,7 +22,7 @@ Public Class gasolinera_configuracion_zonasgasolinera_alta_zona_gasolinera_aspx
         MyBase.New()
         Me.AppRelativeVirtualPath = "~/gasolinera/configuracion/zonasgasolinera/alta_zona_gasolinera.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             Dim dependencias(5) As String
             dependencias(0) = "~/gasolinera/configuracion/zonasgasolinera/alta_zona_gasolinera.aspx"
             dependencias(1) = "~/comunes/sql.aspx"

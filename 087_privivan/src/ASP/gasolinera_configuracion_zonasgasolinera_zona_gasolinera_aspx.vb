@@ -22,7 +22,7 @@ Namespace Global.ASP
             ' Only the first construction reads the markup resource and registers file
             ' dependencies. Later instances reuse the shared values.
             If Not __initialized Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 ' In VB, New String(5) creates six slots, indexes 0 to 5, one for each file below.
                 Dim dependencies() As String = New String(5) {}
                 dependencies(0) = "~/gasolinera/configuracion/zonasgasolinera/zona_gasolinera.aspx"

@@ -22,7 +22,7 @@ Namespace Global.ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/gasolinera/configuracion/zonasgasolinera/listar_zonas.aspx"
             If (__initialized = False) Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies() As String = New String(6) {}
                 dependencies(0) = "~/gasolinera/configuracion/zonasgasolinera/listar_zonas.aspx"
                 dependencies(1) = "~/comunes/sql.aspx"

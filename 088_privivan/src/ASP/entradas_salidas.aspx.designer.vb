@@ -396,7 +396,7 @@ Public Class gasolinera_administracion_productos_entradas_salidas_aspx
         MyBase.New()
         Me.AppRelativeVirtualPath = "~/gasolinera/administracion/productos/entradas_salidas.aspx"
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             Dim dependencies(6) As String
             dependencies(0) = "~/gasolinera/administracion/productos/entradas_salidas.aspx"
             dependencies(1) = "~/comunes/sql.aspx"

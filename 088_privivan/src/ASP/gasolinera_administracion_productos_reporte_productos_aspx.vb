@@ -17,7 +17,7 @@ Namespace Global.ASP
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/gasolinera/administracion/productos/reporte_productos.aspx"
             If Not initialized Then
-                stringResource = Me.ReadStringResource()
+                stringResource = Nothing
                 ' String(4) holds five entries, indexes 0 through 4. A change to any of these
                 ' files makes the page stale.
                 Dim dependencies As String() = New String(4) {}

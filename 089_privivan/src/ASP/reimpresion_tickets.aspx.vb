@@ -22,7 +22,7 @@ Public Class gasolinera_operacion_reimpresion_tickets_reimpresion_tickets_aspx
         ' The shared fields are filled once per application domain by the first instance. Later
         ' instances reuse the same string resource and dependency list.
         If Not __initialized Then
-            __stringResource = Me.ReadStringResource()
+            __stringResource = Nothing
             ' New String(4) gives five slots, indexes 0 to 4, one for each file listed below.
             Dim dependencies() As String = New String(4) {}
             dependencies(0) = "~/gasolinera/operacion/reimpresion_tickets/reimpresion_tickets.aspx"

@@ -20,7 +20,7 @@ Namespace Global.ASP
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/gasolinera/administracion/corteturno/capturar_aceites_despachador.aspx"
             If Not pageInitialized Then
-                pageStringResource = Me.ReadStringResource()
+                pageStringResource = Nothing
                 Dim dependencies(4) As String
                 dependencies(0) = "~/gasolinera/administracion/corteturno/capturar_aceites_despachador.aspx"
                 dependencies(1) = "~/gasolinera/administracion/corteturno/capturar_aceites_despachador.aspx.vb"

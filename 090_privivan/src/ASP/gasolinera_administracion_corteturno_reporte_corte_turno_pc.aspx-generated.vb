@@ -29,7 +29,7 @@ Public Class gasolinera_administracion_corteturno_reporte_corte_turno_pc_aspx
         MyBase.New()
         Me.AppRelativeVirtualPath = "~/gasolinera/administracion/corteturno/reporte_corte_turno_pc.aspx"
         If (gasolinera_administracion_corteturno_reporte_corte_turno_pc_aspx.__initialized = False) Then
-            gasolinera_administracion_corteturno_reporte_corte_turno_pc_aspx.__stringResource = Me.ReadStringResource()
+            gasolinera_administracion_corteturno_reporte_corte_turno_pc_aspx.__stringResource = Nothing
             Dim dependencies(1) As String
             dependencies(0) = "~/gasolinera/administracion/corteturno/reporte_corte_turno_pc.aspx"
             dependencies(1) = "~/gasolinera/administracion/corteturno/reporte_corte_turno_pc.aspx.vb"

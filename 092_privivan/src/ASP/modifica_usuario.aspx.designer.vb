@@ -62,7 +62,7 @@ Namespace Global.ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/usuarios/modifica_usuario.aspx"
             If Not usuarios_modifica_usuario_aspx.__initialized Then
-                usuarios_modifica_usuario_aspx.__stringResource = Me.ReadStringResource()
+                usuarios_modifica_usuario_aspx.__stringResource = Nothing
                 Dim dependencies As String() = New String(6) {}
                 dependencies(0) = "~/usuarios/modifica_usuario.aspx"
                 dependencies(1) = "~/comunes/sql.aspx"

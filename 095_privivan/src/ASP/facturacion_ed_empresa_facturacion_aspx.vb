@@ -21,7 +21,7 @@ Namespace Global.ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/facturacion/ed_empresa_facturacion.aspx"
             If (__initialized = False) Then
-                __stringResource = Me.ReadStringResource()
+                __stringResource = Nothing
                 Dim dependencies(7) As String
                 dependencies(0) = "~/facturacion/ed_empresa_facturacion.aspx"
                 dependencies(1) = "~/comunes/sql.aspx"

@@ -1,0 +1,1 @@
+<%@ Application ClassName="privivan_global" Inherits="ASP.global_asax" Language="VB" %>
