@@ -3,7 +3,7 @@
 # nginx, all on 127.0.0.1, and prints the URL. ./stop.sh ends them.
 set -euo pipefail
 cd "$(dirname "$0")"
-ROOT=$PWD RUN=$PWD/run
+ROOT=$PWD RUN=${RUN:-$PWD/run}
 PORT=${PORT:-8080} FASTCGI=${FASTCGI:-9000} SQLPORT=14330
 mkdir -p "$RUN"
 [ -f web/bin/privivan.Web.dll ] && [ -z "${REBUILD:-}" ] || {
@@ -12,17 +12,17 @@ mkdir -p "$RUN"
   cp -f build/ASP.Web/bin/Debug/*.dll build/privivan.CS/bin/Debug/privivan.CS.dll web/bin/
 }
 SQLSERVER=stubs/sqlserver/bin/Debug/net10.0/sqlserver.dll
-fresh=; [ -f "$RUN/data/Selvoto.db" ] || fresh=1
+if [ ! -f "$RUN/data/Selvoto.db" ]; then
+  dotnet "$SQLSERVER" --data "$RUN/data" --database Selvoto $(for f in db/*.sql; do echo --run-script $f; done)
+fi
 dotnet "$SQLSERVER" --port $SQLPORT --data "$RUN/data" > "$RUN/sqlserver.log" 2>&1 &
 echo $! > "$RUN/sqlserver.pid"
 for i in $(seq 50); do (exec 3<>/dev/tcp/127.0.0.1/$SQLPORT) 2>/dev/null && break; sleep 0.2; done
-if [ -n "$fresh" ]; then
-  for f in db/*.sql; do dotnet "$SQLSERVER" --port $SQLPORT --data "$RUN/data" --database Selvoto --run-script "$f"; done
-fi
 MONO_REGISTRY_PATH="$ROOT/host/registry" MONO_IOMAP=all PATH="$ROOT/stubs/vbnc:$PATH" \
   fastcgi-mono-server4 --applications=/privivan:"$ROOT/web" --socket=tcp:127.0.0.1:$FASTCGI \
   > "$RUN/fastcgi.log" 2>&1 &
 echo $! > "$RUN/fastcgi.pid"
+for i in $(seq 100); do (exec 3<>/dev/tcp/127.0.0.1/$FASTCGI) 2>/dev/null && break; sleep 0.2; done
 mkdir -p "$RUN/root"; ln -sfn "$ROOT/web" "$RUN/root/privivan"
 sed -e "s#@PORT@#$PORT#; s#@FASTCGI@#$FASTCGI#; s#@RUN@#$RUN#g" host/nginx.conf > "$RUN/nginx.conf"
 nginx -c "$RUN/nginx.conf" -p "$RUN" -e "$RUN/nginx-error.log"

@@ -1,5 +1,12 @@
 #!/usr/bin/env bash
-# Builds every project of privivan.sln and runs the tests under tests/.
+# Builds privivan.sln, starts the program on a fresh database (./start.sh), runs the tests under tests/
+# (under Mono, through dotnet test) and stops what it started.
 set -euo pipefail
 cd "$(dirname "$0")"
-dotnet test privivan.sln --nologo -v q
+RUN="$PWD/run" ./stop.sh
+export RUN="$PWD/run-test"
+./stop.sh
+rm -rf "$RUN"
+REBUILD=1 ./start.sh
+trap ./stop.sh EXIT
+dotnet test privivan.sln --no-build --nologo -v q

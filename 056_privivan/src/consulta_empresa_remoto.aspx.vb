@@ -1,5 +1,5 @@
 Partial Public Class consulta_empresa_remoto 
-    Inherits remoto.selvoto_remoto
+    Inherits Global.remoto.selvoto_remoto
 
 #Region " Código generado por el Diseñador de Web Forms "
 

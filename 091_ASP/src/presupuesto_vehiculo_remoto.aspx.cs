@@ -741,13 +741,13 @@ namespace ASP {
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         public virtual System.IAsyncResult BeginProcessRequest(System.Web.HttpContext context, System.AsyncCallback cb, object data) {
-            System.IAsyncResult async = this.AspCompatBeginProcessRequest(context, cb, data);
+            System.IAsyncResult async = this.AsyncPageBeginProcessRequest(context, cb, data);
             return async;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         public virtual void EndProcessRequest(System.IAsyncResult ar) {
-            this.AspCompatEndProcessRequest(ar);
+            this.AsyncPageEndProcessRequest(ar);
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]

@@ -915,12 +915,12 @@ Namespace ASP
         Public Overridable Function BeginProcessRequest(ByVal context As HttpContext, ByVal cb As AsyncCallback, ByVal data As Object) As IAsyncResult Implements IHttpAsyncHandler.BeginProcessRequest
             ' Requests take this asynchronous path so that AspCompat mode can move them to a
             ' single-threaded apartment thread.
-            Return AspCompatBeginProcessRequest(context, cb, data)
+            Return AsyncPageBeginProcessRequest(context, cb, data)
         End Function
 
         <DebuggerNonUserCode()>
         Public Overridable Sub EndProcessRequest(ByVal ar As IAsyncResult) Implements IHttpAsyncHandler.EndProcessRequest
-            AspCompatEndProcessRequest(ar)
+            AsyncPageEndProcessRequest(ar)
         End Sub
 
         <DebuggerNonUserCode()>

@@ -845,12 +845,12 @@ Public Class vales_caducar_vales_aspx
 
     <DebuggerNonUserCode()>
     Public Overridable Function BeginProcessRequest(ByVal context As HttpContext, ByVal cb As AsyncCallback, ByVal data As Object) As IAsyncResult Implements System.Web.IHttpAsyncHandler.BeginProcessRequest
-        Return AspCompatBeginProcessRequest(context, cb, data)
+        Return AsyncPageBeginProcessRequest(context, cb, data)
     End Function
 
     <DebuggerNonUserCode()>
     Public Overridable Sub EndProcessRequest(ByVal ar As IAsyncResult) Implements System.Web.IHttpAsyncHandler.EndProcessRequest
-        AspCompatEndProcessRequest(ar)
+        AsyncPageEndProcessRequest(ar)
     End Sub
 
     <DebuggerNonUserCode()>

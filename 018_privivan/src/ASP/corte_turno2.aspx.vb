@@ -1053,12 +1053,12 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
     Public Overridable Function BeginProcessRequest(ByVal context As System.Web.HttpContext, ByVal cb As System.AsyncCallback, ByVal data As Object) As System.IAsyncResult Implements System.Web.IHttpAsyncHandler.BeginProcessRequest
         ' The asynchronous entry point passes the request to the AspCompat path, which is what
         ' makes AspCompatMode take effect.
-        Return Me.AspCompatBeginProcessRequest(context, cb, data)
+        Return Me.AsyncPageBeginProcessRequest(context, cb, data)
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Public Overridable Sub EndProcessRequest(ByVal ar As System.IAsyncResult) Implements System.Web.IHttpAsyncHandler.EndProcessRequest
-        Me.AspCompatEndProcessRequest(ar)
+        Me.AsyncPageEndProcessRequest(ar)
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()>

@@ -1322,12 +1322,12 @@ Namespace Global.ASP
         Public Overridable Function BeginProcessRequest(ByVal context As HttpContext, ByVal cb As System.AsyncCallback, ByVal data As Object) As System.IAsyncResult Implements System.Web.IHttpAsyncHandler.BeginProcessRequest
             ' The request is handled through the ASP compatibility path so that it runs in the
             ' apartment model set by AspCompatMode.
-            Return Me.AspCompatBeginProcessRequest(context, cb, data)
+            Return Me.AsyncPageBeginProcessRequest(context, cb, data)
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()> _
         Public Overridable Sub EndProcessRequest(ByVal ar As System.IAsyncResult) Implements System.Web.IHttpAsyncHandler.EndProcessRequest
-            Me.AspCompatEndProcessRequest(ar)
+            Me.AsyncPageEndProcessRequest(ar)
         End Sub
 
         <System.Diagnostics.DebuggerNonUserCode()> _

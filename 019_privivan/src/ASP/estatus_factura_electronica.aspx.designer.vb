@@ -833,12 +833,12 @@ Namespace Global.ASP
 
         <DebuggerNonUserCode()>
         Public Overridable Function BeginProcessRequest(ByVal context As HttpContext, ByVal cb As AsyncCallback, ByVal data As Object) As IAsyncResult Implements IHttpAsyncHandler.BeginProcessRequest
-            Return AspCompatBeginProcessRequest(context, cb, data)
+            Return AsyncPageBeginProcessRequest(context, cb, data)
         End Function
 
         <DebuggerNonUserCode()>
         Public Overridable Sub EndProcessRequest(ByVal ar As IAsyncResult) Implements IHttpAsyncHandler.EndProcessRequest
-            AspCompatEndProcessRequest(ar)
+            AsyncPageEndProcessRequest(ar)
         End Sub
 
         <DebuggerNonUserCode()>

@@ -319,12 +319,12 @@ Partial Public Class empresas_alta_empresa_aspx
 
     <System.Diagnostics.DebuggerNonUserCodeAttribute()>
     Public Overridable Function BeginProcessRequest(ByVal context As System.Web.HttpContext, ByVal cb As System.AsyncCallback, ByVal data As Object) As System.IAsyncResult Implements System.Web.IHttpAsyncHandler.BeginProcessRequest
-        Return Me.AspCompatBeginProcessRequest(context, cb, data)
+        Return Me.AsyncPageBeginProcessRequest(context, cb, data)
     End Function
 
     <System.Diagnostics.DebuggerNonUserCodeAttribute()>
     Public Overridable Sub EndProcessRequest(ByVal ar As System.IAsyncResult) Implements System.Web.IHttpAsyncHandler.EndProcessRequest
-        Me.AspCompatEndProcessRequest(ar)
+        Me.AsyncPageEndProcessRequest(ar)
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCodeAttribute()>

@@ -1276,12 +1276,12 @@ Namespace Global.ASP
         Public Overridable Function BeginProcessRequest(ByVal context As System.Web.HttpContext, ByVal cb As System.AsyncCallback, ByVal data As Object) As System.IAsyncResult Implements System.Web.IHttpAsyncHandler.BeginProcessRequest
             ' Handing the request to the compatibility begin method is what puts the page on a
             ' single-threaded apartment thread. AspCompatMode in the constructor depends on this.
-            Return Me.AspCompatBeginProcessRequest(context, cb, data)
+            Return Me.AsyncPageBeginProcessRequest(context, cb, data)
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Public Overridable Sub EndProcessRequest(ByVal ar As System.IAsyncResult) Implements System.Web.IHttpAsyncHandler.EndProcessRequest
-            Me.AspCompatEndProcessRequest(ar)
+            Me.AsyncPageEndProcessRequest(ar)
         End Sub
 
         <System.Diagnostics.DebuggerNonUserCode()>

@@ -1855,12 +1855,12 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
         ' Sends the request down the ASP compatibility path requested by AspCompatMode in the
         ' constructor. EndProcessRequest must finish it through the matching
         ' AspCompatEndProcessRequest.
-        Return AspCompatBeginProcessRequest(context, cb, data)
+        Return AsyncPageBeginProcessRequest(context, cb, data)
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Public Overridable Sub EndProcessRequest(ByVal ar As IAsyncResult) Implements System.Web.IHttpAsyncHandler.EndProcessRequest
-        AspCompatEndProcessRequest(ar)
+        AsyncPageEndProcessRequest(ar)
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()>

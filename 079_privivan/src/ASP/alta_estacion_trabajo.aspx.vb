@@ -466,11 +466,11 @@ Public Class gasolinera_configuracion_estaciontrabajo_alta_estacion_trabajo_aspx
 	End Function
 
 	Public Overridable Function BeginProcessRequest(ByVal context As HttpContext, ByVal cb As AsyncCallback, ByVal data As Object) As IAsyncResult Implements IHttpAsyncHandler.BeginProcessRequest
-		Return AspCompatBeginProcessRequest(context, cb, data)
+		Return AsyncPageBeginProcessRequest(context, cb, data)
 	End Function
 
 	Public Overridable Sub EndProcessRequest(ByVal ar As IAsyncResult) Implements IHttpAsyncHandler.EndProcessRequest
-		AspCompatEndProcessRequest(ar)
+		AsyncPageEndProcessRequest(ar)
 	End Sub
 
 	Public Overrides Sub ProcessRequest(ByVal context As HttpContext)

@@ -940,12 +940,12 @@ Public Class gasolinera_operacion_kilometraje_kilometraje_manual_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Public Overridable Function BeginProcessRequest(ByVal context As HttpContext, ByVal cb As AsyncCallback, ByVal data As Object) As IAsyncResult Implements IHttpAsyncHandler.BeginProcessRequest
-        Return AspCompatBeginProcessRequest(context, cb, data)
+        Return AsyncPageBeginProcessRequest(context, cb, data)
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Public Overridable Sub EndProcessRequest(ByVal ar As IAsyncResult) Implements IHttpAsyncHandler.EndProcessRequest
-        AspCompatEndProcessRequest(ar)
+        AsyncPageEndProcessRequest(ar)
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()>

@@ -726,12 +726,12 @@ Namespace Global.ASP
         Public Overridable Function BeginProcessRequest(ByVal context As System.Web.HttpContext, ByVal cb As System.AsyncCallback, ByVal data As Object) As System.IAsyncResult Implements System.Web.IHttpAsyncHandler.BeginProcessRequest
             ' With AspCompatMode on, requests go through the AspCompat path instead of
             ' ProcessRequest.
-            Return AspCompatBeginProcessRequest(context, cb, data)
+            Return AsyncPageBeginProcessRequest(context, cb, data)
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Public Overridable Sub EndProcessRequest(ByVal ar As System.IAsyncResult) Implements System.Web.IHttpAsyncHandler.EndProcessRequest
-            AspCompatEndProcessRequest(ar)
+            AsyncPageEndProcessRequest(ar)
         End Sub
 
         <System.Diagnostics.DebuggerNonUserCode()>

@@ -573,12 +573,12 @@ Public Class gasolinera_configuracion_zonasgasolinera_alta_zona_gasolinera_aspx
 
     <DebuggerNonUserCode()> _
     Public Overridable Function BeginProcessRequest(ByVal context As HttpContext, ByVal cb As AsyncCallback, ByVal data As Object) As IAsyncResult Implements System.Web.IHttpAsyncHandler.BeginProcessRequest
-        Return Me.AspCompatBeginProcessRequest(context, cb, data)
+        Return Me.AsyncPageBeginProcessRequest(context, cb, data)
     End Function
 
     <DebuggerNonUserCode()> _
     Public Overridable Sub EndProcessRequest(ByVal ar As IAsyncResult) Implements System.Web.IHttpAsyncHandler.EndProcessRequest
-        Me.AspCompatEndProcessRequest(ar)
+        Me.AsyncPageEndProcessRequest(ar)
     End Sub
 
     <DebuggerNonUserCode()> _

@@ -2035,12 +2035,12 @@ Public Class gasolinera_operacion_reimpresion_tickets_reimpresion_tickets_aspx
         ' Requests take the ASP compatibility path, which runs the page on a single-threaded
         ' apartment thread so apartment-threaded COM components can be called. This must agree
         ' with AspCompatMode set in the constructor.
-        Return Me.AspCompatBeginProcessRequest(context, cb, data)
+        Return Me.AsyncPageBeginProcessRequest(context, cb, data)
     End Function
 
     <DebuggerNonUserCode()>
     Public Overridable Sub EndProcessRequest(ByVal ar As IAsyncResult) Implements System.Web.IHttpAsyncHandler.EndProcessRequest
-        Me.AspCompatEndProcessRequest(ar)
+        Me.AsyncPageEndProcessRequest(ar)
     End Sub
 
     <DebuggerNonUserCode()>

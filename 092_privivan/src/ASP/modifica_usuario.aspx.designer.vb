@@ -983,12 +983,12 @@ Namespace Global.ASP
 
         <DebuggerNonUserCode()> _
         Public Overridable Function BeginProcessRequest(ByVal context As HttpContext, ByVal cb As System.AsyncCallback, ByVal data As Object) As System.IAsyncResult Implements System.Web.IHttpAsyncHandler.BeginProcessRequest
-            Return Me.AspCompatBeginProcessRequest(context, cb, data)
+            Return Me.AsyncPageBeginProcessRequest(context, cb, data)
         End Function
 
         <DebuggerNonUserCode()> _
         Public Overridable Sub EndProcessRequest(ByVal ar As System.IAsyncResult) Implements System.Web.IHttpAsyncHandler.EndProcessRequest
-            Me.AspCompatEndProcessRequest(ar)
+            Me.AsyncPageEndProcessRequest(ar)
         End Sub
 
         <DebuggerNonUserCode()> _

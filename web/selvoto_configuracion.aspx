@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" AspCompat="true" Inherits="privivan.selvoto_configuracion" CodeFile="selvoto_configuracion.aspx.vb" %>
+<%@ Page Language="vb" AutoEventWireup="false" AspCompat="true" Inherits="privivan.selvoto_configuracion" %>
 <%@ Import Namespace="System.Data.SqlClient" %>
 <!--#include virtual = "/privivan/comunes/sql.aspx"-->
 <%
