@@ -4,8 +4,13 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 ROOT=$PWD RUN=${RUN:-$PWD/run}
-PORT=${PORT:-8080} FASTCGI=${FASTCGI:-9000} SQLPORT=14330
+PORT=${PORT:-8080} FASTCGI=${FASTCGI:-9000} SQLPORT=${SQLPORT:-14330}
 mkdir -p "$RUN"
+REGISTRY="$ROOT/host/registry"
+if [ "$SQLPORT" != 14330 ]; then   # the registry names the stand-in's port
+  rm -rf "$RUN/registry"; cp -r "$REGISTRY" "$RUN/registry"; REGISTRY="$RUN/registry"
+  sed -i "s/127.0.0.1,14330/127.0.0.1,$SQLPORT/" "$REGISTRY/LocalMachine/software/vellaro/vellaro/values.xml"
+fi
 [ -f web/bin/privivan.Web.dll ] && [ -z "${REBUILD:-}" ] || {
   dotnet build privivan.sln -nologo -v q >/dev/null
   mkdir -p web/bin
@@ -18,7 +23,7 @@ fi
 dotnet "$SQLSERVER" --port $SQLPORT --data "$RUN/data" > "$RUN/sqlserver.log" 2>&1 &
 echo $! > "$RUN/sqlserver.pid"
 for i in $(seq 50); do (exec 3<>/dev/tcp/127.0.0.1/$SQLPORT) 2>/dev/null && break; sleep 0.2; done
-MONO_REGISTRY_PATH="$ROOT/host/registry" MONO_IOMAP=all PATH="$ROOT/stubs/vbnc:$PATH" \
+MONO_REGISTRY_PATH="$REGISTRY" MONO_IOMAP=all PATH="$ROOT/stubs/vbnc:$PATH" \
   fastcgi-mono-server4 --applications=/privivan:"$ROOT/web" --socket=tcp:127.0.0.1:$FASTCGI \
   > "$RUN/fastcgi.log" 2>&1 &
 echo $! > "$RUN/fastcgi.pid"

@@ -7,6 +7,15 @@
         If Request("mensaje") = "1" Then
             LRespuesta.Text = Server.HtmlEncode(Session("mensaje1") & " " & Session("mensaje2") & " " & Session("mensaje3") & " " & Session("mensaje4"))
         End If
+        If Request("SobreNombre") IsNot Nothing Then
+            ' Usuarios de COVES: sobrenombre, clave y estación.
+            Dim Coves As New AccesoCoves
+            Coves.ValidarUsuarioCOVES(Application("Conexion"), Request("SobreNombre"), Request("Clave"), Val(Request("NumEs")))
+            Session("Usuario_COVES") = Coves.NumUsuarioCOVES
+            Session("TipoUsuario") = Coves.TipoUsuarioCOVES.ToString
+            If Coves.NumUsuarioCOVES > 0 Then Response.Redirect("/privivan/reportes/reportespersonalizados/reportes_personalizados.aspx?NumEs=" & Val(Request("NumEs")))
+            LRespuesta.Text = Server.HtmlEncode(Coves.SobreNombre)
+        End If
         If Request("IDAdaptador") Is Nothing Then Return
         Dim Respuesta As String = New ClassSelvoto().IniciarSession(Application("Conexion"), Request("IDAdaptador"), Request("Identificador1"), _
                                                     Request("Identificador2"), Request("NombrePC"), Request("FechaTC"), Request("Firma"))

@@ -11,6 +11,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class gasolinera_operacion_puntoventa_punto_venta_aceites_aspx
         Inherits Global.gasolinera_operacion_puntoventa_punto_venta_aceites
+        Implements System.Web.SessionState.IRequiresSessionState
         Implements System.Web.IHttpAsyncHandler
 
         Private Shared __initialized As Boolean

@@ -13,7 +13,7 @@ namespace ASP {
     
     
     [System.Runtime.CompilerServices.CompilerGlobalScopeAttribute()]
-    public class remoto_vehiculosremoto_presupuesto_vehiculo_remoto_aspx : privivan.presupuesto_vehiculo_remoto, System.Web.IHttpAsyncHandler {
+    public class remoto_vehiculosremoto_presupuesto_vehiculo_remoto_aspx : privivan.presupuesto_vehiculo_remoto, System.Web.IHttpAsyncHandler, System.Web.SessionState.IRequiresSessionState {
         
         private static bool __initialized;
         

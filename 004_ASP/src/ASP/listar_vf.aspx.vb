@@ -14,6 +14,7 @@ Namespace ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()> _
 Partial Public Class gasolinera_configuracion_vf_listar_vf_aspx
     Inherits Global.gasolinera_configuracion_vf_listar_vf
+    Implements System.Web.SessionState.IRequiresSessionState
     Implements System.Web.IHttpAsyncHandler
 
     Private Shared __initialized As Boolean

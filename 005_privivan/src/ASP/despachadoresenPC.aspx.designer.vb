@@ -11,6 +11,7 @@ Namespace Global.ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()>
 Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
     Inherits Global.privivan.despachadoresenPC
+    Implements System.Web.SessionState.IRequiresSessionState
     Implements System.Web.IHttpAsyncHandler
 
     '''<summary>

@@ -11,6 +11,7 @@ Namespace Global.ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()> _
 Public Class gasolinera_administracion_corteturno_listar_cortes_turno_edicion_pc_aspx
     Inherits Global.privivan.listar_cortes_turno_edicion_pc
+    Implements System.Web.SessionState.IRequiresSessionState
     Implements System.Web.IHttpAsyncHandler
 
     Private Shared __initialized As Boolean

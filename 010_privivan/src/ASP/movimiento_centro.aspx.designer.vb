@@ -3,6 +3,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class gasolinera_consultas_movimientos_movimiento_centro_aspx
         Inherits privivan.movimiento_centro
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
         Private Shared __stringResource As Object

@@ -10,6 +10,7 @@ Namespace Global.ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()>
 Public Class vales_caducar_vales_aspx
     Inherits privivan.vales_caducar_vales
+    Implements System.Web.SessionState.IRequiresSessionState
     Implements System.Web.IHttpAsyncHandler
 
     Private Shared _initialized As Boolean

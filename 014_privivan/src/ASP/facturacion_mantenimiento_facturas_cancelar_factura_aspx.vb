@@ -3,6 +3,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()> _
     Public Class facturacion_mantenimiento_facturas_cancelar_factura_aspx
         Inherits Global.privivan.Cancelar_Factura
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
         Private Shared __stringResource As Object

@@ -10,6 +10,7 @@ Namespace Global.ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()>
 Public Class facturacion_mantenimiento_facturas_reimpresion_factura_aspx
     Inherits privivan.reimpresion_factura
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Private Shared __initialized As Boolean
     Private Shared __stringResource As Object

@@ -14,6 +14,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()> _
     Public Class facturacion_mantenimiento_facturas_cancelar_factura_vales_aspx
         Inherits privivan.Cancelar_Factura_Vales
+        Implements System.Web.SessionState.IRequiresSessionState
         Implements System.Web.IHttpAsyncHandler
 
         Private Shared __initialized As Boolean

@@ -9,6 +9,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class facturacion_mantenimiento_facturas_estatus_factura_electronica_aspx
         Inherits Global.privivan.facturacion_mantenimiento_facturas_estatus_factura_electronica
+        Implements System.Web.SessionState.IRequiresSessionState
         Implements System.Web.IHttpAsyncHandler
 
         Private Shared __initialized As Boolean

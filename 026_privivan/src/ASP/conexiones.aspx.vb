@@ -9,6 +9,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class conexiones_aspx
         Inherits Global.privivan.conexiones
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
         Private Shared __stringResource As Object

@@ -8,6 +8,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class kiosco_aspx
         Inherits Global.privivan.kiosco
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
 

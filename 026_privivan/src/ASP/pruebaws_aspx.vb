@@ -6,6 +6,7 @@ Imports System.Web.UI.WebControls
 Namespace Global.ASP
     Public Class pruebaws_aspx
         Inherits Global.privivan.pruebaWS
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/pruebaWS.aspx"

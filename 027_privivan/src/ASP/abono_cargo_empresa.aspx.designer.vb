@@ -8,6 +8,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()> _
     Public Class empresas_abono_cargo_empresa_aspx
         Inherits Global.privivan.abono_cargo_empresa
+        Implements System.Web.SessionState.IRequiresSessionState
         Implements System.Web.IHttpAsyncHandler
 
         Private Shared __initialized As Boolean

@@ -6,6 +6,7 @@ Imports privivan
 Namespace Global.ASP
 Partial Public Class empresas_alta_empresa_aspx
     Inherits Global.privivan.alta_empresa
+    Implements System.Web.SessionState.IRequiresSessionState
 
     <DebuggerNonUserCode()>
     Private Function __BuildControlCOpcion2Cond() As Global.System.Web.UI.HtmlControls.HtmlInputText

@@ -16,6 +16,7 @@ Namespace Global.ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()>
 Public Class gasolinera_operacion_ventascombustibles_ventas_basadas_tickets_centro_aspx
     Inherits ventas_basadas_tickets_centro
+    Implements System.Web.SessionState.IRequiresSessionState
 
     ''' <summary>
     ''' These three are shared by every instance in the application domain. The first page

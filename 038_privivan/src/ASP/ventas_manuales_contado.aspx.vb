@@ -8,6 +8,7 @@ Namespace Global.ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()>
 Public Class gasolinera_operacion_ventascombustibles_ventas_manuales_contado_aspx
     Inherits privivan.ventas_manuales_contado
+    Implements System.Web.SessionState.IRequiresSessionState
     Implements System.Web.IHttpAsyncHandler
 
     Private Shared __initialized As Boolean

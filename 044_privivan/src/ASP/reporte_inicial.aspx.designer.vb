@@ -3,6 +3,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class gasolinera_administracion_corteturno_reporte_inicial_aspx
         Inherits Global.privivan.gasolinera_administracion_corteturno_reporte_inicial
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
         Private Shared __stringResource As Object

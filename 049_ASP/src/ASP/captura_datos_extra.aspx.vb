@@ -12,6 +12,8 @@ Namespace ASP
 Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
 
     Inherits Global.gasolinera_operacion_capturadatosextra_captura_datos_extra
+
+    Implements System.Web.SessionState.IRequiresSessionState
     Implements System.Web.IHttpAsyncHandler
 
     Private Shared __initialized As Boolean

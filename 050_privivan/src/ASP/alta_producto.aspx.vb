@@ -14,6 +14,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class gasolinera_administracion_productos_alta_producto_aspx
         Inherits privivan.alta_producto
+        Implements System.Web.SessionState.IRequiresSessionState
         Implements System.Web.IHttpAsyncHandler
 
         ''' <summary>

@@ -11,6 +11,7 @@ Namespace Global.ASP
 <System.Runtime.CompilerServices.CompilerGlobalScopeAttribute()>
 Public Class gasolinera_administracion_productos_consulta_productos_aspx
     Inherits privivan.consulta_productos
+    Implements System.Web.SessionState.IRequiresSessionState
     Implements System.Web.IHttpAsyncHandler
 
     Private Shared __initialized As Boolean

@@ -8,6 +8,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()> _
     Public Class gasolinera_administracion_productos_entrada_salida_exhibidor_aspx
         Inherits privivan.entrada_salida_exhibidor
+        Implements System.Web.SessionState.IRequiresSessionState
         Implements System.Web.IHttpAsyncHandler
 
         Private Shared __initialized As Boolean

@@ -8,6 +8,7 @@ Namespace Global.ASP
 <Global.System.Runtime.CompilerServices.CompilerGlobalScopeAttribute()>  _
 Public Class pp_getposcargas_aspx
     Inherits Global.privivan.GetPosCargas
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Private Shared __initialized As Boolean
 

@@ -12,6 +12,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class remoto_empresasremoto_consulta_empresa_remoto_aspx
         Inherits privivan.consulta_empresa_remoto
+        Implements System.Web.SessionState.IRequiresSessionState
         Implements System.Web.IHttpAsyncHandler
 
         Private Shared __initialized As Boolean

@@ -13,6 +13,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class gasolinera_consultas_identificadores_identificadores_aspx
         Inherits privivan.identificadores
+        Implements System.Web.SessionState.IRequiresSessionState
         Implements System.Web.IHttpAsyncHandler
 
         ''' <summary>

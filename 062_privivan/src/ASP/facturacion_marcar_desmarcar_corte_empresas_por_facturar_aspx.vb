@@ -3,6 +3,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class facturacion_marcar_desmarcar_corte_empresas_por_facturar_aspx
         Inherits privivan.corte_empresas_por_facturar
+        Implements System.Web.SessionState.IRequiresSessionState
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Public Sub New()

@@ -15,6 +15,7 @@ Namespace Global.ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()>
 Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
     Inherits privivan.estacionservicio
+    Implements System.Web.SessionState.IRequiresSessionState
     Implements System.Web.IHttpAsyncHandler
 
     Private Shared __initialized As Boolean

@@ -8,6 +8,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class comunes_comprobante_cargo_abono_ticket_aspx
         Inherits Global.privivan.comprobante_cargo_abono_ticket
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
 

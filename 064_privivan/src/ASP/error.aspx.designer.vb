@@ -7,6 +7,7 @@ Namespace Global.ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()>
 Public Class comunes_error_aspx
     Inherits privivan._error
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Private Shared __initialized As Boolean
     Private Shared __stringResource As Object

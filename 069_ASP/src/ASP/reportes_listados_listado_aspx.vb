@@ -6,6 +6,7 @@ Imports CrystalDecisions.Web
 Namespace ASP
     Public Class reportes_listados_listado_aspx
         Inherits Global.reportes_listados_listado
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/reportes/listados/listado.aspx"

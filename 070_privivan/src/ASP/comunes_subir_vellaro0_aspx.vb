@@ -13,6 +13,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class comunes_subir_vellaro0_aspx
         Inherits Global.privivan.comunes_subir_vellaro0
+        Implements System.Web.SessionState.IRequiresSessionState
         Implements System.Web.IHttpAsyncHandler
 
         ''' <summary>

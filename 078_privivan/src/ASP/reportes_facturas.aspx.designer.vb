@@ -2,6 +2,7 @@ Imports privivan
 Namespace Global.ASP
 Public Class reportes_facturas_reporte_facturas_aspx
     Inherits privivan.reporte_facturas
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Public Sub New()
         Me.AppRelativeVirtualPath = "~/reportes/facturas/reporte_facturas.aspx"

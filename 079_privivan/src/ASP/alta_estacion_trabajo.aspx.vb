@@ -8,6 +8,7 @@ Imports System.Web.UI.WebControls
 Namespace Global.ASP
 Public Class gasolinera_configuracion_estaciontrabajo_alta_estacion_trabajo_aspx
 	Inherits privivan.alta_estacion_trabajo
+	Implements System.Web.SessionState.IRequiresSessionState
 	Implements IHttpAsyncHandler
 
 	''' <summary>

@@ -10,6 +10,7 @@ Namespace Global.ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()>
 Public Class gasolinera_operacion_kilometraje_kilometraje_manual_aspx
     Inherits privivan.kilometraje_manual
+    Implements System.Web.SessionState.IRequiresSessionState
     Implements System.Web.IHttpAsyncHandler
 
     Private Shared __initialized As Boolean

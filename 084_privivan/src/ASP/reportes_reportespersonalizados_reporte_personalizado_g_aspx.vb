@@ -6,6 +6,7 @@ Imports System.Web.UI.WebControls
 Namespace Global.ASP
     Public Class reportes_reportespersonalizados_reporte_personalizado_g_aspx
         Inherits Global.privivan.reportes_reportespersonalizados_reporte_personalizado_g
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/reportes/reportespersonalizados/reporte_personalizado_g.aspx"

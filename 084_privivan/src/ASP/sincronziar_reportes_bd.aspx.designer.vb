@@ -7,6 +7,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class reportes_reportespersonalizados_sincronziar_reportes_bd_aspx
         Inherits privivan.sincronziar_reportes_bd
+        Implements System.Web.SessionState.IRequiresSessionState
         Implements System.Web.IHttpAsyncHandler
 
         Private Shared __initialized As Boolean

@@ -13,6 +13,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class gasolinera_configuracion_kioscos_alta_kiosco_aspx
         Inherits privivan.alta_kiosco
+        Implements System.Web.SessionState.IRequiresSessionState
         Implements System.Web.IHttpAsyncHandler
 
         ''' <summary>

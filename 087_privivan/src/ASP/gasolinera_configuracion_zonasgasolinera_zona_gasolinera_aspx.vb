@@ -5,6 +5,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class gasolinera_configuracion_zonasgasolinera_zona_gasolinera_aspx
         Inherits privivan.zona_gasolinera
+        Implements System.Web.SessionState.IRequiresSessionState
         Implements System.Web.IHttpAsyncHandler
 
         ''' <summary>

@@ -9,6 +9,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class gasolinera_configuracion_zonasgasolinera_listar_zonas_aspx
         Inherits privivan.listar_zonas
+        Implements System.Web.SessionState.IRequiresSessionState
         Implements System.Web.IHttpAsyncHandler
 
         Private Shared __initialized As Boolean

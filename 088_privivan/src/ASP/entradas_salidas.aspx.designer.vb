@@ -14,6 +14,7 @@ Namespace Global.ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()> _
 Public Class gasolinera_administracion_productos_entradas_salidas_aspx
     Inherits Global.privivan.entradas_salidas
+    Implements System.Web.SessionState.IRequiresSessionState
     Implements System.Web.IHttpAsyncHandler
 
     '''<summary>

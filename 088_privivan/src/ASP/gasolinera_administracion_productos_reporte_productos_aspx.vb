@@ -4,6 +4,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class gasolinera_administracion_productos_reporte_productos_aspx
         Inherits Global.privivan.reporte_productos
+        Implements System.Web.SessionState.IRequiresSessionState
 
         ''' <summary>
         ''' These fields are Shared, so the string resource and the dependency list are built once

@@ -9,6 +9,7 @@ Namespace Global.ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()>
 Public Class gasolinera_operacion_reimpresion_tickets_reimpresion_tickets_aspx
     Inherits privivan.reimpresion_tickets
+    Implements System.Web.SessionState.IRequiresSessionState
     Implements System.Web.IHttpAsyncHandler
 
     Private Shared __initialized As Boolean

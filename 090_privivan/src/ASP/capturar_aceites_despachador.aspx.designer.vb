@@ -11,6 +11,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class gasolinera_administracion_corteturno_capturar_aceites_despachador_aspx
         Inherits privivan.capturar_aceites_despachador
+        Implements System.Web.SessionState.IRequiresSessionState
         Implements System.Web.IHttpAsyncHandler
 
         Private Shared pageInitialized As Boolean

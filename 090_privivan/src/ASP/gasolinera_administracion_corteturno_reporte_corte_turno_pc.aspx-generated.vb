@@ -15,6 +15,7 @@ Namespace Global.ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()> _
 Public Class gasolinera_administracion_corteturno_reporte_corte_turno_pc_aspx
     Inherits privivan.reporte_corte_turno_pc
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Private Shared __initialized As Boolean
 

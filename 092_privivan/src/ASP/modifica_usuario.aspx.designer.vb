@@ -11,6 +11,7 @@ Namespace Global.ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()> _
     Public Class usuarios_modifica_usuario_aspx
         Inherits privivan.modifica_usuario
+        Implements System.Web.SessionState.IRequiresSessionState
         Implements System.Web.IHttpAsyncHandler
 
         Private Shared __initialized As Boolean
