@@ -39,4 +39,6 @@ INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp,
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000002', 0, 1, 0, 0)
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000003', 0, 1, 0, 0)
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000004', 0, 1, 0, 0)
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000005', 0, 1, 0, 0)
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000006', 0, 1, 0, 0)
 GO
