@@ -560,7 +560,7 @@ CREATE TABLE dbo.TPosCarga (
   EstadoPC int DEFAULT 0,
   FechaCorte datetime,
   FechaMov datetime,
-  idPrepago int DEFAULT 0,
+  idPrepago varchar(20) DEFAULT '',
   Kilometraje decimal(18,4) DEFAULT 0,
   ModoOperacion int DEFAULT 0,
   Monto money DEFAULT 0,

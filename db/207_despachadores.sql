@@ -42,3 +42,13 @@ INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp,
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000005', 0, 1, 0, 0)
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000006', 0, 1, 0, 0)
 GO
+-- Despachador de una posición de carga (despachadoresenPC): la posición queda con el identificador del
+-- despachador en idPrepago (así la lee la página) y su número; con @NumDesp = 0 queda sin despachador.
+CREATE PROCEDURE dbo.sp_Update_DespPC @NumPosCarga int, @NumDesp int
+AS
+BEGIN
+  UPDATE TPosCarga SET NumDespachador = @NumDesp,
+    idPrepago = isnull((SELECT Identificador FROM TDespachadores WHERE NumDesp = @NumDesp AND @NumDesp > 0), '')
+  WHERE NumPosCarga = @NumPosCarga
+END
+GO
