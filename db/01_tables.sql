@@ -560,7 +560,7 @@ CREATE TABLE dbo.TPosCarga (
   EstadoPC int DEFAULT 0,
   FechaCorte datetime,
   FechaMov datetime,
-  idPrepago int DEFAULT 0,
+  idPrepago varchar(20) DEFAULT '',
   Kilometraje decimal(18,4) DEFAULT 0,
   ModoOperacion int DEFAULT 0,
   Monto money DEFAULT 0,
@@ -628,9 +628,9 @@ CREATE TABLE dbo.TProductos (
 )
 GO
 CREATE TABLE dbo.TProductosAut (
+  TipoRegistro char(1) DEFAULT '',
   NumRegistro int DEFAULT 0,
-  Producto int DEFAULT 0,
-  TipoRegistro char(1) DEFAULT ''
+  Producto smallint DEFAULT 0
 )
 GO
 CREATE TABLE dbo.TSeriesFact (
