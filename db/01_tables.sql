@@ -509,7 +509,7 @@ CREATE TABLE dbo.TMovs (
   Descripcion varchar(100) DEFAULT '',
   EstadoImp int DEFAULT 0,
   Fecha datetime DEFAULT getdate(),
-  FechaFact datetime,
+  FechaFact datetime DEFAULT getdate(),
   FechaIni datetime DEFAULT getdate(),
   FolioCR varchar(30) DEFAULT '',
   IEPS money DEFAULT 0,

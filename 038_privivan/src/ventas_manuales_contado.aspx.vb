@@ -201,7 +201,7 @@ Partial Public Class ventas_manuales_contado
             End If
 
 
-        Catch
+        Catch ex As Exception When Not TypeOf ex Is Threading.ThreadAbortException
             myReader.Close()
             mTrans.Rollback()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + _
