@@ -341,14 +341,16 @@ CREATE TABLE dbo.TExhibidoresProductos (
   NumEs int DEFAULT 0,
   NumExhibidorProductos int DEFAULT 0,
   NumZonaGasolinera int DEFAULT 0,
-  Descripcion varchar(100) DEFAULT ''
+  Descripcion varchar(100) DEFAULT '',
+  PRIMARY KEY (NumEs, NumExhibidorProductos)
 )
 GO
 CREATE TABLE dbo.TExistenciasProductos (
   NumEs int DEFAULT 0,
   NumExhibidorProductos int DEFAULT 0,
   Existencia decimal(18,4) DEFAULT 0,
-  Producto int DEFAULT 0
+  Producto smallint DEFAULT 0,
+  PRIMARY KEY (NumEs, NumExhibidorProductos, Producto)
 )
 GO
 CREATE TABLE dbo.TExistenciasTanques (
@@ -613,7 +615,7 @@ CREATE TABLE dbo.TProductos (
   ClavePemex varchar(20) DEFAULT '',
   Codigo varchar(30) DEFAULT '',
   Descripcion varchar(100) DEFAULT '',
-  Disponibles tinyint NOT NULL DEFAULT 0,
+  Disponibles decimal(18,4) NOT NULL DEFAULT 0,
   FolioVales tinyint NOT NULL DEFAULT 0,
   IEPS money DEFAULT 0,
   IEPSFact money DEFAULT 0,
@@ -622,7 +624,7 @@ CREATE TABLE dbo.TProductos (
   Orden int DEFAULT 0,
   Precio money DEFAULT 0,
   PrecioFact money DEFAULT 0,
-  Producto int DEFAULT 0,
+  Producto int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   Tipo int DEFAULT 0,
   Unidad varchar(20) DEFAULT ''
 )

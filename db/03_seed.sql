@@ -207,8 +207,10 @@ GO
 INSERT INTO TTipoVenta (TipoVenta, Descripcion, TipoRegistro) VALUES (0, 'CONTADO', 'D')
 INSERT INTO TTipoVenta (TipoVenta, Descripcion, TipoRegistro) VALUES (1, 'CREDITO', 'D')
 GO
+SET IDENTITY_INSERT TProductos ON
 INSERT INTO TProductos (Producto, Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, Unidad) VALUES (0, '0', 'NINGUNO', 0, 0, 0, 0, 0, '')
 INSERT INTO TProductos (Producto, Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, Unidad) VALUES (1, '1', 'MAGNA', 0, 0, 1, 0, 0, 'LTS')
 INSERT INTO TProductos (Producto, Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, Unidad) VALUES (2, '2', 'PREMIUM', 0, 0, 1, 0, 0, 'LTS')
 INSERT INTO TProductos (Producto, Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, Unidad) VALUES (3, '3', 'DIESEL', 0, 0, 1, 0, 0, 'LTS')
+SET IDENTITY_INSERT TProductos OFF
 GO

@@ -180,7 +180,7 @@ Partial Class alta_exhibidor_productos
 
         Catch
             Tr.Rollback()
-            Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=" + ProductosAut.Items(i).Text + "&error=" + QuitarCambioDeLinea(Err.Description, Sql))
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=" + resultado.GetValue(i).ToString + "&error=" + QuitarCambioDeLinea(Err.Description, Sql))
 
         End Try
 
