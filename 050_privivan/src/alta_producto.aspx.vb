@@ -128,7 +128,7 @@ Partial Public Class alta_producto
         End Try
 
         Try
-            laCadena = "Insert Into TProductos (Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, ImageName, NumFormatoVale, Unidad) Values (@Codigo, @Descripcion, @Precio, @PrecioFact, @Tipo, 0, 0, @ImageName, @NumFormatoVale, @Unidad)"
+            laCadena = "Insert Into TProductos (Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, ImageName, NumFormatoVale, Unidad, ManejoInventario) Values (@Codigo, @Descripcion, @Precio, @PrecioFact, @Tipo, 0, 0, @ImageName, @NumFormatoVale, @Unidad, @ManejoInventario)"
             elComando.Parameters.Clear()
             elComando.Parameters.AddWithValue("@Codigo", CCodigo.Text)
             elComando.Parameters.AddWithValue("@Descripcion", CDescripcion.Text)
@@ -138,6 +138,7 @@ Partial Public Class alta_producto
             elComando.Parameters.AddWithValue("@ImageName", strFullPath)
             elComando.Parameters.AddWithValue("@NumFormatoVale", CFormatoVales.SelectedItem.Value.ToString)
             elComando.Parameters.AddWithValue("@Unidad", CUnidad.Text)
+            elComando.Parameters.AddWithValue("@ManejoInventario", CManejoInventario.SelectedItem.Value.ToString)
             elComando.CommandTimeout = TimeOutCommand
             elComando.CommandText = laCadena
             elComando.ExecuteNonQuery()

@@ -96,7 +96,7 @@ Public Partial Class entrada_salida_exhibidor2
                 dbread.Read()
                 LNumExhibidorProductos.Text = dbread("NumExhibidorProductos")
                 LDescripcion.Text = Trim(dbread("Descripcion"))
-                LZonaGasolinera.Text = dbread("ZonaGasolinera")
+                LZonaGasolinera.Text = dbread("ZonaGasolinera") & ""
                 LNumEs.Text = dbread("NumEs")
             Catch
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, dbsql))
