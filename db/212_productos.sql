@@ -59,3 +59,7 @@ BEGIN
   VALUES (isnull(@NumEs, 0), 0, 0, @NumUsuario, @NumCorteTurno, 14, @Descripcion, isnull(@Anterior, 0), isnull(@Anterior, 0) - @Cantidad, 0, @Producto, @Cantidad, isnull(@Anterior, 0) - @Cantidad)
 END
 GO
+-- Un despachador de la estación 1 para el punto de venta de aceites (su exhibidor se asigna al iniciar el turno).
+INSERT INTO TDespachadores (Nombre, SobreNombre, Identificador, EstadoOper)
+SELECT 'DESPACHADOR 1', 'DESP1', '2000000000000001', 1 WHERE NOT EXISTS (SELECT * FROM TDespachadores WHERE NumDesp > 0)
+GO
