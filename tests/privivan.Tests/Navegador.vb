@@ -30,12 +30,13 @@ Public Class Navegador
 
     ' Envía la forma de la última página abierta: sus campos (los de la página, con los dados encima) y el botón.
     Public Function Enviar(ByVal Campos As Dictionary(Of String, String), Optional ByVal Boton As String = Nothing) As String
-        Dim Valores As New Dictionary(Of String, String)
+        Dim Valores As New Dictionary(Of String, String), Archivos As New List(Of String)
         For Each m As Match In Regex.Matches(Html, "<input[^>]*>", RegexOptions.IgnoreCase)
             Dim Nombre = Atributo(m.Value, "name"), Tipo = Atributo(m.Value, "type").ToLower
             If Nombre Is Nothing OrElse Tipo = "submit" OrElse Tipo = "image" OrElse Tipo = "button" Then Continue For
+            If Tipo = "file" Then Archivos.Add(Nombre) : Continue For
             If (Tipo = "checkbox" OrElse Tipo = "radio") AndAlso Not Regex.IsMatch(m.Value, "checked", RegexOptions.IgnoreCase) Then Continue For
-            Valores(Nombre) = WebUtility.HtmlDecode(If(Atributo(m.Value, "value"), "on"))
+            Valores(Nombre) = WebUtility.HtmlDecode(If(Atributo(m.Value, "value"), If(Tipo = "checkbox" OrElse Tipo = "radio", "on", "")))
         Next
         For Each m As Match In Regex.Matches(Html, "<select[^>]*name=""([^""]+)""[^>]*>(.*?)</select>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             Dim Opcion = Regex.Match(m.Groups(2).Value, "<option[^>]*selected[^>]*value=""([^""]*)""|<option[^>]*value=""([^""]*)""[^>]*selected", RegexOptions.IgnoreCase)
@@ -44,9 +45,14 @@ Public Class Navegador
         Next
         For Each c In Campos : Valores(c.Key) = c.Value : Next
         If Boton IsNot Nothing Then Valores(Boton) = If(Valores.ContainsKey(Boton), Valores(Boton), "Aceptar")
-        Dim Accion = Atributo(Regex.Match(Html, "<form[^>]*>", RegexOptions.IgnoreCase).Value, "action")
+        Dim Forma = Regex.Match(Html, "<form[^>]*>", RegexOptions.IgnoreCase).Value, Accion = Atributo(Forma, "action")
         Dim Destino = If(String.IsNullOrEmpty(Accion), New Uri(Url), New Uri(New Uri(Url), WebUtility.HtmlDecode(Accion)))
-        Return Leer(Cliente.PostAsync(Destino, New FormUrlEncodedContent(Valores)).Result)
+        If Not Regex.IsMatch(Forma, "multipart/form-data", RegexOptions.IgnoreCase) Then Return Leer(Cliente.PostAsync(Destino, New FormUrlEncodedContent(Valores)).Result)
+        ' Una forma multipart/form-data va como la manda el navegador: con cada archivo, vacío si no se eligió.
+        Dim Partes As New MultipartFormDataContent
+        For Each v In Valores : Partes.Add(New StringContent(v.Value), v.Key) : Next
+        For Each a In Archivos : Partes.Add(New ByteArrayContent(New Byte() {}), a, """""") : Next
+        Return Leer(Cliente.PostAsync(Destino, Partes).Result)
     End Function
 
     Private Function Leer(ByVal Respuesta As HttpResponseMessage) As String
