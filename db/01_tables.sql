@@ -628,9 +628,9 @@ CREATE TABLE dbo.TProductos (
 )
 GO
 CREATE TABLE dbo.TProductosAut (
+  TipoRegistro char(1) DEFAULT '',
   NumRegistro int DEFAULT 0,
-  Producto int DEFAULT 0,
-  TipoRegistro char(1) DEFAULT ''
+  Producto int DEFAULT 0
 )
 GO
 CREATE TABLE dbo.TSeriesFact (

@@ -142,8 +142,8 @@ GO
 INSERT INTO TTipoSaldo (TipoSaldo, Descripcion) VALUES (0, 'COMPARTIDO')
 INSERT INTO TTipoSaldo (TipoSaldo, Descripcion) VALUES (1, 'INDIVIDUAL')
 GO
-INSERT INTO TTipoMov (TipoMov, Descripcion, Iniciales) VALUES (0, 'CARGO', 'C')
-INSERT INTO TTipoMov (TipoMov, Descripcion, Iniciales) VALUES (1, 'ABONO', 'A')
+INSERT INTO TTipoMov (TipoMov, Descripcion, Iniciales) VALUES (0, 'ABONO', 'A')
+INSERT INTO TTipoMov (TipoMov, Descripcion, Iniciales) VALUES (1, 'CARGO', 'C')
 INSERT INTO TTipoMov (TipoMov, Descripcion, Iniciales) VALUES (2, 'VENTA COMBUSTIBLE', 'VC')
 INSERT INTO TTipoMov (TipoMov, Descripcion, Iniciales) VALUES (3, 'VENTA PRODUCTOS', 'VP')
 INSERT INTO TTipoMov (TipoMov, Descripcion, Iniciales) VALUES (4, 'VENTA CONTADO', 'VT')

@@ -145,7 +145,7 @@ Partial Class abono_cargo_empresa
                 CodigoError = 107
                 AccionMensaje = "Se Completo la Transaccion de Abono a la Empresa: " & Trim(Me.CRazonSocial.Text)
             Case 1
-                Consulta = "Exec CargoEmpresa @NumEs, @NumEmpresa, @NumUsuario, @Monto, @Descripcion"
+                Consulta = "Exec CargoEmpresa @NumEs = @NumEs, @NumEmpresa = @NumEmpresa, @NumUsuario = @NumUsuario, @Monto = @Monto, @Descripcion = @Descripcion"
                 CodigoError = 108
                 AccionMensaje = "Se Completo la Transaccion de Cargo a la Empresa: " & Trim(Me.CRazonSocial.Text)
         End Select
@@ -172,7 +172,7 @@ Partial Class abono_cargo_empresa
             Dr.Close()
 
             If Me.ChkImprimir.Checked Then
-                Response.Write("<script>window.open('/privivan/comunes/comprobante_cargo_abono.aspx?NumMov=" & NumMovimiento.ToString & "','ComprobanteCA','resizable=no,width=1023,height=690,left=0,top=0');</script>")
+                Response.Write("<script>window.open('/privivan/comunes/comprobante_cargo_abono_ticket.aspx?NumMov=" & NumMovimiento.ToString & "','ComprobanteCA','resizable=no,width=1023,height=690,left=0,top=0');</script>")
             End If
         Catch
             trans.Rollback()

@@ -505,7 +505,7 @@ Public Class TokenWriter
                 If t.WireLength = 4 Then
                     U8(4) : I32(CInt(m))
                 Else
-                    U8(8) : I32(CInt(m >> 32)) : I32(CInt(m And &HFFFFFFFFL))
+                    U8(8) : I32(CInt(m >> 32)) : Bytes(BitConverter.GetBytes(CUInt(m And &HFFFFFFFFL)))
                 End If
             Case &H6A
                 Dim d = Math.Round(Values.ToDecimal(v), Math.Min(t.Scale, 28))
