@@ -630,7 +630,7 @@ GO
 CREATE TABLE dbo.TProductosAut (
   TipoRegistro char(1) DEFAULT '',
   NumRegistro int DEFAULT 0,
-  Producto int DEFAULT 0
+  Producto smallint DEFAULT 0
 )
 GO
 CREATE TABLE dbo.TSeriesFact (

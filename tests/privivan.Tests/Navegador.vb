@@ -35,7 +35,7 @@ Public Class Navegador
             Dim Nombre = Atributo(m.Value, "name"), Tipo = Atributo(m.Value, "type").ToLower
             If Nombre Is Nothing OrElse Tipo = "submit" OrElse Tipo = "image" OrElse Tipo = "button" Then Continue For
             If (Tipo = "checkbox" OrElse Tipo = "radio") AndAlso Not Regex.IsMatch(m.Value, "checked", RegexOptions.IgnoreCase) Then Continue For
-            Valores(Nombre) = WebUtility.HtmlDecode(If(Atributo(m.Value, "value"), "on"))
+            Valores(Nombre) = WebUtility.HtmlDecode(If(Atributo(m.Value, "value"), If(Tipo = "checkbox" OrElse Tipo = "radio", "on", "")))
         Next
         For Each m As Match In Regex.Matches(Html, "<select[^>]*name=""([^""]+)""[^>]*>(.*?)</select>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             Dim Opcion = Regex.Match(m.Groups(2).Value, "<option[^>]*selected[^>]*value=""([^""]*)""|<option[^>]*value=""([^""]*)""[^>]*selected", RegexOptions.IgnoreCase)

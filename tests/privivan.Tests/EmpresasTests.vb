@@ -1,0 +1,76 @@
+Imports Xunit
+
+' Empresas de crédito de flotillas: alta, lista (búsqueda, suspender, elegir), modificación y abonos / cargos
+' al saldo, por HTTP contra el programa en marcha. Cada prueba da de alta sus propias empresas.
+Public Class EmpresasTests
+
+    Private Shared Function Siglas() As String
+        Return "E" & Guid.NewGuid.ToString("N").Substring(0, 7).ToUpper
+    End Function
+
+    ' Alta por alta_empresa.aspx (tipo crédito, un departamento "General" de la página).
+    Private Shared Sub Alta(ByVal n As Navegador, ByVal Sig As String)
+        n.Abrir("/privivan/empresas/alta_empresa.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", "Empresa " & Sig}, {"CSiglas", Sig},
+                 {"CRFC", "R" & Sig & "01"}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", "1"}}, "BtnAceptar")
+    End Sub
+
+    ' Abre la lista con la opción dada, busca las siglas y elige el único renglón.
+    Private Shared Function Elegir(ByVal n As Navegador, ByVal Opcion As Integer, ByVal Sig As String) As String
+        n.Abrir("/privivan/empresas/listar_empresas.aspx?opcion=" & Opcion)
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Sig}}, "BtnBuscar")
+        Assert.Contains("Empresa " & Sig, n.Html)
+        Return n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosEmpresa$ctl02$ctl01"}})
+    End Function
+
+    <Fact>
+    Public Sub AltaDeEmpresaApareceEnLaListaYNoRepiteSiglas()
+        Dim n = Navegador.Administrador(), Sig = Siglas()
+        Alta(n, Sig)
+        Elegir(n, 15, Sig)
+        Assert.Contains("consulta_empresa.aspx?NumEmpresa=", n.Url)
+        Alta(n, Sig)
+        Assert.Contains("err=1&", n.Url)
+    End Sub
+
+    <Fact>
+    Public Sub CargoYAbonoCambianElSaldo()
+        Dim n = Navegador.Administrador(), Sig = Siglas()
+        Alta(n, Sig)
+        Elegir(n, 13, Sig)
+        Assert.Contains("abono_cargo_empresa.aspx", n.Url)
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoMovimiento", "1"}, {"CMonto", "150"}, {"CDescripcion", "Cargo"}}, "BtnAceptar")
+        Assert.Contains("-$150.00", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoMovimiento", "0"}, {"CMonto", "100"}, {"CDescripcion", "Abono"}, {"ChkImprimir", "on"}}, "BtnAceptar")
+        Assert.Contains("-$50.00", n.Html)
+        Dim Comprobante = Text.RegularExpressions.Regex.Match(n.Html, "comprobante_cargo_abono_ticket\.aspx\?NumMov=\d+").Value
+        Assert.Contains(">Abono<", n.Abrir("/privivan/comunes/" & Comprobante))
+    End Sub
+
+    <Fact>
+    Public Sub ModificarEmpresaCambiaDatosYDepartamentos()
+        Dim n = Navegador.Administrador(), Sig = Siglas()
+        Alta(n, Sig)
+        Elegir(n, 12, Sig)
+        Assert.Contains("modifica_empresa.aspx", n.Url)
+        Dim Depto = Text.RegularExpressions.Regex.Match(n.Html, "value=""(\d+)#General#").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"CDireccion", "Calle Nueva 12"}, {"CRFC2", "AB1"},
+                 {"Deptos", Depto & "#General#0#0#,-1#Taller#0#0#"}}, "BtnAceptar")
+        Assert.Contains("listar_empresas.aspx?opcion=12", n.Url)
+        Elegir(n, 12, Sig)
+        Assert.Contains("Calle Nueva 12", n.Html)
+        Assert.Contains(">Taller<", n.Html)
+    End Sub
+
+    <Fact>
+    Public Sub SuspenderYActivarEmpresa()
+        Dim n = Navegador.Administrador(), Sig = Siglas()
+        Alta(n, Sig)
+        Elegir(n, 14, Sig)
+        Assert.Contains("Operacion Completada con Exito", n.Html)
+        Assert.Matches("<td>\d+</td><td>0</td><td>" & Sig, n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosEmpresa$ctl02$ctl01"}})
+        Assert.Matches("<td>\d+</td><td>1</td><td>" & Sig, n.Html)
+    End Sub
+
+End Class
