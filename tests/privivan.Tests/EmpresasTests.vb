@@ -9,10 +9,10 @@ Public Class EmpresasTests
     End Function
 
     ' Alta por alta_empresa.aspx (tipo crédito, un departamento "General" de la página).
-    Private Shared Sub Alta(ByVal n As Navegador, ByVal Sig As String)
+    Private Shared Sub Alta(ByVal n As Navegador, ByVal Sig As String, Optional ByVal Tipo As String = "1")
         n.Abrir("/privivan/empresas/alta_empresa.aspx")
         n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", "Empresa " & Sig}, {"CSiglas", Sig},
-                 {"CRFC", "R" & Sig & "01"}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", "1"}}, "BtnAceptar")
+                 {"CRFC", "R" & Sig & "01"}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", Tipo}}, "BtnAceptar")
     End Sub
 
     ' Abre la lista con la opción dada, busca las siglas y elige el único renglón.
@@ -71,6 +71,21 @@ Public Class EmpresasTests
         Assert.Matches("<td>\d+</td><td>0</td><td>" & Sig, n.Html)
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosEmpresa$ctl02$ctl01"}})
         Assert.Matches("<td>\d+</td><td>1</td><td>" & Sig, n.Html)
+    End Sub
+
+    <Fact>
+    Public Sub CorteDeSaldoDejaEnCeroLoPorFacturar()
+        Dim n = Navegador.Administrador(), Sig = Siglas()
+        Alta(n, Sig, "2")
+        Elegir(n, 13, Sig)
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoMovimiento", "1"}, {"CMonto", "300"}, {"CDescripcion", "Cargo"}}, "BtnAceptar")
+        n.Abrir("/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Sig}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosEmpresa$ctl02$ctl00"}})
+        n.Enviar(New Dictionary(Of String, String) From {{"CHoraHasta", "2359"}}, "BtnActualizar")
+        Assert.Contains("<span id=""lblSaldoPorFacturar"">300.00<", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"txtSaldoDeseado", "0"}}, "btnAjustarSaldoPorFacturar")
+        Assert.Contains("<span id=""lblSaldoPorFacturar"">0.00<", n.Html)
     End Sub
 
 End Class
