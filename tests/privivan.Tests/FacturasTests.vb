@@ -1,0 +1,63 @@
+Imports System.Text.RegularExpressions
+Imports Xunit
+
+' Facturación: series de facturas, su selección por estación de trabajo y las facturas, por HTTP contra el
+' programa en marcha.
+Public Class FacturasTests
+
+    Private Const Configuracion As String = "/privivan/facturacion/series/series_facturas_configuracion.aspx"
+
+    ' Da de alta una serie (la página la guarda como electrónica) y la deja como no electrónica
+    ' modificándola (sin facturación electrónica activada la lista de la fila sólo tiene NO); regresa su número.
+    Private Shared Function AltaSerie(ByVal n As Navegador, ByVal Serie As String, ByVal Folio As Integer) As String
+        n.Abrir(Configuracion)
+        n.Enviar(New Dictionary(Of String, String) From {{"CSerieNueva", Serie}, {"CSerieBF", "F" & Serie}, {"CNumFacturaNueva", Folio.ToString}}, "BtnAlta")
+        Dim Fila = Regex.Match(n.Html, "<tr[^>]*>(?:(?!</tr>).)*>" & Serie & "<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosSeries\$ctl\d+)\$ctl00", RegexOptions.Singleline)
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila.Groups(1).Value & "$ctl00"}})
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila.Groups(1).Value & "$ctl00"}})
+        Return Regex.Match(n.Abrir("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx"), "<option value=""(\d+)"">" & Serie & "\s").Groups(1).Value
+    End Function
+
+    ' Una estación de trabajo nueva (adaptador terminado en 81) con dos series, y su entrada.
+    Private Shared Function EstacionConSeries(ByVal n As Navegador, ByVal Serie1 As String, ByVal Serie2 As String) As Navegador
+        Dim Adaptador = "0000" & New Random().Next(10000000, 99999999).ToString & "0981"
+        n.Abrir("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CIdentificador", Adaptador}, {"CDescripcion", "PC" & Adaptador}, {"CSerie1", Serie1}, {"CSerie2", Serie2}, {"CNumEs", "1"}}, "BtnAceptar")
+        Dim Caja As New Navegador
+        Caja.Abrir(Navegador.Entrada(Adaptador, "1000000000000001", "PC" & Adaptador))
+        Return Caja
+    End Function
+
+    Private Shared Function Unica() As String
+        Return "S" & Guid.NewGuid.ToString("N").Substring(0, 6).ToUpper
+    End Function
+
+    <Fact>
+    Public Sub SeriesDeFacturasAltaModificacionYBaja()
+        Dim n = Navegador.Administrador(), A = Unica(), B = Unica()
+        n.Abrir(Configuracion)
+        n.Enviar(New Dictionary(Of String, String) From {{"CSerieNueva", A}, {"CSerieBF", "FA"}, {"CNumFacturaNueva", "100"}}, "BtnAlta")
+        n.Enviar(New Dictionary(Of String, String) From {{"CSerieNueva", B}, {"CSerieBF", "FB"}, {"CNumFacturaNueva", "500"}}, "BtnAlta")
+        Assert.Matches(">" & A & "</span></td><td><span[^>]*>100</span></td><td><span[^>]*>SI (&#39;|')FA(&#39;|') BUZONFISCAL<", n.Html)
+        Dim FilaB = Regex.Match(n.Html, ">" & B & "<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosSeries\$ctl\d+)\$ctl00", RegexOptions.Singleline).Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", FilaB & "$ctl00"}})
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", FilaB & "$ctl00"}, {FilaB & "$CNumFacturaSerie", "650"}})
+        Assert.Matches(">" & B & "</span></td><td><span[^>]*>650<", n.Html)
+        Dim FilaA = Regex.Match(n.Html, ">" & A & "<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosSeries\$ctl\d+)\$ctl01", RegexOptions.Singleline).Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", FilaA & "$ctl01"}})
+        Assert.DoesNotContain(">" & A & "<", n.Html)
+        Assert.Contains(">" & B & "<", n.Html)
+    End Sub
+
+    <Fact>
+    Public Sub SeriesDeFacturasSiguienteFolio()
+        Dim n = Navegador.Administrador(), A = Unica()
+        AltaSerie(n, A, 20)
+        n.Abrir("/privivan/facturacion/series/series_facturas.aspx")
+        Dim Fila = Regex.Match(n.Html, ">" & A & "<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosSeries\$ctl\d+)\$ctl00", RegexOptions.Singleline).Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl00"}})
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl00"}, {Fila & "$CNumFacturaSerie", "77"}})
+        Assert.Matches(">" & A & "</td><td><span[^>]*>77<", n.Html)
+    End Sub
+
+End Class

@@ -1,0 +1,1 @@
+selecciona_impresora.aspx
