@@ -60,4 +60,24 @@ Public Class FacturasTests
         Assert.Matches(">" & A & "</td><td><span[^>]*>77<", n.Html)
     End Sub
 
+    ' Las páginas de facturas mandan a selecciona_serie.aspx (selecciona_impresora) sin serie escogida; la
+    ' serie escogida regresa a Session("Regresar"). Con una sola serie regresa sin preguntar.
+    <Fact>
+    Public Sub SeleccionDeSerieRegresaALaPaginaQueLaPidio()
+        Dim n = Navegador.Administrador(), A = Unica(), B = Unica()
+        Dim NumA = AltaSerie(n, A, 1), NumB = AltaSerie(n, B, 1)
+        Dim Reimpresion = "/privivan/facturacion/mantenimiento_facturas/reimpresion_factura.aspx?NumEmpresa=1&NumFactura=999&NumSerie=" & NumA & "&NuevoFolio=0&TipoBusqueda=1"
+        Dim Caja = EstacionConSeries(n, NumA, NumB)
+        Caja.Abrir(Reimpresion)
+        Assert.Contains("/facturacion/selecciona_serie.aspx", Caja.Url)
+        Dim Fila = Regex.Match(Caja.Html, ">" & B & "<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosSeries\$ctl\d+)\$ctl00", RegexOptions.Singleline).Groups(1).Value
+        Assert.Matches(">" & A & "<", Caja.Html)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl00"}})
+        ' De regreso en la reimpresión, ya con serie: busca la factura 999, que no existe.
+        Assert.Matches("error\.aspx.*From TFacturas Where", Uri.UnescapeDataString(Caja.Url))
+        Dim Sola = EstacionConSeries(n, NumA, NumA)
+        Sola.Abrir(Reimpresion)
+        Assert.Matches("error\.aspx.*From TFacturas Where", Uri.UnescapeDataString(Sola.Url))
+    End Sub
+
 End Class
