@@ -80,4 +80,28 @@ Public Class FacturasTests
         Assert.Matches("error\.aspx.*From TFacturas Where", Uri.UnescapeDataString(Sola.Url))
     End Sub
 
+    ' Selección de empresa para facturar (menú Factura Rapida): busca, manda a la factura de la empresa, y no
+    ' deja modificar una empresa que no es esporádica.
+    <Fact>
+    Public Sub SeleccionDeEmpresaParaFacturar()
+        Dim n = Navegador.Administrador(), Clave = Unica(), Fecha = New Random().Next(100000, 999999).ToString
+        ' Razón social, siglas y RFC no se repiten entre empresas.
+        For Each Empresa In {New With {.Nombre = "UNO", .Tipo = "2"}, New With {.Nombre = "DOS", .Tipo = "0"}}
+            n.Abrir("/privivan/empresas/alta_empresa.aspx")
+            n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", Clave & " " & Empresa.Nombre}, {"CSiglas", Clave & Empresa.Nombre},
+                                                             {"CRFC", "AAA" & Fecha & Empresa.Nombre}, {"CTipoEmpresa", Empresa.Tipo}}, "BtnAceptar")
+        Next
+        Assert.Contains("url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=4", n.Abrir("/privivan/selvoto_operacion.aspx"))
+        n.Abrir("/privivan/facturacion/listar_empresas_factura.aspx?opcion=4")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Clave}}, "BtnBuscar")
+        Dim Filas = Regex.Matches(n.Html, "<td>(\d+)</td><td>" & Clave & " (UNO|DOS)</td>")
+        Assert.Equal(2, Filas.Count)
+        Dim Uno = Regex.Match(n.Html, "<td>(\d+)</td><td>" & Clave & " UNO</td>").Groups(1).Value
+        Dim Fila = Regex.Match(n.Html, Clave & " UNO<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosEmpresa\$ctl\d+)\$ctl01", RegexOptions.Singleline).Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl00"}})
+        Assert.Contains("alert(""No se puede Modificar la empresa ya que es una Empresa de Credito o Debito"")", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl01"}})
+        Assert.Contains("/privivan/facturacion/factura_rapida/factura_rapida.aspx?opcion=4&NumEmpresa=" & Uno, n.Url)
+    End Sub
+
 End Class
