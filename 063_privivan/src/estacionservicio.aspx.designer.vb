@@ -910,6 +910,11 @@ Partial Public Class estacionservicio
     Protected WithEvents BtnGuardar As Global.System.Web.UI.WebControls.Button
 
     '''<summary>
+    '''BtnModificar control.
+    '''</summary>
+    Protected WithEvents BtnModificar As Global.System.Web.UI.WebControls.Button
+
+    '''<summary>
     '''PanelModifica control.
     '''</summary>
     '''<remarks>

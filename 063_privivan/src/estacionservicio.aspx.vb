@@ -250,7 +250,7 @@ Partial Class estacionservicio
         Cnx = Nothing
     End Sub
 
-    Private Sub BtnModificar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnModificar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnModificar.Click
         PanelConsulta.Visible = False
         PanelModifica.Visible = True
         Javascript.SetFocusControl("CRazonSocial", Page)

@@ -515,6 +515,7 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
         parser.AddParsedSubObject(ctlLNumImpAutoServicio)
         ' Resource text at offset 820, length 467, closes the summary panel.
         parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(820, 467, True))
+        parser.AddParsedSubObject(__BuildControlBtnModificar())
         Return ctrl
     End Function
 
@@ -1317,6 +1318,16 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "BtnGuardar"
         ctrl.Text = "Guardar"
+        Return ctrl
+    End Function
+
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Private Function __BuildControlBtnModificar() As Button
+        Dim ctrl As New Button()
+        BtnModificar = ctrl
+        ctrl.ApplyStyleSheetSkin(Me)
+        ctrl.ID = "BtnModificar"
+        ctrl.Text = "Modificar"
         Return ctrl
     End Function
 

@@ -1,0 +1,41 @@
+-- privivan: stored procedures of the station configuration pages (issue 13)
+
+-- The station's budget-refresh hour (estacionservicio.aspx reads it as a time); the seeded station has none.
+UPDATE TEstaciones SET HoraActPresupuestos = '19000101 06:00' WHERE NumEs = 1 AND HoraActPresupuestos IS NULL
+GO
+
+-- Modo de despacho (mododedespacho.aspx): 0 or 1, the index of the mode the user picked, into
+-- TConfiguracion 'ModoDeDespacho' (read by the operation menu and by the page itself).
+CREATE PROCEDURE dbo.sp_ModoDeDespacho @Modo int
+AS
+BEGIN
+  UPDATE TConfiguracion SET Valor = CONVERT(varchar(10), @Modo) WHERE UPPER(LTRIM(RTRIM(Variable))) = 'MODODEDESPACHO'
+END
+GO
+
+-- Closes an open shift of a dispatcher (estacionservicio.aspx when dispatch by zones is turned off,
+-- corte_turno.aspx and listar_cortes_turno.aspx): the shift leaves Estado 0 (open) and takes the closing date.
+CREATE PROCEDURE dbo.FinalizarTurno @NumCorteTurno int, @NumDespachador int, @Estado int
+AS
+BEGIN
+  UPDATE TCortesTurno SET Estado = 1, Fecha = GETDATE()
+   WHERE NumCorteTurno = @NumCorteTurno AND NumDespachador = @NumDespachador AND Estado = 0
+END
+GO
+
+-- Sale types 0 to 8 belong to the system (tipo_ventas.aspx lists and numbers the user's own types from 9 on,
+-- as Max(TipoVenta) + 1); the seed holds 0 and 1, so the rest are reserved here.
+INSERT INTO TTipoVenta (TipoVenta, Descripcion, TipoRegistro) VALUES (2, 'RESERVADO 2', 'D')
+INSERT INTO TTipoVenta (TipoVenta, Descripcion, TipoRegistro) VALUES (3, 'RESERVADO 3', 'D')
+INSERT INTO TTipoVenta (TipoVenta, Descripcion, TipoRegistro) VALUES (4, 'RESERVADO 4', 'D')
+INSERT INTO TTipoVenta (TipoVenta, Descripcion, TipoRegistro) VALUES (5, 'RESERVADO 5', 'D')
+INSERT INTO TTipoVenta (TipoVenta, Descripcion, TipoRegistro) VALUES (6, 'RESERVADO 6', 'D')
+INSERT INTO TTipoVenta (TipoVenta, Descripcion, TipoRegistro) VALUES (7, 'RESERVADO 7', 'D')
+INSERT INTO TTipoVenta (TipoVenta, Descripcion, TipoRegistro) VALUES (8, 'RESERVADO 8', 'D')
+GO
+
+-- The station's scheduled processes (listar_procesos.aspx / proceso.aspx edit them; the programs that run them
+-- are outside the web application): Programa 0 Autorizaciones, 1 Impresiones, 2 Control Volumetrico, 3 Tanques.
+INSERT INTO TProcesos (NumProceso, Proceso, Descripcion, Programa, Repeticion, IntervaloRep, ResultadoUP, FechaUP, DescripcionUP, TipoProceso) VALUES (1, 'TANQUES', 'LECTURA DE TANQUES', 3, 1, 1, 0, '20000101 00:00', '', 0)
+INSERT INTO TProcesos (NumProceso, Proceso, Descripcion, Programa, Repeticion, IntervaloRep, ResultadoUP, FechaUP, DescripcionUP, TipoProceso) VALUES (2, 'CONTROLVOLUMETRICO', 'ARCHIVOS DE CONTROL VOLUMETRICO', 2, 2, 1, 0, '20000101 00:00', '', 0)
+GO
