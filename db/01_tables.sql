@@ -480,7 +480,7 @@ CREATE TABLE dbo.TKioscosSelvoto (
   NumSerie2 int DEFAULT 0,
   Descripcion varchar(100) DEFAULT '',
   EstadoKR int DEFAULT 0,
-  FechaMov datetime,
+  FechaMov datetime DEFAULT getdate(),
   Identificador varchar(20) DEFAULT '',
   PermitirFactura tinyint NOT NULL DEFAULT 0,
   PermitirPV tinyint NOT NULL DEFAULT 0,
@@ -602,9 +602,9 @@ CREATE TABLE dbo.TProcesos (
   FechaUP datetime,
   IntervaloRep int DEFAULT 0,
   Proceso varchar(100) DEFAULT '',
-  Programa varchar(255) DEFAULT '',
+  Programa int DEFAULT 0,
   Repeticion int DEFAULT 0,
-  ResultadoUP varchar(255) DEFAULT '',
+  ResultadoUP int DEFAULT 0,
   TipoProceso int DEFAULT 0
 )
 GO
@@ -651,6 +651,8 @@ CREATE TABLE dbo.TSeriesNC (
 GO
 CREATE TABLE dbo.TTerminales (
   NumSerie int DEFAULT 0,
+  Programa varchar(50) DEFAULT '',
+  Version varchar(50) DEFAULT '',
   NumTerminal int DEFAULT 0,
   Autorizacion varchar(50) DEFAULT '',
   Descripcion varchar(100) DEFAULT '',

@@ -20,47 +20,6 @@ Namespace ASP
         ''' The four hidden inputs keep fixed IDs and names, so the browser posts them under those
         ''' exact keys.
         ''' </summary>
-        Protected WithEvents idenvalidar As Global.System.Web.UI.HtmlControls.HtmlInputHidden
-        Protected WithEvents idenvalidar2 As Global.System.Web.UI.HtmlControls.HtmlInputHidden
-        Protected WithEvents adaptador As Global.System.Web.UI.HtmlControls.HtmlInputHidden
-        Protected WithEvents opcion As Global.System.Web.UI.HtmlControls.HtmlInputHidden
-        Protected WithEvents Titulo As Global.System.Web.UI.WebControls.Label
-        Protected WithEvents CNumUsuario As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents LUsuario As Global.System.Web.UI.WebControls.Label
-        Protected WithEvents CNumTerminal As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents CPrograma As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents CDescripcion As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents VDescripcion As Global.System.Web.UI.WebControls.RequiredFieldValidator
-        Protected WithEvents REDescripcion As Global.System.Web.UI.WebControls.RegularExpressionValidator
-        Protected WithEvents CVersion As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents CDireccionIP As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents CNumSerie As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents VDescripcion0 As Global.System.Web.UI.WebControls.RequiredFieldValidator
-        Protected WithEvents REDescripcion0 As Global.System.Web.UI.WebControls.RegularExpressionValidator
-        Protected WithEvents CEstadoConexion As Global.System.Web.UI.WebControls.DropDownList
-        Protected WithEvents COpcion1 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion2 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion3 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion4 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion5 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion6 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion7 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion8 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion9 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion10 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion11 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion12 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion13 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion14 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion15 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion16 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion17 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion18 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion19 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpcion20 As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents BtnAceptar As Global.System.Web.UI.WebControls.Button
-        Protected WithEvents BtnCancelar As Global.System.Web.UI.WebControls.Button
-        Protected WithEvents forma As Global.System.Web.UI.HtmlControls.HtmlForm
 
         Private Shared initialized As Boolean
         Private Shared stringResource As Object

@@ -15,49 +15,6 @@ Namespace ASP
         Private Shared __stringResource As Object
         Private Shared __fileDependencies As Object
 
-        Protected WithEvents idenvalidar As HtmlInputHidden
-        Protected WithEvents idenvalidar2 As HtmlInputHidden
-        Protected WithEvents adaptador As HtmlInputHidden
-        Protected WithEvents opcion As HtmlInputHidden
-        Protected WithEvents Titulo As Label
-        Protected WithEvents CNumUsuario As TextBox
-        Protected WithEvents LUsuario As Label
-        Protected WithEvents CNumTerminal As TextBox
-        Protected WithEvents CPrograma As TextBox
-        Protected WithEvents CDescripcion As TextBox
-        Protected WithEvents VDescripcion As RequiredFieldValidator
-        Protected WithEvents REDescripcion As RegularExpressionValidator
-        Protected WithEvents CVersion As TextBox
-        Protected WithEvents CDireccionIP As TextBox
-        Protected WithEvents CTipoTerminal As DropDownList
-        Protected WithEvents CNumSerie As TextBox
-        Protected WithEvents VDescripcion0 As RequiredFieldValidator
-        Protected WithEvents CTipoTransaccion As DropDownList
-        Protected WithEvents CEstadoConexion As DropDownList
-        Protected WithEvents CAutorizacion As TextBox
-        Protected WithEvents COpcion1 As TextBox
-        Protected WithEvents COpcion2 As TextBox
-        Protected WithEvents COpcion3 As TextBox
-        Protected WithEvents COpcion4 As TextBox
-        Protected WithEvents COpcion5 As TextBox
-        Protected WithEvents COpcion6 As TextBox
-        Protected WithEvents COpcion7 As TextBox
-        Protected WithEvents COpcion8 As TextBox
-        Protected WithEvents COpcion9 As TextBox
-        Protected WithEvents COpcion10 As TextBox
-        Protected WithEvents COpcion11 As TextBox
-        Protected WithEvents COpcion12 As TextBox
-        Protected WithEvents COpcion13 As TextBox
-        Protected WithEvents COpcion14 As TextBox
-        Protected WithEvents COpcion15 As TextBox
-        Protected WithEvents COpcion16 As TextBox
-        Protected WithEvents COpcion17 As TextBox
-        Protected WithEvents COpcion18 As TextBox
-        Protected WithEvents COpcion19 As TextBox
-        Protected WithEvents COpcion20 As TextBox
-        Protected WithEvents BtnAceptar As Button
-        Protected WithEvents BtnCancelar As Button
-        Protected WithEvents forma As HtmlForm
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Public Sub New()
