@@ -39,3 +39,8 @@ GO
 INSERT INTO TProcesos (NumProceso, Proceso, Descripcion, Programa, Repeticion, IntervaloRep, ResultadoUP, FechaUP, DescripcionUP, TipoProceso) VALUES (1, 'TANQUES', 'LECTURA DE TANQUES', 3, 1, 1, 0, '20000101 00:00', '', 0)
 INSERT INTO TProcesos (NumProceso, Proceso, Descripcion, Programa, Repeticion, IntervaloRep, ResultadoUP, FechaUP, DescripcionUP, TipoProceso) VALUES (2, 'CONTROLVOLUMETRICO', 'ARCHIVOS DE CONTROL VOLUMETRICO', 2, 2, 1, 0, '20000101 00:00', '', 0)
 GO
+
+-- The station's general display stand (number 1 may serve several zones: alta_zona_gasolinera.aspx offers it
+-- always, the other stands only while no zone holds them); a zone cannot be saved without a stand.
+INSERT INTO TExhibidoresProductos (NumEs, NumExhibidorProductos, NumZonaGasolinera, Descripcion) VALUES (1, 1, 0, 'ALMACEN GENERAL')
+GO
