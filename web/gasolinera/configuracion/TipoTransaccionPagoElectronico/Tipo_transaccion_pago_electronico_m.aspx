@@ -1,7 +1,6 @@
-<%@ Page Language="VB" AutoEventWireup="false" AspCompat="true" CodeFile="tipo_transaccion_pago_electronico_m.aspx.vb" Inherits="gasolinera_configuracion_tipotransaccionpagoelectronico_tipo_transaccion_pago_electronico_m" %>
+<%@ Page Language="VB" AutoEventWireup="false" AspCompat="true" Inherits="gasolinera_configuracion_tipotransaccionpagoelectronico_tipo_transaccion_pago_electronico_m" %>
 <%@ Register TagPrefix="cc1" Namespace="BunnyBear" Assembly="msgBox" %>
 <%@ Import Namespace="System.Data.SqlClient" %>
-<!-- #include file="../../../comunes/menu_arriba_configuracion.aspx"-->
 <html>
 <head>
 <title>Casa Grande - Distribucion Electronica CFE</title>
