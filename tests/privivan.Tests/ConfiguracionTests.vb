@@ -1,0 +1,158 @@
+Imports Xunit
+
+' Configuración de la estación (issue 13), por HTTP contra el programa en marcha: datos de la estación, modo de
+' despacho, tipos de cambio, tipos de venta, tipos de transacción de pago electrónico, favoritos, terminales VF,
+' zonas, kioscos y procesos programados. Cada prueba crea sus propios datos con nombres únicos.
+Public Class ConfiguracionTests
+
+    Private Shared Function Unico(ByVal Prefijo As String) As String
+        Return Prefijo & Guid.NewGuid.ToString("N").Substring(0, 6).ToUpper
+    End Function
+
+    <Fact>
+    Public Sub DatosDeLaEstacionSeModifican()
+        Dim n = Navegador.Administrador()
+        Dim Nombre = Unico("ESTACION ")
+        n.Abrir("/privivan/gasolinera/configuracion/estacionservicio/estacionservicio.aspx")
+        Assert.Contains("name=""BtnModificar""", n.Html)
+        Assert.Contains("name=""CRazonSocial""", n.Enviar(New Dictionary(Of String, String), "BtnModificar"))
+        n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", Nombre}, {"CDireccion", "AV JUAREZ 100"}, {"CCiudad", "TIJUANA"}, {"CColonia", "CENTRO"}, {"CCodigoPostal", "22000"}, {"CTelefono", "6641234567"}, {"CFax", "6641234568"}, {"CHoraActPresupuestos", "0700"}}, "BtnGuardar")
+        Assert.Contains(Nombre, n.Abrir("/privivan/gasolinera/configuracion/estacionservicio/estacionservicio.aspx"))
+        Assert.DoesNotContain("name=""CRazonSocial""", n.Html)
+    End Sub
+
+    <Fact>
+    Public Sub ModoDeDespachoSeCambiaYSeLee()
+        Dim n = Navegador.Administrador()
+        Const Pagina = "/privivan/gasolinera/operacion/mododedespacho/mododedespacho.aspx"
+        For Each Modo In {"1", "0"}
+            n.Abrir(Pagina)
+            Assert.Contains("SE CAMBIO EL MODO DE DESPACHO", n.Enviar(New Dictionary(Of String, String) From {{"rbModoDespacho", Modo}}, "btnAceptar"))
+            Assert.Matches("<input[^>]*value=""" & Modo & """ checked=""checked""", n.Abrir(Pagina))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub TiposDeCambioSeAgreganYSeEditan()
+        Dim n = Navegador.Administrador()
+        Dim Dolar = Unico("DOLAR"), Euro = Unico("EURO")
+        n.Abrir("/privivan/gasolinera/configuracion/tipocambio/tipo_cambio.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Dolar}, {"CValor", "17.25"}, {"CFechaInicial", "01/01/2026"}, {"CFechaFinal", "31/12/2026"}}, "BtnAlta")
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Euro}, {"CValor", "19.5"}, {"CFechaInicial", "01/02/2026"}, {"CFechaFinal", "30/06/2026"}}, "BtnAlta")
+        Assert.Contains(Dolar, n.Html)
+        Assert.Contains(Euro, n.Html)
+        ' La fila del euro: su liga Editar, luego Guardar con el valor nuevo.
+        Dim Fila = Text.RegularExpressions.Regex.Match(n.Html, Euro & ".*?__doPostBack\(&#39;(DatosTipoCambio\$ctl\d+)\$ctl00", Text.RegularExpressions.RegexOptions.Singleline).Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl00"}})
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl00"}, {Fila & "$CValor", "20.1"}})
+        Assert.Contains("20.1000", n.Html)
+        ' Una fecha imposible lleva a la página de error.
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Unico("MAL")}, {"CValor", "1"}, {"CFechaInicial", "45/13/2026"}, {"CFechaFinal", "x"}}, "BtnAlta")
+        Assert.Contains("/privivan/comunes/error.aspx", n.Url)
+    End Sub
+
+    <Fact>
+    Public Sub TiposDeVentaSeAgreganEditanYBorran()
+        Dim n = Navegador.Administrador()
+        Dim Uno = Unico("FLOTILLA"), Dos = Unico("PROMO")
+        n.Abrir("/privivan/gasolinera/configuracion/tipoventas/tipo_ventas.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Uno}}, "BtnAlta")
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Dos}}, "BtnAlta")
+        Assert.Matches(">(9|[1-9]\d+)</td><td>\s*<span[^>]*>" & Uno, n.Html)
+        Dim Fila = Text.RegularExpressions.Regex.Match(n.Html, Dos & ".*?__doPostBack\(&#39;(DatosTipoVenta\$ctl\d+)\$ctl00", Text.RegularExpressions.RegexOptions.Singleline).Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl00"}})
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl00"}, {Fila & "$CDescripcionUpdate", Dos & " VERANO"}})
+        Assert.Contains(Dos & " VERANO", n.Html)
+        Fila = Text.RegularExpressions.Regex.Match(n.Html, Uno & ".*?__doPostBack\(&#39;(DatosTipoVenta\$ctl\d+)\$ctl00", Text.RegularExpressions.RegexOptions.Singleline).Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl01"}})
+        Assert.DoesNotContain(Uno, n.Html)
+    End Sub
+
+    <Fact>
+    Public Sub TiposDeTransaccionPagoElectronicoSeAgreganYSeListan()
+        Dim n = Navegador.Administrador()
+        Dim Tipo = Unico("TPE")
+        n.Abrir("/privivan/gasolinera/configuracion/TipoTransaccionPagoElectronico/Tipo_transaccion_pago_electronico_m.aspx?TipoTransaccion=0")
+        n.Enviar(New Dictionary(Of String, String) From {{"txtDescripcion", Tipo}, {"ddTipoVenta", "1"}}, "btnAlta")
+        Assert.EndsWith("/tipo_transaccion_pago_electronico.aspx", New Uri(n.Url).AbsolutePath)
+        Dim Num = Text.RegularExpressions.Regex.Match(n.Html, "TipoTransaccion=(\d+)"">" & Tipo).Groups(1).Value
+        Assert.NotEqual("", Num)
+        n.Abrir("/privivan/gasolinera/configuracion/TipoTransaccionPagoElectronico/Tipo_transaccion_pago_electronico_m.aspx?TipoTransaccion=" & Num)
+        n.Enviar(New Dictionary(Of String, String) From {{"txtDescripcion", Tipo & "B"}}, "btnAlta")
+        Assert.Contains(Tipo & "B", n.Html)
+    End Sub
+
+    <Fact>
+    Public Sub FavoritosSeAgreganYSeEditan()
+        Dim n = Navegador.Administrador()
+        Dim Uno = Unico("MANUAL"), Dos = Unico("SOPORTE")
+        n.Abrir("/privivan/gasolinera/configuracion/favoritos/favoritos_configuracion.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Uno}, {"CURL", "http://127.0.0.1/manual"}, {"COrden", "1"}}, "BtnAlta")
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Dos}, {"CURL", "http://127.0.0.1/soporte"}, {"COrden", "2"}}, "BtnAlta")
+        Assert.Contains(Uno, n.Html)
+        Dim Fila = Text.RegularExpressions.Regex.Match(n.Html, Dos & ".*?__doPostBack\(&#39;(DatosFavoritos\$ctl\d+)\$ctl00", Text.RegularExpressions.RegexOptions.Singleline).Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl00"}})
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl00"}, {Fila & "$CURL2", "http://127.0.0.1/ayuda"}})
+        Assert.Contains("http://127.0.0.1/ayuda", n.Html)
+    End Sub
+
+    <Fact>
+    Public Sub TerminalesVFSeAgreganListanYEditan()
+        Dim n = Navegador.Administrador()
+        Dim Caja = Unico("C")
+        n.Abrir("/privivan/gasolinera/configuracion/vf/listar_vf.aspx")
+        n.Enviar(New Dictionary(Of String, String), "BtnAlta")
+        Assert.EndsWith("/alta_vf.aspx", New Uri(n.Url).AbsolutePath)
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Caja}, {"CDireccionIP", "127.0.0.1"}, {"CNumSerie", "1001"}}, "BtnAceptar")
+        Assert.EndsWith("/listar_vf.aspx", New Uri(n.Url).AbsolutePath)
+        Dim Fila = Text.RegularExpressions.Regex.Match(n.Html, Caja & ".*?__doPostBack\(&#39;(DatosTerminalesVF\$ctl\d+\$ctl00)", Text.RegularExpressions.RegexOptions.Singleline).Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila}})
+        Assert.Contains("terminal_vf.aspx?NumTerminal=", n.Url)
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Caja & "B"}, {"CAutorizacion", "AUT77"}}, "BtnAceptar")
+        Assert.Contains(Caja & "B", n.Html)
+    End Sub
+
+    <Fact>
+    Public Sub ZonasSeAgreganEditanYListan()
+        Dim n = Navegador.Administrador()
+        Dim Zona = (New Random).Next(1000, 999999).ToString, Isla = Unico("ISLA")
+        n.Abrir("/privivan/gasolinera/configuracion/zonasgasolinera/listar_zonas.aspx")
+        n.Enviar(New Dictionary(Of String, String), "BtnAlta")
+        n.Enviar(New Dictionary(Of String, String) From {{"CNumZonaGasolinera", Zona}, {"CDescripcion", Isla}}, "BtnAceptar")
+        Assert.Contains(Isla, n.Html)
+        n.Abrir("/privivan/gasolinera/configuracion/zonasgasolinera/zona_gasolinera.aspx?NumZonaGasolinera=" & Zona & "&NumEs=1")
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Isla & "B"}}, "BtnAceptar")
+        Assert.EndsWith("/listar_zonas.aspx", New Uri(n.Url).AbsolutePath)
+        Assert.Contains(Isla & "B", n.Html)
+    End Sub
+
+    <Fact>
+    Public Sub KioscosSeListan()
+        ' El alta de un kiosco pide impresora, series y despachador de la estación, que dan otras áreas.
+        Dim n = Navegador.Administrador()
+        Assert.Contains("DatosKioscosSelvoto", n.Abrir("/privivan/gasolinera/configuracion/kioscos/listar_kioscos.aspx"))
+        n.Enviar(New Dictionary(Of String, String), "BtnAlta")
+        Assert.EndsWith("/alta_kiosco.aspx", New Uri(n.Url).AbsolutePath)
+    End Sub
+
+    <Fact>
+    Public Sub PaginaDelKioscoAbre()
+        Dim n = Navegador.Administrador()
+        Assert.Contains("Kiosco=1", n.Abrir("/privivan/kiosco.aspx"))
+    End Sub
+
+    <Fact>
+    Public Sub ProcesosSeListanYSeEditan()
+        Dim n = Navegador.Administrador()
+        Dim Texto = Unico("LECTURA ")
+        n.Abrir("/privivan/gasolinera/configuracion/procesos/listar_procesos.aspx")
+        Assert.Contains("Hora(s)", n.Html)
+        Assert.Contains("Dia(s)", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosProcesos$ctl02$ctl00"}})
+        Assert.Contains("proceso.aspx?NumProceso=", n.Url)
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Texto}}, "BtnAceptar")
+        Assert.EndsWith("/listar_procesos.aspx", New Uri(n.Url).AbsolutePath)
+        Assert.Contains(Texto, n.Html)
+    End Sub
+
+End Class
