@@ -100,6 +100,9 @@ Public Class ConfiguracionTests
     Public Sub TerminalesVFSeAgreganListanYEditan()
         Dim n = Navegador.Administrador()
         Dim Caja = Unico("C")
+        ' Una terminal se guarda con su tipo de transacción de pago electrónico: se da uno de alta antes.
+        n.Abrir("/privivan/gasolinera/configuracion/TipoTransaccionPagoElectronico/Tipo_transaccion_pago_electronico_m.aspx?TipoTransaccion=0")
+        n.Enviar(New Dictionary(Of String, String) From {{"txtDescripcion", Unico("TPE")}}, "btnAlta")
         n.Abrir("/privivan/gasolinera/configuracion/vf/listar_vf.aspx")
         n.Enviar(New Dictionary(Of String, String), "BtnAlta")
         Assert.EndsWith("/alta_vf.aspx", New Uri(n.Url).AbsolutePath)
