@@ -307,10 +307,11 @@ Public Class listar_usuarios
               "Set @NumUsuario = @pNumUsuario " & _
               "Select @EstadoOper = EstadoOper From TUsuarios Where NumUsuario = @NumUsuario " & _
               "Update TUsuarios Set EstadoOper = CASE WHEN EstadoOper = 0 THEN 1 ELSE 0 END Where NumUsuario = @NumUsuario " & _
-              "Insert Into TBitacora (NumUsuario, NumUsu, Descripcion) Values (@NumUsuario, @NumUsuario, CASE WHEN @EstadoOper = 1 THEN 'Susp de usaurio:' ELSE 'Activar de Usuario:' END + '" & Replace(Left(CNombre.Text, 41), "'", "''") & "')"
+              "Insert Into TBitacora (NumUsuario, NumUsu, Descripcion) Values (@NumUsuarioMaster, @NumUsuario, CASE WHEN @EstadoOper = 1 THEN 'Susp de usaurio:' ELSE 'Activar de Usuario:' END + '" & Replace(Left(CNombre.Text, 41), "'", "''") & "')"
 
         Try
             objCommand.Parameters.AddWithValue("@pNumUsuario", CNumUsuario.Text)
+            objCommand.Parameters.AddWithValue("@NumUsuarioMaster", CNumUsuarioMaster.Text)
             objCommand.CommandTimeout = TimeOutCommand
             objCommand.CommandText = Sql
             objCommand.ExecuteNonQuery()

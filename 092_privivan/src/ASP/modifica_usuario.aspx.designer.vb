@@ -18,45 +18,6 @@ Namespace Global.ASP
         Private Shared __stringResource As Object
         Private Shared __fileDependencies As Object
 
-        Protected WithEvents idenvalidar As Global.System.Web.UI.HtmlControls.HtmlInputHidden
-        Protected WithEvents idenvalidar2 As Global.System.Web.UI.HtmlControls.HtmlInputHidden
-        Protected WithEvents adaptador As Global.System.Web.UI.HtmlControls.HtmlInputHidden
-        Protected WithEvents opcion As Global.System.Web.UI.HtmlControls.HtmlInputHidden
-        Protected WithEvents Titulo As Global.System.Web.UI.WebControls.Label
-        Protected WithEvents CNumUsuario As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents CIdentificadorAnt As Global.System.Web.UI.HtmlControls.HtmlInputHidden
-        Protected WithEvents CLocalizacion As Global.System.Web.UI.HtmlControls.HtmlInputHidden
-        Protected WithEvents CNumUsuarioMaster As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents CClaveAnt As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents LUsuario As Global.System.Web.UI.WebControls.Label
-        Protected WithEvents CIdentificador As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents VIdentificador As Global.System.Web.UI.WebControls.RequiredFieldValidator
-        Protected WithEvents REIdentificador As Global.System.Web.UI.WebControls.RegularExpressionValidator
-        Protected WithEvents BtnLeer As Global.System.Web.UI.WebControls.Button
-        Protected WithEvents CEstadoOper As Global.System.Web.UI.WebControls.DropDownList
-        Protected WithEvents CNombre As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents VNombre As Global.System.Web.UI.WebControls.RequiredFieldValidator
-        Protected WithEvents RENombre As Global.System.Web.UI.WebControls.RegularExpressionValidator
-        Protected WithEvents CSobreNombre As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents VSobreNombre As Global.System.Web.UI.WebControls.RequiredFieldValidator
-        Protected WithEvents RESobreNombre As Global.System.Web.UI.WebControls.RegularExpressionValidator
-        Protected WithEvents CDias As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents VCDias As Global.System.Web.UI.WebControls.RequiredFieldValidator
-        Protected WithEvents RangeValidator2 As Global.System.Web.UI.WebControls.RangeValidator
-        Protected WithEvents CTipoPantalla As Global.System.Web.UI.WebControls.DropDownList
-        Protected WithEvents CHoras As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents VHoras As Global.System.Web.UI.WebControls.RequiredFieldValidator
-        Protected WithEvents REHoraInicial As Global.System.Web.UI.WebControls.RegularExpressionValidator
-        Protected WithEvents CClave As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents COpciones As Global.System.Web.UI.WebControls.TextBox
-        Protected WithEvents BtnOpcionesAutorizadas As Global.System.Web.UI.HtmlControls.HtmlInputButton
-        Protected WithEvents BtnTipoProdAutorizados As Global.System.Web.UI.HtmlControls.HtmlInputButton
-        Protected WithEvents BtnAceptar As Global.System.Web.UI.WebControls.Button
-        Protected WithEvents OpcionesDisp As Global.System.Web.UI.HtmlControls.HtmlSelect
-        Protected WithEvents OpcionesAut As Global.System.Web.UI.HtmlControls.HtmlSelect
-        Protected WithEvents ProductosDisp As Global.System.Web.UI.HtmlControls.HtmlSelect
-        Protected WithEvents ProductosAut As Global.System.Web.UI.HtmlControls.HtmlSelect
-        Protected WithEvents forma As Global.System.Web.UI.HtmlControls.HtmlForm
 
         <DebuggerNonUserCode()> _
         Public Sub New()
