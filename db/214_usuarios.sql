@@ -5,3 +5,10 @@ INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp,
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('3000000000000003', 0, 1, 0, 0)
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('3000000000000004', 0, 1, 0, 0)
 GO
+-- Datos del sistema que muestra la consola SQL (comunes/sql.aspx, GInfo): el primer dato lleva "SELVOTO".
+CREATE PROCEDURE info
+AS
+SELECT 'SELVOTO ' + DB_NAME() AS Sistema,
+       (SELECT TOP 1 SistemaSelvoto FROM TVersiones ORDER BY FechaAplicacion DESC) AS Version,
+       GETDATE() AS Fecha
+GO

@@ -1,4 +1,4 @@
-<%@ Page language="vb" AutoEventWireup="false" enableSessionState="True" Inherits="privivan.prueba_bloqueador" CodeFile="prueba_bloqueador.aspx.vb" %>
+<%@ Page language="vb" AutoEventWireup="false" enableSessionState="True" Inherits="privivan.prueba_bloqueador" %>
 <html>
 	<head>
 		<title>Prueba_Bloqueador</title>

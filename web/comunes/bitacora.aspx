@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeFile="bitacora.aspx.vb" Inherits="comunes_bitacora" %>
+<%@ Page Language="vb" AutoEventWireup="false" Inherits="privivan.comunes_bitacora" %>
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 <html xmlns="http://www.w3.org/1999/xhtml">
 <head runat="server">
