@@ -2,7 +2,7 @@ Imports privivan
 Imports Microsoft.VisualBasic
 Imports System.Data.SqlClient
 Namespace Global.ASP
-Partial Class comunes_menu_arriba_configuracion_aspx
+Partial Public Class comunes_menu_arriba_configuracion_aspx
     Inherits System.Web.UI.Page
     Implements System.Web.SessionState.IRequiresSessionState
 
