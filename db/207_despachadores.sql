@@ -52,3 +52,50 @@ BEGIN
   WHERE NumPosCarga = @NumPosCarga
 END
 GO
+-- Identificadores libres para los despachadores de las pruebas de turnos (TurnosTests).
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000011', 0, 1, 0, 0)
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000012', 0, 1, 0, 0)
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000013', 0, 1, 0, 0)
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000014', 0, 1, 0, 0)
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000015', 0, 1, 0, 0)
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000016', 0, 1, 0, 0)
+GO
+-- Corte de turno de un despachador (corte_turno, listar_cortes_turno, corte_turno2, corte_turno_zonas): el
+-- dinero entregado (@Total) queda como abono del despachador (TTipoMov 12) y sube su saldo; su último corte es
+-- ahora, suelta sus zonas y queda en @Estado (2 disponible, 0 suspendido).
+CREATE PROCEDURE dbo.CorteTurnoDesp @NumEs int, @NumDespachador int, @NumUsuario int, @Total money, @Descripcion varchar(100), @Estado int
+AS
+BEGIN
+  DECLARE @SaldoAnt money
+  SELECT @SaldoAnt = Saldo FROM TDespachadores WHERE NumDesp = @NumDespachador
+  IF @SaldoAnt IS NULL
+  BEGIN
+    RAISERROR('No existe el despachador', 16, 1)
+    RETURN
+  END
+  IF @Total <> 0
+  BEGIN
+    INSERT INTO TMovs (NumEs, NumDespachador, NumUsuario, TipoMov, Monto, SaldoAnt, Saldo, Descripcion, Fecha, FechaIni)
+    VALUES (@NumEs, @NumDespachador, @NumUsuario, 12, @Total, @SaldoAnt, @SaldoAnt + @Total, @Descripcion, getdate(), getdate())
+  END
+  UPDATE TDespachadores SET Saldo = Saldo + @Total, FechaUltCorte = getdate(), EstadoOper = @Estado, NumZonaGasolinera = 0
+  WHERE NumDesp = @NumDespachador
+  UPDATE TZonasGasolinera SET NumDespachador = 0 WHERE NumDespachador = @NumDespachador
+END
+GO
+-- Cierra el detalle de un turno que ya lo tiene (TCortesTurnoDetalle del tipo @Tipo): cada renglón queda con
+-- las ventas (TTipoMov 2 y 3) del despachador desde el inicio del turno, de su producto y de su posición de
+-- carga (-1: todas).
+CREATE PROCEDURE dbo.FinalizarTurno @NumCorteTurno int, @NumDespachador int, @Tipo int
+AS
+BEGIN
+  DECLARE @FechaIni datetime
+  SELECT @FechaIni = FechaIni FROM TCortesTurno WHERE NumCorteTurno = @NumCorteTurno
+  UPDATE TCortesTurnoDetalle SET
+    MontoVentas = isnull((SELECT Sum(Monto) FROM TMovs WHERE NumDespachador = @NumDespachador AND TipoMov IN (2, 3) AND Fecha >= @FechaIni
+      AND Producto = TCortesTurnoDetalle.Producto AND (TCortesTurnoDetalle.NumPosCarga = -1 OR NumPosCarga = TCortesTurnoDetalle.NumPosCarga)), 0),
+    VolumenVentas = isnull((SELECT Sum(Volumen) FROM TMovs WHERE NumDespachador = @NumDespachador AND TipoMov IN (2, 3) AND Fecha >= @FechaIni
+      AND Producto = TCortesTurnoDetalle.Producto AND (TCortesTurnoDetalle.NumPosCarga = -1 OR NumPosCarga = TCortesTurnoDetalle.NumPosCarga)), 0)
+  WHERE NumCorteTurno = @NumCorteTurno AND Tipo = @Tipo
+END
+GO

@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="listar_despachadores_iniciar_corte_masivo_sencillo2.aspx.vb" Inherits="gasolinera_administracion_corteturno_listar_despachadores_iniciar_corte_masivo_sencillo2" %>
+<%@ Page Language="VB" AutoEventWireup="false" Inherits="privivan.gasolinera_administracion_corteturno_listar_despachadores_iniciar_corte_masivo_sencillo2" %>
 <html>
 	<head>
 		<LINK href="/privivan/css/Estilo3.css" rel="stylesheet"></LINK>

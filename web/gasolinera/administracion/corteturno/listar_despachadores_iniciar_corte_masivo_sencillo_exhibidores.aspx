@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" AspCompat="true" CodeFile="listar_despachadores_iniciar_corte_masivo_sencillo_exhibidores.aspx.vb" Inherits="gasolinera_administracion_corteturno_listar_despachadores_iniciar_corte_masivo_sencillo_exhibidores" %>
+<%@ Page Language="vb" AutoEventWireup="false" AspCompat="true" Inherits="privivan.gasolinera_administracion_corteturno_listar_despachadores_iniciar_corte_masivo_sencillo_exhibidores" %>
 <%@ Import Namespace="System.Data.SqlClient" %>
 <%-- INICIO DE MENU Y REVISION DE PERMISOS --%>
 <%

@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" debug="true" CodeFile="reporte_final.aspx.vb" Inherits="gasolinera_administracion_corteturno_reporte_final" EnableSessionState="true"%>
+<%@ Page Language="VB" AutoEventWireup="false" debug="true" Inherits="privivan.gasolinera_administracion_corteturno_reporte_final" EnableSessionState="true"%>
 <%@ Import Namespace="CrystalDecisions.CrystalReports.Engine" %>
 <%@ Import Namespace="CrystalDecisions.ReportSource" %>
 <%@ Import Namespace="CrystalDecisions.Shared" %>
