@@ -59,4 +59,18 @@ Public Class TurnosTests
         Assert.Matches("<td>RAUL SOTO</td><td>RAUL</td><td>[^<]*</td><td>\$0\.00</td><td>\d{4}-\d\d-\d\d [\d:]+</td><td>\d+</td>", n.Html)
     End Sub
 
+    ' Los reportes inicial y final del turno: la lista de cortes abre la ventana .asp, que pasa a la página del reporte.
+    <Fact>
+    Public Sub ReportesInicialYFinalDelTurno()
+        Dim n = Navegador.Administrador()
+        Dim D = Alta(n, "4000000000000014", "EVA LARA")
+        Iniciar(n, D)
+        For Each Reporte In {"Inicial|corte_antes.rpt", "Final|corte_despues.rpt"}
+            n.Abrir(Corte & "listar_cortes_turno.aspx?DespAut=" & D)
+            Dim Ventana = Regex.Match(n.Enviar(New Dictionary(Of String, String), "BtnReporte" & Reporte.Split("|"c)(0)), "window.open\('([^']+)'").Groups(1).Value
+            Assert.Contains(".aspx"" + location.search", n.Abrir(Ventana))
+            Assert.Matches(Reporte.Split("|"c)(1) & ".*NumDesp.*\b" & D & "\b", n.Abrir(Ventana.Replace(".asp?", ".aspx?")))
+        Next
+    End Sub
+
 End Class

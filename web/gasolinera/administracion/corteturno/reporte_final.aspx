@@ -1,4 +1,5 @@
 <%@ Page Language="VB" AutoEventWireup="false" debug="true" Inherits="privivan.gasolinera_administracion_corteturno_reporte_final" EnableSessionState="true"%>
+<%@ Register Assembly="CrystalDecisions.Web" Namespace="CrystalDecisions.Web" TagPrefix="CR" %>
 <%@ Import Namespace="CrystalDecisions.CrystalReports.Engine" %>
 <%@ Import Namespace="CrystalDecisions.ReportSource" %>
 <%@ Import Namespace="CrystalDecisions.Shared" %>
