@@ -73,4 +73,17 @@ Public Class TurnosTests
         Next
     End Sub
 
+    ' Inicio masivo sencillo: el despachador marcado queda trabajando (EstadoOper 1) y pasa a la lista de los que trabajan.
+    <Fact>
+    Public Sub InicioMasivoSencilloPoneAlDespachadorATrabajar()
+        Dim n = Navegador.Administrador()
+        Dim D = Alta(n, "4000000000000015", "OLGA RIOS")
+        n.Abrir(Corte & "listar_despachadores_iniciar_corte_masivo_sencillo2.aspx")
+        Dim Casilla = Regex.Match(n.Html, "name=""(ChkDespachadores\$\d+)"" value=""" & D & """").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{Casilla, D}}, "BtnSiguiente")
+        Assert.Contains("corte_turno_pc2.aspx", n.Url)
+        n.Abrir(Corte & "listar_despachadores_iniciar_corte_masivo_sencillo2.aspx")
+        Assert.Matches("ChkDespachadoresTrabajando_\d"" type=""checkbox"" name=""ChkDespachadoresTrabajando\$\d+"" disabled=""disabled"" value=""" & D & """", n.Html)
+    End Sub
+
 End Class
