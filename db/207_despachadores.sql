@@ -85,7 +85,8 @@ END
 GO
 -- Cierra el detalle de un turno que ya lo tiene (TCortesTurnoDetalle del tipo @Tipo): cada renglón queda con
 -- las ventas (TTipoMov 2 y 3) del despachador desde el inicio del turno, de su producto y de su posición de
--- carga (-1: todas).
+-- carga (-1: todas); un turno aún abierto (Estado 0) queda cerrado con la fecha de ahora (estacionservicio.aspx
+-- cierra así los turnos abiertos cuando deja el despacho por zonas).
 CREATE PROCEDURE dbo.FinalizarTurno @NumCorteTurno int, @NumDespachador int, @Tipo int
 AS
 BEGIN
@@ -97,5 +98,6 @@ BEGIN
     VolumenVentas = isnull((SELECT Sum(Volumen) FROM TMovs WHERE NumDespachador = @NumDespachador AND TipoMov IN (2, 3) AND Fecha >= @FechaIni
       AND Producto = TCortesTurnoDetalle.Producto AND (TCortesTurnoDetalle.NumPosCarga = -1 OR NumPosCarga = TCortesTurnoDetalle.NumPosCarga)), 0)
   WHERE NumCorteTurno = @NumCorteTurno AND Tipo = @Tipo
+  UPDATE TCortesTurno SET Estado = 1, Fecha = getdate() WHERE NumCorteTurno = @NumCorteTurno AND NumDespachador = @NumDespachador AND Estado = 0
 END
 GO

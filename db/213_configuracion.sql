@@ -13,16 +13,6 @@ BEGIN
 END
 GO
 
--- Closes an open shift of a dispatcher (estacionservicio.aspx when dispatch by zones is turned off,
--- corte_turno.aspx and listar_cortes_turno.aspx): the shift leaves Estado 0 (open) and takes the closing date.
-CREATE PROCEDURE dbo.FinalizarTurno @NumCorteTurno int, @NumDespachador int, @Estado int
-AS
-BEGIN
-  UPDATE TCortesTurno SET Estado = 1, Fecha = GETDATE()
-   WHERE NumCorteTurno = @NumCorteTurno AND NumDespachador = @NumDespachador AND Estado = 0
-END
-GO
-
 -- Sale types 0 to 8 belong to the system (tipo_ventas.aspx lists and numbers the user's own types from 9 on,
 -- as Max(TipoVenta) + 1); the seed holds 0 and 1, so the rest are reserved here.
 INSERT INTO TTipoVenta (TipoVenta, Descripcion, TipoRegistro) VALUES (2, 'RESERVADO 2', 'D')

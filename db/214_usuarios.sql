@@ -19,7 +19,7 @@ GO
 CREATE PROCEDURE RPFacturasUtilFolio @NumEs int
 AS
 SELECT [Desc] = S.Descripcion, FolioInicial = IsNull(Min(F.NumFactura), S.NumFacturaSerie), FolioFinal = S.NumFacturaSerie,
-       [No.Facturas] = Count(F.NumFactura)
+       NoFacturas = Count(F.NumFactura)
 FROM TSeriesFact S LEFT JOIN TFacturas F ON F.NumSerie = S.NumSerie
 WHERE S.NumEs = @NumEs
 GROUP BY S.NumSerie, S.Descripcion, S.NumFacturaSerie

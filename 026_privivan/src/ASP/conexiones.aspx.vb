@@ -933,7 +933,7 @@ Namespace Global.ASP
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControl__control78() As BoundColumn
             Dim column As BoundColumn = New BoundColumn()
-            column.DataField = "No.Facturas"
+            column.DataField = "NoFacturas"
             column.HeaderText = "Folios Utilizados"
             Me.__BuildControl__control79(column.ItemStyle)
             Return column
@@ -952,7 +952,7 @@ Namespace Global.ASP
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControl__control80() As BoundColumn
             Dim column As BoundColumn = New BoundColumn()
-            column.DataField = "No.Facturas"
+            column.DataField = "NoFacturas"
             column.HeaderText = "Folios Restantes"
             Me.__BuildControl__control81(column.ItemStyle)
             Return column
