@@ -116,8 +116,8 @@ GO
 INSERT INTO TOpciones (Opcion, Descripcion, Nivel) SELECT Opcion, 'OPCION ' + ltrim(str(Opcion)), 1 FROM TOpcionesAut WHERE NumUsuario = 1
 GO
 INSERT INTO TTipoEmpresa (TipoEmpresa, Descripcion) VALUES (0, 'CONTADO')
-INSERT INTO TTipoEmpresa (TipoEmpresa, Descripcion) VALUES (1, 'CREDITO')
-INSERT INTO TTipoEmpresa (TipoEmpresa, Descripcion) VALUES (2, 'DEBITO')
+INSERT INTO TTipoEmpresa (TipoEmpresa, Descripcion) VALUES (1, 'DEBITO')
+INSERT INTO TTipoEmpresa (TipoEmpresa, Descripcion) VALUES (2, 'CREDITO')
 GO
 INSERT INTO TTEstadoOper (EstadoOper, Descripcion) VALUES (0, 'INACTIVO')
 INSERT INTO TTEstadoOper (EstadoOper, Descripcion) VALUES (1, 'ACTIVO')
