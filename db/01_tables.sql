@@ -207,8 +207,8 @@ GO
 CREATE TABLE dbo.TElementosVale (
   NumElementoVale int DEFAULT 0,
   Descripcion varchar(100) DEFAULT '',
-  Igual tinyint NOT NULL DEFAULT 0,
-  Seleccionar tinyint NOT NULL DEFAULT 0,
+  Igual varchar(50) DEFAULT '',
+  Seleccionar varchar(100) DEFAULT '',
   Tabla varchar(50) DEFAULT '',
   Tipo int DEFAULT 0
 )
@@ -702,9 +702,10 @@ GO
 CREATE TABLE dbo.TTFormatoVale (
   NumFormatoVale int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   Descripcion varchar(100) DEFAULT '',
-  Inicio int DEFAULT 0,
+  Inicio varchar(100) DEFAULT '',
   TamanoFact int DEFAULT 0,
-  TamanoVale int DEFAULT 0
+  TamanoVale int DEFAULT 0,
+  n1 int DEFAULT 0, n2 int DEFAULT 0, k int DEFAULT 0, m int DEFAULT 0, s int DEFAULT 0, v1 int DEFAULT 0, v2 int DEFAULT 0, c int DEFAULT 0
 )
 GO
 CREATE TABLE dbo.TTipoCambio (
@@ -838,7 +839,7 @@ CREATE TABLE dbo.TVales (
   NumFactura int DEFAULT 0,
   NumSerie int DEFAULT 0,
   NumVale int DEFAULT 0,
-  EstadoVale int DEFAULT 0,
+  EstadoVale int DEFAULT 1,
   Fecha datetime DEFAULT getdate(),
   FechaCaducado datetime,
   FechaCancelado datetime,

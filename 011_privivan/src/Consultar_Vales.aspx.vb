@@ -280,19 +280,12 @@ Public Class consultar_vales
                             "FechaCancelado = Convert(Char(16), FechaCancelado, 21),  " & _
                             "FechaCaducado = Convert(Char(16), FechaCaducado, 21),  " & _
                             "NumFactura = TSeriesFact.Descripcion + Str(TVales.NumFactura) " & _
-                     "From TVales, " & _
-                            "TProductos, " & _
-                            "TTEstadoVale, " & _
-                            "TSeriesFact, " & _
-                            "TFacturas, " & _
-                            "TEmpresas  " & _
-                     "Where	TVales.TipoVale = TProductos.Producto and  " & _
-                            "TVales.EstadoVale = TTEstadoVale.EstadoVale and " & _
-                            "TVales.NumSerie = TSeriesFact.NumSerie and " & _
-                            "TVales.NumFactura = TFacturas.NumFactura and " & _
-                            "TVales.NumSerie = TFacturas.NumSerie and " & _
-                            "TFacturas.NumEmpresa = TEmpresas.NumEmpresa and " & _
-                            "TVales.NumVale = @NumVale and " & _
+                     "From TVales Inner Join TProductos On TVales.TipoVale = TProductos.Producto " & _
+                            "Inner Join TTEstadoVale On TVales.EstadoVale = TTEstadoVale.EstadoVale " & _
+                            "Left Join TSeriesFact On TVales.NumSerie = TSeriesFact.NumSerie " & _
+                            "Left Join TFacturas On TVales.NumFactura = TFacturas.NumFactura and TVales.NumSerie = TFacturas.NumSerie " & _
+                            "Left Join TEmpresas On TFacturas.NumEmpresa = TEmpresas.NumEmpresa " & _
+                     "Where	TVales.NumVale = @NumVale and " & _
                             "TVales.TipoVale = @TipoVale"
 
             ' Characters 3 to 9 are the voucher number and characters 1 to 2 are the product type.

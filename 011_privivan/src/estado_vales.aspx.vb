@@ -114,7 +114,7 @@ Partial Public Class estado_vales
             Conexion = Nothing
 
             Javascript.SetFocusControl("CCodigoBarras", Page)
-            CCodigoBarras.Attributes.Add("onkeypress", "javascript: submitbuscar('BtnBuscarPorCodigo');")
+            CCodigoBarras.Attributes.Add("onkeypress", "javascript: submitbuscar('BtnBuscarPorTeclado');")
             CNumVale.Attributes.Add("onkeypress", "javascript: submitbuscar('BtnBuscarPorTeclado');")
 
             Dim RecibirPrestadosYVales As Integer = 1
@@ -231,14 +231,12 @@ Partial Public Class estado_vales
                   " FechaCancelado = Convert(Char(16), FechaCancelado, 21), " + _
                   " FechaCaducado = Convert(Char(16), FechaCaducado, 21), " + _
                   " NumFactura = TSeriesFact.Descripcion + Str(TVales.NumFactura) " + _
-                  "From TVales, TProductos, TTEstadoVale, TSeriesFact, TFacturas, TEmpresas " + _
+                  "From TVales Inner Join TProductos On TVales.TipoVale = TProductos.Producto " + _
+                  "Inner Join TTEstadoVale On TVales.EstadoVale = TTEstadoVale.EstadoVale " + _
+                  "Left Join TSeriesFact On TVales.NumSerie = TSeriesFact.NumSerie " + _
+                  "Left Join TFacturas On TVales.NumFactura = TFacturas.NumFactura and TVales.NumSerie = TFacturas.NumSerie " + _
+                  "Left Join TEmpresas On TFacturas.NumEmpresa = TEmpresas.NumEmpresa " + _
                   " Where " + vbTab + _
-                  "TVales.TipoVale = TProductos.Producto and " + _
-                  " TVales.EstadoVale = TTEstadoVale.EstadoVale and " + _
-                  "TVales.NumSerie = TSeriesFact.NumSerie and " + _
-                  "TVales.NumFactura = TFacturas.NumFactura and " + _
-                  "TVales.NumSerie = TFacturas.NumSerie and " + _
-                  "TFacturas.NumEmpresa = TEmpresas.NumEmpresa and " + _
                   "TVales.NumVale = " + NumVale.ToString + " and TVales.TipoVale = " + TipoVale.ToString
 
             Comando.CommandTimeout = Variables.TimeOutCommand
@@ -457,8 +455,8 @@ Partial Public Class estado_vales
         ' the information unless the lookup itself fails and overwrites it.
         BuscarVale(CodigoBarras, PonerleFocusA)
 
-        Session("FechaFacturacion") = CFecha.Value
-        Session("HoraFacturacion") = CHora.Text
+        Session("FechaVales") = CFecha.Value
+        Session("HoraVales") = CHora.Text
     End Sub
 
 End Class

@@ -261,6 +261,6 @@ Partial Public Class imprimir_vales
 Salir:
         Cn.Close()
         Cn = Nothing
-        Response.Redirect("/privivan/selvoto_operacion.aspx")
+        If LError.Text = "" Then Response.Redirect("/privivan/selvoto_operacion.aspx")
     End Sub
 End Class

@@ -468,6 +468,9 @@ Public Class SqlGen
         Dim da = ta IsNot Nothing AndAlso ta.IsDate, db = tb IsNot Nothing AndAlso tb.IsDate
         If da AndAlso Not db AndAlso Not TypeOf b Is NullLiteral Then y = "tsql_dt(" & y & ")"
         If db AndAlso Not da AndAlso Not TypeOf a Is NullLiteral Then x = "tsql_dt(" & x & ")"
+        ' Text met by a number is converted to a number, as SQL Server does (SQLite orders every number before every text).
+        If ta IsNot Nothing AndAlso ta.IsNumeric AndAlso tb IsNot Nothing AndAlso tb.IsText Then y = "CAST(" & y & " AS NUMERIC)" : tb = ta
+        If tb IsNot Nothing AndAlso tb.IsNumeric AndAlso ta IsNot Nothing AndAlso ta.IsText Then x = "CAST(" & x & " AS NUMERIC)" : ta = tb
         If (ta IsNot Nothing AndAlso ta.IsText) OrElse (tb IsNot Nothing AndAlso tb.IsText) Then y &= " COLLATE TSQL"
         Return {x, y}
     End Function
