@@ -1,0 +1,97 @@
+Imports System.Text.RegularExpressions
+Imports Xunit
+
+' Vales: crear, imprimir, consultar, cambiar de estado y caducar, por HTTP contra el programa en marcha.
+' El producto de vale 10 ('VALE 100', formato 1) es el de db/211_vales.sql.
+Public Class ValesTests
+
+    ' Crea Cantidad vales del producto 10 desde el siguiente número que propone la página y devuelve el primero.
+    Private Shared Function CrearVales(ByVal n As Navegador, ByVal Cantidad As Integer, Optional ByVal Imprimir As Boolean = True) As Integer
+        n.Abrir("/privivan/vales/crear_vales.aspx")
+        Dim Inicial = CInt(Regex.Match(n.Html, "value=""(\d+)"" name=""CValeInicial""").Groups(1).Value)
+        If Not Imprimir Then n.Html = n.Html.Replace("name=""ChkMandarImprimir"" checked=""checked""", "name=""ChkMandarImprimir""")
+        n.Enviar(New Dictionary(Of String, String) From {{"CCantidad", Cantidad.ToString}, {"CValeFinal", (Inicial + Cantidad - 1).ToString}}, "BtnAceptar")
+        Return Inicial
+    End Function
+
+    Private Shared Function Codigo(ByVal NumVale As Integer) As String
+        Return "10" & NumVale.ToString.PadLeft(7, "0"c)
+    End Function
+
+    ' El estado que muestra la consulta de un vale.
+    Private Shared Function Estado(ByVal n As Navegador, ByVal NumVale As Integer) As String
+        n.Abrir("/privivan/vales/consultar_vales.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CCodigoBarras", Codigo(NumVale)}}, "BtnBuscarPorCodigo")
+        Return Regex.Match(n.Html, "id=""LEstadoVale"">([^<]*)<").Groups(1).Value
+    End Function
+
+    ' Cambia el estado de un vale (opción de RadioEstadoVale) y devuelve la página.
+    Private Shared Function Cambiar(ByVal n As Navegador, ByVal Opcion As String, ByVal NumVale As Integer, Optional ByVal Fecha As String = Nothing) As String
+        n.Abrir("/privivan/vales/estado_vales.aspx")
+        Dim Campos As New Dictionary(Of String, String) From {{"RadioEstadoVale", Opcion}, {"CCodigoBarras", Codigo(NumVale)}}
+        If Fecha IsNot Nothing Then Campos("CFecha") = Fecha : Campos("CHora") = "0930"
+        Return n.Enviar(Campos, "BtnBuscarPorTeclado")
+    End Function
+
+    <Fact>
+    Public Sub CrearValesLosImprimeYNoRepiteUnRango()
+        Dim n = Navegador.Administrador()
+        Dim Inicial = CrearVales(n, 3)
+        Assert.EndsWith("/privivan/selvoto_operacion.aspx", New Uri(n.Url).AbsolutePath)
+        Assert.Equal("IMPRESO", Estado(n, Inicial + 2))
+        n.Abrir("/privivan/vales/crear_vales.aspx")
+        Assert.Contains("Ya existen Vales dados de Alta", n.Enviar(New Dictionary(Of String, String) From {{"CValeInicial", Inicial.ToString}, {"CCantidad", "2"}, {"CValeFinal", (Inicial + 1).ToString}}, "BtnAceptar"))
+    End Sub
+
+    <Fact>
+    Public Sub ImprimirValesCreados()
+        Dim n = Navegador.Administrador()
+        Dim Inicial = CrearVales(n, 2, False)
+        Assert.Equal("CREADO", Estado(n, Inicial))
+        n.Abrir("/privivan/vales/imprimir_vales.aspx")
+        Assert.Contains("No se han Creado algunos Vales", n.Enviar(New Dictionary(Of String, String) From {{"CValeInicial", Inicial.ToString}, {"CCantidad", "3"}, {"CValeFinal", (Inicial + 2).ToString}}, "BtnAceptar"))
+        n.Abrir("/privivan/vales/imprimir_vales.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CValeInicial", Inicial.ToString}, {"CCantidad", "2"}, {"CValeFinal", (Inicial + 1).ToString}}, "BtnAceptar")
+        Assert.Equal("IMPRESO", Estado(n, Inicial + 1))
+    End Sub
+
+    <Fact>
+    Public Sub ConsultarValePorProductoYNumero()
+        Dim n = Navegador.Administrador()
+        Dim Inicial = CrearVales(n, 1)
+        n.Abrir("/privivan/vales/consultar_vales.aspx")
+        n.Enviar(New Dictionary(Of String, String), "BtnBuscarPorTipo")
+        n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "10"}, {"CNumVale", Inicial.ToString}}, "BtnBuscarPorTeclado")
+        Assert.Contains("id=""LNumVale"">" & Inicial & "<", n.Html)
+        Assert.Contains("id=""LTipoVale"">VALE 100<", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "10"}, {"CNumVale", "9999999"}}, "BtnBuscarPorTeclado")
+        Assert.Contains("NO SE ENCONTRO EL VALE", n.Html)
+    End Sub
+
+    <Fact>
+    Public Sub CambiarEstadoDeVales()
+        Dim n = Navegador.Administrador()
+        Dim Inicial = CrearVales(n, 2)
+        Assert.Contains("id=""LEstadoVale"">EN TRANSITO<", Cambiar(n, "3", Inicial))
+        Assert.Contains("id=""LEstadoVale"">RECIBIDO<", Cambiar(n, "1", Inicial))
+        Assert.Contains("id=""LEstadoVale"">PERDIDO<", Cambiar(n, "4", Inicial))
+        Assert.Contains("id=""LEstadoVale"">RECIBIDO<", Cambiar(n, "5", Inicial))
+        Assert.Contains("no se encuentra en Transito", Cambiar(n, "1", Inicial + 1))
+        Assert.Equal("IMPRESO", Estado(n, Inicial + 1))
+    End Sub
+
+    <Fact>
+    Public Sub CaducarValesEnTransito()
+        Dim n = Navegador.Administrador()
+        Dim Inicial = CrearVales(n, 1)
+        Cambiar(n, "3", Inicial, Now.AddDays(-40).ToString("dd/MM/yyyy"))
+        n.Abrir("/privivan/vales/caducar_vales.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"txtDiasCaducidad", "30"}}, "btnBuscar")
+        Assert.Contains("VALE 100", n.Html)
+        Dim Marca = Regex.Match(n.Html, "name=""([^""]*chkMarcado)""").Groups(1).Value
+        Assert.Contains("PROCESO REALIZADO CORRECTAMENTE", n.Enviar(New Dictionary(Of String, String) From {{Marca, "on"}}, "btnCaducar"))
+        Assert.Contains("NO SE ENCONTRO NINGUN VALE CON MAS DE 30 DIAS", n.Html)
+        Assert.Equal("CADUCADO", Estado(n, Inicial))
+    End Sub
+
+End Class
