@@ -590,7 +590,8 @@ CREATE TABLE dbo.TPosVale (
   Alineacion varchar(10) DEFAULT '',
   Columna int DEFAULT 0,
   Renglon int DEFAULT 0,
-  Tamano int DEFAULT 0
+  Tamano int DEFAULT 0,
+  PRIMARY KEY (NumFormatoVale, NumElementoVale)
 )
 GO
 CREATE TABLE dbo.TProcesos (

@@ -105,12 +105,12 @@ Public Class alta_formato_vales
 
 
         Try
-            ConsultaSQL = "Select NumElementoFact, Descripcion From TElementosFact"
+            ConsultaSQL = "Select NumElementoVale, Descripcion From TElementosVale"
             Adaptador2 = New SqlDataAdapter(ConsultaSQL, Conn)
 
             DatSet = New Data.DataSet
-            Adaptador2.Fill(DatSet, "TElementosFact")
-            DatosElementosVale.DataSource = DatSet.Tables("TElementosFact").DefaultView
+            Adaptador2.Fill(DatSet, "TElementosVale")
+            DatosElementosVale.DataSource = DatSet.Tables("TElementosVale").DefaultView
             DatosElementosVale.DataBind()
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ConsultaSQL))
@@ -161,7 +161,7 @@ Public Class alta_formato_vales
             ' A blank start line is saved as 27 rather than as an empty value.
             CInicio.Text = "27"
         End If
-        ConsultaSQL = "Insert Into TTFormatoVale (Descripcion, TamanoFact, Inicio) " & _
+        ConsultaSQL = "Insert Into TTFormatoVale (Descripcion, TamanoVale, Inicio) " & _
                       "values " & _
                       " (@Descripcion, @TamanoFact, @Inicio)"
         Comm.CommandTimeout = TimeOutCommand
@@ -211,7 +211,7 @@ Public Class alta_formato_vales
                     Tamano = CInt(CType(DatosElementosVale.Items(i).FindControl("CTamano"), TextBox).Text)
                     Alineacion = CInt(CType(DatosElementosVale.Items(i).FindControl("CAlineacion"), DropDownList).SelectedItem.Value)
 
-                    ConsultaSQL = "Insert Into TPosVale (NumFormatoVale, NumElementoFact, Renglon, Columna, Tamano, Alineacion) " & _
+                    ConsultaSQL = "Insert Into TPosVale (NumFormatoVale, NumElementoVale, Renglon, Columna, Tamano, Alineacion) " & _
                                  "values" & _
                                  " (@NumFormatoVale, @NumElementoFact, @Renglon, @Columna, @Tamano, @Alineacion)"
 
@@ -262,7 +262,7 @@ Public Class alta_formato_vales
             Conn.Close()
             Conn = Nothing
             ' This is in the Finally block, so the list page is reached after the commit.
-            Response.Redirect("/privivan/facturacion/formatos/formatos.aspx")
+            Response.Redirect("/privivan/vales/formatos/formatos.aspx")
         End Try
     End Sub
 
@@ -270,7 +270,7 @@ Public Class alta_formato_vales
     ''' Leaves without saving anything.
     ''' </summary>
     Private Sub BtnCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancelar.Click
-        Response.Redirect("/privivan/facturacion/formatos/formatos.aspx")
+        Response.Redirect("/privivan/vales/formatos/formatos.aspx")
     End Sub
 
 End Class

@@ -94,4 +94,27 @@ Public Class ValesTests
         Assert.Equal("CADUCADO", Estado(n, Inicial))
     End Sub
 
+    <Fact>
+    Public Sub FormatoDeValesNuevoYModificado()
+        Dim n = Navegador.Administrador()
+        Dim Nombre = "FORMATO " & Now.Ticks Mod 100000000
+        Dim Elemento = Function(Fila As Integer, Campo As String) "DatosElementosVale$ctl0" & Fila & "$" & Campo
+        n.Abrir("/privivan/vales/formatos/formatos.aspx")
+        n.Enviar(New Dictionary(Of String, String), "BtnAlta")
+        ' Elemento 1 (número de vale) en el renglón 1 y elemento 5 (código de barras) en el 2.
+        n.Enviar(New Dictionary(Of String, String) From {{"CFormatoVale", Nombre}, {"CTamanoVale", "2"}, {"CInicio", "27,64"},
+            {Elemento(1, "ChkAgregarElemento"), "on"}, {Elemento(1, "CRenglon"), "1"}, {Elemento(1, "CColumna"), "0"}, {Elemento(1, "CTamano"), "10"}, {Elemento(1, "CAlineacion"), "1"},
+            {Elemento(5, "ChkAgregarElemento"), "on"}, {Elemento(5, "CRenglon"), "2"}, {Elemento(5, "CColumna"), "0"}, {Elemento(5, "CTamano"), "20"}, {Elemento(5, "CAlineacion"), "2"}}, "BtnAceptar")
+        Dim Numero = Regex.Match(n.Html, "<td>(\d+)</td><td>" & Nombre & "</td><td>2</td>").Groups(1).Value
+        Assert.NotEqual("", Numero)
+        Dim Valor = Function(Fila As Integer, Campo As String) Regex.Match(n.Html, "value=""(\d*)""[^>]*name=""" & Regex.Escape(Elemento(Fila, Campo)) & """").Groups(1).Value
+        n.Abrir("/privivan/vales/formatos/formato_vales.aspx?NumFormatoVale=" & Numero)
+        Assert.Equal("2", Valor(5, "CRenglon"))
+        Assert.Equal("0", Valor(2, "CRenglon"))
+        n.Enviar(New Dictionary(Of String, String) From {{Elemento(1, "CColumna"), "5"}}, "BtnAceptar")
+        Assert.EndsWith("/privivan/vales/formatos/formatos.aspx", New Uri(n.Url).AbsolutePath)
+        n.Abrir("/privivan/vales/formatos/formato_vales.aspx?NumFormatoVale=" & Numero)
+        Assert.Equal("5", Valor(1, "CColumna"))
+    End Sub
+
 End Class
