@@ -117,4 +117,15 @@ Public Class ValesTests
         Assert.Equal("5", Valor(1, "CColumna"))
     End Sub
 
+    <Fact>
+    Public Sub ReportesDeVales()
+        Dim n = Navegador.Administrador()
+        ' El menú de operación abre el inventario por comunes/abrir_pagina.htm (liga = el reporte).
+        Dim Liga = Regex.Match(n.Html, "abrir_pagina\.htm\?liga=([^&]*&Detallado=0)").Groups(1).Value
+        Assert.Contains("200", n.Cliente.GetAsync(Navegador.Base & "/privivan/comunes/abrir_pagina.htm?liga=" & Liga).Result.StatusCode.ToString("d"))
+        Assert.Matches("inventario_vales\.rpt.*ValeInicial</th><td>1<.*ValeFinal</th><td>9999999<", n.Abrir(Liga))
+        n.Abrir("/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=4&Detallado=1&FechaInicial=01/12/2026&FechaFinal=31/12/2026&EmpresaInicial=1&EmpresaFinal=5&ValeInicial=3")
+        Assert.Matches("vales_recibidos\.rpt.*FechaFinal</th><td>31/12/2026<.*ValeFinal</th><td>9999999<.*EmpresaFinal</th><td>5<", n.Html)
+    End Sub
+
 End Class

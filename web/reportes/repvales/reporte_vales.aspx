@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="reporte_vales.aspx.vb" Inherits="reportes_repvales_reporte_vales" %>
+<%@ Page Language="VB" AutoEventWireup="false" Inherits="reportes_repvales_reporte_vales" %>
 
 <%@ Import Namespace="CrystalDecisions.CrystalReports.Engine"%>
 <%@ Register Assembly="CrystalDecisions.Web, Version=10.5.3700.0, Culture=neutral, PublicKeyToken=692fbea5521e1304"
