@@ -207,8 +207,8 @@ GO
 CREATE TABLE dbo.TElementosVale (
   NumElementoVale int DEFAULT 0,
   Descripcion varchar(100) DEFAULT '',
-  Igual tinyint NOT NULL DEFAULT 0,
-  Seleccionar tinyint NOT NULL DEFAULT 0,
+  Igual varchar(50) DEFAULT '',
+  Seleccionar varchar(100) DEFAULT '',
   Tabla varchar(50) DEFAULT '',
   Tipo int DEFAULT 0
 )
@@ -592,7 +592,8 @@ CREATE TABLE dbo.TPosVale (
   Alineacion varchar(10) DEFAULT '',
   Columna int DEFAULT 0,
   Renglon int DEFAULT 0,
-  Tamano int DEFAULT 0
+  Tamano int DEFAULT 0,
+  PRIMARY KEY (NumFormatoVale, NumElementoVale)
 )
 GO
 CREATE TABLE dbo.TProcesos (
@@ -706,9 +707,10 @@ GO
 CREATE TABLE dbo.TTFormatoVale (
   NumFormatoVale int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   Descripcion varchar(100) DEFAULT '',
-  Inicio int DEFAULT 0,
+  Inicio varchar(100) DEFAULT '',
   TamanoFact int DEFAULT 0,
-  TamanoVale int DEFAULT 0
+  TamanoVale int DEFAULT 0,
+  n1 int DEFAULT 0, n2 int DEFAULT 0, k int DEFAULT 0, m int DEFAULT 0, s int DEFAULT 0, v1 int DEFAULT 0, v2 int DEFAULT 0, c int DEFAULT 0
 )
 GO
 CREATE TABLE dbo.TTipoCambio (
@@ -842,7 +844,7 @@ CREATE TABLE dbo.TVales (
   NumFactura int DEFAULT 0,
   NumSerie int DEFAULT 0,
   NumVale int DEFAULT 0,
-  EstadoVale int DEFAULT 0,
+  EstadoVale int DEFAULT 1,
   Fecha datetime DEFAULT getdate(),
   FechaCaducado datetime,
   FechaCancelado datetime,
