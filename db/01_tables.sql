@@ -416,7 +416,7 @@ CREATE TABLE dbo.TFormatosReportes (
   SQL1 varchar(max) DEFAULT '',
   SQL2 varchar(max) DEFAULT '',
   TipoOpcion int DEFAULT 0,
-  TipoReporte int DEFAULT 0,
+  TipoReporte varchar(20) DEFAULT '',
   UrlWS varchar(255) DEFAULT ''
 )
 GO

@@ -1,7 +1,11 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeFile="nuevo_reporte_SQL.aspx.vb" AspCompat="true"
+<%@ Page Language="vb" AutoEventWireup="false" AspCompat="true"
 	Inherits="privivan.nuevo_reporte_SQL" %>
 <%@ Reference Page="~/comunes/sql.aspx" %>
 <%@ Import Namespace="System.Data.SqlClient" %>
+<script runat="server">
+    ' The pieces of the operation menu's script that this markup writes; their include is not in the repository.
+    Dim contenidoIntranet, contenidoTitulo, contenidoRestoMenu, contenidoRestoMenu2, opcionesValesRemoto, menuFacturacion, contenidoMenu3, contenidoFinal As String
+</script>
 <% response.write(contenidoIntranet)
     'DECLARACION DE VARIABLES
     Dim idenvalidar As String

@@ -1,0 +1,77 @@
+-- Reportes (issue 17): reportes de gasolinera (reporte_gasolinera.aspx) y reportes personalizados.
+-- Un formato personalizado de tipo SQL recién dado de alta (paso 1): su procedimiento queda "SP" hasta que
+-- el paso 2 (nuevo_reporte_SQL.aspx) lo escribe.
+INSERT INTO TFormatosReportes (NumCentroWS, Descripcion, Detallado, Procedimiento, RepGas, RPT, SQL1, SQL2, TipoOpcion, TipoReporte, UrlWS)
+VALUES (0, 'Cargos por Empresa', 1, 'SP', 1, '', '', '', 0, 'SQL', '')
+GO
+-- Saldo de cada empresa (abonos menos cargos y consumos) en TVirtualCredito, y sus facturas con adeudo en
+-- TVirtualFacturas, para Relacion_Creditos.rpt (cartera de clientes a una fecha).
+CREATE PROCEDURE dbo.ReporteCredito @EmpresaInicial varchar(20), @EmpresaFinal varchar(20), @FechaHasta datetime
+AS
+SELECT E.NumEmpresa, E.Siglas, E.RazonSocial, E.TipoEmpresa, E.CreditoMaximo,
+       Saldo = IsNull((SELECT Sum(CASE WHEN M.TipoMov = 0 THEN M.Monto ELSE -M.Monto END) FROM TMovs M
+                       WHERE M.NumEmpresa = E.NumEmpresa AND M.TipoMov IN (0, 1, 3) AND M.Cancelado = 0 AND M.Fecha <= @FechaHasta), 0)
+INTO dbo.TVirtualCredito
+FROM TEmpresas E
+WHERE E.TipoEmpresa = 2 AND E.Siglas BETWEEN @EmpresaInicial AND @EmpresaFinal
+SELECT F.NumEmpresa, F.NumSerie, F.NumFactura, F.Fecha_Emision, F.Monto, F.MontoPagado, Adeudo = F.Monto - F.MontoPagado
+INTO dbo.TVirtualFacturas
+FROM TFacturas F, dbo.TVirtualCredito C
+WHERE F.NumEmpresa = C.NumEmpresa AND F.Cancelada = 0 AND F.Monto > F.MontoPagado AND F.Fecha_Emision <= @FechaHasta
+GO
+-- La misma cartera entre dos fechas: saldo inicial, cargos, abonos y saldo final de cada empresa.
+CREATE PROCEDURE dbo.ReporteCreditoDiferencial @EmpresaInicial varchar(20), @EmpresaFinal varchar(20), @FechaInicial datetime, @FechaFinal datetime
+AS
+SELECT E.NumEmpresa, E.Siglas, E.RazonSocial, E.TipoEmpresa,
+       SaldoInicial = IsNull((SELECT Sum(CASE WHEN M.TipoMov = 0 THEN M.Monto ELSE -M.Monto END) FROM TMovs M
+                       WHERE M.NumEmpresa = E.NumEmpresa AND M.TipoMov IN (0, 1, 3) AND M.Cancelado = 0 AND M.Fecha < @FechaInicial), 0),
+       Cargos = IsNull((SELECT Sum(M.Monto) FROM TMovs M WHERE M.NumEmpresa = E.NumEmpresa AND M.TipoMov IN (1, 3) AND M.Cancelado = 0
+                       AND M.Fecha BETWEEN @FechaInicial AND @FechaFinal), 0),
+       Abonos = IsNull((SELECT Sum(M.Monto) FROM TMovs M WHERE M.NumEmpresa = E.NumEmpresa AND M.TipoMov = 0 AND M.Cancelado = 0
+                       AND M.Fecha BETWEEN @FechaInicial AND @FechaFinal), 0)
+INTO dbo.TVirtualCredito
+FROM TEmpresas E
+WHERE E.TipoEmpresa = 2 AND E.Siglas BETWEEN @EmpresaInicial AND @EmpresaFinal
+SELECT F.NumEmpresa, F.NumSerie, F.NumFactura, F.Fecha_Emision, F.Monto, F.MontoPagado, Adeudo = F.Monto - F.MontoPagado
+INTO dbo.TVirtualFacturas
+FROM TFacturas F, dbo.TVirtualCredito C
+WHERE F.NumEmpresa = C.NumEmpresa AND F.Cancelada = 0 AND F.Monto > F.MontoPagado AND F.Fecha_Emision <= @FechaFinal
+GO
+-- Relación de débitos: por empresa de débito, abonos, cargos y consumos entre dos fechas (los cargos aparte de
+-- los consumos cuando @SepararCargosdeConsumos es 1).
+CREATE PROCEDURE dbo.ReporteDebito @EmpresaInicial varchar(20), @EmpresaFinal varchar(20), @FechaInicial datetime, @FechaFinal datetime, @SepararCargosdeConsumos int
+AS
+SELECT E.NumEmpresa, E.Siglas, E.RazonSocial,
+       Abonos = IsNull(Sum(CASE WHEN M.TipoMov = 0 THEN M.Monto END), 0),
+       Cargos = IsNull(Sum(CASE WHEN M.TipoMov = 1 OR (M.TipoMov = 3 AND @SepararCargosdeConsumos <> 1) THEN M.Monto END), 0),
+       Consumos = IsNull(Sum(CASE WHEN M.TipoMov = 3 AND @SepararCargosdeConsumos = 1 THEN M.Monto END), 0)
+FROM TEmpresas E LEFT JOIN TMovs M ON M.NumEmpresa = E.NumEmpresa AND M.Cancelado = 0 AND M.Fecha BETWEEN @FechaInicial AND @FechaFinal
+WHERE E.TipoEmpresa = 1 AND E.Siglas BETWEEN @EmpresaInicial AND @EmpresaFinal
+GROUP BY E.NumEmpresa, E.Siglas, E.RazonSocial
+GO
+-- Saldos de las empresas de los tipos dados (3: todos) a una fecha.
+CREATE PROCEDURE dbo.ReporteSaldos @EmpresaInicial varchar(20), @EmpresaFinal varchar(20), @FechaHasta datetime, @TipoEmpresa int
+AS
+SELECT E.NumEmpresa, E.Siglas, E.RazonSocial, E.TipoEmpresa,
+       Saldo = IsNull((SELECT Sum(CASE WHEN M.TipoMov = 0 THEN M.Monto ELSE -M.Monto END) FROM TMovs M
+                       WHERE M.NumEmpresa = E.NumEmpresa AND M.TipoMov IN (0, 1, 3) AND M.Cancelado = 0 AND M.Fecha <= @FechaHasta), 0)
+FROM TEmpresas E
+WHERE (E.TipoEmpresa = @TipoEmpresa OR @TipoEmpresa = 3) AND E.Siglas BETWEEN @EmpresaInicial AND @EmpresaFinal
+GO
+-- Resumen de la estación: ventas por producto y tipo de movimiento entre dos fechas.
+CREATE PROCEDURE dbo.ResumenGasolinera @NumEs int, @FechaInicial datetime, @FechaFinal datetime
+AS
+SELECT M.Producto, M.TipoMov, Volumen = Sum(M.Volumen), Monto = Sum(M.Monto)
+FROM TMovs M
+WHERE M.NumEs = @NumEs AND M.TipoMov IN (2, 3, 4) AND M.Cancelado = 0 AND M.Fecha BETWEEN @FechaInicial AND @FechaFinal
+GROUP BY M.Producto, M.TipoMov
+GO
+-- Totalizadores de las posiciones de carga (TPosCargaASP): primera y última lectura y lo vendido entre dos fechas.
+CREATE PROCEDURE dbo.ReporteTotalizadoresCoves @FechaInicial datetime, @FechaFinal datetime
+AS
+SELECT M.NumPosCarga, M.Producto, TotalizadorInicial = Min(M.Totalizador), TotalizadorFinal = Max(M.Totalizador),
+       Volumen = Sum(M.Volumen), Monto = Sum(M.Monto)
+FROM TMovs M
+WHERE M.NumPosCarga > 0 AND M.TipoMov IN (2, 3) AND M.Fecha BETWEEN @FechaInicial AND @FechaFinal
+GROUP BY M.NumPosCarga, M.Producto
+GO
