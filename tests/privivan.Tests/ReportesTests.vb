@@ -47,4 +47,30 @@ Public Class ReportesTests
         Assert.Matches(Sig1 & "</td><td>150", n.Html)
         Assert.Matches(Sig2 & "</td><td>70", n.Html)
     End Sub
+    ' Reporte de gasolinera "Cargos vs Abonos" entre dos fechas: los cargos de dos empresas nuevas entran en su total;
+    ' la cartera de clientes corre ReporteCredito.
+    <Fact>
+    Public Sub ReporteDeGasolineraTotalizaLosCargosEntreDosFechas()
+        Dim n = Navegador.Administrador(), Hoy = Date.Today.ToString("dd/MM/yyyy")
+        Dim Reporte = "/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoCargoAbono=1&CargosYAbonos=0,1&TipoReporte=13&FechaInicial=" & Hoy & "&FechaFinal=" & Hoy & "%2023:59"
+        Dim Total = Function() CDec(Regex.Match(n.Abrir(Reporte), "TotalCargos</th><td>\$([\d,.]+)").Groups(1).Value)
+        Dim Antes = Total()
+        EmpresaConCargo(n, "150") : EmpresaConCargo(n, "70")
+        Assert.True(Total() - Antes >= 220)
+        Assert.Contains("Relacion_Creditos.rpt", n.Abrir("/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoReporte=5&FechaHasta=" & Hoy))
+    End Sub
+
+    <Fact>
+    Public Sub ListadoDeEmpresasMuestraSuReporteYTipos()
+        Dim Html = Navegador.Administrador().Abrir("/privivan/reportes/listados/listado.aspx?NumEs=1&TipoReporte=0&Detallado=1&TipoEmpresa=1,2")
+        Assert.Contains("listado_empresas.rpt", Html)
+        Assert.Matches("TipoEmpresa</th><td>1, 2", Html)
+    End Sub
+
+    <Fact>
+    Public Sub ReporteDeFacturasDiariasMuestraSuReporteYFechas()
+        Dim Html = Navegador.Administrador().Abrir("/privivan/reportes/facturas/reporte_facturas.aspx?NumEs=1&TipoReporte=1&Orden=2&TTFactura=1,2,&FechaInicial=01/12/2026&FechaFinal=31/12/2026")
+        Assert.Contains("Facturas_Diarias_OrdenFacturas.rpt", Html)
+        Assert.Matches("FechaFinal</th><td>31/12/2026", Html)
+    End Sub
 End Class
