@@ -1,6 +1,6 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="reporte_especial.aspx.vb" Inherits="privivan.reporte_especial" %>
+<%@ Page Language="VB" AutoEventWireup="false" Inherits="privivan.reporte_especial" %>
 
-<%@ Register Assembly="CrystalDecisions.Web, Version=13.0.2000.0, Culture=neutral, PublicKeyToken=692fbea5521e1304"
+<%@ Register Assembly="CrystalDecisions.Web"
     Namespace="CrystalDecisions.Web" TagPrefix="CR" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
