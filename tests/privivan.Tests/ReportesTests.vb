@@ -1,0 +1,76 @@
+Imports System.Text.RegularExpressions
+Imports Xunit
+
+' Reportes: los de Crystal (el sustituto muestra el nombre del reporte, sus parámetros y sus datos) y los
+' personalizados (paso 2 del asistente, selección con condiciones y el reporte), por HTTP contra el programa.
+Public Class ReportesTests
+
+    Private Const Personalizados As String = "/privivan/reportes/reportespersonalizados/"
+
+    ' Una empresa de crédito nueva con un cargo del monto dado (alta_empresa y abono_cargo_empresa).
+    Private Shared Function EmpresaConCargo(ByVal n As Navegador, ByVal Monto As String) As String
+        Dim Sig = "R" & Guid.NewGuid.ToString("N").Substring(0, 7).ToUpper
+        n.Abrir("/privivan/empresas/alta_empresa.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", "Empresa " & Sig}, {"CSiglas", Sig},
+                 {"CRFC", "R" & Sig & "01"}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", "2"}}, "BtnAceptar")
+        n.Abrir("/privivan/empresas/listar_empresas.aspx?opcion=13")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Sig}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosEmpresa$ctl02$ctl01"}})
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoMovimiento", "1"}, {"CMonto", Monto}, {"CDescripcion", "Cargo"}}, "BtnAceptar")
+        Return Sig
+    End Function
+
+    <Fact>
+    Public Sub ReportePersonalizadoDelAsistenteCorreConSusCondiciones()
+        Dim n = Navegador.Administrador()
+        Dim Sig1 = EmpresaConCargo(n, "150"), Sig2 = EmpresaConCargo(n, "70")
+        Dim Proc = "RPCargos" & DateTime.Now.Ticks.ToString
+        Dim Texto = "CREATE PROCEDURE dbo." & Proc & " (@FechaInicial datetime, @FechaFinal datetime)AS" & vbCrLf &
+            "Select TEmpresas.Siglas, Sum(TMovs.Monto) as Cargos Into dbo.TMovsReportes From TMovs, TEmpresas" &
+            " Where TMovs.NumEmpresa = TEmpresas.NumEmpresa and TMovs.TipoMov = 1 and TMovs.Fecha Between @FechaInicial and @FechaFinal Group by TEmpresas.Siglas" & vbCrLf &
+            "Select Sum(Cargos) as Total Into dbo.TMovsReportesSuma From dbo.TMovsReportes"
+        ' Paso 2: un texto que no es el del procedimiento del formato se rechaza; el correcto se crea.
+        n.Abrir(Personalizados & "nuevo_reporte_SQL.aspx?NumFormatoReporte=1")
+        n.Enviar(New Dictionary(Of String, String) From {{"CProcedimiento", Proc}, {"CProcedimientoDetalle", "CREATE PROCEDURE dbo.Otro AS Select 1"}}, "BtnAceptar")
+        Assert.Contains("no es el mismo", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CProcedimiento", Proc}, {"CProcedimientoDetalle", Texto}}, "BtnAceptar")
+        Assert.Contains("listar_formatos_reportes.aspx", n.Url)
+        Assert.Contains("Cargos por Empresa", n.Html)
+        ' Selección: las condiciones salen de los parámetros del procedimiento; Aceptar abre el reporte.
+        n.Abrir(Personalizados & "reportes_personalizados.aspx")
+        Dim Hoy = Date.Today.ToString("dd/MM/yyyy")
+        n.Enviar(New Dictionary(Of String, String) From {{"Condicion_reporte1$CFecha", Hoy}, {"Condicion_reporte1$CHora", "0000"},
+                 {"Condicion_reporte2$CFecha", Hoy}, {"Condicion_reporte2$CHora", "2359"}}, "BtnAceptar")
+        Dim Ventana = Regex.Match(n.Html, "window\.open\('([^']+)'").Groups(1).Value
+        Assert.Contains("FECHAINICIAL=" & Hoy, Ventana)
+        n.Abrir(Regex.Unescape(Ventana).Replace(" ", "%20"))
+        Assert.Matches(Sig1 & "</td><td>150", n.Html)
+        Assert.Matches(Sig2 & "</td><td>70", n.Html)
+    End Sub
+    ' Reporte de gasolinera "Cargos vs Abonos" entre dos fechas: los cargos de dos empresas nuevas entran en su total;
+    ' la cartera de clientes corre ReporteCredito.
+    <Fact>
+    Public Sub ReporteDeGasolineraTotalizaLosCargosEntreDosFechas()
+        Dim n = Navegador.Administrador(), Hoy = Date.Today.ToString("dd/MM/yyyy")
+        Dim Reporte = "/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoCargoAbono=1&CargosYAbonos=0,1&TipoReporte=13&FechaInicial=" & Hoy & "&FechaFinal=" & Hoy & "%2023:59"
+        Dim Total = Function() CDec(Regex.Match(n.Abrir(Reporte), "TotalCargos</th><td>\$([\d,.]+)").Groups(1).Value)
+        Dim Antes = Total()
+        EmpresaConCargo(n, "150") : EmpresaConCargo(n, "70")
+        Assert.True(Total() - Antes >= 220)
+        Assert.Contains("Relacion_Creditos.rpt", n.Abrir("/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoReporte=5&FechaHasta=" & Hoy))
+    End Sub
+
+    <Fact>
+    Public Sub ListadoDeEmpresasMuestraSuReporteYTipos()
+        Dim Html = Navegador.Administrador().Abrir("/privivan/reportes/listados/listado.aspx?NumEs=1&TipoReporte=0&Detallado=1&TipoEmpresa=1,2")
+        Assert.Contains("listado_empresas.rpt", Html)
+        Assert.Matches("TipoEmpresa</th><td>1, 2", Html)
+    End Sub
+
+    <Fact>
+    Public Sub ReporteDeFacturasDiariasMuestraSuReporteYFechas()
+        Dim Html = Navegador.Administrador().Abrir("/privivan/reportes/facturas/reporte_facturas.aspx?NumEs=1&TipoReporte=1&Orden=2&TTFactura=1,2,&FechaInicial=01/12/2026&FechaFinal=31/12/2026")
+        Assert.Contains("Facturas_Diarias_OrdenFacturas.rpt", Html)
+        Assert.Matches("FechaFinal</th><td>31/12/2026", Html)
+    End Sub
+End Class
