@@ -135,5 +135,7 @@ INSERT INTO TPosVale (NumFormatoVale, NumElementoVale, Renglon, Columna, Tamano,
 INSERT INTO TPosVale (NumFormatoVale, NumElementoVale, Renglon, Columna, Tamano, Alineacion) VALUES (1, 1, 3, 0, 10, '1')
 INSERT INTO TPosVale (NumFormatoVale, NumElementoVale, Renglon, Columna, Tamano, Alineacion) VALUES (1, 5, 4, 0, 20, '2')
 GO
-INSERT INTO TProductos (Producto, Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, Unidad, NumFormatoVale) VALUES (10, '10', 'VALE 100', 100, 100, 2, 0, 1, 'PZA', 1)
+SET IDENTITY_INSERT TProductos ON
+INSERT INTO TProductos (Producto, Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, Unidad, NumFormatoVale) VALUES (11, '11', 'VALE 100', 100, 100, 2, 0, 1, 'PZA', 1)
+SET IDENTITY_INSERT TProductos OFF
 GO

@@ -24,8 +24,9 @@ Public Class InicioTests
     Public Sub UsuarioDeCovesEntraConSuClave()
         Dim n As New Navegador
         Assert.Contains(">-1</span>", n.Abrir("/privivan/selvoto.aspx?SobreNombre=COVES&Clave=otra&NumEs=1"))
-        n.Abrir("/privivan/selvoto.aspx?SobreNombre=COVES&Clave=coves&NumEs=1")
-        Assert.Contains("reportes_personalizados.aspx?NumEs=1", n.Url)
+        Dim Cliente As New System.Net.Http.HttpClient(New System.Net.Http.HttpClientHandler With {.AllowAutoRedirect = False})
+        Dim Respuesta = Cliente.GetAsync(Navegador.Base & "/privivan/selvoto.aspx?SobreNombre=COVES&Clave=coves&NumEs=1").Result
+        Assert.Contains("reportes_personalizados.aspx?NumEs=1", Respuesta.Headers.Location.ToString)
     End Sub
 
 End Class

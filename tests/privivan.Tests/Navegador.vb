@@ -2,6 +2,9 @@ Imports System.Net
 Imports System.Net.Http
 Imports System.Text.RegularExpressions
 
+' Las pruebas comparten la base de datos del programa en marcha: corren una tras otra.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ' Un navegador para las pruebas por HTTP: guarda las cookies, entra como la estación del administrador
 ' y envía las formas de las páginas con sus campos ocultos (__VIEWSTATE …), como lo hace un navegador.
 Public Class Navegador

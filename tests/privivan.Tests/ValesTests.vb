@@ -2,7 +2,7 @@ Imports System.Text.RegularExpressions
 Imports Xunit
 
 ' Vales: crear, imprimir, consultar, cambiar de estado y caducar, por HTTP contra el programa en marcha.
-' El producto de vale 10 ('VALE 100', formato 1) es el de db/211_vales.sql.
+' El producto de vale 11 ('VALE 100', formato 1) es el de db/211_vales.sql.
 Public Class ValesTests
 
     ' Crea Cantidad vales del producto 10 desde el siguiente número que propone la página y devuelve el primero.
@@ -15,7 +15,7 @@ Public Class ValesTests
     End Function
 
     Private Shared Function Codigo(ByVal NumVale As Integer) As String
-        Return "10" & NumVale.ToString.PadLeft(7, "0"c)
+        Return "11" & NumVale.ToString.PadLeft(7, "0"c)
     End Function
 
     ' El estado que muestra la consulta de un vale.
@@ -61,10 +61,10 @@ Public Class ValesTests
         Dim Inicial = CrearVales(n, 1)
         n.Abrir("/privivan/vales/consultar_vales.aspx")
         n.Enviar(New Dictionary(Of String, String), "BtnBuscarPorTipo")
-        n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "10"}, {"CNumVale", Inicial.ToString}}, "BtnBuscarPorTeclado")
+        n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "11"}, {"CNumVale", Inicial.ToString}}, "BtnBuscarPorTeclado")
         Assert.Contains("id=""LNumVale"">" & Inicial & "<", n.Html)
         Assert.Contains("id=""LTipoVale"">VALE 100<", n.Html)
-        n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "10"}, {"CNumVale", "9999999"}}, "BtnBuscarPorTeclado")
+        n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "11"}, {"CNumVale", "9999999"}}, "BtnBuscarPorTeclado")
         Assert.Contains("NO SE ENCONTRO EL VALE", n.Html)
     End Sub
 
