@@ -1,0 +1,46 @@
+Imports Xunit
+
+' Portal remoto de las empresas (remoto/): la empresa de db/216_remoto.sql entra con su RFC y su código de
+' acceso remoto, ve sus datos, entra a un departamento con el código de éste y cambia el presupuesto de
+' un vehículo, por HTTP contra el programa en marcha.
+Public Class RemotoTests
+
+    ' Entra como la empresa del portal (lo que hace el guion de la página: la forma a Action con Bandera=1).
+    Private Shared Function Entrar(Optional ByVal Codigo As String = "R16CLAVE") As Navegador
+        Dim n As New Navegador
+        n.Abrir("/privivan/remoto/selvoto_remoto.aspx?nada=0&Bandera=1")
+        n.Enviar(New Dictionary(Of String, String) From {{"CRFC", "TRE160101AB1"}, {"CCodAccesoRem", Codigo}})
+        Return n
+    End Function
+
+    ' Entra al departamento elegido en movil_depto.aspx, que vuelve a la página de Session Action.
+    Private Shared Sub Depto(ByVal n As Navegador, ByVal Nombre As String, ByVal Codigo As String)
+        n.Abrir("/privivan/remoto/movil_depto.aspx")
+        Dim Num = Text.RegularExpressions.Regex.Match(n.Html, "value=""(\d+)"">" & Nombre & "<").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"CDepto", Num}, {"CCodAccesoRemDepto", Codigo}, {"BtnAceptar.x", "5"}, {"BtnAceptar.y", "5"}})
+    End Sub
+
+    <Fact>
+    Public Sub EmpresaEntraConSuCodigoYVeSusDatos()
+        Dim n = Entrar("MALA")
+        Assert.DoesNotContain("TRANSPORTES REMOTO SA", n.Html)
+        Assert.Contains("name=""CCodAccesoRem"" value=""""", n.Html)
+        n = Entrar()
+        Assert.Contains(">TRANSPORTES REMOTO SA<", n.Html)
+        Assert.Contains(">REPARTO<", n.Html)
+        Assert.Contains(">TRANSPORTES REMOTO SA<", n.Abrir("/privivan/remoto/empresasremoto/consulta_empresa_remoto.aspx"))
+    End Sub
+
+    <Fact>
+    Public Sub DepartamentoCambiaElPresupuestoDeSuVehiculo()
+        Dim n = Entrar()
+        n.Abrir("/privivan/remoto/vehiculosremoto/presupuesto_vehiculo_remoto.aspx?NumVehiculo=3")
+        Depto(n, "OFICINA", "MALO")
+        Assert.Contains("movil_depto.aspx", n.Url)
+        Depto(n, "OFICINA", "D16OFI")
+        Assert.Contains(">R16-003<", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CPresupuestoManual", "750.00"}, {"CUnidadDeSaldo", "0"}}, "BtnAceptar")
+        Assert.Contains(">750.00 PESOS<", n.Abrir("/privivan/remoto/vehiculosremoto/presupuesto_vehiculo_remoto.aspx?NumVehiculo=3"))
+    End Sub
+
+End Class
