@@ -21,7 +21,7 @@ Partial Class kilometraje_remoto
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim bdr As String
-        Session("Action") = "/privivan/remoto/reportesremoto/reportes_remoto.aspx?nada=0"
+        Session("Action") = "/privivan/remoto/kilometrajeremoto/kilometraje_remoto.aspx?nada=0"
         ' Bandera "1" means the request carries remote credentials, so the company is validated
         ' and stored in session before the numeric check below reads it.
         If Request("Bandera") = "1" Then

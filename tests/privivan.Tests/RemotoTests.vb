@@ -43,4 +43,18 @@ Public Class RemotoTests
         Assert.Contains(">750.00 PESOS<", n.Abrir("/privivan/remoto/vehiculosremoto/presupuesto_vehiculo_remoto.aspx?NumVehiculo=3"))
     End Sub
 
+    <Fact>
+    Public Sub CapturaDeKilometrajeDeUnaVenta()
+        Dim n = Entrar()
+        n.Abrir("/privivan/remoto/kilometrajeremoto/kilometraje_remoto.aspx")
+        Assert.Contains(">Captura de Odometro<", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusquedaMov", "999999"}}, "BtnBuscar")
+        Assert.Contains("No existe el movimiento", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusquedaMov", "2"}}, "BtnBuscar")
+        Assert.Contains(">R16-002<", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CKilometraje", "45210"}}, "BtnAceptar")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusquedaMov", "2"}}, "BtnBuscar")
+        Assert.Contains("value=""45210", n.Html)
+    End Sub
+
 End Class

@@ -3,6 +3,14 @@
 	<head>
 		<title>Sistema Selvoto REMOTO</title>
 		<LINK href="/privivan/css/Estilo1.css" rel="stylesheet"></LINK>
+		<% If IsNumeric(Session("Empresa_Remoto")) AndAlso Session("Empresa_Remoto") > 0 Then
+			Dim Cmd As New System.Data.SqlClient.SqlCommand("Select Definible1 = isnull(Definible1, 'Kilometraje') from TEmpresas Where NumEmpresa = @NumEmpresa", New System.Data.SqlClient.SqlConnection(CStr(Application("Conexion"))))
+			Cmd.Parameters.AddWithValue("@NumEmpresa", Session("Empresa_Remoto"))
+			Cmd.Connection.Open()
+			Dim rsTempo As System.Data.SqlClient.SqlDataReader = Cmd.ExecuteReader()
+			If rsTempo.Read() Then Session("Kilometraje") = rsTempo("Definible1")
+			Cmd.Connection.Close()
+		End If %>
 		<script>
 		function subm()
 		{
