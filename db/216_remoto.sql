@@ -20,8 +20,8 @@ INSERT INTO TVehiculos (NumEmpresa, NumDepto, Identificador, Descripcion, Placas
 SELECT d.NumEmpresa, d.NumDepto, '1600000000000003', 'AUTO OFICINA', 'R16-003', 500, 0, 2, 1, 0, 1 FROM TDeptos d WHERE d.CodAccesoRem = 'D16OFI'
 GO
 INSERT INTO TMovs (NumEmpresa, NumDepto, NumVehiculo, NumEs, TipoMov, Producto, Volumen, Precio, Monto, Saldo, Descripcion, Fecha, FechaIni, FechaFact)
-SELECT NumEmpresa, NumDepto, NumVehiculo, 1, 2, 1, 20, 10, 200, -200, 'MAGNA', '2024-03-01 10:00', '2024-03-01 10:00', '2024-03-01 10:00' FROM TVehiculos WHERE Identificador = '1600000000000001'
+SELECT NumEmpresa, NumDepto, NumVehiculo, 1, 3, 1, 20, 10, 200, -200, 'MAGNA', '2024-03-01 10:00', '2024-03-01 10:00', '2024-03-01 10:00' FROM TVehiculos WHERE Identificador = '1600000000000001'
 GO
 INSERT INTO TMovs (NumEmpresa, NumDepto, NumVehiculo, NumEs, TipoMov, Producto, Volumen, Precio, Monto, Saldo, Descripcion, Fecha, FechaIni, FechaFact)
-SELECT NumEmpresa, NumDepto, NumVehiculo, 1, 2, 3, 15, 10, 150, -350, 'DIESEL', '2024-03-02 11:00', '2024-03-02 11:00', '2024-03-02 11:00' FROM TVehiculos WHERE Identificador = '1600000000000002'
+SELECT NumEmpresa, NumDepto, NumVehiculo, 1, 3, 3, 15, 10, 150, -350, 'DIESEL', '2024-03-02 11:00', '2024-03-02 11:00', '2024-03-02 11:00' FROM TVehiculos WHERE Identificador = '1600000000000002'
 GO
