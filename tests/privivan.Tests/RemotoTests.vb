@@ -1,6 +1,6 @@
 Imports Xunit
 
-' Portal remoto de las empresas (remoto/): la empresa de db/216_remoto.sql entra con su RFC y su código de
+' Portal remoto de las empresas (remoto/): la empresa 1600 de db/216_remoto.sql entra con su RFC y su código de
 ' acceso remoto, ve sus datos, entra a un departamento con el código de éste y cambia el presupuesto de
 ' un vehículo, por HTTP contra el programa en marcha.
 Public Class RemotoTests
@@ -34,13 +34,13 @@ Public Class RemotoTests
     <Fact>
     Public Sub DepartamentoCambiaElPresupuestoDeSuVehiculo()
         Dim n = Entrar()
-        n.Abrir("/privivan/remoto/vehiculosremoto/presupuesto_vehiculo_remoto.aspx?NumVehiculo=3")
+        n.Abrir("/privivan/remoto/vehiculosremoto/presupuesto_vehiculo_remoto.aspx?NumVehiculo=1603")
         Depto(n, "OFICINA", "MALO")
         Assert.Contains("movil_depto.aspx", n.Url)
         Depto(n, "OFICINA", "D16OFI")
         Assert.Contains(">R16-003<", n.Html)
         n.Enviar(New Dictionary(Of String, String) From {{"CPresupuestoManual", "750.00"}, {"CUnidadDeSaldo", "0"}}, "BtnAceptar")
-        Assert.Contains(">750.00 PESOS<", n.Abrir("/privivan/remoto/vehiculosremoto/presupuesto_vehiculo_remoto.aspx?NumVehiculo=3"))
+        Assert.Contains(">750.00 PESOS<", n.Abrir("/privivan/remoto/vehiculosremoto/presupuesto_vehiculo_remoto.aspx?NumVehiculo=1603"))
     End Sub
 
     <Fact>
@@ -50,11 +50,23 @@ Public Class RemotoTests
         Assert.Contains(">Captura de Odometro<", n.Html)
         n.Enviar(New Dictionary(Of String, String) From {{"CBusquedaMov", "999999"}}, "BtnBuscar")
         Assert.Contains("No existe el movimiento", n.Html)
-        n.Enviar(New Dictionary(Of String, String) From {{"CBusquedaMov", "2"}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusquedaMov", "1602"}}, "BtnBuscar")
         Assert.Contains(">R16-002<", n.Html)
         n.Enviar(New Dictionary(Of String, String) From {{"CKilometraje", "45210"}}, "BtnAceptar")
-        n.Enviar(New Dictionary(Of String, String) From {{"CBusquedaMov", "2"}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusquedaMov", "1602"}}, "BtnBuscar")
         Assert.Contains("value=""45210", n.Html)
+    End Sub
+
+    ' El estado de cuenta rápido, con la dirección y los datos que arma reportes_remoto.aspx (reporte 12).
+    <Fact>
+    Public Sub EstadoDeCuentaRapido()
+        Dim n = Entrar()
+        n.Abrir("/privivan/remoto/reportesremoto/reportesremoto/Reporte_Rapido_Remoto.aspx?FechaInicial=01/01/2024&FechaFinal=31/12/2024&Detallado=0&NumEs=1&NumEmpresa=1600&TipoReporte=12")
+        Assert.Contains(">TRANSPORTES REMOTO SA<", n.Html)
+        Assert.Contains(">R16-001<", n.Html)
+        Assert.Contains(">R16-002<", n.Html)
+        n.Abrir("/privivan/remoto/reportesremoto/reportesremoto/Reporte_Rapido_Remoto.aspx?FechaInicial=01/01/2024&FechaFinal=31/12/2024&Detallado=0&NumEs=1&NumEmpresa=99999&TipoReporte=12")
+        Assert.Contains("err=160", n.Url)
     End Sub
 
 End Class
