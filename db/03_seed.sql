@@ -199,8 +199,8 @@ INSERT INTO TEstadosImpresion (EstadoImp, Descripcion) VALUES (1, 'IMPRESO')
 GO
 INSERT INTO TEstadosTransaccionPC (Estado, Descripcion) VALUES (0, 'INICIADA')
 INSERT INTO TEstadosTransaccionPC (Estado, Descripcion) VALUES (1, 'AUTORIZADA')
-INSERT INTO TEstadosTransaccionPC (Estado, Descripcion) VALUES (2, 'FINALIZADA')
-INSERT INTO TEstadosTransaccionPC (Estado, Descripcion) VALUES (3, 'CANCELADA')
+INSERT INTO TEstadosTransaccionPC (Estado, Descripcion) VALUES (2, 'CANCELADA')
+INSERT INTO TEstadosTransaccionPC (Estado, Descripcion) VALUES (3, 'FINALIZADA')
 GO
 INSERT INTO TTipoTerminal (TipoTerminal, Descripcion) VALUES (1, 'TERMINAL BANCARIA')
 GO

@@ -1,10 +1,10 @@
-<%@ Page aspcompat="true"  Language="VB" AutoEventWireup="false" Inherits="gasolinera_operacion_transaccionespagoelectronico_estatus_transacciones_pagoelectronico" CodeFile="estatus_transacciones_pagoelectronico.aspx.vb"  CodeFileBaseClass="Page" %>
+<%@ Page aspcompat="true"  Language="VB" AutoEventWireup="false" Inherits="gasolinera_operacion_transaccionespagoelectronico_estatus_transacciones_pagoelectronico" %>
 <%@ Import Namespace="System.Data.SqlClient" %>
 <%@ Register TagPrefix="Mensaje" Namespace="BunnyBear" Assembly="msgBox" %>
 <html xmlns="http:/4/www.w3.org/1999/xhtml">
 <head id="Head1" runat="server">
     <link href="/privivan/css/Estilo3.css" rel="stylesheet" />
-<!-- #include file="/privivan/comunes/arriba.asp" -->
+<!-- #include virtual="/privivan/comunes/arriba.asp" -->
 <%
   Dim idenvalidar As String = Session("idenvalidar")
 
@@ -281,7 +281,7 @@
   Rs2.Close()
   Conexion.Close()
 %>
-<!-- #include file="/privivan/comunes/menu_arriba_operacion.aspx" -->
+<!-- #include virtual="/privivan/comunes/menu_arriba_operacion.aspx" -->
     <title>.:OPERACION:. SELVOTO</title>
 		<SCRIPT language="JavaScript" src="/privivan/js/Calendar.js"></SCRIPT>
 		<script>
@@ -300,7 +300,7 @@
     <input name="idenvalidar" id="idenvalidar" type="hidden" runat="server" />
 <input name="idenvalidar2" id="idenvalidar2" type="hidden" runat="server" />
 <input name="adaptador" id="adaptador" type="hidden" runat="server" />
-<input name="opcion" id="opcion" type="hidden" runat="server" /><!-- #include file="/privivan/comunes/idents.asp" -->
+<input name="opcion" id="opcion" type="hidden" runat="server" /><!-- #include virtual="/privivan/comunes/idents.asp" -->
     <table class="TablaPrincipal" align="center">
         <tr>
 		    <td align="middle"><asp:Label ID="Titulo" runat="server">Transacciones de Pago Electronico</asp:Label>

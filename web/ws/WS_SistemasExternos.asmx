@@ -1,0 +1,1 @@
+<%@ WebService Language="VB" Class="privivan.WS_SistemasExternos" %>
