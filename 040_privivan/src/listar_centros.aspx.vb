@@ -81,7 +81,7 @@ Public Class listar_centros
                 "EstadoOper=(Select EstadoOper From TEmpresas Where NumEmpresa = TCentrosSelvoto.NumEmpresa), " & _
                 "Saldo=(Select Saldo From TEmpresas Where NumEmpresa = TCentrosSelvoto.NumEmpresa), " & _
                 "FechaUltCargo=isnull((Select FechaUltCargo From TEmpresas Where NumEmpresa = TCentrosSelvoto.NumEmpresa),'01-01-2003'), " & _
-                "FechaUltAbono=isnull((Select FechaUltCargo From TEmpresas Where NumEmpresa = TCentrosSelvoto.NumEmpresa),'01-01-2003'), " & _
+                "FechaUltAbono=isnull((Select FechaUltAbono From TEmpresas Where NumEmpresa = TCentrosSelvoto.NumEmpresa),'01-01-2003'), " & _
                 "TieneIdentificadores=(Select Count(*) From TIdentificadores Where NumProp = TCentrosSelvoto.NumCentro and TLocalizacionID = 8), " & _
                 "RazonSocial=(Select RazonSocial From TEmpresas Where NumEmpresa = TCentrosSelvoto.NumEmpresa) " & _
                 "From TCentrosSelvoto " & _
@@ -157,7 +157,7 @@ Public Class listar_centros
         End Try
     End Sub
 
-    Private Sub DatosCentro_PageIndexChanged(ByVal source As Object, ByVal e As System.Web.UI.WebControls.DataGridPageChangedEventArgs)
+    Private Sub DatosCentro_PageIndexChanged(ByVal source As Object, ByVal e As System.Web.UI.WebControls.DataGridPageChangedEventArgs) Handles DatosCentro.PageIndexChanged
         DatosCentro.CurrentPageIndex = e.NewPageIndex
         ' The stored query is rerun with the new page index, whether it came from the first load
         ' or from a search.
@@ -173,8 +173,8 @@ Public Class listar_centros
         Sql = "Select 	NumCentro, Descripcion, Puerto, IP, " & _
                         "EstadoOper=(Select EstadoOper From TEmpresas Where NumEmpresa = TCentrosSelvoto.NumEmpresa), " & _
                         "Saldo=(Select Saldo From TEmpresas Where NumEmpresa = TCentrosSelvoto.NumEmpresa), " & _
-                        "FechaUltCargo=(Select FechaUltCargo From TEmpresas Where NumEmpresa = TCentrosSelvoto.NumEmpresa), " & _
-                        "FechaUltAbono=(Select FechaUltCargo From TEmpresas Where NumEmpresa = TCentrosSelvoto.NumEmpresa), " & _
+                        "FechaUltCargo=isnull((Select FechaUltCargo From TEmpresas Where NumEmpresa = TCentrosSelvoto.NumEmpresa),'01-01-2003'), " & _
+                        "FechaUltAbono=isnull((Select FechaUltAbono From TEmpresas Where NumEmpresa = TCentrosSelvoto.NumEmpresa),'01-01-2003'), " & _
                         "TieneIdentificadores=(Select Count(*) From TIdentificadores Where NumProp = TCentrosSelvoto.NumCentro and TLocalizacionID = 8), " & _
                         "RazonSocial=(Select RazonSocial From TEmpresas Where NumEmpresa = TCentrosSelvoto.NumEmpresa) " & _
                 "From TCentrosSelvoto " & _

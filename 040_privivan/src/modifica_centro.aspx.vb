@@ -226,7 +226,8 @@ Public Class modifica_centro
                         "IPPrincipal = @IPPrincipal, " & _
                         "IPSecundaria = @IPSecundaria, " & _
                         "Prioridad = @Prioridad  " & _
-                        "Where NumCentro = @NumCentroAnt"
+                        "Where NumCentro = @NumCentroAnt " & _
+                        "Update TIdentificadores Set NumProp = @NumCentro Where TLocalizacionID = 8 and NumProp = @NumCentroAnt"
             Comm.CommandTimeout = TimeOutCommand
             Comm.CommandText = Consulta
             Comm.Parameters.Clear()

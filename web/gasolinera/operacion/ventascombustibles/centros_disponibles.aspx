@@ -1,0 +1,24 @@
+<%@ Page Language="vb" AutoEventWireup="false" Inherits="privivan.centros_disponibles" %>
+<html>
+<head><title>Centros Disponibles</title></head>
+<body id="Cuerpo" runat="server">
+<form id="forma" name="forma" runat="server">
+<input id="idenvalidar" type="hidden" name="idenvalidar" runat="server" />
+<input id="idenvalidar2" type="hidden" name="idenvalidar2" runat="server" />
+<input id="adaptador" type="hidden" name="adaptador" runat="server" />
+<input id="opcion" type="hidden" name="opcion" runat="server" />
+<asp:TextBox ID="CNumUsuario" runat="server" Visible="False" />
+<asp:TextBox ID="CNumEs" runat="server" Visible="False" />
+<asp:TextBox ID="CNumCentro" runat="server" Visible="False" />
+<asp:Label ID="Titulo" runat="server">Centros Disponibles</asp:Label>
+<asp:DataGrid ID="DatosEmpresa" runat="server" AutoGenerateColumns="False" Width="100%">
+<Columns>
+<asp:BoundColumn DataField="NumCentro" HeaderText="No."></asp:BoundColumn>
+<asp:BoundColumn DataField="Descripcion" HeaderText="Centro"></asp:BoundColumn>
+<asp:BoundColumn DataField="Siglas" HeaderText="Empresa"></asp:BoundColumn>
+<asp:ButtonColumn Text="Elegir" CommandName="Select"></asp:ButtonColumn>
+</Columns>
+</asp:DataGrid>
+</form>
+</body>
+</html>
