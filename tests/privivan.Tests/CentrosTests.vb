@@ -1,0 +1,132 @@
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Text.RegularExpressions
+Imports Xunit
+
+' Centros Selvoto (TCentrosSelvoto) y las ventas cargadas a ellos, por HTTP contra el programa en marcha.
+' Cada prueba da de alta sus empresas y centros; la que necesita un centro en línea arranca el centro de
+' stubs/centro en 127.0.0.1:8735 (al que apunta el IPClientes del centro) y lo detiene al terminar.
+Public Class CentrosTests
+
+    Private Const Centros As String = "/privivan/gasolinera/administracion/centrosradec/"
+    Private Const PuertoCentro As String = "8735"
+    Private Shared ReadOnly Azar As New Random
+
+    Private Shared Function Siglas() As String
+        Return "C" & Guid.NewGuid.ToString("N").Substring(0, 7).ToUpper
+    End Function
+
+    ' Una empresa de crédito por alta_empresa.aspx y un centro suyo por alta_centro.aspx; devuelve el número.
+    Private Shared Function AltaCentro(ByVal n As Navegador, ByVal Sig As String, ByVal IPClientes As String) As String
+        n.Abrir("/privivan/empresas/alta_empresa.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", "Empresa " & Sig}, {"CSiglas", Sig},
+                 {"CRFC", "R" & Sig & "01"}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", "2"}}, "BtnAceptar")
+        n.Abrir(Centros & "alta_centro.aspx")
+        Dim Empresa = Regex.Match(n.Html, "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
+        Dim Numero = Azar.Next(100, 30000).ToString
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "CENTRO " & Sig}, {"CNumCentro", Numero}, {"CIP", "127.0.0.1"},
+                 {"CPuerto", PuertoCentro}, {"CIpClientes", IPClientes}, {"CNumEmpresa", Empresa}, {"CIPPrincipal", "127.0.0.1"}, {"CPrioridad", "1"}}, "BtnAceptar")
+        Return Numero
+    End Function
+
+    ' Busca el centro en la lista de la opción dada y lo elige.
+    Private Shared Sub Elegir(ByVal n As Navegador, ByVal Opcion As Integer, ByVal Sig As String)
+        n.Abrir(Centros & "listar_centros.aspx?opcion=" & Opcion)
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Sig}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(n.Html, "(DatosCentro\$ctl\d+\$ctl\d+)").Value}})
+    End Sub
+
+    Private Shared Function IniciarCentro() As Process
+        Dim Raiz = AppContext.BaseDirectory
+        Do Until File.Exists(Path.Combine(Raiz, "privivan.sln")) : Raiz = Path.GetDirectoryName(Raiz.TrimEnd("/"c)) : Loop
+        Dim Carpeta = Path.Combine(Path.GetTempPath(), "centro-" & Guid.NewGuid.ToString("N"))
+        Dim p = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/centro/bin/Debug/net10.0/centro.dll") & """ " & PuertoCentro & " """ & Carpeta & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        p.StandardOutput.ReadLine()
+        Return p
+    End Function
+
+    <Fact>
+    Public Sub AltaDeCentroLoListaYLoConsulta()
+        Dim n = Navegador.Administrador(), Sig = Siglas()
+        Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+        Assert.Contains("selvoto_configuracion.aspx", n.Url)
+        Elegir(n, 114, Sig)
+        Assert.Contains("consulta_centro.aspx?NumCentro=" & Numero, n.Url)
+        Assert.Contains("Empresa " & Sig, n.Html)
+    End Sub
+
+    <Fact>
+    Public Sub ModificarCentroYNoCambiarLaEmpresaConActividad()
+        Dim n = Navegador.Administrador(), Sig = Siglas(), Otra = Siglas()
+        AltaCentro(n, Otra, "127.0.0.1:" & PuertoCentro)
+        Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+        Elegir(n, 113, Sig)
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "CENTRO " & Sig & " B"}}, "BtnAceptar")
+        Assert.Contains("listar_centros.aspx?opcion=113", n.Url)
+        Assert.Contains("CENTRO " & Sig & " B", n.Html)
+        ' Con saldo distinto de cero (cargo en la empresa) no se cambia la empresa del centro.
+        n.Abrir("/privivan/empresas/listar_empresas.aspx?opcion=13")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Sig}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosEmpresa$ctl02$ctl01"}})
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoMovimiento", "1"}, {"CMonto", "50"}, {"CDescripcion", "Cargo"}}, "BtnAceptar")
+        n.Abrir(Centros & "modifica_centro.aspx?NumCentro=" & Numero)
+        Dim Empresa = Regex.Match(n.Html, "<option value=""(\d+)"">Empresa " & Otra & "<").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"CNumEmpresa", Empresa}}, "BtnAceptar")
+        Assert.Contains("No se puede Modificar el campo Empresa", n.Html)
+    End Sub
+
+    <Fact>
+    Public Sub EstadoDeCentrosYBajaDeCentro()
+        Dim Centro = IniciarCentro()
+        Try
+            Dim n = Navegador.Administrador(), Sig = Siglas(), Fuera = Siglas()
+            Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+            Dim NumFuera = AltaCentro(n, Fuera, "127.0.0.1:1")
+            n.Abrir(Centros & "estado_de_centrosradec.aspx")
+            Assert.Matches("<td>" & Numero & "</td><td>CENTRO " & Sig & "</td><td>[^<]*</td><td[^>]*>D</td><td>[^<]*</td><td style=""color:Green;"">Ok</td>", n.Html)
+            Assert.Matches("<td>" & NumFuera & "</td><td>CENTRO " & Fuera & "</td><td>[^<]*</td><td[^>]*>D</td><td>[^<]*</td><td style=""color:Red;"">X</td>", n.Html)
+            Elegir(n, 111, Fuera)
+            Assert.DoesNotContain("CENTRO " & Fuera, n.Html)
+        Finally
+            Centro.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ElegirCentroYEntrarAlCentroRemoto()
+        Dim n = Navegador.Administrador(), Sig = Siglas()
+        Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+        n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1&M=1")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(n.Html, Numero & "</td>.*?(DatosEmpresa\$ctl\d+\$ctl\d+)", RegexOptions.Singleline).Groups(1).Value}})
+        Assert.Contains("ventas_combustibles_centro_WS.aspx?NumCentro=" & Numero, n.Url)
+        n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Numero)
+        Assert.Contains("action=""http://127.0.0.1:" & PuertoCentro & "/centro/remotogas/movil_remotogas.aspx""", n.Html)
+        Assert.Contains("value=""1000000000000001"" name=""ad""", n.Html)
+    End Sub
+
+    <Fact>
+    Public Sub VentaDeTicketCargadaAUnCentro()
+        Dim Centro = IniciarCentro()
+        Try
+            Dim n = Navegador.Administrador(), Sig = Siglas()
+            Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+            n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_contado.aspx")
+            n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "10#0"}, {"CVolumen", "1"}}, "BtnAceptar")
+            n.Abrir("/privivan/gasolinera/operacion/cancelarnotas/cancelar_notas.aspx")
+            n.Enviar(New Dictionary(Of String, String), "BtnTodas")
+            Dim Tickets = Regex.Matches(n.Html, "<td>1</td><td>(\d+)</td><td>[^<]*</td><td>\$85\.00</td><td>[^<]*</td><td>DESP1</td><td>&nbsp;</td>")
+            Dim Folio = Tickets(Tickets.Count - 1).Groups(1).Value
+            Const Venta As String = "/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets_centro.aspx?NumCentro="
+            n.Abrir(Venta & Numero)
+            n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Folio}}, "BtnBuscarFolio")
+            Assert.Contains("value=""85.00""", n.Html)
+            n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "Venta Ticket"}}, "BtnAceptar")
+            Assert.Contains("Venta Manual: CENTRO " & Sig & ", Monto:85.00", n.Html)
+            ' El ticket ya cargado no se vuelve a encontrar.
+            n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Folio}}, "BtnBuscarFolio")
+            Assert.DoesNotContain("value=""85.00""", n.Html)
+        Finally
+            Centro.Kill()
+        End Try
+    End Sub
+End Class
