@@ -76,16 +76,16 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
                 CFechaInicial.Value = FormatDateTime(DateAdd(DateInterval.Day, -1, Now), DateFormat.ShortDate)
                 CHoraInicial.Text = privivan.Fechas.Hora4(FormatDateTime(HoraCorte, Microsoft.VisualBasic.DateFormat.ShortTime))
             Else
-                CFechaInicial.Value = FormatDateTime(Session("FechaInicial"), DateFormat.ShortDate)
-                CHoraInicial.Text = privivan.Fechas.Hora4(FormatDateTime(Session("FechaInicial"), Microsoft.VisualBasic.DateFormat.ShortTime))
+                CFechaInicial.Value = FormatDateTime(Session("FechaInicialExp"), DateFormat.ShortDate)
+                CHoraInicial.Text = privivan.Fechas.Hora4(FormatDateTime(Session("FechaInicialExp"), Microsoft.VisualBasic.DateFormat.ShortTime))
             End If
 
             If Session("FechaFinalExp") = "" Then
                 CFechaFinal.Value = FormatDateTime(Now, DateFormat.ShortDate)
                 CHoraFinal.Text = privivan.Fechas.Hora4(FormatDateTime(HoraCorte, Microsoft.VisualBasic.DateFormat.ShortTime))
             Else
-                CFechaFinal.Value = FormatDateTime(Session("FechaFinal"), DateFormat.ShortDate)
-                CHoraFinal.Text = privivan.Fechas.Hora4(FormatDateTime(Session("FechaFinal"), Microsoft.VisualBasic.DateFormat.ShortTime))
+                CFechaFinal.Value = FormatDateTime(Session("FechaFinalExp"), DateFormat.ShortDate)
+                CHoraFinal.Text = privivan.Fechas.Hora4(FormatDateTime(Session("FechaFinalExp"), Microsoft.VisualBasic.DateFormat.ShortTime))
             End If
 
             DoDataBindDD()
@@ -330,7 +330,7 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
                     Codigo = .Cells(8).Text
                     Dim LecturaCentro As WS_ImportacionMovimientos = New WS_ImportacionMovimientos
                     LecturaCentro.Url = "http://" + lblIpClientes.Text.Trim + "/centro/ws/ws_importacionmovimientos.asmx"
-                    Respuesta = LecturaCentro.ImportarVenta(NumEs, NumMov, SiglasEmpCentro, NumDepto, NumCaja, NumEmpleado, Usuario, Fecha, Kilometraje, Codigo, Monto, Volumen, Precio, HoraImp, Llave)
+                    Respuesta = LecturaCentro.ImportarVenta(NumEs, NumMov, SiglasEmpCentro, NumDepto, NumCaja, NumEmpleado, Usuario, Fecha, Kilometraje, Codigo, Volumen, Precio, Monto, HoraImp, Llave)
                     If Respuesta.NumError = 0 Then
                         Try
                             ' Marking the sale with Cancelado = 1 is what drops it from later
