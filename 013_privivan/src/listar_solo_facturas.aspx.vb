@@ -62,7 +62,7 @@ Partial Class listar_solo_facturas1
                     If Left(Request.Item("NombreArchivoFacturaElectronica"), 7) = "MENSAJE" Then
                         lblEjecutar.Text = lblEjecutar.Text & "window.open('/privivan/comunes/mensajes.asp?mensaje1=Mensaje Facturacion Electronica&Mensaje2=" & System.Web.HttpUtility.JavaScriptStringEncode(NombreArchivoFacturaElectronica) & "','Mensaje','scrollbars=yes,resizable=no,width=350,height=290,left=150,top=150;');"
                     Else
-                        lblEjecutar.Text = lblEjecutar.Text + "window.open('/FE-PDF/" + System.Web.HttpUtility.JavaScriptStringEncode(Request.Item("EnCarpetaFE_PDF").Trim) + "/" + System.Web.HttpUtility.JavaScriptStringEncode(Request.Item("NombreArchivoFacturaElectronica").Trim) + "','FacturaElectronica','" + Session("VentanaFE") + "');"
+                        lblEjecutar.Text = lblEjecutar.Text + "window.open('/FE-PDF/" + System.Web.HttpUtility.JavaScriptStringEncode(Request.Item("CarpetaEnFE_PDF").Trim) + "/" + System.Web.HttpUtility.JavaScriptStringEncode(Request.Item("NombreArchivoFacturaElectronica").Trim) + "','FacturaElectronica','" + Session("VentanaFE") + "');"
                     End If
                 End If
 
@@ -70,7 +70,7 @@ Partial Class listar_solo_facturas1
                     If Left(Request.Item("NombreArchivoNotaCredito"), 7) = "MENSAJE" Then
                         lblEjecutar.Text = lblEjecutar.Text & "window.open('/privivan/comunes/mensajes.asp?mensaje1=Mensaje Nota Credito&Mensaje2=" & System.Web.HttpUtility.JavaScriptStringEncode(NombreArchivoNotaCredito) & "','MensajeNC','scrollbars=yes,resizable=no,width=350,height=290,left=150,top=150;');"
                     Else
-                        lblEjecutar.Text = lblEjecutar.Text + "window.open('/FE-PDF/" + System.Web.HttpUtility.JavaScriptStringEncode(Request.Item("EnCarpetaFE_PDF").Trim) + "/" + System.Web.HttpUtility.JavaScriptStringEncode(Request.Item("NombreArchivoNotaCredito").Trim) + "','NotaCredito','" + Session("VentanaFE") + "');"
+                        lblEjecutar.Text = lblEjecutar.Text + "window.open('/FE-PDF/" + System.Web.HttpUtility.JavaScriptStringEncode(Request.Item("CarpetaEnFE_PDF").Trim) + "/" + System.Web.HttpUtility.JavaScriptStringEncode(Request.Item("NombreArchivoNotaCredito").Trim) + "','NotaCredito','" + Session("VentanaFE") + "');"
                     End If
                 End If
 
@@ -193,7 +193,7 @@ Partial Class listar_solo_facturas1
             If Request.Item("FacturaInicial") <> "" Then
                 Session("FacturaInicial") = Request.Item("FacturaInicial")
                 Session("FacturaFinal") = Request.Item("FacturaFinal")
-                Session("NumSerie") = Request.Item("NumSerie")
+                If Request.Item("NumSerie") <> "" Then Session("NumSerie") = Request.Item("NumSerie")
             Else
                 If Session("NumSerie") = "" Then
                     Session("NumSerie") = Session("NumSerie1")
