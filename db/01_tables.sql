@@ -371,7 +371,7 @@ CREATE TABLE dbo.TFacturas (
   Concepto varchar(255) DEFAULT '',
   Fecha_Emision datetime,
   Fecha_Pago datetime,
-  Fecha_Real datetime,
+  Fecha_Real datetime DEFAULT getdate(),
   FolioFinal int DEFAULT 0,
   FolioInicial int DEFAULT 0,
   InfoAdicional varchar(500) DEFAULT '',
@@ -379,7 +379,7 @@ CREATE TABLE dbo.TFacturas (
   Monto money DEFAULT 0,
   MontoPagado money DEFAULT 0,
   SerieE varchar(20) DEFAULT '',
-  SerieElectronica tinyint,
+  SerieElectronica tinyint DEFAULT 0,
   TipoFactura int DEFAULT 0,
   TipoPago int DEFAULT 0,
   VerificadaCFD tinyint NOT NULL DEFAULT 0

@@ -157,3 +157,26 @@ BEGIN
   Update TVales Set NumFactura = 0, NumSerie = 0 Where NumFactura = @NumFactura and NumSerie = @NumSerie and EstadoVale = 3
 END
 GO
+-- Puts a failed electronic-invoice transaction back in the queue (listar_facturas, listar_solo_facturas,
+-- estatus_factura_electronica): state 0 is pending, so the electronic-invoice service takes it again.
+CREATE PROCEDURE dbo.FE_ReactivarTransaccion @NumTransaccion int
+AS
+BEGIN
+  If Not Exists (Select * From TTransaccionesFacturaElectronica Where NumTransaccion = @NumTransaccion)
+  BEGIN
+    RAISERROR('Transaccion no encontrada', 16, 1)
+    RETURN
+  END
+  Update TTransaccionesFacturaElectronica Set Estado = 0, Respuesta = '', Fecha = getdate() Where NumTransaccion = @NumTransaccion
+END
+GO
+-- The state of a queued transaction (factFacturas.EsperarRespuesta polls it): the transaction with the name
+-- of its stamped file, once the service has made one.
+CREATE PROCEDURE dbo.FE_AUTO_EsperarRespuesta @NumTransaccion int
+AS
+BEGIN
+  Select T.NumTransaccion, T.Operacion, T.Estado, T.Respuesta, T.FechaFactura, T.NumFactura, T.NumFacturaE, T.NumSerie, T.SerieE,
+         NombreArchivo = isnull((Select Top 1 NombreArchivo From TFacturasElectronicas Where NumFacturaE = T.NumFacturaE and SerieE = T.SerieE and LTrim(RTrim(NombreArchivo)) <> ''), '')
+  From TTransaccionesFacturaElectronica T Where T.NumTransaccion = @NumTransaccion
+END
+GO

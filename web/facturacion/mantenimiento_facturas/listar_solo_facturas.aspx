@@ -10,7 +10,7 @@ function combo(c, NumFactura, NumSerie, TipoFactura, TipoBusqueda, Factura, NumE
   switch (c.value) {
     case '81': if (confirm('Cancelar la factura ' + Factura + '?')) location.href = r + 'Cancelar_Factura.aspx?' + q + '&serie_factura=' + Factura + '&tipofactura=' + TipoFactura + '&desmarcar=0&pagina=' + Pagina; break;
     case '90': if (confirm('Cancelar la factura ' + Factura + ' y liberar sus ventas?')) location.href = r + 'Cancelar_Factura.aspx?' + q + '&serie_factura=' + Factura + '&tipofactura=' + TipoFactura + '&desmarcar=1&pagina=' + Pagina; break;
-    case '83': location.href = r + 'reimpresion_factura.aspx?' + q + '&Serie_Factura=' + Factura + '&TipoBusqueda=' + TipoBusqueda + '&NuevoFolio=' + (confirm('Reimprimir con nuevo folio?') ? '1' : '0'); break;
+    case '83': location.href = r + 'reimpresion_factura.aspx?' + q + '&Serie_Factura=' + Factura + '&NuevoFolio=' + (confirm('Reimprimir con nuevo folio?') ? '1' : '0'); break;
     case '87': location.href = r + 'pago_facturas.aspx?' + q; break;
     case '89': location.href = r + 'factura.aspx?' + q; break;
     case '154': if (confirm('Nota de credito para la factura ' + Factura + '?')) location.href = r + 'Nota_Credito.aspx?' + q; break;

@@ -1,0 +1,122 @@
+Imports System.Text.RegularExpressions
+Imports Xunit
+
+' Mantenimiento de facturas: lista, consulta, pagos, cancelación y reimpresión, por HTTP contra el programa en
+' marcha. Las facturas son las de prueba de db/210_facturas_mantenimiento.sql (serie PMF, folios 1 a 20 de
+' la empresa de crédito PMFCRE, 21 a 30 de la de contado PMFCON, $1,000.00 cada una); cada prueba usa folios
+' suyos.
+Public Class MantenimientoFacturasTests
+
+    Private Const Ruta As String = "/privivan/facturacion/mantenimiento_facturas/"
+
+    ' Una estación de trabajo nueva con la serie PMF como su serie de facturas, y su entrada.
+    Private Shared Function Caja() As Navegador
+        Dim n = Navegador.Administrador()
+        Dim Serie = Regex.Match(n.Abrir("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx"), "<option value=""(\d+)"">PMF\s").Groups(1).Value
+        Dim Adaptador = "0000" & New Random().Next(10000000, 99999999).ToString & "1081"
+        n.Enviar(New Dictionary(Of String, String) From {{"CIdentificador", Adaptador}, {"CDescripcion", "PC" & Adaptador}, {"CSerie1", Serie}, {"CSerie2", Serie}, {"CNumEs", "1"}}, "BtnAceptar")
+        Dim c As New Navegador
+        c.Abrir(Navegador.Entrada(Adaptador, "1000000000000001", "PC" & Adaptador))
+        Return c
+    End Function
+
+    ' Los datos que el combo de la lista manda a las páginas de una factura (combo(this, folio, serie, tipo, ...)).
+    Private Shared Function Liga(ByVal c As Navegador, ByVal Folio As Integer, Optional ByVal Lista As String = "listar_solo_facturas.aspx") As String
+        c.Abrir(Ruta & Lista)
+        c.Enviar(New Dictionary(Of String, String) From {{"CFacturaInicial", Folio.ToString}, {"CFacturaFinal", Folio.ToString}}, "BtnBuscarFactura")
+        Dim m = Regex.Match(c.Html, "combo\(this,(\d+),(\d+),(\d+),(\d),&#39;([^&]*)&#39;,(\d+),")
+        Assert.True(m.Success, "sin la factura " & Folio)
+        Return "NumFactura=" & m.Groups(1).Value & "&NumSerie=" & m.Groups(2).Value & "&NumEmpresa=" & m.Groups(6).Value & "&tipobusqueda=" & m.Groups(4).Value &
+               "&FacturaInicial=" & Folio & "&FacturaFinal=" & Folio & "&serie_factura=" & m.Groups(5).Value &
+               "&tipofactura=" & m.Groups(3).Value & "&pagina=0"
+    End Function
+
+    Private Shared Function Saldo(ByVal c As Navegador, ByVal NumEmpresa As String) As Decimal
+        c.Abrir("/privivan/facturacion/listar_empresas_factura.aspx?opcion=4")
+        c.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "PRUEBA MF"}}, "BtnBuscar")
+        Return Decimal.Parse(Regex.Match(c.Html, "<td>" & NumEmpresa & "</td><td>PRUEBA MF[^<]*</td><td>[^<]*</td><td[^>]*>.*?</td><td>[^<]*</td><td>([-\d,.]+)</td>").Groups(1).Value, Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ' Lista de la serie: busca un rango de folios y muestra sus facturas con el combo de acciones del usuario.
+    <Fact>
+    Public Sub ListaDeFacturasDeLaSerie()
+        Dim c = Caja()
+        c.Abrir(Ruta & "listar_solo_facturas.aspx")
+        c.Enviar(New Dictionary(Of String, String) From {{"CFacturaInicial", "13"}, {"CFacturaFinal", "14"}}, "BtnBuscarFactura")
+        Assert.Contains(">PMF13-0<", c.Html)
+        Assert.Contains(">PMF14-0<", c.Html)
+        Assert.DoesNotContain(">PMF15-0<", c.Html)
+        Assert.Matches("<option value=""87"">Aplicar Pago</option>", c.Html)
+    End Sub
+
+    ' Consulta de una factura: encabezado y sus pagos; una factura que no existe manda a la página de error.
+    <Fact>
+    Public Sub ConsultaDeFactura()
+        Dim c = Caja(), q = Liga(c, 15)
+        c.Abrir(Ruta & "pago_facturas.aspx?" & q)
+        c.Enviar(New Dictionary(Of String, String) From {{"CMonto", "250"}, {"CDescripcion", "ABONO"}}, "BtnAceptar")
+        c.Abrir(Ruta & "factura.aspx?" & q)
+        Assert.Contains("PRUEBA MF CREDITO", c.Html)
+        Assert.Matches(">\$750\.00<", c.Html)
+        Assert.Matches("ABONO</td><td>\$250\.00<", c.Html)
+        c.Abrir(Ruta & "factura.aspx?" & q.Replace("NumFactura=15", "NumFactura=9999"))
+        Assert.Contains("/comunes/error.aspx", c.Url)
+    End Sub
+
+    ' Pago de dos facturas, una completa y otra en parte; un pago mayor al adeudo no pasa. El saldo de la
+    ' empresa sube con lo pagado.
+    <Fact>
+    Public Sub PagoDeFacturas()
+        Dim c = Caja(), q1 = Liga(c, 1), q2 = Liga(c, 2)
+        Dim Empresa = Regex.Match(q1, "NumEmpresa=(\d+)").Groups(1).Value, Antes = Saldo(c, Empresa)
+        c.Abrir(Ruta & "pago_facturas.aspx?" & q1)
+        c.Enviar(New Dictionary(Of String, String) From {{"CMonto", "1500"}, {"CDescripcion", "DE MAS"}}, "BtnAceptar")
+        Assert.Contains("El Monto no puede ser mayor al Adeudo", c.Html)
+        c.Enviar(New Dictionary(Of String, String) From {{"CMonto", "1000"}, {"CDescripcion", "PAGO TOTAL"}}, "BtnAceptar")
+        Assert.Contains("listar_solo_facturas.aspx", c.Url)
+        c.Abrir(Ruta & "pago_facturas.aspx?" & q2)
+        c.Enviar(New Dictionary(Of String, String) From {{"CMonto", "400"}, {"CDescripcion", "PAGO PARCIAL"}}, "BtnAceptar")
+        Assert.Matches("PMF2-0<(?:(?!</tr>).)*>\$600\.00<", c.Html)
+        Liga(c, 1)
+        Assert.Matches("PMF1-0<(?:(?!</tr>).)*>\$0\.00<", c.Html)
+        Assert.Equal(Antes + 1400D, Saldo(c, Empresa))
+    End Sub
+
+    ' Cancelación: una factura de crédito pagada y otra sin pagar (lo que debía regresa al saldo), una de
+    ' contado; una factura ya cancelada no se cancela otra vez.
+    <Fact>
+    Public Sub CancelacionDeFacturas()
+        Dim c = Caja(), Pagada = Liga(c, 3), SinPagar = Liga(c, 4), Contado = Liga(c, 21)
+        Dim Empresa = Regex.Match(Pagada, "NumEmpresa=(\d+)").Groups(1).Value
+        c.Abrir(Ruta & "pago_facturas.aspx?" & Pagada)
+        c.Enviar(New Dictionary(Of String, String) From {{"CMonto", "1000"}, {"CDescripcion", "PAGO"}}, "BtnAceptar")
+        Dim Antes = Saldo(c, Empresa)
+        c.Abrir(Ruta & "Cancelar_Factura.aspx?desmarcar=0&" & Pagada)
+        Assert.Equal(Antes, Saldo(c, Empresa))
+        c.Abrir(Ruta & "Cancelar_Factura.aspx?desmarcar=0&" & SinPagar)
+        Assert.Contains("listar_solo_facturas.aspx", c.Url)
+        Assert.Equal(Antes + 1000D, Saldo(c, Empresa))
+        c.Abrir(Ruta & "Cancelar_Factura.aspx?desmarcar=0&" & Contado)
+        Liga(c, 21)
+        Assert.Matches("combo\(this,21,[^""]*"">\s*<option value=""-1"">[^<]*</option>\s*<option value=""89"">Consultar</option>\s*</select>", c.Html)
+        c.Abrir(Ruta & "Cancelar_Factura.aspx?desmarcar=0&" & SinPagar)
+        Assert.Contains("Factura cancelada o no encontrada", Uri.UnescapeDataString(c.Url))
+    End Sub
+
+    ' Reimpresión con folio nuevo: la factura pasa al siguiente folio de la serie, con sus artículos, y la
+    ' original queda cancelada.
+    <Fact>
+    Public Sub ReimpresionConFolioNuevo()
+        Dim c = Caja(), q = Liga(c, 6)
+        c.Abrir(Ruta & "reimpresion_factura.aspx?NuevoFolio=1&" & q)
+        Assert.Contains("listar_solo_facturas.aspx", c.Url)
+        Liga(c, 6)
+        Assert.Matches("combo\(this,6,[^""]*"">\s*<option value=""-1"">[^<]*</option>\s*<option value=""89"">Consultar</option>\s*</select>", c.Html)
+        c.Enviar(New Dictionary(Of String, String) From {{"CFacturaInicial", "31"}, {"CFacturaFinal", "99"}}, "BtnBuscarFactura")
+        Dim Nueva = Regex.Matches(c.Html, ">PMF(\d+)-0<").Cast(Of Match).Select(Function(m) CInt(m.Groups(1).Value)).Max
+        Assert.True(Nueva > 30)
+        c.Abrir(Ruta & "factura.aspx?" & q.Replace("NumFactura=6&", "NumFactura=" & Nueva & "&"))
+        Assert.Contains("PRUEBA MF CREDITO", c.Html)
+    End Sub
+
+End Class
