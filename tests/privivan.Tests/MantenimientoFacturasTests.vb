@@ -49,6 +49,23 @@ Public Class MantenimientoFacturasTests
         Assert.Matches("<option value=""87"">Aplicar Pago</option>", c.Html)
     End Sub
 
+    ' Facturas de una empresa: busca un rango de folios de la empresa; un pago desde su combo regresa a ella; una
+    ' empresa que no existe manda a la página de error.
+    <Fact>
+    Public Sub ListaDeFacturasDeLaEmpresa()
+        Dim c = Caja(), Empresa = Regex.Match(Liga(c, 16), "NumEmpresa=(\d+)").Groups(1).Value
+        c.Abrir(Ruta & "listar_facturas.aspx?NumEmpresa=" & Empresa)
+        Assert.Contains("PRUEBA MF CREDITO", c.Html)
+        Dim q = Liga(c, 16, "listar_facturas.aspx?NumEmpresa=" & Empresa)
+        Assert.Contains("tipobusqueda=1", q)
+        Assert.DoesNotContain(">PMF17-0<", c.Html)
+        c.Abrir(Ruta & "pago_facturas.aspx?" & q)
+        c.Enviar(New Dictionary(Of String, String) From {{"CMonto", "100"}, {"CDescripcion", "PAGO"}}, "BtnAceptar")
+        Assert.Contains("listar_facturas.aspx?NumEmpresa=" & Empresa, c.Url)
+        c.Abrir(Ruta & "listar_facturas.aspx?NumEmpresa=99999")
+        Assert.Contains("/comunes/error.aspx", c.Url)
+    End Sub
+
     ' Consulta de una factura: encabezado y sus pagos; una factura que no existe manda a la página de error.
     <Fact>
     Public Sub ConsultaDeFactura()
