@@ -45,7 +45,7 @@ INSERT INTO TEstaciones (NumEs, Siglas, RazonSocial, Direccion, Colonia, Ciudad,
 GO
 INSERT INTO TEstacionesTrabajo (Identificador, NumEs, Descripcion, Identificador1, Identificador2, FechaTC, Firma, Fecha) VALUES ('0000000000000081', 1, 'SERVIDOR', '1000000000000001', '', '20240101', 'E0C1C2D6050612A62345D0F6FD66145EA040A392', getdate())
 GO
-INSERT INTO TUsuarios (Identificador, Nombre, SobreNombre, EstadoOper, TiposProductos, Clave, Opciones, TipoPantalla) VALUES ('1000000000000001', 'ADMINISTRADOR', 'ADMIN', 1, '', '', '1111111111', 0)
+INSERT INTO TUsuarios (Identificador, Nombre, SobreNombre, EstadoOper, TiposProductos, FechaCadMovs, Clave, Opciones, TipoPantalla) VALUES ('1000000000000001', 'ADMINISTRADOR', 'ADMIN', 1, '1111', '1979-02-27', '', '1111111111', 0)
 INSERT INTO TUsuariosCoves (NumUsuarioCOVES, Clave, SobreNombre, TipoUsuarioCoves) VALUES (1, 'VFX3D0nEwHeAT4N/A5gz4ce6MmQ=', 'COVES', 0)
 GO
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('1000000000000001', 0, 7, 1, 0)

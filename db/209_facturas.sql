@@ -17,3 +17,20 @@ BEGIN
   ORDER BY E.RazonSocial
 END
 GO
+-- FacturaRapida: registers the invoice whose lines (TArticulosFactura) and movements (TMovs) the page has just
+-- written (factura_rapida, factura_vales): the TFacturas row with the series' electronic flag and letters, the
+-- IVA of the issue date, the amount paid (@Monto; all of @Total for a cash invoice, which is then paid on
+-- issue), and moves the series on to its next folio.
+CREATE PROCEDURE dbo.FacturaRapida @NumEs int, @NumEmpresa int, @NumUsuario int, @FechaEmision datetime, @NumSerie int, @NumFactura int,
+  @Total money, @Monto money, @Descripcion varchar(255), @TipoPago int, @InfoAdicional varchar(500), @TipoFactura int, @FolioInicial int, @FolioFinal int
+AS
+BEGIN
+  INSERT INTO TFacturas (NumEmpresa, NumFactura, NumSerie, NumUsuario, Concepto, Fecha_Emision, Fecha_Real, Fecha_Pago, FolioInicial, FolioFinal,
+                         InfoAdicional, IVA, Monto, MontoPagado, SerieE, SerieElectronica, TipoFactura, TipoPago)
+  SELECT @NumEmpresa, @NumFactura, @NumSerie, @NumUsuario, @Descripcion, @FechaEmision, GetDate(), CASE WHEN @Monto >= @Total THEN GetDate() ELSE NULL END,
+         @FolioInicial, @FolioFinal, @InfoAdicional, dbo.DameIVA(@FechaEmision), @Total, @Monto, SerieBF, SerieElectronica, @TipoFactura, @TipoPago
+  FROM TSeriesFact WHERE NumSerie = @NumSerie
+  UPDATE TSeriesFact SET NumFacturaSerie = @NumFactura + 1 WHERE NumSerie = @NumSerie
+  UPDATE TEmpresas SET FechaUltFact = GetDate() WHERE NumEmpresa = @NumEmpresa
+END
+GO

@@ -635,7 +635,8 @@ Public Module Facturas
 
     Public Function GenerarArchivoFactura(ByVal NombreArchivo As String, ByVal DescripcionSerie As String, ByVal CadenaFactura As String, ByVal IPComputadoraConImpresora As String) As String
         EscribirENBitacora("Generando Archivo FACTURA...")
-
+        EscribirENArchivo(NombreArchivo, CadenaFactura, True)
+        PedirImpresionFactura(IPComputadoraConImpresora, DescripcionSerie)
         EscribirENBitacora("Generando Archivo FACTURA REALIZADA...")
         GenerarArchivoFactura = "OK"
     End Function

@@ -40,7 +40,7 @@ Public Class global_asax
 
 
 
-        Application.Item("FolderFacturas") = "\privivan\temporales\"
+        Application.Item("FolderFacturas") = "/privivan/temporales/"
 
         Application.Item("PaginaErrorKiosco") = "/kiosco/comunes/error.aspx"
 

@@ -104,4 +104,46 @@ Public Class FacturasTests
         Assert.Contains("/privivan/facturacion/factura_rapida/factura_rapida.aspx?opcion=4&NumEmpresa=" & Uno, n.Url)
     End Sub
 
+    ' Una empresa del tipo dado (0 contado, 2 crédito) con razón social "<Clave> <Nombre>"; la caja la escoge en la
+    ' selección de empresas de la opción del menú, y abre su factura.
+    Private Shared Sub FacturarEmpresa(ByVal n As Navegador, ByVal Caja As Navegador, ByVal Clave As String, ByVal Tipo As String, ByVal Opcion As String)
+        n.Abrir("/privivan/empresas/alta_empresa.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", Clave & " EMPRESA"}, {"CSiglas", Clave}, {"CEstado", "14"},
+                                                         {"CRFC", "AAA" & New Random().Next(100000, 999999).ToString}, {"CTipoEmpresa", Tipo}}, "BtnAceptar")
+        Caja.Abrir("/privivan/facturacion/listar_empresas_factura.aspx?opcion=" & Opcion)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Clave}}, "BtnBuscar")
+        Dim Fila = Regex.Match(Caja.Html, Clave & " EMPRESA<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosEmpresa\$ctl\d+)\$ctl01", RegexOptions.Singleline).Groups(1).Value
+        Caja.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl01"}})
+    End Sub
+
+    ' Agrega un renglón a la factura rápida: cantidad y producto (por su descripción) en el renglón de captura.
+    Private Shared Sub AgregarRenglon(ByVal Caja As Navegador, ByVal Cantidad As String, ByVal Producto As String)
+        Dim Fila = Regex.Match(Caja.Html, "name=""(DatosFactura\$ctl\d+)\$CCantidad""").Groups(1).Value
+        Dim Valor = Regex.Match(Caja.Html, "<option[^>]*value=""([^""]+)"">" & Producto & "<").Groups(1).Value
+        Caja.Enviar(New Dictionary(Of String, String) From {{Fila & "$CCantidad", Cantidad}, {Fila & "$CProducto", Valor}}, Fila & "$BtnAgregar")
+    End Sub
+
+    ' Factura rápida (menú Factura Rapida) de una empresa de contado, con serie no electrónica: dos productos con su
+    ' IVA y total; a crédito no se deja (la empresa no es de crédito); de contado queda la factura, el siguiente
+    ' folio de la serie y el archivo de la factura.
+    <Fact>
+    Public Sub FacturaRapidaDeContado()
+        Dim n = Navegador.Administrador(), A = Unica()
+        Dim NumA = AltaSerie(n, A, 300)
+        Dim Caja = EstacionConSeries(n, NumA, NumA)
+        n.Abrir("/privivan/gasolinera/administracion/productos/alta_producto.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CCodigo", A}, {"CPrecio", "50"}, {"CDescripcion", A}, {"CUnidad", "PZA"}}, "BtnAceptar")
+        FacturarEmpresa(n, Caja, A, "0", "4")
+        Assert.Contains("/facturacion/factura_rapida/factura_rapida.aspx", Caja.Url)
+        AgregarRenglon(Caja, "2", "ACEITE")
+        AgregarRenglon(Caja, "3", A)
+        Assert.Matches("id=""LIVA"">\$44\.14<(.|\n)*id=""LTotal"">\$320\.00<", Caja.Html)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CMonto", "0"}}, "BtnRealizarFactura")
+        Assert.Contains("No puedes hacer una Factura de Credito si la Empresa no es de Credito", Caja.Html)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CMonto", "320"}}, "BtnRealizarFactura")
+        Assert.Contains("/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=", Caja.Url)
+        Assert.Matches(">" & A & "</td><td><span[^>]*>301<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
+        Assert.Equal("ERROR", n.Abrir("/privivan/temporales/F" & A & ".txt").Trim)
+    End Sub
+
 End Class
