@@ -243,7 +243,7 @@ CREATE TABLE dbo.TEmpresas (
   FechaUltAbono datetime,
   FechaUltCargo datetime,
   FechaUltCorte datetime,
-  FechaUltFact datetime,
+  FechaUltFact datetime DEFAULT getdate(),
   Firma varchar(100) DEFAULT '',
   HorasAut varchar(24) DEFAULT '',
   IDBandaMagnetica varchar(40) DEFAULT '',

@@ -34,3 +34,35 @@ BEGIN
   UPDATE TEmpresas SET FechaUltFact = GetDate() WHERE NumEmpresa = @NumEmpresa
 END
 GO
+-- FacturaContado: the invoice of a company's unbilled cash sales (factura_contado), whose lines and movements the
+-- page has written: paid on issue (TipoFactura 1), and the series moves on to its next folio; the company's
+-- last invoice date becomes now (the next period starts there).
+CREATE PROCEDURE dbo.FacturaContado @NumEs int, @NumEmpresa int, @NumUsuario int, @FechaEmision datetime, @NumSerie int, @NumFactura int,
+  @Monto money, @Articulos varchar(255), @TipoPago int, @InfoAdicional varchar(500)
+AS
+BEGIN
+  INSERT INTO TFacturas (NumEmpresa, NumFactura, NumSerie, NumUsuario, Concepto, Fecha_Emision, Fecha_Real, Fecha_Pago, InfoAdicional, IVA, Monto,
+                         MontoPagado, SerieE, SerieElectronica, TipoFactura, TipoPago)
+  SELECT @NumEmpresa, @NumFactura, @NumSerie, @NumUsuario, @Articulos, @FechaEmision, GetDate(), GetDate(), @InfoAdicional, dbo.DameIVA(@FechaEmision),
+         @Monto, @Monto, SerieBF, SerieElectronica, 1, @TipoPago
+  FROM TSeriesFact WHERE NumSerie = @NumSerie
+  UPDATE TSeriesFact SET NumFacturaSerie = @NumFactura + 1 WHERE NumSerie = @NumSerie
+  UPDATE TEmpresas SET FechaUltFact = GetDate() WHERE NumEmpresa = @NumEmpresa
+END
+GO
+-- FacturaCredito: the credit invoice of a company's tickets (factura_credito_tickets), whose lines and tickets the
+-- page has written: unpaid (TipoFactura 2, @MontoPagado), the series moves on to its next folio, and the
+-- company's last invoice date becomes the date of the last invoiced ticket (@FechaFinal).
+CREATE PROCEDURE dbo.FacturaCredito @NumEs int, @NumEmpresa int, @NumUsuario int, @FechaEmision datetime, @NumSerie int, @NumFactura int,
+  @Monto money, @MontoPagado money, @Comentarios varchar(255), @TipoPago int, @InfoAdicional varchar(500), @FechaFinal datetime
+AS
+BEGIN
+  INSERT INTO TFacturas (NumEmpresa, NumFactura, NumSerie, NumUsuario, Concepto, Fecha_Emision, Fecha_Real, InfoAdicional, IVA, Monto, MontoPagado,
+                         SerieE, SerieElectronica, TipoFactura, TipoPago)
+  SELECT @NumEmpresa, @NumFactura, @NumSerie, @NumUsuario, @Comentarios, @FechaEmision, GetDate(), @InfoAdicional, dbo.DameIVA(@FechaEmision), @Monto,
+         @MontoPagado, SerieBF, SerieElectronica, 2, @TipoPago
+  FROM TSeriesFact WHERE NumSerie = @NumSerie
+  UPDATE TSeriesFact SET NumFacturaSerie = @NumFactura + 1 WHERE NumSerie = @NumSerie
+  UPDATE TEmpresas SET FechaUltFact = IsNull(@FechaFinal, GetDate()) WHERE NumEmpresa = @NumEmpresa
+END
+GO

@@ -85,23 +85,24 @@ Public Class FacturasTests
     <Fact>
     Public Sub SeleccionDeEmpresaParaFacturar()
         Dim n = Navegador.Administrador(), Clave = Unica(), Fecha = New Random().Next(100000, 999999).ToString
+        Dim Serie = AltaSerie(n, Clave, 1), Caja = EstacionConSeries(n, Serie, Serie)
         ' Razón social, siglas y RFC no se repiten entre empresas.
         For Each Empresa In {New With {.Nombre = "UNO", .Tipo = "2"}, New With {.Nombre = "DOS", .Tipo = "0"}}
             n.Abrir("/privivan/empresas/alta_empresa.aspx")
             n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", Clave & " " & Empresa.Nombre}, {"CSiglas", Clave & Empresa.Nombre},
-                                                             {"CRFC", "AAA" & Fecha & Empresa.Nombre}, {"CTipoEmpresa", Empresa.Tipo}}, "BtnAceptar")
+                                                             {"CRFC", "AAA" & Fecha & Empresa.Nombre}, {"CTipoEmpresa", Empresa.Tipo}, {"CEstado", "14"}}, "BtnAceptar")
         Next
         Assert.Contains("url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=4", n.Abrir("/privivan/selvoto_operacion.aspx"))
-        n.Abrir("/privivan/facturacion/listar_empresas_factura.aspx?opcion=4")
-        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Clave}}, "BtnBuscar")
-        Dim Filas = Regex.Matches(n.Html, "<td>(\d+)</td><td>" & Clave & " (UNO|DOS)</td>")
+        Caja.Abrir("/privivan/facturacion/listar_empresas_factura.aspx?opcion=4")
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Clave}}, "BtnBuscar")
+        Dim Filas = Regex.Matches(Caja.Html, "<td>(\d+)</td><td>" & Clave & " (UNO|DOS)</td>")
         Assert.Equal(2, Filas.Count)
-        Dim Uno = Regex.Match(n.Html, "<td>(\d+)</td><td>" & Clave & " UNO</td>").Groups(1).Value
-        Dim Fila = Regex.Match(n.Html, Clave & " UNO<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosEmpresa\$ctl\d+)\$ctl01", RegexOptions.Singleline).Groups(1).Value
-        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl00"}})
-        Assert.Contains("alert(""No se puede Modificar la empresa ya que es una Empresa de Credito o Debito"")", n.Html)
-        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl01"}})
-        Assert.Contains("/privivan/facturacion/factura_rapida/factura_rapida.aspx?opcion=4&NumEmpresa=" & Uno, n.Url)
+        Dim Uno = Regex.Match(Caja.Html, "<td>(\d+)</td><td>" & Clave & " UNO</td>").Groups(1).Value
+        Dim Fila = Regex.Match(Caja.Html, Clave & " UNO<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosEmpresa\$ctl\d+)\$ctl01", RegexOptions.Singleline).Groups(1).Value
+        Caja.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl00"}})
+        Assert.Contains("alert(""No se puede Modificar la empresa ya que es una Empresa de Credito o Debito"")", Caja.Html)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl01"}})
+        Assert.Contains("/privivan/facturacion/factura_rapida/factura_rapida.aspx?opcion=4&NumEmpresa=" & Uno, Caja.Url)
     End Sub
 
     ' Una empresa del tipo dado (0 contado, 2 crédito) con razón social "<Clave> <Nombre>"; la caja la escoge en la
@@ -144,6 +145,21 @@ Public Class FacturasTests
         Assert.Contains("/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=", Caja.Url)
         Assert.Matches(">" & A & "</td><td><span[^>]*>301<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
         Assert.Equal("ERROR", n.Abrir("/privivan/temporales/F" & A & ".txt").Trim)
+    End Sub
+
+    ' Factura de las ventas de contado de una empresa (menú opción 1): el periodo va de su última factura (su alta)
+    ' a ahora; sin ventas de contado de la empresa en él, no hay factura.
+    <Fact>
+    Public Sub FacturaContadoSinVentasEnElPeriodo()
+        Dim n = Navegador.Administrador(), A = Unica()
+        Dim NumA = AltaSerie(n, A, 1)
+        Dim Caja = EstacionConSeries(n, NumA, NumA)
+        FacturarEmpresa(n, Caja, A, "0", "1")
+        Assert.Contains("/facturacion/factura_contado/factura_contado.aspx?opcion=1&NumEmpresa=", Caja.Url)
+        Assert.Matches("id=""CFechaInicial""[^>]*value=""" & Now.ToString("dd/MM/yyyy") & """", Caja.Html)
+        Caja.Enviar(New Dictionary(Of String, String), "BtnAceptar")
+        Assert.Contains("alert(""No se Encontro Ningun Movimiento con estas Fechas"")", Caja.Html)
+        Assert.DoesNotContain("BtnRealizarFactura", Caja.Html)
     End Sub
 
 End Class
