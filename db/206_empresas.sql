@@ -32,3 +32,23 @@ BEGIN
   Values (@NumEs, @NumEmpresa, @NumUsuario, 1, @Descripcion, @Monto, @Fecha, @Fecha, @Fecha, @SaldoAnt, @SaldoAnt - @Monto)
 END
 GO
+-- Datos de las pruebas de vehículos, conductores y departamentos (VehiculosTests): no hay página de alta
+-- de vehículos ni de conductores, así que dos empresas de crédito los traen ya puestos.
+DECLARE @Emp int, @Emp2 int, @General int, @Reparto int, @Veh int
+INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado) VALUES ('FLOTILLA VEHICULOS PRUEBA', 'FLOVEH', 'FVP010101AA1', 2, 1, 1)
+SET @Emp = @@IDENTITY
+INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado) VALUES ('FLOTILLA DESTINO PRUEBA', 'FLODES', 'FDP010101AA1', 2, 1, 1)
+SET @Emp2 = @@IDENTITY
+INSERT INTO TDeptos (NumEmpresa, Descripcion) VALUES (@Emp, 'General')
+SET @General = @@IDENTITY
+INSERT INTO TDeptos (NumEmpresa, Descripcion) VALUES (@Emp, 'Reparto')
+SET @Reparto = @@IDENTITY
+INSERT INTO TDeptos (NumEmpresa, Descripcion) VALUES (@Emp2, 'General')
+INSERT INTO TVehiculos (NumEmpresa, NumDepto, Descripcion, Placas, Identificador, EstadoOper, CreditoMax) VALUES (@Emp, @General, 'Camioneta Suspender', 'VEH-001', '6000000000000001', 1, 500)
+INSERT INTO TVehiculos (NumEmpresa, NumDepto, Descripcion, Placas, Identificador, EstadoOper, CreditoMax) VALUES (@Emp, @General, 'Camioneta Baja', 'VEH-002', '6000000000000002', 1, 800)
+SET @Veh = @@IDENTITY
+INSERT INTO TVehiculos (NumEmpresa, NumDepto, Descripcion, Placas, Identificador, EstadoOper, CreditoMax) VALUES (@Emp, @Reparto, 'Camion Reparto', 'VEH-003', '6000000000000003', 1, 1000)
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('6000000000000002', 0, 6, @Veh, 0)
+INSERT INTO TConductores (NumEmpresa, NumDepto, Nombre, SobreNombre, Identificador, EstadoOper) VALUES (@Emp, @General, 'Conductor General Prueba', 'CGENERAL', '6100000000000001', 1)
+INSERT INTO TConductores (NumEmpresa, NumDepto, Nombre, SobreNombre, Identificador, EstadoOper) VALUES (@Emp, @Reparto, 'Conductor Reparto Prueba', 'CREPARTO', '6100000000000002', 1)
+GO

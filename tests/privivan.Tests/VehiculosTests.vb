@@ -1,0 +1,66 @@
+Imports System.Text.RegularExpressions
+Imports Xunit
+
+' Vehículos, conductores, identificadores y departamentos de las empresas de crédito, por HTTP contra el
+' programa en marcha. Las empresas FLOVEH y FLODES, con sus vehículos y conductores, vienen de
+' db/206_empresas.sql (no hay página de alta de vehículos ni de conductores).
+Public Class VehiculosTests
+
+    ' El destino del postback (p. ej. DatosVehiculo$ctl03$ctl00) del botón del renglón de la tabla que lleva el texto.
+    Private Shared Function Renglon(ByVal Html As String, ByVal Tabla As String, ByVal Texto As String, Optional ByVal Boton As Integer = 0) As String
+        For Each m As Match In Regex.Matches(Html, "<tr[^>]*>(.*?)</tr>", RegexOptions.Singleline)
+            If m.Groups(1).Value.Contains(Texto) Then
+                Return Regex.Matches(m.Groups(1).Value, Regex.Escape(Tabla) & "\$ctl\d+\$ctl\d+")(Boton).Value
+            End If
+        Next
+        Throw New Exception("No hay renglón con " & Texto)
+    End Function
+
+    ' Del menú Vehículos: elige la empresa en el selector y abre la lista de sus vehículos.
+    Private Shared Sub VehiculosDe(ByVal n As Navegador, ByVal Opcion As Integer, ByVal Siglas As String)
+        n.Abrir("/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=" & Opcion)
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Siglas}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosEmpresa", ">" & Siglas & "<")}})
+    End Sub
+
+    <Fact>
+    Public Sub SuspenderYActivarVehiculoDeUnaEmpresa()
+        Dim n = Navegador.Administrador()
+        VehiculosDe(n, 33, "FLOVEH")
+        Assert.Contains("listar_vehiculos.aspx?opcion=33", n.Url)
+        Assert.Contains("VEH-003", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosVehiculo", ">VEH-001<")}})
+        Assert.Contains("Operacion Completada con Exito", n.Html)
+        Assert.Matches("<td>\d+</td><td>0</td><td>VEH-001</td>", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosVehiculo", ">VEH-001<")}})
+        Assert.Matches("<td>\d+</td><td>1</td><td>VEH-001</td>", n.Html)
+    End Sub
+
+    <Fact>
+    Public Sub BajaDeVehiculoBuscadoPorPlacas()
+        Dim n = Navegador.Administrador()
+        n.Abrir("/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=31")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda2", "NO-EXISTE"}}, "BtnBuscarVehiculo")
+        Assert.Contains("No se Encontro Ningun Vehiculo", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda2", "VEH-002"}}, "BtnBuscarVehiculo")
+        Assert.Contains("listar_solo_vehiculos.aspx?opcion=31", n.Url)
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosVehiculo", ">VEH-002<")}})
+        Assert.DoesNotContain(">VEH-002<", n.Html)
+        Assert.DoesNotContain("Error", n.Url)
+    End Sub
+
+    <Fact>
+    Public Sub SelectorDeEmpresaDeConductoresLlevaASusConductores()
+        Dim n = Navegador.Administrador()
+        n.Abrir("/privivan/conductores/listar_empresas_conductor.aspx?opcion=34")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda2", "NADIE-ASI"}}, "BtnBuscarConductor")
+        Assert.Contains("No se Encontro Ningun Conductor", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "FLOVEH"}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosEmpresa", ">FLOVEH<")}})
+        Assert.Contains("/privivan/conductores/listar_conductores.aspx?opcion=34&NumEmpresa=", n.Url)
+        n.Abrir("/privivan/conductores/listar_empresas_conductor.aspx?opcion=34")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda2", "CGENERAL"}}, "BtnBuscarConductor")
+        Assert.Contains("/privivan/conductores/listar_solo_conductores.aspx?opcion=34", n.Url)
+    End Sub
+
+End Class

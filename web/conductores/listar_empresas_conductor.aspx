@@ -1,0 +1,47 @@
+<%@ Page Language="vb" AutoEventWireup="false" Inherits="privivan.listar_empresas_conductor" %>
+<%@ Register TagPrefix="uc1" Namespace="BunnyBear" Assembly="msgBox" %>
+<html>
+<head>
+<title>Conductores</title>
+<script type="text/javascript">
+function submitbuscar(boton) {
+    if (window.event && window.event.keyCode == 13) { window.event.returnValue = false; document.getElementById(boton).click(); }
+}
+</script>
+</head>
+<body>
+<uc1:msgBox id="Mensaje" runat="server"></uc1:msgBox>
+<form id="forma" name="forma" runat="server">
+<input id="idenvalidar" type="hidden" name="idenvalidar" runat="server" />
+<input id="idenvalidar2" type="hidden" name="idenvalidar2" runat="server" />
+<input id="adaptador" type="hidden" name="adaptador" runat="server" />
+<input id="opcion" type="hidden" name="opcion" runat="server" />
+<input id="Avance" type="hidden" name="Avance" runat="server" />
+<table width="100%">
+<tr><td align="center"><asp:Label ID="Titulo" runat="server" /></td>
+<td align="right">Usuario: <asp:Label ID="LUsuario" runat="server" /></td></tr>
+<tr><td colspan="2">Empresa: <asp:TextBox ID="CBusqueda" runat="server" />
+<asp:RegularExpressionValidator ID="RERazonSocial" runat="server" ControlToValidate="CBusqueda" ErrorMessage="Error" ValidationExpression="([[a-zA-Z_.\-ñÑáéíóúÁÉÍÓÚ#&amp;@+0-9]*\d*\s*)*"></asp:RegularExpressionValidator>
+<asp:Button ID="BtnBuscar" runat="server" Text="Buscar" />
+<asp:CheckBox ID="Esporadicos" runat="server" Text="Incluir Esporadicas" /></td></tr>
+<tr><td colspan="2">Conductor: <asp:TextBox ID="CBusqueda2" runat="server" />
+<asp:RegularExpressionValidator ID="REBusqueda2" runat="server" ControlToValidate="CBusqueda2" ErrorMessage="Error" ValidationExpression="([[a-zA-Z_.\-ñÑáéíóúÁÉÍÓÚ#&amp;@+0-9]*\d*\s*)*"></asp:RegularExpressionValidator>
+<asp:Button ID="BtnLeer" runat="server" Text="Leer" />
+<asp:Button ID="BtnBuscarConductor" runat="server" Text="Buscar Conductor" /></td></tr>
+</table>
+<asp:DataGrid ID="DatosEmpresa" runat="server" AutoGenerateColumns="False" AllowPaging="True" PageSize="20" Width="100%">
+<Columns>
+<asp:BoundColumn DataField="NumEmpresa" HeaderText="No."></asp:BoundColumn>
+<asp:BoundColumn DataField="EstadoOper" HeaderText="Edo."></asp:BoundColumn>
+<asp:BoundColumn DataField="Siglas" HeaderText="Siglas"></asp:BoundColumn>
+<asp:BoundColumn DataField="RazonSocial" HeaderText="Razon Social"></asp:BoundColumn>
+<asp:BoundColumn DataField="RFC" HeaderText="RFC"></asp:BoundColumn>
+<asp:BoundColumn DataField="TipoEmpresa" HeaderText="Tipo"></asp:BoundColumn>
+<asp:BoundColumn DataField="Saldo" HeaderText="Saldo" DataFormatString="{0:c}"></asp:BoundColumn>
+<asp:ButtonColumn Text="Elegir" CommandName="Edit"></asp:ButtonColumn>
+</Columns>
+<PagerStyle Mode="NumericPages"></PagerStyle>
+</asp:DataGrid>
+</form>
+</body>
+</html>
