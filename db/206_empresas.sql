@@ -52,3 +52,13 @@ INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp,
 INSERT INTO TConductores (NumEmpresa, NumDepto, Nombre, SobreNombre, Identificador, EstadoOper) VALUES (@Emp, @General, 'Conductor General Prueba', 'CGENERAL', '6100000000000001', 1)
 INSERT INTO TConductores (NumEmpresa, NumDepto, Nombre, SobreNombre, Identificador, EstadoOper) VALUES (@Emp, @Reparto, 'Conductor Reparto Prueba', 'CREPARTO', '6100000000000002', 1)
 GO
+-- El conductor y el vehículo 'borrado.' a los que transfiere_depto pasa los movimientos viejos del departamento
+-- que cambia de empresa (sin empresa, fuera de las listas: Nombre / Descripcion 'BORRADO.').
+INSERT INTO TConductores (NumEmpresa, NumDepto, Nombre, SobreNombre) VALUES (0, 0, 'BORRADO.', 'borrado.')
+INSERT INTO TVehiculos (NumEmpresa, NumDepto, Descripcion, Placas) VALUES (0, 0, 'BORRADO.', 'borrado.')
+GO
+-- Una venta a crédito del departamento Reparto de FLOVEH (su camión y su conductor).
+INSERT INTO TMovs (NumEs, NumEmpresa, NumDepto, NumVehiculo, NumConductor, TipoMov, Descripcion, Monto, Producto)
+SELECT 1, v.NumEmpresa, v.NumDepto, v.NumVehiculo, c.NumConductor, 3, 'Venta Credito Prueba', 250, 0
+FROM TVehiculos v, TConductores c WHERE v.Placas = 'VEH-003' AND c.SobreNombre = 'CREPARTO'
+GO

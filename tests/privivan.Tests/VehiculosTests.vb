@@ -28,7 +28,6 @@ Public Class VehiculosTests
         Dim n = Navegador.Administrador()
         VehiculosDe(n, 33, "FLOVEH")
         Assert.Contains("listar_vehiculos.aspx?opcion=33", n.Url)
-        Assert.Contains("VEH-003", n.Html)
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosVehiculo", ">VEH-001<")}})
         Assert.Contains("Operacion Completada con Exito", n.Html)
         Assert.Matches("<td>\d+</td><td>0</td><td>VEH-001</td>", n.Html)
@@ -47,6 +46,25 @@ Public Class VehiculosTests
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosVehiculo", ">VEH-002<")}})
         Assert.DoesNotContain(">VEH-002<", n.Html)
         Assert.DoesNotContain("Error", n.Url)
+    End Sub
+
+    ' El valor de la opción de la lista que tiene el texto.
+    Private Shared Function Opcion(ByVal Html As String, ByVal Lista As String, ByVal Texto As String) As String
+        Dim Select1 = Regex.Match(Html, "<select name=""" & Lista & """.*?</select>", RegexOptions.Singleline).Value
+        Return Regex.Match(Select1, "<option[^>]*value=""([^""]*)"">" & Texto & "<").Groups(1).Value
+    End Function
+
+    <Fact>
+    Public Sub TransferirDepartamentoConSusVehiculosAOtraEmpresa()
+        Dim n = Navegador.Administrador()
+        n.Abrir("/privivan/gasolinera/administracion/transfieredepto/transfiere_depto.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "EmpresaOrigen"}, {"EmpresaOrigen", Opcion(n.Html, "EmpresaOrigen", "FLOTILLA VEHICULOS PRUEBA")}})
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DeptoOrigen"}, {"DeptoOrigen", Opcion(n.Html, "DeptoOrigen", "Reparto")}})
+        Assert.Contains(">VEH-003<", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"EmpresaDestino", Opcion(n.Html, "EmpresaDestino", "FLOTILLA DESTINO PRUEBA")}}, "BtnAceptar")
+        Assert.Contains("Departamento Transferido", n.Html)
+        VehiculosDe(n, 34, "FLODES")
+        Assert.Contains(">VEH-003<", n.Html)
     End Sub
 
     <Fact>
