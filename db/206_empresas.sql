@@ -62,3 +62,9 @@ INSERT INTO TMovs (NumEs, NumEmpresa, NumDepto, NumVehiculo, NumConductor, TipoM
 SELECT 1, v.NumEmpresa, v.NumDepto, v.NumVehiculo, c.NumConductor, 3, 'Venta Credito Prueba', 250, 0
 FROM TVehiculos v, TConductores c WHERE v.Placas = 'VEH-003' AND c.SobreNombre = 'CREPARTO'
 GO
+-- Identificadores de un vehículo y de un conductor de FLOVEH (localización 6 vehículo, 5 conductor).
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma)
+SELECT Identificador, 0, 6, NumVehiculo, 0 FROM TVehiculos WHERE Placas = 'VEH-001'
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma)
+SELECT Identificador, 0, 5, NumConductor, 0 FROM TConductores WHERE SobreNombre = 'CGENERAL'
+GO

@@ -48,6 +48,17 @@ Public Class VehiculosTests
         Assert.DoesNotContain("Error", n.Url)
     End Sub
 
+    <Fact>
+    Public Sub LocalizarIdentificadorDeUnVehiculo()
+        Dim n = Navegador.Administrador()
+        n.Abrir("/privivan/gasolinera/consultas/identificadores/identificadores.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusquedaIden", "9999999999999999"}}, "BtnBuscar")
+        Assert.Contains("Identificador no Encontrado", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusquedaIden", "6000000000000001"}}, "BtnBuscar")
+        Assert.Contains("FLOTILLA VEHICULOS PRUEBA", n.Html)
+        Assert.Contains("Camioneta Suspender", n.Html)
+    End Sub
+
     ' El valor de la opción de la lista que tiene el texto.
     Private Shared Function Opcion(ByVal Html As String, ByVal Lista As String, ByVal Texto As String) As String
         Dim Select1 = Regex.Match(Html, "<select name=""" & Lista & """.*?</select>", RegexOptions.Singleline).Value
