@@ -35,11 +35,11 @@ GO
 -- Datos de las pruebas de vehículos, conductores y departamentos (VehiculosTests): no hay página de alta
 -- de vehículos ni de conductores, así que dos empresas de crédito los traen ya puestos.
 DECLARE @Emp int, @Emp2 int, @General int, @Reparto int, @Veh int
-INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado) VALUES ('FLOTILLA VEHICULOS PRUEBA', 'FLOVEH', 'FVP010101AA1', 2, 1, 1)
+INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado, CodAccesoRem) VALUES ('FLOTILLA VEHICULOS PRUEBA', 'FLOVEH', 'FVP010101AA1', 2, 1, 1, '123456')
 SET @Emp = @@IDENTITY
 INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado) VALUES ('FLOTILLA DESTINO PRUEBA', 'FLODES', 'FDP010101AA1', 2, 1, 1)
 SET @Emp2 = @@IDENTITY
-INSERT INTO TDeptos (NumEmpresa, Descripcion) VALUES (@Emp, 'General')
+INSERT INTO TDeptos (NumEmpresa, Descripcion, CodAccesoRem) VALUES (@Emp, 'General', '11')
 SET @General = @@IDENTITY
 INSERT INTO TDeptos (NumEmpresa, Descripcion) VALUES (@Emp, 'Reparto')
 SET @Reparto = @@IDENTITY

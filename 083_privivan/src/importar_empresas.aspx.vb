@@ -89,7 +89,7 @@ Partial Class importar_empresas
 
         ' The whole file is bound before this check, so the message reports the real row count and
         ' the grid still previews every row while import is blocked.
-        If DatosEmpresas.Items.Count > 501 Then
+        If DatosEmpresas.Items.Count > 500 Then
             BtnFinalizar.Enabled = False
             LError.Text = "No es posible Importar estas empresas ya que solo se soportan archivos que contengan maximo 500 empresas<br />Este archivo cuenta con " & DatosEmpresas.Items.Count.ToString & ", dividalo y vuelva a intentarlo"
         End If
@@ -114,7 +114,7 @@ Partial Class importar_empresas
         Select Case ListaResultados
             Case "0"
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application.Item("BD") + ", Servidor: " + Application.Item("Servidor") + "&error=" + QuitarCambioDeLinea(Err.Description, ""))
-            Case "1105"
+            Case "1105", "-1"
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=1105&error=" + QuitarCambioDeLinea(Err.Description, ""))
             Case Else
                 If Not ListaResultados = "" Then

@@ -59,6 +59,51 @@ Public Class VehiculosTests
         Assert.Contains("Camioneta Suspender", n.Html)
     End Sub
 
+    <Fact>
+    Public Sub CambioDePresupuestoRemotoImprimeSuComprobante()
+        Dim a = Navegador.Administrador()
+        VehiculosDe(a, 34, "FLOVEH")
+        Dim Pagina = "/privivan/remoto/vehiculosremoto/presupuesto_vehiculo_remoto.aspx?NumVehiculo=" & Regex.Match(a.Html, "<td>(\d+)</td><td>\d</td><td>VEH-001</td>").Groups(1).Value
+        Dim n As New Navegador
+        n.Abrir(Pagina & "&Bandera=1&CRFC=FVP010101AA1&CCodAccesoRem=123456")
+        Dim Depto = Opcion(n.Abrir("/privivan/remoto/movil_depto.aspx"), "CDepto", "General")
+        n.Abrir(Pagina & "&Bandera=2&CDepto=" & Depto & "&CCodAccesoRemDepto=11")
+        n.Enviar(New Dictionary(Of String, String) From {{"CPresupuestoManual", "750"}, {"CUnidadDeSaldo", "0"}, {"ChkImprimir", "on"}}, "BtnAceptar")
+        Assert.Contains("comprobante_presupuesto.aspx?Tipo=2", n.Url)
+        Assert.Contains("Camioneta Suspender", n.Html)
+        Assert.Contains("$750.00", n.Html)
+    End Sub
+
+    ' Sube el archivo con el botón Siguiente de importar_empresas, como lo manda el navegador (multipart).
+    Private Shared Sub Subir(ByVal n As Navegador, ByVal Contenido As String)
+        Dim Partes As New Net.Http.MultipartFormDataContent
+        For Each m As Match In Regex.Matches(n.Html, "<input[^>]*type=""hidden""[^>]*>")
+            Partes.Add(New Net.Http.StringContent(Net.WebUtility.HtmlDecode(Regex.Match(m.Value, "value=""([^""]*)""").Groups(1).Value)), Regex.Match(m.Value, "name=""([^""]*)""").Groups(1).Value)
+        Next
+        Partes.Add(New Net.Http.StringContent("Siguiente"), "BtnSiguiente")
+        Partes.Add(New Net.Http.ByteArrayContent(Text.Encoding.UTF8.GetBytes(Contenido)), "Archivo", "empresas.txt")
+        Dim Respuesta = n.Cliente.PostAsync(n.Url, Partes).Result
+        n.Url = Respuesta.RequestMessage.RequestUri.ToString
+        n.Html = Respuesta.Content.ReadAsStringAsync.Result
+    End Sub
+
+    <Fact>
+    Public Sub ImportarEmpresasDeUnArchivo()
+        Dim n = Navegador.Administrador(), S = Guid.NewGuid.ToString("N").Substring(0, 5).ToUpper
+        n.Abrir("/privivan/gasolinera/administracion/importarempresas/importar_empresas.aspx")
+        n.Enviar(New Dictionary(Of String, String), "BtnSiguiente")
+        Assert.Contains("0 Empresas para Importar", n.Html)
+        n.Abrir("/privivan/gasolinera/administracion/importarempresas/importar_empresas.aspx")
+        Subir(n, """IMPORTADA UNO " & S & """,""I1" & S & """,""Calle 1"",""Centro"",""Merida"",""1"",""97000"",""9991"",""0"",""IU" & S & "01"",""2""" & vbCrLf &
+                 """IMPORTADA DOS " & S & """,""I2" & S & """,""Calle 2"",""Centro"",""Merida"",""1"",""97000"",""9992"",""0"",""ID" & S & "01"",""1""" & vbCrLf)
+        Assert.Contains("2 Empresas para Importar", n.Html)
+        n.Enviar(New Dictionary(Of String, String), "BtnFinalizar")
+        Assert.Contains("Se Importaron 2 de 2 empresas", n.Html)
+        n.Abrir("/privivan/empresas/listar_empresas.aspx?opcion=15")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", S}}, "BtnBuscar")
+        Assert.Contains("IMPORTADA DOS " & S, n.Html)
+    End Sub
+
     ' El valor de la opción de la lista que tiene el texto.
     Private Shared Function Opcion(ByVal Html As String, ByVal Lista As String, ByVal Texto As String) As String
         Dim Select1 = Regex.Match(Html, "<select name=""" & Lista & """.*?</select>", RegexOptions.Singleline).Value

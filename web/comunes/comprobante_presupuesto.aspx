@@ -1,5 +1,5 @@
 <%@ Reference page="sql.aspx" %>
-<%@ Page language="vb" Debug="true" AutoEventWireup="false" CodeFile="comprobante_presupuesto.aspx.vb" Inherits="privivan.comprobante_presupuesto" %>
+<%@ Page language="vb" Debug="true" AutoEventWireup="false" Inherits="privivan.comprobante_presupuesto" %>
 <!DOCTYPE HTML PUBLIC "-//W3C//DTD HTML 4.0 Transitional//EN">
 <html>
 	<head>
