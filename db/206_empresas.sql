@@ -57,11 +57,6 @@ GO
 INSERT INTO TConductores (NumEmpresa, NumDepto, Nombre, SobreNombre) VALUES (0, 0, 'BORRADO.', 'borrado.')
 INSERT INTO TVehiculos (NumEmpresa, NumDepto, Descripcion, Placas) VALUES (0, 0, 'BORRADO.', 'borrado.')
 GO
--- Una venta a crédito del departamento Reparto de FLOVEH (su camión y su conductor).
-INSERT INTO TMovs (NumEs, NumEmpresa, NumDepto, NumVehiculo, NumConductor, TipoMov, Descripcion, Monto, Producto)
-SELECT 1, v.NumEmpresa, v.NumDepto, v.NumVehiculo, c.NumConductor, 3, 'Venta Credito Prueba', 250, 0
-FROM TVehiculos v, TConductores c WHERE v.Placas = 'VEH-003' AND c.SobreNombre = 'CREPARTO'
-GO
 -- Identificadores de un vehículo y de un conductor de FLOVEH (localización 6 vehículo, 5 conductor).
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma)
 SELECT Identificador, 0, 6, NumVehiculo, 0 FROM TVehiculos WHERE Placas = 'VEH-001'
