@@ -32,3 +32,34 @@ BEGIN
   Values (@NumEs, @NumEmpresa, @NumUsuario, 1, @Descripcion, @Monto, @Fecha, @Fecha, @Fecha, @SaldoAnt, @SaldoAnt - @Monto)
 END
 GO
+-- Datos de las pruebas de vehículos, conductores y departamentos (VehiculosTests): no hay página de alta
+-- de vehículos ni de conductores, así que dos empresas de crédito los traen ya puestos.
+DECLARE @Emp int, @Emp2 int, @General int, @Reparto int, @Veh int
+INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado, CodAccesoRem) VALUES ('FLOTILLA VEHICULOS PRUEBA', 'FLOVEH', 'FVP010101AA1', 2, 1, 1, '123456')
+SET @Emp = @@IDENTITY
+INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado) VALUES ('FLOTILLA DESTINO PRUEBA', 'FLODES', 'FDP010101AA1', 2, 1, 1)
+SET @Emp2 = @@IDENTITY
+INSERT INTO TDeptos (NumEmpresa, Descripcion, CodAccesoRem) VALUES (@Emp, 'General', '11')
+SET @General = @@IDENTITY
+INSERT INTO TDeptos (NumEmpresa, Descripcion) VALUES (@Emp, 'Reparto')
+SET @Reparto = @@IDENTITY
+INSERT INTO TDeptos (NumEmpresa, Descripcion) VALUES (@Emp2, 'General')
+INSERT INTO TVehiculos (NumEmpresa, NumDepto, Descripcion, Placas, Identificador, EstadoOper, CreditoMax) VALUES (@Emp, @General, 'Camioneta Suspender', 'VEH-001', '6000000000000001', 1, 500)
+INSERT INTO TVehiculos (NumEmpresa, NumDepto, Descripcion, Placas, Identificador, EstadoOper, CreditoMax) VALUES (@Emp, @General, 'Camioneta Baja', 'VEH-002', '6000000000000002', 1, 800)
+SET @Veh = @@IDENTITY
+INSERT INTO TVehiculos (NumEmpresa, NumDepto, Descripcion, Placas, Identificador, EstadoOper, CreditoMax) VALUES (@Emp, @Reparto, 'Camion Reparto', 'VEH-003', '6000000000000003', 1, 1000)
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('6000000000000002', 0, 6, @Veh, 0)
+INSERT INTO TConductores (NumEmpresa, NumDepto, Nombre, SobreNombre, Identificador, EstadoOper) VALUES (@Emp, @General, 'Conductor General Prueba', 'CGENERAL', '6100000000000001', 1)
+INSERT INTO TConductores (NumEmpresa, NumDepto, Nombre, SobreNombre, Identificador, EstadoOper) VALUES (@Emp, @Reparto, 'Conductor Reparto Prueba', 'CREPARTO', '6100000000000002', 1)
+GO
+-- El conductor y el vehículo 'borrado.' a los que transfiere_depto pasa los movimientos viejos del departamento
+-- que cambia de empresa (sin empresa, fuera de las listas: Nombre / Descripcion 'BORRADO.').
+INSERT INTO TConductores (NumEmpresa, NumDepto, Nombre, SobreNombre) VALUES (0, 0, 'BORRADO.', 'borrado.')
+INSERT INTO TVehiculos (NumEmpresa, NumDepto, Descripcion, Placas) VALUES (0, 0, 'BORRADO.', 'borrado.')
+GO
+-- Identificadores de un vehículo y de un conductor de FLOVEH (localización 6 vehículo, 5 conductor).
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma)
+SELECT Identificador, 0, 6, NumVehiculo, 0 FROM TVehiculos WHERE Placas = 'VEH-001'
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma)
+SELECT Identificador, 0, 5, NumConductor, 0 FROM TConductores WHERE SobreNombre = 'CGENERAL'
+GO
