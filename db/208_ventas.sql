@@ -63,12 +63,12 @@ GO
 UPDATE TPosCarga SET NumDespachador = (SELECT min(NumDesp) FROM TDespachadores WHERE NumDesp > 0)
 WHERE NumEs = 1 AND NumPosCarga = 2 AND NumDespachador = 0
 GO
--- A product that is not fuel (Tipo 0), with its stock in display stand 1.
+-- A product that is not fuel (Tipo 0), with its stock in display stand 1 (1000 pieces, which the tests share).
 IF NOT EXISTS (SELECT * FROM TProductos WHERE Tipo = 0 AND Producto > 0)
 BEGIN
   INSERT INTO TProductos (Producto, Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, Unidad, ManejoInventario)
   VALUES (10, '10', 'ACEITE', 85, 85, 0, 1, 0, 'PZA', 1)
-  INSERT INTO TExistenciasProductos (NumEs, NumExhibidorProductos, Producto, Existencia) VALUES (1, 1, 10, 10)
+  INSERT INTO TExistenciasProductos (NumEs, NumExhibidorProductos, Producto, Existencia) VALUES (1, 1, 10, 1000)
 END
 GO
 -- Cash sale typed by hand for a dispatcher at a fuel position (ventas_manuales_contado): a movement of type 2

@@ -3,7 +3,7 @@ Imports Xunit
 
 ' Ventas de combustible y productos y sus movimientos, por HTTP contra el programa en marcha.
 ' Datos de db/: el despachador DESP1, las posiciones 1 y 2 (la 2 con una venta sin terminar) y el producto
-' ACEITE (10, no combustible) con 10 piezas en el exhibidor 1.
+' ACEITE (10, no combustible) con 1000 piezas en el exhibidor 1, que comparten las pruebas.
 Public Class VentasTests
 
     Private Const Contado As String = "/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_contado.aspx"
@@ -26,7 +26,7 @@ Public Class VentasTests
         Dim n = Navegador.Administrador()
         VenderAceite(n, "2")
         Assert.Contains("Venta Manual Contado: DESP1, Volumen:2, Producto:ACEITE", n.Html)
-        VenderAceite(n, "1000")
+        VenderAceite(n, "100000")
         Assert.Contains("err=913", n.Url)
         Assert.Contains("Solo hay en existencia", n.Html)
     End Sub
