@@ -105,11 +105,41 @@ Public Class ProductosTests
     End Sub
 
     <Fact>
+    Public Sub ListaDeProductosLlevaASusPaginas()
+        Dim n = Navegador.Administrador()
+        Dim d = "ACEITEL" & Azar.Next(99999)
+        Dim p = AltaProducto(n, d, "10")
+        n.Abrir(Productos & "listar_productos.aspx")
+        Dim Fila = Regex.Match(n.Html, "<td>" & p & "</td>.*?</tr>", RegexOptions.Singleline).Value
+        Assert.Contains(d, Fila)
+        For Each Pagina In {"consulta_productos", "manejo_productos", "entradas_salidas"}
+            Assert.Contains(Pagina & ".aspx?Producto=" & p, Fila)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ManejoDeProductoModificaYBorra()
+        Dim n = Navegador.Administrador()
+        Dim d = "ACEITEJ" & Azar.Next(99999)
+        Dim p = AltaProducto(n, d, "10")
+        n.Abrir(Productos & "manejo_productos.aspx?Producto=" & p)
+        n.Enviar(Campos("CPrecio", "40", "CClavePemex", "7", "CUnidad", "LTS"), "BtnGuardar")
+        Assert.Matches("<td>" & p & "</td><td>[^<]*</td><td>" & d & "</td><td>40.0000</td>", n.Html)
+        n.Abrir(Productos & "manejo_productos.aspx?Producto=" & p)
+        Assert.Matches("value=""LTS""[^>]*id=""CUnidad""", n.Html)
+        n.Enviar(Campos(), "BtnEliminar")
+        Assert.DoesNotContain(d, n.Html)
+        n.Abrir(Productos & "manejo_productos.aspx?Producto=" & p)
+        Assert.Contains("err=171", n.Url)
+    End Sub
+
+    <Fact>
     Public Sub ReporteDeInventarioLlevaALaEstacion()
         Dim n = Navegador.Administrador()
         n.Abrir(Productos & "reporte_productos.aspx")
         Assert.Contains("TipoReporte=29", n.Url)
         Assert.Contains("NumEs=1", n.Url)
+        Assert.Contains("rep_exhibidores_productos2.rpt", n.Html)
     End Sub
 
     <Fact>
