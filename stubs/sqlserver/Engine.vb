@@ -259,6 +259,7 @@ Partial Public Class Session
     Public TranCount As Integer
     Private _txSeq As Long
     Private ReadOnly _tempTables As New List(Of String)
+    Private ReadOnly _txTempTables As New List(Of String)   ' temp tables made inside the open transaction: a rollback drops them
     <ThreadStatic> Public Shared Current As Session
 
     Public Sub New(engine As Engine, db As Database, id As Integer)
@@ -274,6 +275,7 @@ Partial Public Class Session
 
     Public Sub TempCreated(mapped As String)
         If Not _tempTables.Contains(mapped) Then _tempTables.Add(mapped)
+        If TranCount > 0 AndAlso Not _txTempTables.Contains(mapped) Then _txTempTables.Add(mapped)
     End Sub
 
     Public Sub Reset()
@@ -341,6 +343,14 @@ Partial Public Class Session
             Dim tx = UndoTx
             UndoTx = Nothing
             Db.Undo(tx)
+            For Each t In _txTempTables
+                Try
+                    Db.Exec("DROP TABLE IF EXISTS temp.[" & t & "]")
+                Catch ex As Exception
+                End Try
+                _tempTables.Remove(t)
+            Next
+            If _txTempTables.Count > 0 Then Db.SchemaChanged()
             EndTransaction()
         End SyncLock
         If notify AndAlso Output IsNot Nothing Then Output.EnvChangeBytes(10, New Byte() {}, Descriptor())
@@ -348,6 +358,7 @@ Partial Public Class Session
 
     Private Sub EndTransaction()
         UndoTx = Nothing
+        _txTempTables.Clear()
         Db.OpenTransactions = Math.Max(0, Db.OpenTransactions - 1)
     End Sub
 End Class

@@ -1,0 +1,60 @@
+Imports System.Text.RegularExpressions
+Imports Xunit
+
+' Facturación periódica: facturación automática, factura mensual al público en general, cobro del 1 %, reporte
+' previo a la factura y formato de impresión de facturas, por HTTP contra el programa en marcha.
+Public Class FacturacionPeriodicaTests
+
+    Private Shared Function Unica() As String
+        Return "P" & Guid.NewGuid.ToString("N").Substring(0, 6).ToUpper
+    End Function
+
+    ' Una serie no electrónica nueva (alta y modificación, como FacturasTests); regresa su número.
+    Private Shared Function AltaSerie(ByVal n As Navegador, ByVal Serie As String, ByVal Folio As Integer) As String
+        n.Abrir("/privivan/facturacion/series/series_facturas_configuracion.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CSerieNueva", Serie}, {"CSerieBF", "F" & Serie}, {"CNumFacturaNueva", Folio.ToString}}, "BtnAlta")
+        Dim Fila = Regex.Match(n.Html, "<tr[^>]*>(?:(?!</tr>).)*>" & Serie & "<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosSeries\$ctl\d+)\$ctl00", RegexOptions.Singleline)
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila.Groups(1).Value & "$ctl00"}})
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila.Groups(1).Value & "$ctl00"}})
+        Return Regex.Match(n.Abrir("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx"), "<option value=""(\d+)"">" & Serie & "\s").Groups(1).Value
+    End Function
+
+    ' Una estación de trabajo nueva con esa serie, y su entrada con el administrador.
+    Private Shared Function Caja(ByVal n As Navegador, ByVal Serie As String) As Navegador
+        Dim Adaptador = "0000" & New Random().Next(10000000, 99999999).ToString & "0981"
+        n.Abrir("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CIdentificador", Adaptador}, {"CDescripcion", "PC" & Adaptador}, {"CSerie1", Serie}, {"CSerie2", Serie}, {"CNumEs", "1"}}, "BtnAceptar")
+        Dim c As New Navegador
+        c.Abrir(Navegador.Entrada(Adaptador, "1000000000000001", "PC" & Adaptador))
+        Return c
+    End Function
+
+    ' Una empresa de crédito que se factura todos los días de la semana, con un cargo; regresa su número.
+    Private Shared Function EmpresaConCargo(ByVal n As Navegador, ByVal Clave As String, ByVal Cargo As String) As String
+        n.Abrir("/privivan/empresas/alta_empresa.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", Clave & " EMPRESA"}, {"CSiglas", Clave}, {"CEstado", "14"}, {"CRFC", "AAA" & New Random().Next(100000, 999999).ToString},
+                                                         {"CTipoEmpresa", "2"}, {"VarDiasFacturacionSemanal", "1111111"}}, "BtnAceptar")
+        n.Abrir("/privivan/empresas/listar_empresas.aspx?opcion=13")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Clave}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosEmpresa$ctl02$ctl01"}})
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoMovimiento", "1"}, {"CMonto", Cargo}, {"CDescripcion", "Cargo"}}, "BtnAceptar")
+        Return Regex.Match(n.Url, "NumEmpresa=(\d+)").Groups(1).Value
+    End Function
+
+    ' Facturación automática (menú) de empresas de crédito: lista las que tienen movimientos sin facturar hasta el
+    ' corte, y factura la marcada con su cargo; el siguiente folio de la serie y el archivo de la factura quedan.
+    <Fact>
+    Public Sub FacturacionAutomaticaDeCredito()
+        Dim n = Navegador.Administrador(), A = Unica()
+        Dim c = Caja(n, AltaSerie(n, A, 700))
+        EmpresaConCargo(n, A, "116")
+        c.Abrir("/privivan/facturacion/factura_automatica/factura_automatica.aspx")
+        c.Enviar(New Dictionary(Of String, String) From {{"CTipoEmpresa", "2"}, {"CFechaFinal", Now.AddDays(1).ToString("dd/MM/yyyy")}}, "BtnBuscarFacturas")
+        Dim Fila = Regex.Match(c.Html, ">" & A & " EMPRESA<(?:(?!</tr>).)*name=""(DatosFacturas\$ctl\d+\$ChkFacturar)""", RegexOptions.Singleline).Groups(1).Value
+        Assert.Matches(">" & A & " EMPRESA</td><td>Factura de Credito hasta: [^<]*<br /> Cargos \$116\.00</td><td>116\.0000<", c.Html)
+        c.Enviar(New Dictionary(Of String, String) From {{Fila, "on"}}, "BtnRealizarFacturas")
+        Assert.Contains("Facturas realizadas", c.Html)
+        Assert.Matches(">" & A & "</td><td><span[^>]*>701<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
+    End Sub
+
+End Class
