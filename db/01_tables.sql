@@ -900,3 +900,26 @@ CREATE TABLE dbo.TZonasGasolinera (
   Descripcion varchar(100) DEFAULT ''
 )
 GO
+-- Facturación periódica (issue 9): tablas de trabajo de la hoja de factura mensual (factura_mensual.aspx), que
+-- llenan dbo.DameFacturaMensual, DameFacturaMensual2 y DameFacturaMensual3 y la página lee en seguida.
+CREATE TABLE dbo.TFacturaMensualVentas (
+  [Ventas Contado] money DEFAULT 0,
+  [Ventas Contado Emp.] money DEFAULT 0,
+  [Ventas Empresas] money DEFAULT 0,
+  [Manual Empresas] money DEFAULT 0,
+  [Basadas Ticket] money DEFAULT 0,
+  [Manual Contado] money DEFAULT 0,
+  Abonos money DEFAULT 0
+)
+GO
+CREATE TABLE dbo.TFacturaMensualFacturas (
+  [Facturas Credito] money DEFAULT 0,
+  [Facturas Debito] money DEFAULT 0,
+  [Facturas Contado] money DEFAULT 0
+)
+GO
+CREATE TABLE dbo.TFacturaMensualNoFact (
+  TipoVenta int DEFAULT 0,
+  Monto money DEFAULT 0
+)
+GO

@@ -27,7 +27,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_nofacturado
 		Dim StrConn As String = Application("Conexion")
 
 		If Session("NumSerie1") = "" Then
-			Session("Regresar") = "/privivan/facturacion/factura_contado/factura_contado.aspx?opcion=1&NumEmpresa=" & Request("NumEmpresa")
+			Session("Regresar") = "/privivan/facturacion/factura_mensual/factura_mensual_nofacturado.aspx?opcion=1&NumEmpresa=" & Request("NumEmpresa")
 			Response.Redirect("/privivan/facturacion/selecciona_serie.aspx?Opcion=73")
 		End If
 		If Session("NumSerie2") = "1" Then
@@ -35,7 +35,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_nofacturado
 		Else
 			BtnCambiarSerie.Visible = False
 		End If
-		CNumEmpresa.Text = Request("NumEmpresa")
+		If Not Page.IsPostBack Then CNumEmpresa.Text = Request("NumEmpresa")
 		Try
 			Conexion = New SqlClient.SqlConnection(StrConn)
 			Conexion.Open()
@@ -109,7 +109,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_nofacturado
 			End If
 			DR.Close()
 		Catch
-			Session("Regresar") = "/privivan/facturacion/factura_contado/factura_contado.aspx?opcion=1&NumEmpresa=" & Request("NumEmpresa")
+			Session("Regresar") = "/privivan/facturacion/factura_mensual/factura_mensual_nofacturado.aspx?opcion=1&NumEmpresa=" & Request("NumEmpresa")
 			Response.Redirect("/privivan/facturacion/selecciona_serie.aspx")
 		End Try
 		
@@ -284,7 +284,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_nofacturado
 				  "FROM TMovs " & _
 				  "INNER JOIN TProductos ON TMovs.Producto = TProductos.Producto " & _
 				  "WHERE 	TMovs.TipoMov = 2 AND " & _
-				  "TMovs.NumEmpresa = @NumEmpresa AND " & _
+				  "TMovs.Cancelado = 0 AND TMovs.NumEmpresa = 0 AND TMovs.NumPosCarga > 0 AND " & _
 				  "TMovs.NumFactura = 0 AND " & _
 				  "TProductos.Producto > 0 AND " & _
 				  "TMovs.NumEs > 0 AND " & _
@@ -328,7 +328,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_nofacturado
 				  "Update TMovs " & _
 				  "Set NumFactura = @NumFactura, NumSerie = @NumSerie " & _
 				  "WHERE 	TipoMov = 2 AND " & _
-				  "NumEmpresa = @NumEmpresa AND " & _
+				  "Cancelado = 0 AND NumEmpresa = 0 AND NumPosCarga > 0 AND " & _
 				  "NumFactura = 0 AND " & _
 				  "Producto > 0 AND " & _
 			  "NumEs > 0 AND " & _
@@ -437,7 +437,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_nofacturado
 	Private Sub BtnCambiarSerie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCambiarSerie.Click
 		Session("NumSerie1") = ""
 		Session("NumSerie2") = ""
-		Session("Regresar") = "/privivan/facturacion/factura_contado/factura_contado.aspx?NumEmpresa=" & Request("NumEmpresa")
+		Session("Regresar") = "/privivan/facturacion/factura_mensual/factura_mensual_nofacturado.aspx?NumEmpresa=" & Request("NumEmpresa")
 		Response.Redirect("/privivan/facturacion/selecciona_serie.aspx")
 	End Sub
 

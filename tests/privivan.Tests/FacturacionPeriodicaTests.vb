@@ -57,4 +57,50 @@ Public Class FacturacionPeriodicaTests
         Assert.Matches(">" & A & "</td><td><span[^>]*>701<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
     End Sub
 
+    Private Shared Sub VentaManualDeContado(ByVal n As Navegador, ByVal Producto As String, ByVal Cantidad As String)
+        n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_contado.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CProducto", Producto}, {"CVolumen", Cantidad}}, "BtnAceptar")
+    End Sub
+
+    ' Factura al público en general de las ventas de contado sin empresa de un periodo: la vista previa y la
+    ' factura toman las mismas ventas (la factura no sale vacía); un periodo sin ventas no muestra renglones.
+    <Fact>
+    Public Sub FacturaPublicoGeneralDeVentasNoFacturadas()
+        Dim n = Navegador.Administrador(), A = Unica(), Hoy = Now.ToString("dd/MM/yyyy")
+        Dim c = Caja(n, AltaSerie(n, A, 40))
+        VentaManualDeContado(n, "10#0", "2")
+        VentaManualDeContado(n, "10#0", "1")
+        Const Pagina = "/privivan/facturacion/factura_mensual/factura_mensual_nofacturado.aspx"
+        c.Abrir(Pagina)
+        Assert.Contains(">XAXX010101000<", c.Html)
+        c.Enviar(New Dictionary(Of String, String) From {{"CFechaInicial", "01/01/2001"}, {"CFechaFinal", "02/01/2001"}}, "BtnAceptar")
+        Assert.DoesNotContain(">ACEITE<", c.Html)
+        c.Enviar(New Dictionary(Of String, String) From {{"CFechaInicial", Hoy}, {"CFechaFinal", Hoy}}, "BtnAceptar")
+        Assert.Matches("<td>[\d,.]+</td><td>ACEITE</td>", c.Html)
+        c.Enviar(New Dictionary(Of String, String), "BtnRealizarFactura")
+        Assert.Contains("/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=", c.Url)
+        Assert.Matches(">" & A & "</td><td><span[^>]*>41<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
+        c.Abrir(Pagina)
+        c.Enviar(New Dictionary(Of String, String) From {{"CFechaInicial", Hoy}, {"CFechaFinal", Hoy}}, "BtnAceptar")
+        Assert.DoesNotContain(">ACEITE<", c.Html)
+    End Sub
+
+    ' Hoja de factura mensual (menú): ventas de contado del combustible en el periodo y lo sugerido a facturar,
+    ' con liga a la factura mensual.
+    <Fact>
+    Public Sub HojaDeFacturaMensual()
+        Dim n = Navegador.Administrador(), Hoy = Now.ToString("dd/MM/yyyy"), Manana = Now.AddDays(1).ToString("dd/MM/yyyy")
+        n.Abrir("/privivan/gasolinera/administracion/productos/consulta_productos.aspx?Producto=2")
+        n.Enviar(New Dictionary(Of String, String), "BtnModificar")
+        n.Enviar(New Dictionary(Of String, String) From {{"CPrecio", "20"}, {"CClavePemex", "7"}}, "BtnGuardar")
+        n.Abrir("/privivan/facturacion/factura_mensual/factura_mensual.aspx")
+        Dim Antes = n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "2"}, {"CFechaInicial", Hoy}, {"CFechaFinal", Manana}}, "BtnBuscarMovimientos")
+        Dim Total = CDbl(Regex.Match(Antes, "id=""LVentasContado"">([\d,.]+)<").Groups(1).Value)
+        VentaManualDeContado(n, "2#1", "10")
+        n.Abrir("/privivan/facturacion/factura_mensual/factura_mensual.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "2"}, {"CFechaInicial", Hoy}, {"CFechaFinal", Manana}}, "BtnBuscarMovimientos")
+        Assert.True(CDbl(Regex.Match(n.Html, "id=""LVentasContado"">([\d,.]+)<").Groups(1).Value) > Total)
+        Assert.Matches("id=""LSugerido""><a href='factura_mensual_realizar\.aspx\?Producto=2&", n.Html)
+    End Sub
+
 End Class
