@@ -28,7 +28,7 @@ Public Class reporte_rapido_factura
         Return Join(Nombres.ToArray, ",")
     End Function
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim Conex As SqlConnection = Nothing
         Dim Comm As System.Data.SqlClient.SqlCommand = New System.Data.SqlClient.SqlCommand
         Dim Reader As SqlDataReader = Nothing

@@ -103,4 +103,19 @@ Public Class FacturacionPeriodicaTests
         Assert.Matches("id=""LSugerido""><a href='factura_mensual_realizar\.aspx\?Producto=2&", n.Html)
     End Sub
 
+    ' Reporte previo a la factura de una empresa: sus movimientos sin facturar del periodo, con los totales de
+    ' ventas, cargos y abonos; fuera del periodo no hay ninguno.
+    <Fact>
+    Public Sub ReportePrevioALaFactura()
+        Dim n = Navegador.Administrador(), A = Unica()
+        Dim Empresa = EmpresaConCargo(n, A, "116")
+        Dim Ruta = "/privivan/facturacion/factura_credito/reporte_rapido_factura.aspx?ProductosSql=0&DeptosSql=0&CargosAbonos=1&NumEmpresa=" & Empresa
+        n.Abrir(Ruta & "&FechaInicial=" & Now.AddDays(-1).ToString("dd/MM/yyyy") & "&FechaFinal=" & Now.AddDays(1).ToString("dd/MM/yyyy"))
+        Assert.Contains(">" & A & " EMPRESA<", n.Html)
+        Assert.Matches("<td>C</td><td>Cargo</td>", n.Html)
+        Assert.Matches("id=""LTCargos"">\$116\.00<(.|\n)*id=""LTotal"">\$116\.00<", n.Html)
+        n.Abrir(Ruta & "&FechaInicial=01/01/2001&FechaFinal=02/01/2001")
+        Assert.DoesNotContain("<td>Cargo</td>", n.Html)
+    End Sub
+
 End Class
