@@ -63,3 +63,15 @@ SELECT Identificador, 0, 6, NumVehiculo, 0 FROM TVehiculos WHERE Placas = 'VEH-0
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma)
 SELECT Identificador, 0, 5, NumConductor, 0 FROM TConductores WHERE SobreNombre = 'CGENERAL'
 GO
+-- Datos de MovimientosEmpresaTests (liberar_chipst): una empresa cuyos vehículo y conductor con chip no
+-- consumen desde 2020.
+DECLARE @Emp int, @Depto int
+INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado) VALUES ('FLOTILLA CHIPS SIN CONSUMO', 'FLOCHP', 'FCS010101AA1', 2, 1, 1)
+SET @Emp = @@IDENTITY
+INSERT INTO TDeptos (NumEmpresa, Descripcion) VALUES (@Emp, 'General')
+SET @Depto = @@IDENTITY
+INSERT INTO TVehiculos (NumEmpresa, NumDepto, Descripcion, Placas, Identificador, EstadoOper, FechaUltVenta) VALUES (@Emp, @Depto, 'Pipa Sin Consumo', 'CHP-001', '6200000000000001', 1, '2020-01-15')
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('6200000000000001', 0, 6, @@IDENTITY, 0)
+INSERT INTO TConductores (NumEmpresa, NumDepto, Nombre, SobreNombre, Identificador, EstadoOper, FechaUltVenta) VALUES (@Emp, @Depto, 'Conductor Sin Consumo', 'CSINCONS', '6210000000000001', 1, '2020-02-20')
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('6210000000000001', 0, 5, @@IDENTITY, 0)
+GO

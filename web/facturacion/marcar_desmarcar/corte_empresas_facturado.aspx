@@ -1,4 +1,4 @@
-<%@ Page  Language="vb" AutoEventWireup="false" EnableSessionState="True" CodeFile="corte_empresas_facturado.aspx.vb" Inherits="privivan.corte_empresas_facturado" %>
+<%@ Page  Language="vb" AutoEventWireup="false" EnableSessionState="True" Inherits="privivan.corte_empresas_facturado" %>
 <!DOCTYPE HTML PUBLIC "-//W3C//DTD HTML 4.0 Transitional//EN">
 <html>
   <head>

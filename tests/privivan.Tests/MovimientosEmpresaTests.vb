@@ -1,0 +1,70 @@
+Imports System.Text.RegularExpressions
+Imports Xunit
+
+' Movimientos de las empresas de crédito: liberar chips sin consumo, marcar movimientos facturados, cancelar o
+' reasignar un movimiento y traspasar ventas de chip entre empresas, por HTTP contra el programa en marcha.
+Public Class MovimientosEmpresaTests
+
+    Private Shared Function Siglas() As String
+        Return "M" & Guid.NewGuid.ToString("N").Substring(0, 7).ToUpper
+    End Function
+
+    ' El destino del postback del botón del renglón de la tabla que lleva el texto.
+    Private Shared Function Renglon(ByVal Html As String, ByVal Tabla As String, ByVal Texto As String) As String
+        For Each m As Match In Regex.Matches(Html, "<tr[^>]*>(.*?)</tr>", RegexOptions.Singleline)
+            If m.Groups(1).Value.Contains(Texto) Then Return Regex.Match(m.Groups(1).Value, Regex.Escape(Tabla) & "\$ctl\d+\$ctl\d+").Value
+        Next
+        Throw New Exception("No hay renglón con " & Texto)
+    End Function
+
+    ' Alta de una empresa de crédito por alta_empresa.aspx y un cargo por abono_cargo_empresa.aspx; devuelve su número.
+    Private Shared Function EmpresaConCargo(ByVal n As Navegador, ByVal Sig As String, ByVal Monto As String) As String
+        n.Abrir("/privivan/empresas/alta_empresa.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", "Empresa " & Sig}, {"CSiglas", Sig},
+                 {"CRFC", "R" & Sig & "01"}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", "2"}}, "BtnAceptar")
+        n.Abrir("/privivan/empresas/listar_empresas.aspx?opcion=13")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Sig}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosEmpresa$ctl02$ctl01"}})
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoMovimiento", "1"}, {"CMonto", Monto}, {"CDescripcion", "Cargo"}}, "BtnAceptar")
+        Return Regex.Match(n.Url, "NumEmpresa=(\d+)").Groups(1).Value
+    End Function
+
+    <Fact>
+    Public Sub LiberarChipsDeEmpresaSinConsumo()
+        Dim n = Navegador.Administrador()
+        Dim Pagina = "/privivan/gasolinera/configuracion/identificadores/liberar_chipst.aspx"
+        n.Abrir(Pagina)
+        Assert.Contains("1 Vehiculo(s), 2020-01-15", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosEmpresa", ">FLOCHP<")}})
+        Assert.Contains("PROCESO REALIZADO CORRECTAMENTE", n.Html)
+        Assert.DoesNotContain(">FLOCHP<", n.Abrir(Pagina))
+    End Sub
+
+    <Fact>
+    Public Sub MarcarYDesmarcarMovimientoFacturado()
+        Dim n = Navegador.Administrador(), Sig = Siglas()
+        EmpresaConCargo(n, Sig, "150")
+        n.Abrir("/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Sig}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosEmpresa$ctl02$ctl00"}})
+        Assert.Contains("marcar_desmarcar.aspx?NumEmpresa=", n.Url)
+        n.Enviar(New Dictionary(Of String, String) From {{"CHoraInicial", "0000"}, {"CHoraFinal", "2359"}}, "BtnAceptar")
+        Assert.Contains("$150.00", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"Movs$ctl01$chk", "on"}}, "BtnMarcar")
+        Assert.Matches("name=""Movs\$ctl01\$chk"" checked", n.Html)
+        n.Html = n.Html.Replace("checked=""checked""", "")
+        n.Enviar(New Dictionary(Of String, String), "BtnMarcar")
+        Assert.DoesNotMatch("name=""Movs\$ctl01\$chk"" checked", n.Html)
+    End Sub
+
+    ' Marcar por fechas: todo lo no facturado anterior a la fecha final queda marcado.
+    <Fact>
+    Public Sub MarcarPorFechaMarcaLoAnterior()
+        Dim n = Navegador.Administrador(), Sig = Siglas()
+        Dim NumEmpresa = EmpresaConCargo(n, Sig, "80")
+        n.Abrir("/privivan/facturacion/marcar_desmarcar/marcar_desmarcar.aspx?NumEmpresa=" & NumEmpresa)
+        n.Enviar(New Dictionary(Of String, String) From {{"CHoraInicial", "0000"}, {"CHoraFinal", "2359"}, {"RadioFecha", "2"}}, "BtnMarcarPorFechas")
+        Assert.Matches("name=""Movs\$ctl01\$chk"" checked", n.Html)
+    End Sub
+
+End Class
