@@ -75,3 +75,32 @@ INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp,
 INSERT INTO TConductores (NumEmpresa, NumDepto, Nombre, SobreNombre, Identificador, EstadoOper, FechaUltVenta) VALUES (@Emp, @Depto, 'Conductor Sin Consumo', 'CSINCONS', '6210000000000001', 1, '2020-02-20')
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('6210000000000001', 0, 5, @@IDENTITY, 0)
 GO
+-- Cancels a sale made from a cash ticket (VentaManualTicket: TipoMov 3 whose NumMovFact is the ticket's folio):
+-- the ticket is free again to be charged (NumFactura 0) and the company gets the amount back as a credit
+-- dated as the sale was billed, written last so that the caller's Select @@IDENTITY is that credit.
+CREATE PROCEDURE dbo.CancelarVentaManualTicket @NumMov int, @NumUsuario int, @Descripcion varchar(100)
+AS
+BEGIN
+  Declare @NumEs int, @NumEmpresa int, @Folio int, @Monto money, @Fecha datetime
+  Select @NumEs = NumEs, @NumEmpresa = NumEmpresa, @Folio = NumMovFact, @Monto = Monto, @Fecha = FechaFact From TMovs Where NumMov = @NumMov
+  Update TMovs Set NumFactura = 0 Where NumMov = @Folio And NumMov <> @NumMov And TipoMov = 2
+  Exec AbonoEmpresaMasivo @NumEs, @NumEmpresa, @NumUsuario, @Fecha, @Monto, @Descripcion
+END
+GO
+-- Datos de MovimientosEmpresaTests (cancelar_movimientos, cancelar_movimientos_masivo): FLOORI con tres ventas
+-- a crédito con chip (bombas 1 y 2) del 1 de junio de 2025, FLODST con departamento y FLOSIN sin él.
+DECLARE @Emp int, @Depto int
+INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado, Saldo) VALUES ('FLOTILLA ORIGEN CHIP', 'FLOORI', 'FOC010101AA1', 2, 1, 1, -666)
+SET @Emp = @@IDENTITY
+INSERT INTO TDeptos (NumEmpresa, Descripcion) VALUES (@Emp, 'General')
+SET @Depto = @@IDENTITY
+INSERT INTO TMovs (NumEs, NumPosCarga, NumEmpresa, NumDepto, TipoMov, Producto, Precio, Volumen, Monto, SaldoAnt, Saldo, Descripcion, Fecha, FechaFact, FechaIni)
+VALUES (1, 1, @Emp, @Depto, 3, 1, 20, 5.55, 111, 0, -111, 'VENTA CHIP PRUEBA', '2025-06-01 10:00', '2025-06-01 10:00', '2025-06-01 10:00')
+INSERT INTO TMovs (NumEs, NumPosCarga, NumEmpresa, NumDepto, TipoMov, Producto, Precio, Volumen, Monto, SaldoAnt, Saldo, Descripcion, Fecha, FechaFact, FechaIni)
+VALUES (1, 2, @Emp, @Depto, 3, 1, 20, 11.1, 222, -111, -333, 'VENTA CHIP PRUEBA', '2025-06-01 11:00', '2025-06-01 11:00', '2025-06-01 11:00')
+INSERT INTO TMovs (NumEs, NumPosCarga, NumEmpresa, NumDepto, TipoMov, Producto, Precio, Volumen, Monto, SaldoAnt, Saldo, Descripcion, Fecha, FechaFact, FechaIni)
+VALUES (1, 2, @Emp, @Depto, 3, 1, 20, 16.65, 333, -333, -666, 'VENTA CHIP PRUEBA', '2025-06-01 12:00', '2025-06-01 12:00', '2025-06-01 12:00')
+INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado) VALUES ('FLOTILLA DESTINO CHIP', 'FLODST', 'FDC010101AA1', 2, 1, 1)
+INSERT INTO TDeptos (NumEmpresa, Descripcion) VALUES (@@IDENTITY, 'General')
+INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado) VALUES ('FLOTILLA SIN DEPARTAMENTO', 'FLOSIN', 'FSD010101AA1', 2, 1, 1)
+GO

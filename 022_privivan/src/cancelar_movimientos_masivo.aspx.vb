@@ -231,7 +231,7 @@ Partial Class gasolinera_operacion_cancelarnotas_cancelar_movimientos_masivo
                 ' any text-to-date conversion within this batch.
                 Sql = "Set Dateformat dmy " & _
                       " Exec VentaManualTicket @NumMovOrigen, @NumEmpresaDestino, @NumDeptoDestino, 0, 0, @NumUsuario, @Fecha, 'Venta Ticket Automatico', @Monto" & _
-                      " Exec AbonoEmpresaMasivo @NumPosCarga, @NumEmpresa, @NumUsuario, @Fecha, @Monto, 'Canc. Venta Real Automatico' "
+                      " Exec AbonoEmpresaMasivo @NumEs, @NumEmpresa, @NumUsuario, @Fecha, @Monto, 'Canc. Venta Real Automatico' "
                 Try
                     Cmd.CommandTimeout = Variables.TimeOutCommand
                     Cmd.CommandText = Sql
@@ -243,6 +243,7 @@ Partial Class gasolinera_operacion_cancelarnotas_cancelar_movimientos_masivo
                     Cmd.Parameters.AddWithValue("@Fecha", privivan.Fechas.FechaHora(Fecha.ToString))
                     Cmd.Parameters.AddWithValue("@Monto", Monto)
                     Cmd.Parameters.AddWithValue("@NumPosCarga", NumPosCarga)
+                    Cmd.Parameters.AddWithValue("@NumEs", DatosTicketsFacturar.Items(i).Cells(8).Text)
                     Cmd.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
                     Cmd.ExecuteNonQuery()
                 Catch

@@ -67,4 +67,62 @@ Public Class MovimientosEmpresaTests
         Assert.Matches("name=""Movs\$ctl01\$chk"" checked", n.Html)
     End Sub
 
+    Private Const Cancelar As String = "/privivan/gasolinera/operacion/cancelarnotas/cancelar_movimientos.aspx"
+    Private Const Masivo As String = "/privivan/gasolinera/operacion/cancelarnotas/cancelar_movimientos_masivo.aspx"
+
+    ' cancelar_movimientos por empresa: elige la empresa y busca sus movimientos del 1 de junio de 2025 (los sembrados).
+    Private Shared Function MovimientosDe(ByVal n As Navegador, ByVal Sig As String) As String
+        n.Abrir(Cancelar)
+        n.Enviar(New Dictionary(Of String, String) From {{"RadioTipoBusqueda", "2"}, {"__EVENTTARGET", "RadioTipoBusqueda"}})
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Sig}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosEmpresa", ">" & Sig & "<")}})
+        Return n.Enviar(New Dictionary(Of String, String) From {{"CFechaInicial", "01/06/2025"}, {"CHoraInicial", "0000"},
+                        {"CFechaFinal", "01/06/2025"}, {"CHoraFinal", "2359"}}, "BtnTodas")
+    End Function
+
+    Private Shared Function Folio(ByVal Html As String, ByVal Monto As String) As String
+        Return Regex.Match(Html, "<td>1</td><td>(\d+)</td><td>[\d.]+</td><td>" & Regex.Escape(Monto) & "</td>").Groups(1).Value
+    End Function
+
+    ' Una venta a crédito con chip sólo se cancela reasignándola a otra empresa: la otra empresa la paga y a la
+    ' primera se le abona; el folio original ya no puede cancelarse.
+    <Fact>
+    Public Sub ReasignarVentaConChipAOtraEmpresa()
+        Dim n = Navegador.Administrador()
+        Dim Original = Folio(MovimientosDe(n, "FLOORI"), "$111.00")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosTickets", "$111.00")}})
+        Assert.Contains("SOLO puede ser cancelado si es Reasignado", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "FLODST"}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosEmpresa", ">FLODST<")}})
+        Assert.Contains("FLOTILLA DESTINO CHIP", n.Html)
+        n.Enviar(New Dictionary(Of String, String), "BtnCancelarNota")
+        Assert.NotEqual("", Folio(MovimientosDe(n, "FLODST"), "$111.00"))
+        n.Abrir(Cancelar)
+        n.Enviar(New Dictionary(Of String, String) From {{"CFolios", Original}}, "BtnFolios")
+        Assert.Contains("Este Movimiento ya fue cancelado anteriormente", n.Html)
+    End Sub
+
+    ' Traspaso de ventas con chip: la empresa destino debe tener departamento; las ventas pasan a la destino.
+    <Fact>
+    Public Sub TraspasoMasivoDeVentasConChip()
+        Dim n = Navegador.Administrador()
+        Dim Lista = MovimientosDe(n, "FLOORI")
+        Dim Folios = {Folio(Lista, "$222.00"), Folio(Lista, "$333.00")}
+        n.Abrir(Masivo)
+        For Each Sig In {"FLOORI", "FLOSIN"}
+            n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Sig}}, "btnBuscarEmpresa")
+            n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosEmpresa", ">" & Sig & "<")}})
+        Next
+        Assert.Contains("Empresa Destino NO tiene departamentos", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "FLODST"}}, "btnBuscarEmpresa")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosEmpresa", ">FLODST<")}})
+        For Each f In Folios
+            n.Enviar(New Dictionary(Of String, String) From {{"CBusquedaMov", f}}, "BtnBuscar")
+        Next
+        n.Enviar(New Dictionary(Of String, String), "BtnTransferir")
+        Dim Destino = MovimientosDe(n, "FLODST")
+        Assert.NotEqual("", Folio(Destino, "$222.00"))
+        Assert.NotEqual("", Folio(Destino, "$333.00"))
+    End Sub
+
 End Class
