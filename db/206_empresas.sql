@@ -104,3 +104,12 @@ INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado
 INSERT INTO TDeptos (NumEmpresa, Descripcion) VALUES (@@IDENTITY, 'General')
 INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado) VALUES ('FLOTILLA SIN DEPARTAMENTO', 'FLOSIN', 'FSD010101AA1', 2, 1, 1)
 GO
+-- Datos de MovimientosEmpresaTests (modifica_empresa, SaldoCero): FLOFAC, de crédito, debe $700.00: $500.00 de
+-- una factura abierta (serie 0, folio 9001) y $200.00 aún por facturar.
+DECLARE @Emp int
+INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado, Saldo, FechaCaducidad) VALUES ('FLOTILLA FACTURA ABIERTA', 'FLOFAC', 'FFA010101AA1', 2, 1, 1, -700, '2030-12-31')
+SET @Emp = @@IDENTITY
+INSERT INTO TDeptos (NumEmpresa, Descripcion) VALUES (@Emp, 'General')
+INSERT INTO TFacturas (NumEmpresa, NumFactura, NumSerie, NumUsuario, Concepto, Fecha_Emision, Monto, MontoPagado, TipoFactura)
+VALUES (@Emp, 9001, 0, 1, 'FACTURA ABIERTA PRUEBA', '2025-06-01', 500, 0, 1)
+GO

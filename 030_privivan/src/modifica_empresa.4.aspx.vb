@@ -119,6 +119,7 @@ Partial Public Class modifica_empresa
         End Try
 
         CBanderaCambioTipoEmpresa.Text = "SI"
+        CRFC.Text = Left(CRFC.Text, Len(CRFC.Text) - Len(CRFC2.Text))
 
         ActualizarEmpresa()
     End Sub

@@ -125,4 +125,20 @@ Public Class MovimientosEmpresaTests
         Assert.NotEqual("", Folio(Destino, "$333.00"))
     End Sub
 
+    ' Cambiar de tipo a una empresa con saldo (SaldoCero): paga sus facturas abiertas, deja su saldo en cero y la
+    ' guarda con el nuevo tipo. FLOFAC debe $500.00 de una factura y $200.00 por facturar.
+    <Fact>
+    Public Sub CambioDeTipoConFacturaAbiertaDejaSaldoEnCero()
+        Dim n = Navegador.Administrador()
+        n.Abrir("/privivan/empresas/listar_empresas.aspx?opcion=12")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "FLOFAC"}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosEmpresa$ctl02$ctl01"}})
+        Dim NumEmpresa = Regex.Match(n.Url, "NumEmpresa=(\d+)").Groups(1).Value
+        Dim Depto = Regex.Match(n.Html, "value=""(\d+#General#[^""]*)""").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"CTipoEmpresa", "1"}, {"CRFC2", "AB1"}, {"Deptos", Depto}}, "BtnAceptar")
+        Assert.Contains("listar_empresas.aspx?opcion=12", n.Url)
+        Assert.Matches("id=""CSaldo""[^>]*>\$0\.00<", n.Abrir("/privivan/empresas/abono_cargo_empresa.aspx?NumEmpresa=" & NumEmpresa))
+        Assert.Contains("<option selected=""selected"" value=""1"">DEBITO</option>", n.Abrir("/privivan/empresas/modifica_empresa.aspx?NumEmpresa=" & NumEmpresa))
+    End Sub
+
 End Class
