@@ -1,3 +1,4 @@
+Imports System.Linq
 Imports System.Text.RegularExpressions
 Imports Xunit
 
@@ -14,11 +15,11 @@ Public Class VentasTests
         n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "10#0"}, {"CVolumen", Piezas}}, "BtnAceptar")
     End Sub
 
-    ' El folio de la nota más reciente de productos (cancelar_notas, las del día).
+    ' El folio de la nota más reciente de productos (cancelar_notas, las del día: el mayor).
     Private Shared Function UltimaNota(ByVal n As Navegador) As String
         n.Abrir(Notas)
         n.Enviar(New Dictionary(Of String, String), "BtnTodas")
-        Return Regex.Match(n.Html, "<tr[^>]*>\s*<td>1</td><td>(\d+)</td>").Groups(1).Value
+        Return Regex.Matches(n.Html, "<tr[^>]*>\s*<td>1</td><td>(\d+)</td>").Cast(Of Match).Max(Function(m) CInt(m.Groups(1).Value)).ToString
     End Function
 
     <Fact>
