@@ -34,3 +34,14 @@ GO
 -- always, the other stands only while no zone holds them); a zone cannot be saved without a stand.
 INSERT INTO TExhibidoresProductos (NumEs, NumExhibidorProductos, NumZonaGasolinera, Descripcion) VALUES (1, 1, 0, 'ALMACEN GENERAL')
 GO
+
+-- The station's printers are registered by its print program (outside the web application), as the fuel
+-- positions come from the dispensers' controller: no page writes TImpresoras. Two printers of station 1, for
+-- the kiosks (alta_kiosco.aspx / kiosco.aspx cannot save one without a printer) and the self-service printer.
+INSERT INTO TImpresoras (NumEs, NumImpresora, Descripcion, EstadoConexion, MAC, NombreODireccion) VALUES (1, 1, 'IMPRESORA CAJA', 1, '00:11:22:33:44:01', '127.0.0.1')
+INSERT INTO TImpresoras (NumEs, NumImpresora, Descripcion, EstadoConexion, MAC, NombreODireccion) VALUES (1, 2, 'IMPRESORA ISLA', 0, '00:11:22:33:44:02', '127.0.0.1')
+GO
+
+-- A free identifier for the wildcard dispatcher of the kiosk test (ConfiguracionTests).
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4130000000000001', 0, 1, 0, 0)
+GO

@@ -129,13 +129,36 @@ Public Class ConfiguracionTests
         Assert.Contains(Isla & "B", n.Html)
     End Sub
 
+    ' Un kiosco se guarda con impresora (las registra el programa de impresión de la estación: db/213), serie de
+    ' facturas y despachador comodín: la prueba da de alta su serie y su despachador en sus páginas.
     <Fact>
-    Public Sub KioscosSeListan()
-        ' El alta de un kiosco pide impresora, series y despachador de la estación, que dan otras áreas.
+    Public Sub KioscosSeAgreganListanYModifican()
         Dim n = Navegador.Administrador()
-        Assert.Contains("DatosKioscosSelvoto", n.Abrir("/privivan/gasolinera/configuracion/kioscos/listar_kioscos.aspx"))
+        Dim Serie = Unico("K"), Uno = Unico("KIOSCO "), Dos = Unico("KIOSCO "), Num = (New Random).Next(1, 90)
+        Dim Iden = (New Random).Next(10000000, 99999999).ToString & "00000013"
+        n.Abrir("/privivan/facturacion/series/series_facturas_configuracion.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CSerieNueva", Serie}, {"CSerieBF", "F" & Serie}, {"CNumFacturaNueva", "1"}}, "BtnAlta")
+        n.Abrir("/privivan/despachadores/listar_despachadores.aspx?opcion=22")
         n.Enviar(New Dictionary(Of String, String), "BtnAlta")
-        Assert.EndsWith("/alta_kiosco.aspx", New Uri(n.Url).AbsolutePath)
+        n.Enviar(New Dictionary(Of String, String) From {{"CIdentificador", "4130000000000001"}, {"CNombre", "KIOSCO COMODIN"}, {"CSobreNombre", "COMODIN13"}, {"CCreditoMax", "0"}, {"CCargaMax", "50"}, {"CEstadoOper", "2"}}, "BtnAceptar")
+        Const Lista = "/privivan/gasolinera/configuracion/kioscos/listar_kioscos.aspx"
+        Dim Alta = Function(Numero As Integer, Descripcion As String, Impresora As String, Identificador As String)
+                       n.Abrir(Lista)
+                       Dim Forma = n.Enviar(New Dictionary(Of String, String), "BtnAlta")
+                       Dim Valor = Function(Texto As String) Text.RegularExpressions.Regex.Match(Forma, "<option value=""(\d+)"">" & Texto & "<").Groups(1).Value
+                       Return n.Enviar(New Dictionary(Of String, String) From {{"CNumKioscoSelvoto", Numero.ToString}, {"CDescripcion", Descripcion}, {"CNumImpresora", Impresora},
+                                       {"CSerie1", Valor(Serie & "\s+1")}, {"CNumDesp", Valor("COMODIN13")}, {"CIdentificador", Identificador}, {"ChkPermitirTickets", "on"}}, "BtnAceptar")
+                   End Function
+        Alta(Num, Uno, "2", Iden)
+        Assert.Matches(">" & Dos & "</td><td>IMPRESORA CAJA<", Alta(Num + 1, Dos, "1", ""))
+        Assert.Matches(">" & Uno & "</td><td>IMPRESORA ISLA<", n.Html)
+        Assert.Contains("ya esta Asignado a un Kiosco", Alta(Num + 2, Unico("KIOSCO "), "1", Iden))
+        ' Modificar desde la lista: guarda su despachador; otra descripción, otra impresora y la posición 1.
+        n.Abrir(Lista)
+        Dim Fila = Text.RegularExpressions.Regex.Match(n.Html, Uno & ".*?__doPostBack\(&#39;(DatosKioscosSelvoto\$ctl\d+\$ctl\d+)", Text.RegularExpressions.RegexOptions.Singleline).Groups(1).Value
+        Assert.Matches("<option selected=""selected"" value=""\d+"">COMODIN13<", n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila}}))
+        Assert.Contains("kiosco.aspx?NumEs=1&NumKioscoSelvoto=" & Num, n.Url)
+        Assert.Matches(">" & Uno & "B</td><td>IMPRESORA CAJA<", n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Uno & "B"}, {"CNumImpresora", "1"}, {"PosicionesAut", "1"}}, "BtnAceptar"))
     End Sub
 
     <Fact>
