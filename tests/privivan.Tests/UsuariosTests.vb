@@ -130,10 +130,18 @@ Public Class UsuariosTests
     <Fact>
     Public Sub ConexionesDeLaEstacion()
         Dim n = Navegador.Administrador()
+        ' Una serie propia de la estación para la tabla de folios (sin facturas: total 1, utilizados 0, restantes 1).
+        Dim Serie = "C" & Guid.NewGuid.ToString("N").Substring(0, 6).ToUpper
+        n.Abrir("/privivan/facturacion/series/series_facturas_configuracion.aspx")
+        n.Enviar(Campos("CSerieNueva", Serie, "CSerieBF", "F" & Serie, "CNumFacturaNueva", "40"), "BtnAlta")
         ' La lectura de tanques la escribe el controlador de tanques; aquí la escribe la consola.
         Consola(n)
         n.Enviar(Campos("CSQL", "Insert Into TExistenciasTanques (Fecha) Values (GetDate())", "BtnPlay.x", "1", "BtnPlay.y", "1"))
-        Assert.Contains("Fecha Ultima Conexion con Veeder Root: " & Now.ToString("dd/MM/yyyy"), n.Abrir("/privivan/conexiones.aspx"))
+        Dim Pagina = n.Abrir("/privivan/conexiones.aspx")
+        Assert.Contains("Fecha Ultima Conexion con Veeder Root: " & Now.ToString("dd/MM/yyyy"), Pagina)
+        Const Celda = "</td><td[^>]*>"
+        Assert.Matches(">" & Serie & Celda & "40" & Celda & "40" & Celda & "1" & Celda & "0" & Celda & "1<", Pagina)
+        Assert.Matches(">IMPRESORA CAJA" & Celda & "127.0.0.1" & Celda & "[^<]*" & Celda & "Ok<", Pagina)
     End Sub
 
     <Fact>
