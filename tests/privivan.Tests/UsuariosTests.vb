@@ -160,11 +160,20 @@ Public Class UsuariosTests
         Assert.Contains(">Tipo de Archivo no Permitido<", Subir("prueba14.exe"))
     End Sub
 
+    ' Acerca de: la configuración (con acercade=1) abre comunes/acercade.asp, que pasa a comunes/acerca.aspx.
+    <Fact>
+    Public Sub AcercaDeDesdeLaConfiguracion()
+        Dim n = Navegador.Administrador()
+        Assert.Contains("""/privivan/comunes/acercade.asp""", n.Abrir("/privivan/selvoto_configuracion.aspx?acercade=1"))
+        Dim Destino = Text.RegularExpressions.Regex.Match(n.Abrir("/privivan/comunes/acercade.asp"), "location.replace\(""([^""]+)""").Groups(1).Value
+        Assert.Contains("Modulo Flotillas", n.Abrir(New Uri(New Uri(n.Url), Destino).AbsoluteUri))
+        Assert.EndsWith("/privivan/comunes/acerca.aspx", n.Url)
+    End Sub
+
     <Fact>
     Public Sub PaginasDeAdministracion()
         Dim n = Navegador.Administrador()
         Assert.Contains("No Existe el Identificador o Esta Asignado", n.Abrir("/privivan/comunes/error.aspx?back=-1&err=359&ref=1"))
-        Assert.Contains("Modulo Flotillas", n.Abrir("/privivan/comunes/acerca.aspx"))
         Assert.Contains("PROBADOS SATISFACTORIAMENTE", n.Abrir("/privivan/prueba_bloqueador.aspx"))
         Assert.Contains("id=""btnFecha""", n.Abrir("/privivan/prbAJAX.aspx"))
         Assert.Contains("TC.dll#TC.Lid", n.Abrir("/privivan/pruebaWS.aspx"))
