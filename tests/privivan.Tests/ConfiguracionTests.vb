@@ -134,8 +134,8 @@ Public Class ConfiguracionTests
     <Fact>
     Public Sub KioscosSeAgreganListanYModifican()
         Dim n = Navegador.Administrador()
-        Dim Serie = Unico("K"), Uno = Unico("KIOSCO "), Dos = Unico("KIOSCO "), Num = (New Random).Next(1, 90)
-        Dim Iden = (New Random).Next(10000000, 99999999).ToString & "00000013"
+        Dim Azar As New Random(Guid.NewGuid.GetHashCode)
+        Dim Serie = Unico("K"), Uno = Unico("KIOSCO "), Dos = Unico("KIOSCO "), Num = Azar.Next(1, 90), Iden = Azar.Next(10000000, 99999999).ToString & "00000013"
         n.Abrir("/privivan/facturacion/series/series_facturas_configuracion.aspx")
         n.Enviar(New Dictionary(Of String, String) From {{"CSerieNueva", Serie}, {"CSerieBF", "F" & Serie}, {"CNumFacturaNueva", "1"}}, "BtnAlta")
         n.Abrir("/privivan/despachadores/listar_despachadores.aspx?opcion=22")
