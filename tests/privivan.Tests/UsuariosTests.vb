@@ -130,10 +130,18 @@ Public Class UsuariosTests
     <Fact>
     Public Sub ConexionesDeLaEstacion()
         Dim n = Navegador.Administrador()
+        ' Una serie propia de la estación para la tabla de folios (sin facturas: total 1, utilizados 0, restantes 1).
+        Dim Serie = "C" & Guid.NewGuid.ToString("N").Substring(0, 6).ToUpper
+        n.Abrir("/privivan/facturacion/series/series_facturas_configuracion.aspx")
+        n.Enviar(Campos("CSerieNueva", Serie, "CSerieBF", "F" & Serie, "CNumFacturaNueva", "40"), "BtnAlta")
         ' La lectura de tanques la escribe el controlador de tanques; aquí la escribe la consola.
         Consola(n)
         n.Enviar(Campos("CSQL", "Insert Into TExistenciasTanques (Fecha) Values (GetDate())", "BtnPlay.x", "1", "BtnPlay.y", "1"))
-        Assert.Contains("Fecha Ultima Conexion con Veeder Root: " & Now.ToString("dd/MM/yyyy"), n.Abrir("/privivan/conexiones.aspx"))
+        Dim Pagina = n.Abrir("/privivan/conexiones.aspx")
+        Assert.Contains("Fecha Ultima Conexion con Veeder Root: " & Now.ToString("dd/MM/yyyy"), Pagina)
+        Const Celda = "</td><td[^>]*>"
+        Assert.Matches(">" & Serie & Celda & "40" & Celda & "40" & Celda & "1" & Celda & "0" & Celda & "1<", Pagina)
+        Assert.Matches(">IMPRESORA CAJA" & Celda & "127.0.0.1" & Celda & "[^<]*" & Celda & "Ok<", Pagina)
     End Sub
 
     <Fact>
@@ -152,11 +160,20 @@ Public Class UsuariosTests
         Assert.Contains(">Tipo de Archivo no Permitido<", Subir("prueba14.exe"))
     End Sub
 
+    ' Acerca de: la configuración (con acercade=1) abre comunes/acercade.asp, que pasa a comunes/acerca.aspx.
+    <Fact>
+    Public Sub AcercaDeDesdeLaConfiguracion()
+        Dim n = Navegador.Administrador()
+        Assert.Contains("""/privivan/comunes/acercade.asp""", n.Abrir("/privivan/selvoto_configuracion.aspx?acercade=1"))
+        Dim Destino = Text.RegularExpressions.Regex.Match(n.Abrir("/privivan/comunes/acercade.asp"), "location.replace\(""([^""]+)""").Groups(1).Value
+        Assert.Contains("Modulo Flotillas", n.Abrir(New Uri(New Uri(n.Url), Destino).AbsoluteUri))
+        Assert.EndsWith("/privivan/comunes/acerca.aspx", n.Url)
+    End Sub
+
     <Fact>
     Public Sub PaginasDeAdministracion()
         Dim n = Navegador.Administrador()
         Assert.Contains("No Existe el Identificador o Esta Asignado", n.Abrir("/privivan/comunes/error.aspx?back=-1&err=359&ref=1"))
-        Assert.Contains("Modulo Flotillas", n.Abrir("/privivan/comunes/acerca.aspx"))
         Assert.Contains("PROBADOS SATISFACTORIAMENTE", n.Abrir("/privivan/prueba_bloqueador.aspx"))
         Assert.Contains("id=""btnFecha""", n.Abrir("/privivan/prbAJAX.aspx"))
         Assert.Contains("TC.dll#TC.Lid", n.Abrir("/privivan/pruebaWS.aspx"))
