@@ -58,7 +58,11 @@ IF NOT EXISTS (SELECT * FROM TPosCarga WHERE NumEs = 1 AND NumPosCarga = 2)
 GO
 IF NOT EXISTS (SELECT * FROM TDespachadores WHERE NumDesp > 0)
   INSERT INTO TDespachadores (Nombre, SobreNombre, EstadoOper, Identificador, NumExhibidorProductos, Saldo)
-  VALUES ('DESPACHADOR UNO', 'DESP1', 1, '3000000000000001', 1, 0)
+  VALUES ('DESPACHADOR UNO', 'DESP1', 1, '4080000000000001', 1, 0)
+GO
+IF NOT EXISTS (SELECT * FROM TIdentificadores WHERE Identificador = '4080000000000001')
+  INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma)
+  SELECT '4080000000000001', 0, 4, NumDesp, 0 FROM TDespachadores WHERE Identificador = '4080000000000001'
 GO
 UPDATE TPosCarga SET NumDespachador = (SELECT min(NumDesp) FROM TDespachadores WHERE NumDesp > 0)
 WHERE NumEs = 1 AND NumPosCarga = 2 AND NumDespachador = 0
