@@ -1072,7 +1072,7 @@ Partial Class reportes_remoto
     End Sub
 
     Private Sub LBD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LBD.Click
-        Session("RegresarBD") = "/privivan/reportes/repempresas/reportes_empresa.aspx?Personalizados=1&NumEmpresa=" & CNumEmpresa.Text
+        Session("RegresarBD") = "/privivan/remoto/reportesremoto/reportes_remoto.aspx?Personalizados=1&NumEmpresa=" & CNumEmpresa.Text
         Response.Redirect("/privivan/BD.aspx")
 
     End Sub

@@ -69,4 +69,27 @@ Public Class RemotoTests
         Assert.Contains("err=160", n.Url)
     End Sub
 
+    ' Reportes del portal: el estado de cuenta y las ventas de un vehículo elegido en la lista, cada uno en el visor
+    ' reporte_remoto.aspx que abre la ventana; el reporte por conductor no se da a una empresa sin conductores.
+    <Fact>
+    Public Sub ReportesDeLaEmpresaEnElVisor()
+        Dim n = Entrar()
+        n.Abrir("/privivan/remoto/reportesremoto/reportes_remoto.aspx?nada=0")
+        Assert.Contains(">TRANSPORTES REMOTO SA<", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "TipoReporte_6"}, {"TipoReporte", "-1"}})
+        Assert.Contains("Reporte No Valido porque no tiene Conductores o Vehiculos", n.Html)
+        Dim Fechas As New Dictionary(Of String, String) From {{"CFechaInicial", "01/01/2024"}, {"CHoraInicial", "0000"}, {"CFechaFinal", "31/12/2024"}, {"CHoraFinal", "2359"}}
+        Dim Abrir = Function() n.Abrir(Text.RegularExpressions.Regex.Match(n.Enviar(Fechas, "BtnAceptar"), "window.open\('([^']+)'").Groups(1).Value.Replace(" ", "%20"))
+        Dim Visor = Abrir()
+        Assert.Contains("edocuenta.rpt", Visor)
+        Assert.Matches("Ventas</th><td>\$350\.00<", Visor)
+        n.Abrir("/privivan/remoto/reportesremoto/reportes_remoto.aspx?nada=0")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "TipoReporte_7"}, {"TipoReporte", "6"}})
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosCondVehi$ctl03$ctl00"}})
+        Assert.Contains(">CAMION DOS<", n.Html)
+        Visor = Abrir()
+        Assert.Contains("repventas_veh.rpt", Visor)
+        Assert.Matches("NumVehiculo</th><td>1602<", Visor)
+    End Sub
+
 End Class

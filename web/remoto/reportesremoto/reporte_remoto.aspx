@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" Inherits="privivan.reporte_remoto" CodeFile="reporte_remoto.aspx.vb" %>
+<%@ Page Language="VB" AutoEventWireup="false" Inherits="privivan.reporte_remoto" %>
 <%@ Register assembly="CrystalDecisions.Web, Version=10.5.3700.0, Culture=neutral, PublicKeyToken=692fbea5521e1304" namespace="CrystalDecisions.Web" tagprefix="CR" %>
 
 
