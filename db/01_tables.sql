@@ -292,7 +292,7 @@ CREATE TABLE dbo.TEstaciones (
   HoraActPresupuestos datetime,
   HoraCorteGasolinera datetime,
   IntervaloMinutosCoves int DEFAULT 0,
-  IVA decimal(9,4) DEFAULT 0,
+  IVA int DEFAULT 0,
   MascaraSubred varchar(20) DEFAULT '',
   MontoImpAutomatica money DEFAULT 0,
   OpcionesEstacion varchar(20) DEFAULT '',

@@ -167,6 +167,7 @@ INSERT INTO TTFactura (TipoFactura, Descripcion) VALUES (1, 'CREDITO')
 INSERT INTO TTFactura (TipoFactura, Descripcion) VALUES (2, 'CONTADO')
 INSERT INTO TTFactura (TipoFactura, Descripcion) VALUES (3, 'VALES')
 INSERT INTO TTFactura (TipoFactura, Descripcion) VALUES (4, 'PUNTO DE VENTA')
+INSERT INTO TTFactura (TipoFactura, Descripcion) VALUES (5, 'VALES')
 INSERT INTO TTFactura (TipoFactura, Descripcion) VALUES (8, 'UNO POR CIENTO')
 GO
 INSERT INTO TTEstadoPC (EstadoPC, Descripcion) VALUES (0, 'SIN COMUNICACION')

@@ -32,3 +32,23 @@ BEGIN
   SET @Folio = @Folio + 1
 END
 GO
+-- A voucher invoice (type 5) of PRUEBA MF CREDITO, folio 501, $600.00 for six vouchers of $100 (product 11,
+-- numbers 90001 to 90006): three sold (state 4), two received (5) and one cancelled (6), for
+-- Cancelar_Factura_Vales. Voucher invoices are made by factura_vales, which has no markup yet.
+DECLARE @NumSerie int, @Credito int, @Vale int, @Fecha datetime
+SELECT @NumSerie = NumSerie FROM TSeriesFact WHERE Descripcion = 'PMF'
+SELECT @Credito = NumEmpresa FROM TEmpresas WHERE Siglas = 'PMFCRE'
+SET @Fecha = getdate()
+INSERT INTO TFacturas (NumFactura, NumSerie, NumEmpresa, NumUsuario, Fecha_Emision, Fecha_Real, Concepto, InfoAdicional, Monto, MontoPagado,
+                       TipoPago, NumCtaPago, TipoFactura, IVA, SerieElectronica, SerieE, NumFacturaE, Cancelada, FolioInicial, FolioFinal)
+VALUES (501, @NumSerie, @Credito, 1, @Fecha, @Fecha, 'VALES DE COMBUSTIBLE', '', 600, 0, 1, '', 5, 16, 0, '', 0, 0, 90001, 90006)
+INSERT INTO TArticulosFactura (NumFactura, NumSerie, Descripcion, Volumen, Precio, Monto, IEPS, TotalIEPS, TotalIVA)
+VALUES (501, @NumSerie, 'VALE 100', 6, 100, 600, 0, 0, 82.76)
+SET @Vale = 90001
+WHILE @Vale <= 90006
+BEGIN
+  INSERT INTO TVales (NumFactura, NumSerie, NumVale, EstadoVale, Fecha, TipoVale)
+  VALUES (501, @NumSerie, @Vale, CASE WHEN @Vale <= 90003 THEN 4 WHEN @Vale <= 90005 THEN 5 ELSE 6 END, @Fecha, 11)
+  SET @Vale = @Vale + 1
+END
+GO

@@ -180,3 +180,23 @@ BEGIN
   From TTransaccionesFacturaElectronica T Where T.NumTransaccion = @NumTransaccion
 END
 GO
+-- The electronic-invoice transactions of a time range (estatus_factura_electronica, factFacturas.CargarTransacciones),
+-- newest first: @Operacion '' is every operation (GeneraCFD, CancelaCFD, EnviarCFD); @SoloConError = 1 keeps the
+-- ones the service ended with an error (states 3, 5, 7 and 9, as factFacturas.EsperarRespuesta reads them).
+CREATE PROCEDURE dbo.FE_CargarTransacciones @FechaInicial datetime, @FechaFinal datetime, @Operacion varchar(50), @SoloConError int
+AS
+BEGIN
+  Select T.NumTransaccion, T.Fecha, T.Operacion,
+         Factura = isnull((Select LTrim(RTrim(Descripcion)) From TSeriesFact Where NumSerie = T.NumSerie), '') + LTrim(Str(T.NumFactura)),
+         FacturaE = LTrim(RTrim(T.SerieE)) + LTrim(Str(T.NumFacturaE)), T.Estado, T.Respuesta
+  From TTransaccionesFacturaElectronica T
+  Where T.Fecha Between @FechaInicial and @FechaFinal
+    and (LTrim(RTrim(@Operacion)) = '' or T.Operacion = @Operacion)
+    and (@SoloConError = 0 or T.Estado in (3, 5, 7, 9))
+  Order By T.NumTransaccion Desc
+END
+GO
+-- An invoice's folio is one per series (modifica_facturas refuses a new folio that another invoice of the
+-- series already has: "El No. de Factura Nuevo que quiere asignar ya Existe").
+CREATE UNIQUE INDEX IX_TFacturas_Folio ON dbo.TFacturas (NumSerie, NumFactura)
+GO

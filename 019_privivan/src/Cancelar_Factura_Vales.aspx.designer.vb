@@ -218,7 +218,7 @@ Partial Public Class Cancelar_Factura_Vales
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents BtnCancela As Global.BtnCADISA.BotonEnviar
+    Protected WithEvents BtnCancela As Global.BtnVELLARO.BotonEnviar
 
     '''<summary>
     '''Control BtnSalir.

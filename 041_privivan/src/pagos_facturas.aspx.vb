@@ -238,7 +238,6 @@ Partial Public Class pagos_facturas
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0" + "&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Err.Description)
         End Try
 
-        Fecha = CFecha.Value & " " & Left(CHora.Text, 2) & ":" & Right(CHora.Text, 2)
         Try
             strsql = "Set Dateformat dmy " &
                 "Exec PagoFactura @NumEs, @NumUsuario, @NumSerie, @NumFactura, @MontoAPagar, @Descripcion, @Fecha"

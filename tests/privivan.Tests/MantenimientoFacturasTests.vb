@@ -136,4 +136,47 @@ Public Class MantenimientoFacturasTests
         Assert.Contains("PRUEBA MF CREDITO", c.Html)
     End Sub
 
+    ' Una empresa de crédito nueva con razón social "<Clave> EMPRESA" y dos facturas a crédito de la caja (factura
+    ' rápida, un aceite de $100.00 cada una, en la serie PMF de la caja).
+    Private Shared Function EmpresaConFacturas(ByVal c As Navegador, ByVal Clave As String) As String
+        Dim n = Navegador.Administrador()
+        n.Abrir("/privivan/empresas/alta_empresa.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", Clave & " EMPRESA"}, {"CSiglas", Clave}, {"CEstado", "14"},
+                                                         {"CRFC", "AAA" & New Random().Next(100000, 999999).ToString}, {"CTipoEmpresa", "2"}}, "BtnAceptar")
+        For i = 1 To 2
+            c.Abrir("/privivan/facturacion/listar_empresas_factura.aspx?opcion=4")
+            c.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Clave}}, "BtnBuscar")
+            Dim Fila = Regex.Match(c.Html, Clave & " EMPRESA<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosEmpresa\$ctl\d+)\$ctl01", RegexOptions.Singleline).Groups(1).Value
+            c.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl01"}})
+            Dim Renglon = Regex.Match(c.Html, "name=""(DatosFactura\$ctl\d+)\$CCantidad""").Groups(1).Value
+            Dim Aceite = Regex.Match(c.Html, "<option[^>]*value=""([^""]+)"">ACEITE<").Groups(1).Value
+            c.Enviar(New Dictionary(Of String, String) From {{Renglon & "$CCantidad", "1"}, {Renglon & "$CProducto", Aceite}}, Renglon & "$BtnAgregar")
+            c.Enviar(New Dictionary(Of String, String) From {{"CMonto", "0"}}, "BtnRealizarFactura")
+        Next
+        c.Abrir("/privivan/facturacion/pagosfacturas/pagos_facturas.aspx")
+        c.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Clave}}, "BtnBuscar")
+        Return c.Html
+    End Function
+
+    ' Pagos a varias facturas (menú Aplicar Pagos): $150.00 de dos facturas de $100.00 pagan la primera completa y
+    ' la segunda en parte, con la fecha del pago; si se cambian las casillas sin recalcular no se paga; lo que pasa
+    ' del adeudo queda como pago a la cuenta.
+    <Fact>
+    Public Sub PagosAVariasFacturas()
+        Dim c = Caja(), Clave = "PM" & Guid.NewGuid.ToString("N").Substring(0, 6).ToUpper
+        Assert.Contains("/privivan/facturacion/pagosfacturas/pagos_facturas.aspx", Navegador.Administrador().Abrir("/privivan/selvoto_operacion.aspx"))
+        Dim Folios = Regex.Matches(EmpresaConFacturas(c, Clave), ">PMF(\d+)<").Cast(Of Match).Select(Function(m) m.Groups(1).Value).ToList
+        Assert.Equal(2, Folios.Count)
+        c.Enviar(New Dictionary(Of String, String) From {{"CMonto", "150"}}, "BtnBuscarPorMonto")
+        Assert.Matches(">PMF" & Folios(1) & "<(?:(?!</tr>).)*>50\.00</td>", c.Html)
+        c.Enviar(New Dictionary(Of String, String) From {{"DatosFacturasPorPagos$ctl03$ChkPagar", ""}}, "BtnPagarEstasFacturas")
+        Assert.Contains("Debe de Recalcular", c.Html)
+        c.Enviar(New Dictionary(Of String, String) From {{"CMonto", "250"}}, "BtnBuscarPorMonto")
+        Dim Ayer = Now.AddDays(-1).ToString("dd/MM/yyyy")
+        c.Enviar(New Dictionary(Of String, String) From {{"CDescripcion2", "DEPOSITO"}, {"CFecha2", Ayer}, {"CHora2", "0930"}}, "BtnPagarEstasFacturas")
+        Assert.Contains("Pago Facturas: PMF" & Folios(0) & ", PMF" & Folios(1) & ", Monto:200 Pago Cuenta:50", c.Html)
+        c.Abrir(Ruta & "factura.aspx?" & Liga(c, CInt(Folios(1))))
+        Assert.Matches(Ayer & " 09:30[^<]*</td><td>PM DEPOSITO</td><td>\$100\.00<", c.Html)
+    End Sub
+
 End Class
