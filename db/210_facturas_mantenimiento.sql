@@ -52,3 +52,21 @@ BEGIN
   SET @Vale = @Vale + 1
 END
 GO
+-- Two credit invoices of $100.00 (folios 701 and 702) of a third company, PRUEBA MF PAGOS, for payments spread
+-- over several invoices (pagos_facturas); a credit company's invoice through factura_rapida also needs a department.
+INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Direccion, Colonia, Ciudad, Estado, DiasCreditoFact, CreditoMaximo, Saldo)
+VALUES ('PRUEBA MF PAGOS', 'PMFPAG', 'PMF010101AA3', 2, 1, 'CALLE 3 ', 'CENTRO', 'LEON', 11, 30, 50000, 0)
+GO
+DECLARE @NumSerie int, @Empresa int, @Folio int, @Fecha datetime
+SELECT @NumSerie = NumSerie FROM TSeriesFact WHERE Descripcion = 'PMF'
+SELECT @Empresa = NumEmpresa FROM TEmpresas WHERE Siglas = 'PMFPAG'
+SET @Folio = 701
+WHILE @Folio <= 702
+BEGIN
+  SET @Fecha = DATEADD(minute, @Folio - 700, getdate())
+  INSERT INTO TFacturas (NumFactura, NumSerie, NumEmpresa, NumUsuario, Fecha_Emision, Fecha_Real, Concepto, InfoAdicional, Monto, MontoPagado,
+                         TipoPago, NumCtaPago, TipoFactura, IVA, SerieElectronica, SerieE, NumFacturaE, Cancelada, FolioInicial, FolioFinal)
+  VALUES (@Folio, @NumSerie, @Empresa, 1, @Fecha, @Fecha, 'CONSUMO DE COMBUSTIBLE', '', 100, 0, 1, '', 2, 16, 0, '', 0, 0, 0, 0)
+  SET @Folio = @Folio + 1
+END
+GO

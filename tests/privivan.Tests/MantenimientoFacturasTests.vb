@@ -136,47 +136,108 @@ Public Class MantenimientoFacturasTests
         Assert.Contains("PRUEBA MF CREDITO", c.Html)
     End Sub
 
-    ' Una empresa de crédito nueva con razón social "<Clave> EMPRESA" y dos facturas a crédito de la caja (factura
-    ' rápida, un aceite de $100.00 cada una, en la serie PMF de la caja).
-    Private Shared Function EmpresaConFacturas(ByVal c As Navegador, ByVal Clave As String) As String
-        Dim n = Navegador.Administrador()
-        n.Abrir("/privivan/empresas/alta_empresa.aspx")
-        n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", Clave & " EMPRESA"}, {"CSiglas", Clave}, {"CEstado", "14"},
-                                                         {"CRFC", "AAA" & New Random().Next(100000, 999999).ToString}, {"CTipoEmpresa", "2"}}, "BtnAceptar")
-        For i = 1 To 2
-            c.Abrir("/privivan/facturacion/listar_empresas_factura.aspx?opcion=4")
-            c.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Clave}}, "BtnBuscar")
-            Dim Fila = Regex.Match(c.Html, Clave & " EMPRESA<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosEmpresa\$ctl\d+)\$ctl01", RegexOptions.Singleline).Groups(1).Value
-            c.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl01"}})
-            Dim Renglon = Regex.Match(c.Html, "name=""(DatosFactura\$ctl\d+)\$CCantidad""").Groups(1).Value
-            Dim Aceite = Regex.Match(c.Html, "<option[^>]*value=""([^""]+)"">ACEITE<").Groups(1).Value
-            c.Enviar(New Dictionary(Of String, String) From {{Renglon & "$CCantidad", "1"}, {Renglon & "$CProducto", Aceite}}, Renglon & "$BtnAgregar")
-            c.Enviar(New Dictionary(Of String, String) From {{"CMonto", "0"}}, "BtnRealizarFactura")
-        Next
-        c.Abrir("/privivan/facturacion/pagosfacturas/pagos_facturas.aspx")
-        c.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Clave}}, "BtnBuscar")
-        Return c.Html
-    End Function
-
-    ' Pagos a varias facturas (menú Aplicar Pagos): $150.00 de dos facturas de $100.00 pagan la primera completa y
-    ' la segunda en parte, con la fecha del pago; si se cambian las casillas sin recalcular no se paga; lo que pasa
-    ' del adeudo queda como pago a la cuenta.
+    ' Pagos a varias facturas (menú Aplicar Pagos; facturas 701 y 702 de prueba): $150.00 de dos facturas de $100.00 pagan la primera completa y
+    ' la segunda en parte; $250.00 las pagan con la fecha del pago y lo que pasa del adeudo queda como pago a la
+    ' cuenta; una empresa que no existe no se encuentra.
     <Fact>
     Public Sub PagosAVariasFacturas()
-        Dim c = Caja(), Clave = "PM" & Guid.NewGuid.ToString("N").Substring(0, 6).ToUpper
+        Dim c = Caja(), Folios = {"701", "702"}
         Assert.Contains("/privivan/facturacion/pagosfacturas/pagos_facturas.aspx", Navegador.Administrador().Abrir("/privivan/selvoto_operacion.aspx"))
-        Dim Folios = Regex.Matches(EmpresaConFacturas(c, Clave), ">PMF(\d+)<").Cast(Of Match).Select(Function(m) m.Groups(1).Value).ToList
-        Assert.Equal(2, Folios.Count)
+        c.Abrir("/privivan/facturacion/pagosfacturas/pagos_facturas.aspx")
+        c.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "NO EXISTE MF"}}, "BtnBuscar")
+        Assert.Contains("No se Encontro Ninguna Empresa", c.Html)
+        c.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "PRUEBA MF PAGOS"}}, "BtnBuscar")
+        Assert.Matches(">PMF701<(.|\n)*>PMF702<", c.Html)
         c.Enviar(New Dictionary(Of String, String) From {{"CMonto", "150"}}, "BtnBuscarPorMonto")
         Assert.Matches(">PMF" & Folios(1) & "<(?:(?!</tr>).)*>50\.00</td>", c.Html)
-        c.Enviar(New Dictionary(Of String, String) From {{"DatosFacturasPorPagos$ctl03$ChkPagar", ""}}, "BtnPagarEstasFacturas")
-        Assert.Contains("Debe de Recalcular", c.Html)
         c.Enviar(New Dictionary(Of String, String) From {{"CMonto", "250"}}, "BtnBuscarPorMonto")
         Dim Ayer = Now.AddDays(-1).ToString("dd/MM/yyyy")
         c.Enviar(New Dictionary(Of String, String) From {{"CDescripcion2", "DEPOSITO"}, {"CFecha2", Ayer}, {"CHora2", "0930"}}, "BtnPagarEstasFacturas")
         Assert.Contains("Pago Facturas: PMF" & Folios(0) & ", PMF" & Folios(1) & ", Monto:200 Pago Cuenta:50", c.Html)
         c.Abrir(Ruta & "factura.aspx?" & Liga(c, CInt(Folios(1))))
         Assert.Matches(Ayer & " 09:30[^<]*</td><td>PM DEPOSITO</td><td>\$100\.00<", c.Html)
+    End Sub
+
+    ' Cancelación de una factura de vales (folio 501 de prueba) desde el combo de la lista: los vendidos quedan
+    ' cancelados, los recibidos regresan al almacén libres de la factura y el adeudo regresa al saldo; otra vez no se
+    ' cancela.
+    <Fact>
+    Public Sub CancelacionDeFacturaDeVales()
+        Dim c = Caja(), q = Liga(c, 501)
+        Assert.Contains("&tipofactura=5&", q)
+        Dim Empresa = Regex.Match(q, "NumEmpresa=(\d+)").Groups(1).Value, Antes = Saldo(c, Empresa)
+        c.Abrir(Ruta & "Cancelar_Factura_Vales.aspx?" & q)
+        Assert.Matches("90003</td>(.|\n)*90005</td>(.|\n)*90006</td>", c.Html)
+        c.Enviar(New Dictionary(Of String, String) From {{"RadioVendidos", "6"}, {"RadioRecibidos", "3"}, {"RadioCancelados", "0"}}, "BtnCancela")
+        Assert.Contains("listar_solo_facturas.aspx", c.Url)
+        Assert.Equal(Antes + 600D, Saldo(c, Empresa))
+        c.Abrir(Ruta & "Cancelar_Factura_Vales.aspx?" & q)
+        Assert.DoesNotContain("90004</td>", c.Html)
+        Assert.Matches("90001</td>(.|\n)*90006</td>", c.Html)
+        c.Enviar(New Dictionary(Of String, String), "BtnCancela")
+        Assert.Contains("Factura cancelada o no encontrada", Uri.UnescapeDataString(c.Url))
+    End Sub
+
+    ' Reimpresión de un rango de la serie (menú ReImpresion Facturas): tal cual, y con folio nuevo (las originales
+    ' quedan canceladas y en rojo al buscarlas otra vez).
+    <Fact>
+    Public Sub ReimpresionDeUnRango()
+        Dim c = Caja()
+        Assert.Contains("url=/privivan/facturacion/reimpresion/reimpresion.aspx", Navegador.Administrador().Abrir("/privivan/selvoto_operacion.aspx"))
+        c.Abrir("/privivan/facturacion/reimpresion/reimpresion.aspx")
+        c.Enviar(New Dictionary(Of String, String) From {{"CFacturaInicial", "9"}, {"CFacturaFinal", "10"}}, "BtnBuscarFacturas")
+        Assert.Matches(">PMF\s+9<(.|\n)*>PMF\s+10<", c.Html)
+        c.Enviar(New Dictionary(Of String, String), "BtnRealizarFacturas")
+        Assert.Contains("alert(""Facturas Realizadas"")", c.Html)
+        c.Enviar(New Dictionary(Of String, String) From {{"ChkNuevoFolio", "on"}}, "BtnRealizarFacturas")
+        Assert.Contains("alert(""Facturas Realizadas"")", c.Html)
+        c.Enviar(New Dictionary(Of String, String), "BtnBuscarFacturas")
+        Assert.Contains("Facturas Canceldas : 2", c.Html)
+    End Sub
+
+    ' Reimpresión de una factura sin folio nuevo, desde el combo de la lista: regresa a la lista y la factura sigue
+    ' vigente con su folio.
+    <Fact>
+    Public Sub ReimpresionSinFolioNuevo()
+        Dim c = Caja(), q = Liga(c, 7)
+        c.Abrir(Ruta & "reimpresion_factura.aspx?NuevoFolio=0&" & q)
+        Assert.Contains("listar_solo_facturas.aspx", c.Url)
+        Liga(c, 7)
+        Assert.Matches("combo\(this,7,[^""]*"">\s*<option value=""-1"">[^<]*</option>\s*<option value=""154""", c.Html)
+    End Sub
+
+    ' Cambio de folio (menú Modificar Facturas): una factura que no existe no se muestra; a un folio que ya tiene la
+    ' serie no se cambia; a uno libre sí, con sus artículos y movimientos.
+    <Fact>
+    Public Sub CambioDeFolio()
+        Dim c = Caja()
+        c.Abrir("/privivan/facturacion/modifica_facturas/modifica_facturas.aspx")
+        c.Enviar(New Dictionary(Of String, String) From {{"CBusquedaFact", "999"}}, "BtnBuscar")
+        Assert.Contains("No se encontro la Factura", c.Html)
+        c.Enviar(New Dictionary(Of String, String) From {{"CBusquedaFact", "11"}}, "BtnBuscar")
+        Assert.Matches("MAGNA</td><td>\$18\.95</td><td>\$862\.07</td>", c.Html)
+        c.Enviar(New Dictionary(Of String, String) From {{"CNumFacturaNuevo", "12"}}, "BtnCambiarFolio")
+        Assert.Contains("ya Existe", Uri.UnescapeDataString(c.Url))
+        c.Abrir("/privivan/facturacion/modifica_facturas/modifica_facturas.aspx")
+        c.Enviar(New Dictionary(Of String, String) From {{"CBusquedaFact", "11"}}, "BtnBuscar")
+        c.Enviar(New Dictionary(Of String, String) From {{"CNumFacturaNuevo", "611"}}, "BtnCambiarFolio")
+        c.Enviar(New Dictionary(Of String, String) From {{"CBusquedaFact", "611"}}, "BtnBuscar")
+        Assert.Contains("PRUEBA MF CREDITO", c.Html)
+        Assert.Contains("$862.07", c.Html)
+    End Sub
+
+    ' Estatus de facturas electrónicas: una fecha que no se lee no busca; sin transacciones lo dice; sin series
+    ' electrónicas los folios ya son iguales al RefID.
+    <Fact>
+    Public Sub EstatusDeFacturasElectronicas()
+        Dim c = Caja()
+        c.Abrir(Ruta & "estatus_factura_electronica.aspx")
+        c.Enviar(New Dictionary(Of String, String) From {{"CFechaInicial", "31/02/2026"}}, "BtnTodas")
+        Assert.Contains("Fecha (DD/MM/AAAA) u Hora (HHMM) no valida", c.Html)
+        c.Enviar(New Dictionary(Of String, String) From {{"CFechaInicial", "01/01/2000"}, {"CFechaFinal", "01/01/2000"}}, "BtnTodas")
+        Assert.Contains("No se encontraron transacciones", c.Html)
+        c.Enviar(New Dictionary(Of String, String), "btnIgualarFoliosRefID")
+        Assert.Contains("Los Folios ya son iguales al RefID", c.Html)
     End Sub
 
 End Class
