@@ -67,4 +67,25 @@ Public Class VentasTests
         Assert.DoesNotContain("POSICION 2", n.Html)
     End Sub
 
+    ' La empresa 1600 del portal (db/216_remoto.sql) entra con su RFC y su código y, desde kilometraje_remoto
+    ' (LinkManual), captura el odómetro de su vehículo R16-001: el movimiento 14 y la venta 1601 lo llevan.
+    <Fact>
+    Public Sub CapturaManualDeKilometraje()
+        Dim n As New Navegador
+        n.Abrir("/privivan/remoto/selvoto_remoto.aspx?nada=0&Bandera=1")
+        n.Enviar(New Dictionary(Of String, String) From {{"CRFC", "TRE160101AB1"}, {"CCodAccesoRem", "R16CLAVE"}})
+        n.Abrir("/privivan/remoto/kilometrajeremoto/kilometraje_remoto.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "LinkManual"}})
+        Assert.Contains("kilometraje_manual.aspx", n.Url)
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "NOEXISTE"}}, "BtnBuscar")
+        Assert.Contains("No se Encontro Ninguna Vehiculo", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "R16-001"}}, "BtnBuscar")
+        Assert.Contains(">CAMION UNO<", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CVolumen", "40"}, {"CKilometraje", "150200"}, {"CDescripcion", "CARGA"}}, "BtnAceptar")
+        Assert.Contains("Captura Kilometraje: CAMION UNO, Kilometraje:150200", n.Html)
+        n.Abrir("/privivan/remoto/kilometrajeremoto/kilometraje_remoto.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusquedaMov", "1601"}}, "BtnBuscar")
+        Assert.Contains("value=""150200", n.Html)
+    End Sub
+
 End Class

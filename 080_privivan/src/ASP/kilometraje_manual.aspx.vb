@@ -17,43 +17,6 @@ Public Class gasolinera_operacion_kilometraje_kilometraje_manual_aspx
     Private Shared __stringResource As Object
     Private Shared __fileDependencies As Object
 
-    Protected WithEvents Titulo As Label
-    Protected WithEvents Avance As HtmlInputHidden
-    Protected WithEvents submi As HtmlInputHidden
-    Protected WithEvents CNumEmpresa As TextBox
-    Protected WithEvents LUsuario As Label
-    Protected WithEvents CBusqueda As TextBox
-    Protected WithEvents BtnBuscar As Button
-    Protected WithEvents PanelBusqueda As Panel
-    Protected WithEvents DatosVehiculos As DataGrid
-    Protected WithEvents PanelEmpresas As Panel
-    Protected WithEvents LDescripcion As Label
-    Protected WithEvents LPlacas As Label
-    Protected WithEvents LEstadoOper As Label
-    Protected WithEvents NumVehiculo As TextBox
-    Protected WithEvents PanelEmpresa As Panel
-    Protected WithEvents CVolumen As TextBox
-    Protected WithEvents VPrecioProductoB As RequiredFieldValidator
-    Protected WithEvents REPrecioProductoB As RangeValidator
-    Protected WithEvents CDescripcion As TextBox
-    Protected WithEvents RRazonSocial As RequiredFieldValidator
-    Protected WithEvents VRazonSocial As RegularExpressionValidator
-    Protected WithEvents LKilometraje As Label
-    Protected WithEvents CKilometraje As TextBox
-    Protected WithEvents Requiredfieldvalidator1 As RequiredFieldValidator
-    Protected WithEvents Rangevalidator1 As RangeValidator
-    Protected WithEvents CFecha As HtmlInputText
-    Protected WithEvents CHora As TextBox
-    Protected WithEvents VFechaCaducidad As RequiredFieldValidator
-    Protected WithEvents VHoraDeEjecucion As RequiredFieldValidator
-    Protected WithEvents REHora As RangeValidator
-    Protected WithEvents BtnAceptar As Button
-    Protected WithEvents BtnCancelar As Button
-    Protected WithEvents PanelMovimiento As Panel
-    Protected WithEvents LUltimoMovimiento As Label
-    Protected WithEvents forma As HtmlForm
-    Protected WithEvents Cuerpo As HtmlGenericControl
-
     <System.Diagnostics.DebuggerNonUserCode()>
     Public Sub New()
         Me.AppRelativeVirtualPath = "~/gasolinera/operacion/kilometraje/kilometraje_manual.aspx"
