@@ -61,6 +61,7 @@ Partial Public Class movimientos_visual
         If Not Page.IsPostBack Then
             Dim Sql As String = ""
             Sql = " if exists (select * from dbo.sysobjects where id = object_id(N'[dbo].[TMovsConsulta]') and OBJECTPROPERTY(id, N'IsUserTable') = 1) drop table [dbo].[TMovsConsulta] Select Top 8 NumMov, NumMovFact, NumPosCarga, SecDespacho, Volumen, Monto, Fecha, FechaFact, TipoMov, NumEmpresa, NumVehiculo, NumConductor, NumDespachador, NumUsuario, NumFactura, NumSerie, Producto, FechaIni, Precio, NumCentro into dbo.TMovsConsulta From TMovs Order By Fecha Desc  "
+            Session("Sql") = Sql
             DoDataBind(Sql)
             fc_1211920461.Value = Fechas.FormatoFecha(Now(), "ymd")
             fc_1211920532.Value = Fechas.FormatoFecha(Now(), "ymd")
@@ -1583,6 +1584,7 @@ Partial Public Class movimientos_visual
         Dim Sql As String = ""
 
         Sql = " if exists (select * from dbo.sysobjects where id = object_id(N'[dbo].[TMovsConsulta]') and OBJECTPROPERTY(id, N'IsUserTable') = 1) drop table [dbo].[TMovsConsulta] " & _
+              "Set Dateformat dmy " & _
               "Select Top " & CInt(Trim(CNumPaginas.SelectedItem.Value)).ToString & " NumMov, NumMovFact, NumPosCarga, SecDespacho, Volumen, Monto, Fecha, FechaFact, TipoMov, " & _
               "NumEmpresa, NumCentro, NumVehiculo, NumConductor, NumDespachador, NumUsuario, " & _
               "NumFactura, NumSerie, FechaIni, Precio, Producto into dbo.TMovsConsulta From TMovs " & _

@@ -123,6 +123,7 @@ If Not Me.Page.IsPostBack Then
           "From TMovs " & _
           "Order By NumMov Desc "
 
+    Session("Sql") = Sql
     DoDataBind(Sql)
 End If
 End Sub

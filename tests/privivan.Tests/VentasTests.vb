@@ -88,4 +88,29 @@ Public Class VentasTests
         Assert.Contains("value=""150200", n.Html)
     End Sub
 
+    ' Últimos movimientos (selvoto_movimientos): la venta de contado recién hecha encabeza la lista con su detalle.
+    <Fact>
+    Public Sub UltimosMovimientos()
+        Dim n = Navegador.Administrador()
+        VenderAceite(n, "3")
+        n.Abrir("/privivan/gasolinera/consultas/movimientos/selvoto_movimientos.aspx")
+        Assert.Matches("id='T0'.*?ACEITE.*?Volumen.*?3\.00.*?Despachador.*?DESP1", n.Html)
+    End Sub
+
+    ' Monitor de movimientos (movimientos_visual): la búsqueda avanzada de hoy por tipo 2 da la venta de contado
+    ' con su detalle; con unas siglas que no existen no da ninguno.
+    <Fact>
+    Public Sub MonitorDeMovimientosConBusquedaAvanzada()
+        Dim n = Navegador.Administrador()
+        VenderAceite(n, "4")
+        n.Abrir("/privivan/gasolinera/consultas/movimientos/movimientos_visual.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "BtnBusquedaAvanzada"}})
+        Dim Busqueda = n.Html
+        n.Enviar(New Dictionary(Of String, String) From {{"CHoraInicial", "0000"}, {"CHoraFinal", "2359"}, {"DropTipoMov", "2"}}, "btnAceptar")
+        Assert.Matches("id='T0'.*?VENTA CONTADO.*?Volumen</td><td align='right'>4\.00<.*?\$340\.00", n.Html)
+        n.Html = Busqueda
+        n.Enviar(New Dictionary(Of String, String) From {{"CHoraInicial", "0000"}, {"CHoraFinal", "2359"}, {"CSiglas", "NOEXISTE"}}, "btnAceptar")
+        Assert.DoesNotContain("id='T0'", n.Html)
+    End Sub
+
 End Class
