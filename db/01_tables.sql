@@ -460,7 +460,7 @@ GO
 CREATE TABLE dbo.TImpresionesPend (
   NumEs int DEFAULT 0,
   NumImpresora int DEFAULT 0,
-  NumMov int DEFAULT 0,
+  NumMov int DEFAULT 0 PRIMARY KEY,
   Monto money DEFAULT 0
 )
 GO

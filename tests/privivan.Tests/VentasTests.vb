@@ -113,4 +113,20 @@ Public Class VentasTests
         Assert.DoesNotContain("id='T0'", n.Html)
     End Sub
 
+    ' Reimpresión de tickets: la venta recién hecha se manda a la cola de la impresora de su posición
+    ' (TImpresionesPend); mandarla otra vez dice que ya está en la cola.
+    <Fact>
+    Public Sub ReimpresionDeTicketALaCola()
+        Dim n = Navegador.Administrador()
+        VenderAceite(n, "1")
+        Dim Folio = UltimaNota(n)
+        n.Abrir("/privivan/gasolinera/operacion/reimpresion_tickets/reimpresion_tickets.aspx")
+        n.Enviar(New Dictionary(Of String, String), "BtnTodas")
+        Dim Imp = Regex.Match(n.Html, "(DatosTickets\$ctl\d+\$ctl00)&#39;,&#39;&#39;\)"">Imp</a></td><td align=""center"">" & Folio & "<").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Imp}})
+        Assert.Contains("El Movimiento " & Folio & " de $85.00 se envio a Impresion", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Imp}})
+        Assert.Contains("El Movimiento " & Folio & " de $85.00 ya esta en la cola de Impresion", n.Html)
+    End Sub
+
 End Class
