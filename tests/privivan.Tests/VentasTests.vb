@@ -1,3 +1,5 @@
+Imports System.Diagnostics
+Imports System.IO
 Imports System.Text.RegularExpressions
 Imports Xunit
 
@@ -127,6 +129,35 @@ Public Class VentasTests
         Assert.Contains("El Movimiento " & Folio & " de $85.00 se envio a Impresion", n.Html)
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Imp}})
         Assert.Contains("El Movimiento " & Folio & " de $85.00 ya esta en la cola de Impresion", n.Html)
+    End Sub
+
+    ' Reporte de lo capturado hoy en ventas basadas en ticket: la nota de contado se carga a la empresa de un
+    ' centro (el de stubs/centro en 127.0.0.1:8735, al que apunta su IPClientes) y el reporte del usuario la lista.
+    <Fact>
+    Public Sub ReporteDeTicketsCapturadosHoy()
+        Dim Raiz = AppContext.BaseDirectory
+        Do Until File.Exists(Path.Combine(Raiz, "privivan.sln")) : Raiz = Path.GetDirectoryName(Raiz.TrimEnd("/"c)) : Loop
+        Dim Centro = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/centro/bin/Debug/net10.0/centro.dll") & """ 8735 """ &
+                                   Path.Combine(Path.GetTempPath(), "centro-" & Guid.NewGuid.ToString("N")) & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Try
+            Centro.StandardOutput.ReadLine()
+            Dim n = Navegador.Administrador(), Sig = "T" & Guid.NewGuid.ToString("N").Substring(0, 7).ToUpper, Numero = New Random().Next(100, 30000).ToString
+            n.Abrir("/privivan/empresas/alta_empresa.aspx")
+            n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", "Empresa " & Sig}, {"CSiglas", Sig}, {"CRFC", "R" & Sig & "01"}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", "2"}}, "BtnAceptar")
+            n.Abrir("/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx")
+            Dim Empresa = Regex.Match(n.Html, "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
+            n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "CENTRO " & Sig}, {"CNumCentro", Numero}, {"CIP", "127.0.0.1"}, {"CPuerto", "8735"},
+                     {"CIpClientes", "127.0.0.1:8735"}, {"CNumEmpresa", Empresa}, {"CIPPrincipal", "127.0.0.1"}, {"CPrioridad", "1"}}, "BtnAceptar")
+            VenderAceite(n, "1")
+            Dim Folio = UltimaNota(n)
+            n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets_centro.aspx?NumCentro=" & Numero)
+            n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Folio}}, "BtnBuscarFolio")
+            n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "Ticket " & Folio}}, "BtnAceptar")
+            n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/reporte_capturado_tickets.aspx?NumUsuario=1")
+            Assert.Matches(">" & Folio & "</td>.*?>" & Sig & "</td>.*?>Ticket " & Folio & "</td>.*?>\$85\.00</td>", n.Html)
+        Finally
+            Centro.Kill()
+        End Try
     End Sub
 
 End Class
