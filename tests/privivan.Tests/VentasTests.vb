@@ -23,6 +23,13 @@ Public Class VentasTests
         Return Regex.Match(n.Html, "<tr[^>]*>\s*<td>1</td><td>(\d+)</td>").Groups(1).Value
     End Function
 
+    ' El folio del movimiento más reciente: el primero de los últimos movimientos (selvoto_movimientos), que no
+    ' espera al minuto siguiente como las listas por fecha y hora.
+    Private Shared Function UltimoMovimiento(ByVal n As Navegador) As String
+        n.Abrir("/privivan/gasolinera/consultas/movimientos/selvoto_movimientos.aspx")
+        Return Regex.Match(n.Html, "lblImg_0"".*?</td><td>\d+</td><td>(\d+)</td>").Groups(1).Value
+    End Function
+
     <Fact>
     Public Sub VentaManualDeContadoYExistencia()
         Dim n = Navegador.Administrador()
@@ -121,27 +128,33 @@ Public Class VentasTests
     Public Sub ReimpresionDeTicketALaCola()
         Dim n = Navegador.Administrador()
         VenderAceite(n, "1")
-        Dim Folio = UltimaNota(n)
+        Dim Folio = UltimoMovimiento(n)
         n.Abrir("/privivan/gasolinera/operacion/reimpresion_tickets/reimpresion_tickets.aspx")
         n.Enviar(New Dictionary(Of String, String), "BtnTodas")
-        Dim Imp = Regex.Match(n.Html, "(DatosTickets\$ctl\d+\$ctl00)&#39;,&#39;&#39;\)"">Imp</a></td><td align=""center"">" & Folio & "<").Groups(1).Value
+        Dim Imp As String, Pagina = 1
+        Do  ' la venta puede estar en otra página de la lista (la ordena por minuto)
+            Imp = Regex.Match(n.Html, "(DatosTickets\$ctl\d+\$ctl00)&#39;,&#39;&#39;\)"">Imp</a></td><td align=""center"">" & Folio & "<").Groups(1).Value
+            Pagina += 1
+            Dim Siguiente = Regex.Match(n.Html, "(DatosTickets\$ctl\d+\$ctl\d+)&#39;,&#39;&#39;\)"">" & Pagina & "<").Groups(1).Value
+            If Imp <> "" OrElse Siguiente = "" Then Exit Do
+            n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Siguiente}})
+        Loop
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Imp}})
         Assert.Contains("El Movimiento " & Folio & " de $85.00 se envio a Impresion", n.Html)
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Imp}})
         Assert.Contains("El Movimiento " & Folio & " de $85.00 ya esta en la cola de Impresion", n.Html)
     End Sub
 
-    ' Reporte de lo capturado hoy en ventas basadas en ticket: la nota de contado se carga a la empresa de un
-    ' centro (el de stubs/centro en 127.0.0.1:8735, al que apunta su IPClientes) y el reporte del usuario la lista.
-    <Fact>
-    Public Sub ReporteDeTicketsCapturadosHoy()
+    ' Carga una nota de contado nueva a la empresa de un centro nuevo (ventas_basadas_tickets_centro, con el centro de
+    ' stubs/centro en 127.0.0.1:8735, al que apunta su IPClientes); devuelve el folio de la nota y las siglas.
+    Private Shared Function TicketACentro(ByVal n As Navegador) As String()
         Dim Raiz = AppContext.BaseDirectory
         Do Until File.Exists(Path.Combine(Raiz, "privivan.sln")) : Raiz = Path.GetDirectoryName(Raiz.TrimEnd("/"c)) : Loop
         Dim Centro = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/centro/bin/Debug/net10.0/centro.dll") & """ 8735 """ &
                                    Path.Combine(Path.GetTempPath(), "centro-" & Guid.NewGuid.ToString("N")) & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Try
             Centro.StandardOutput.ReadLine()
-            Dim n = Navegador.Administrador(), Sig = "T" & Guid.NewGuid.ToString("N").Substring(0, 7).ToUpper, Numero = New Random().Next(100, 30000).ToString
+            Dim Sig = "T" & Guid.NewGuid.ToString("N").Substring(0, 7).ToUpper, Numero = New Random().Next(100, 30000).ToString
             n.Abrir("/privivan/empresas/alta_empresa.aspx")
             n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", "Empresa " & Sig}, {"CSiglas", Sig}, {"CRFC", "R" & Sig & "01"}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", "2"}}, "BtnAceptar")
             n.Abrir("/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx")
@@ -149,15 +162,42 @@ Public Class VentasTests
             n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "CENTRO " & Sig}, {"CNumCentro", Numero}, {"CIP", "127.0.0.1"}, {"CPuerto", "8735"},
                      {"CIpClientes", "127.0.0.1:8735"}, {"CNumEmpresa", Empresa}, {"CIPPrincipal", "127.0.0.1"}, {"CPrioridad", "1"}}, "BtnAceptar")
             VenderAceite(n, "1")
-            Dim Folio = UltimaNota(n)
+            Dim Folio = UltimoMovimiento(n)
             n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets_centro.aspx?NumCentro=" & Numero)
             n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Folio}}, "BtnBuscarFolio")
             n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "Ticket " & Folio}}, "BtnAceptar")
-            n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/reporte_capturado_tickets.aspx?NumUsuario=1")
-            Assert.Matches(">" & Folio & "</td>.*?>" & Sig & "</td>.*?>Ticket " & Folio & "</td>.*?>\$85\.00</td>", n.Html)
+            Return {Folio, Sig}
         Finally
             Centro.Kill()
         End Try
+    End Function
+
+    ' Reporte de lo capturado hoy en ventas basadas en ticket: lista la nota cargada a la empresa del centro.
+    <Fact>
+    Public Sub ReporteDeTicketsCapturadosHoy()
+        Dim n = Navegador.Administrador(), Ticket = TicketACentro(n)
+        n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/reporte_capturado_tickets.aspx?NumUsuario=1")
+        Assert.Matches(">" & Ticket(0) & "</td>.*?>" & Ticket(1) & "</td>.*?>Ticket " & Ticket(0) & "</td>.*?>\$85\.00</td>", n.Html)
+    End Sub
+
+    ' Movimiento por folio del centro: el centro da su folio a la venta cargada a él (actualizar_folio_CR, la llamada
+    ' del centro) y movimiento_centro la muestra por ese folio (la empresa y el saldo); un folio que no existe, no.
+    <Fact>
+    Public Sub MovimientoPorFolioDelCentro()
+        Dim n = Navegador.Administrador(), Ticket = TicketACentro(n), FolioCR = New Random().Next(100000, 900000).ToString
+        Assert.Contains("OK", n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/actualizar_folio_CR.aspx?FolioCR=" & FolioCR & "&NumMov=" & Ticket(0)))
+        n.Abrir("/privivan/gasolinera/consultas/movimientos/movimiento_centro.aspx?NumCentro=0&NumFolioCentro=" & FolioCR)
+        Assert.Matches("(?s)>Empresa " & Ticket(1) & "<.*>-\$85\.00<", n.Html)
+        Assert.Contains("No se Encontro el Movimiento", n.Abrir("/privivan/gasolinera/consultas/movimientos/movimiento_centro.aspx?NumCentro=0&NumFolioCentro=1"))
+    End Sub
+
+    ' Aviso del centro de si tiene el producto (verificacion_producto_desde_centro_selvoto): lo dice en la página.
+    <Fact>
+    Public Sub VerificacionDeProductoDesdeElCentro()
+        Dim n As New Navegador
+        Const Verificacion As String = "/privivan/gasolinera/operacion/ventascombustibles/verificacion_producto_desde_centro_selvoto.aspx?Codigo=10&CodigoOK="
+        Assert.Contains("El Producto si se Encuentra en el Centro Selvoto", n.Abrir(Verificacion & "1"))
+        Assert.Contains("El Producto NO se Encuentra dado de alta en el Centro Selvoto", n.Abrir(Verificacion & "0"))
     End Sub
 
 End Class
