@@ -1,3 +1,5 @@
+Imports System.Diagnostics
+Imports System.IO
 Imports System.Linq
 Imports System.Text.RegularExpressions
 Imports Xunit
@@ -20,6 +22,13 @@ Public Class VentasTests
         n.Abrir(Notas)
         n.Enviar(New Dictionary(Of String, String), "BtnTodas")
         Return Regex.Matches(n.Html, "<tr[^>]*>\s*<td>1</td><td>(\d+)</td>").Cast(Of Match).Max(Function(m) CInt(m.Groups(1).Value)).ToString
+    End Function
+
+    ' El folio del movimiento más reciente: el primero de los últimos movimientos (selvoto_movimientos), que no
+    ' espera al minuto siguiente como las listas por fecha y hora.
+    Private Shared Function UltimoMovimiento(ByVal n As Navegador) As String
+        n.Abrir("/privivan/gasolinera/consultas/movimientos/selvoto_movimientos.aspx")
+        Return Regex.Match(n.Html, "lblImg_0"".*?</td><td>\d+</td><td>(\d+)</td>").Groups(1).Value
     End Function
 
     <Fact>
@@ -66,6 +75,130 @@ Public Class VentasTests
         Assert.Contains("Debe Asignar una Cantidad", n.Html)
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosPosCarga$ctl02$ctl00"}, {"DatosPosCarga$ctl02$Cantidad", "200"}})
         Assert.DoesNotContain("POSICION 2", n.Html)
+    End Sub
+
+    ' La empresa 1600 del portal (db/216_remoto.sql) entra con su RFC y su código y, desde kilometraje_remoto
+    ' (LinkManual), captura el odómetro de su vehículo R16-001: el movimiento 14 y la venta 1601 lo llevan.
+    <Fact>
+    Public Sub CapturaManualDeKilometraje()
+        Dim n As New Navegador
+        n.Abrir("/privivan/remoto/selvoto_remoto.aspx?nada=0&Bandera=1")
+        n.Enviar(New Dictionary(Of String, String) From {{"CRFC", "TRE160101AB1"}, {"CCodAccesoRem", "R16CLAVE"}})
+        n.Abrir("/privivan/remoto/kilometrajeremoto/kilometraje_remoto.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "LinkManual"}})
+        Assert.Contains("kilometraje_manual.aspx", n.Url)
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "NOEXISTE"}}, "BtnBuscar")
+        Assert.Contains("No se Encontro Ninguna Vehiculo", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "R16-001"}}, "BtnBuscar")
+        Assert.Contains(">CAMION UNO<", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CVolumen", "40"}, {"CKilometraje", "150200"}, {"CDescripcion", "CARGA"}}, "BtnAceptar")
+        Assert.Contains("Captura Kilometraje: CAMION UNO, Kilometraje:150200", n.Html)
+        n.Abrir("/privivan/remoto/kilometrajeremoto/kilometraje_remoto.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusquedaMov", "1601"}}, "BtnBuscar")
+        Assert.Contains("value=""150200", n.Html)
+    End Sub
+
+    ' Últimos movimientos (selvoto_movimientos): la venta de contado recién hecha encabeza la lista con su detalle.
+    <Fact>
+    Public Sub UltimosMovimientos()
+        Dim n = Navegador.Administrador()
+        VenderAceite(n, "3")
+        n.Abrir("/privivan/gasolinera/consultas/movimientos/selvoto_movimientos.aspx")
+        Assert.Matches("id='T0'.*?ACEITE.*?Volumen.*?3\.00.*?Despachador.*?DESP1", n.Html)
+    End Sub
+
+    ' Monitor de movimientos (movimientos_visual): la búsqueda avanzada de hoy por tipo 2 da la venta de contado
+    ' con su detalle; con unas siglas que no existen no da ninguno.
+    <Fact>
+    Public Sub MonitorDeMovimientosConBusquedaAvanzada()
+        Dim n = Navegador.Administrador()
+        VenderAceite(n, "4")
+        n.Abrir("/privivan/gasolinera/consultas/movimientos/movimientos_visual.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "BtnBusquedaAvanzada"}})
+        Dim Busqueda = n.Html
+        n.Enviar(New Dictionary(Of String, String) From {{"CHoraInicial", "0000"}, {"CHoraFinal", "2359"}, {"DropTipoMov", "2"}}, "btnAceptar")
+        Assert.Matches("id='T0'.*?VENTA CONTADO.*?Volumen</td><td align='right'>4\.00<.*?\$340\.00", n.Html)
+        n.Html = Busqueda
+        n.Enviar(New Dictionary(Of String, String) From {{"CHoraInicial", "0000"}, {"CHoraFinal", "2359"}, {"CSiglas", "NOEXISTE"}}, "btnAceptar")
+        Assert.DoesNotContain("id='T0'", n.Html)
+    End Sub
+
+    ' Reimpresión de tickets: la venta recién hecha se manda a la cola de la impresora de su posición
+    ' (TImpresionesPend); mandarla otra vez dice que ya está en la cola.
+    <Fact>
+    Public Sub ReimpresionDeTicketALaCola()
+        Dim n = Navegador.Administrador()
+        VenderAceite(n, "1")
+        Dim Folio = UltimoMovimiento(n)
+        n.Abrir("/privivan/gasolinera/operacion/reimpresion_tickets/reimpresion_tickets.aspx")
+        n.Enviar(New Dictionary(Of String, String), "BtnTodas")
+        Dim Imp As String, Pagina = 1
+        Do  ' la venta puede estar en otra página de la lista (la ordena por minuto)
+            Imp = Regex.Match(n.Html, "(DatosTickets\$ctl\d+\$ctl00)&#39;,&#39;&#39;\)"">Imp</a></td><td align=""center"">" & Folio & "<").Groups(1).Value
+            Pagina += 1
+            Dim Siguiente = Regex.Match(n.Html, "(DatosTickets\$ctl\d+\$ctl\d+)&#39;,&#39;&#39;\)"">" & Pagina & "<").Groups(1).Value
+            If Imp <> "" OrElse Siguiente = "" Then Exit Do
+            n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Siguiente}})
+        Loop
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Imp}})
+        Assert.Contains("El Movimiento " & Folio & " de $85.00 se envio a Impresion", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Imp}})
+        Assert.Contains("El Movimiento " & Folio & " de $85.00 ya esta en la cola de Impresion", n.Html)
+    End Sub
+
+    ' Carga una nota de contado nueva a la empresa de un centro nuevo (ventas_basadas_tickets_centro, con el centro de
+    ' stubs/centro en 127.0.0.1:8735, al que apunta su IPClientes); devuelve el folio de la nota y las siglas.
+    Private Shared Function TicketACentro(ByVal n As Navegador) As String()
+        Dim Raiz = AppContext.BaseDirectory
+        Do Until File.Exists(Path.Combine(Raiz, "privivan.sln")) : Raiz = Path.GetDirectoryName(Raiz.TrimEnd("/"c)) : Loop
+        Dim Centro = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/centro/bin/Debug/net10.0/centro.dll") & """ 8735 """ &
+                                   Path.Combine(Path.GetTempPath(), "centro-" & Guid.NewGuid.ToString("N")) & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Try
+            Centro.StandardOutput.ReadLine()
+            Dim Sig = "T" & Guid.NewGuid.ToString("N").Substring(0, 7).ToUpper, Numero = New Random().Next(100, 30000).ToString
+            n.Abrir("/privivan/empresas/alta_empresa.aspx")
+            n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", "Empresa " & Sig}, {"CSiglas", Sig}, {"CRFC", "R" & Sig & "01"}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", "2"}}, "BtnAceptar")
+            n.Abrir("/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx")
+            Dim Empresa = Regex.Match(n.Html, "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
+            n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "CENTRO " & Sig}, {"CNumCentro", Numero}, {"CIP", "127.0.0.1"}, {"CPuerto", "8735"},
+                     {"CIpClientes", "127.0.0.1:8735"}, {"CNumEmpresa", Empresa}, {"CIPPrincipal", "127.0.0.1"}, {"CPrioridad", "1"}}, "BtnAceptar")
+            VenderAceite(n, "1")
+            Dim Folio = UltimoMovimiento(n)
+            n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets_centro.aspx?NumCentro=" & Numero)
+            n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Folio}}, "BtnBuscarFolio")
+            n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "Ticket " & Folio}}, "BtnAceptar")
+            Return {Folio, Sig}
+        Finally
+            Centro.Kill()
+        End Try
+    End Function
+
+    ' Reporte de lo capturado hoy en ventas basadas en ticket: lista la nota cargada a la empresa del centro.
+    <Fact>
+    Public Sub ReporteDeTicketsCapturadosHoy()
+        Dim n = Navegador.Administrador(), Ticket = TicketACentro(n)
+        n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/reporte_capturado_tickets.aspx?NumUsuario=1")
+        Assert.Matches(">" & Ticket(0) & "</td>.*?>" & Ticket(1) & "</td>.*?>Ticket " & Ticket(0) & "</td>.*?>\$85\.00</td>", n.Html)
+    End Sub
+
+    ' Movimiento por folio del centro: el centro da su folio a la venta cargada a él (actualizar_folio_CR, la llamada
+    ' del centro) y movimiento_centro la muestra por ese folio (la empresa y el saldo); un folio que no existe, no.
+    <Fact>
+    Public Sub MovimientoPorFolioDelCentro()
+        Dim n = Navegador.Administrador(), Ticket = TicketACentro(n), FolioCR = New Random().Next(100000, 900000).ToString
+        Assert.Contains("OK", n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/actualizar_folio_CR.aspx?FolioCR=" & FolioCR & "&NumMov=" & Ticket(0)))
+        n.Abrir("/privivan/gasolinera/consultas/movimientos/movimiento_centro.aspx?NumCentro=0&NumFolioCentro=" & FolioCR)
+        Assert.Matches("(?s)>Empresa " & Ticket(1) & "<.*>-\$85\.00<", n.Html)
+        Assert.Contains("No se Encontro el Movimiento", n.Abrir("/privivan/gasolinera/consultas/movimientos/movimiento_centro.aspx?NumCentro=0&NumFolioCentro=1"))
+    End Sub
+
+    ' Aviso del centro de si tiene el producto (verificacion_producto_desde_centro_selvoto): lo dice en la página.
+    <Fact>
+    Public Sub VerificacionDeProductoDesdeElCentro()
+        Dim n As New Navegador
+        Const Verificacion As String = "/privivan/gasolinera/operacion/ventascombustibles/verificacion_producto_desde_centro_selvoto.aspx?Codigo=10&CodigoOK="
+        Assert.Contains("El Producto si se Encuentra en el Centro Selvoto", n.Abrir(Verificacion & "1"))
+        Assert.Contains("El Producto NO se Encuentra dado de alta en el Centro Selvoto", n.Abrir(Verificacion & "0"))
     End Sub
 
 End Class
