@@ -1,8 +1,12 @@
 -- Reportes (issue 17): reportes de gasolinera (reporte_gasolinera.aspx) y reportes personalizados.
--- Un formato personalizado de tipo SQL recién dado de alta (paso 1): su procedimiento queda "SP" hasta que
--- el paso 2 (nuevo_reporte_SQL.aspx) lo escribe.
+-- Un formato personalizado de tipo SQL con su procedimiento (lo que dejan los pasos 1 y 2 del asistente), para que
+-- la seleccion de reportes personalizados tenga un reporte que correr.
+CREATE PROCEDURE dbo.RPCargosEmpresa (@FechaInicial datetime, @FechaFinal datetime)AS
+Select TEmpresas.Siglas, Sum(TMovs.Monto) as Cargos Into dbo.TMovsReportes From TMovs, TEmpresas Where TMovs.NumEmpresa = TEmpresas.NumEmpresa and TMovs.TipoMov = 1 and TMovs.Fecha Between @FechaInicial and @FechaFinal Group by TEmpresas.Siglas
+Select Sum(Cargos) as Total Into dbo.TMovsReportesSuma From dbo.TMovsReportes
+GO
 INSERT INTO TFormatosReportes (NumCentroWS, Descripcion, Detallado, Procedimiento, RepGas, RPT, SQL1, SQL2, TipoOpcion, TipoReporte, UrlWS)
-VALUES (0, 'Cargos por Empresa', 1, 'SP', 1, '', '', '', 0, 'SQL', '')
+VALUES (0, 'Cargos por Empresa', 1, 'RPCargosEmpresa', 1, '', '', '', 0, 'SQL', '')
 GO
 -- Saldo de cada empresa (abonos menos cargos y consumos) en TVirtualCredito, y sus facturas con adeudo en
 -- TVirtualFacturas, para Relacion_Creditos.rpt (cartera de clientes a una fecha).

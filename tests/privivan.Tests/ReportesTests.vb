@@ -29,6 +29,8 @@ Public Class ReportesTests
             "Select TEmpresas.Siglas, Sum(TMovs.Monto) as Cargos Into dbo.TMovsReportes From TMovs, TEmpresas" &
             " Where TMovs.NumEmpresa = TEmpresas.NumEmpresa and TMovs.TipoMov = 1 and TMovs.Fecha Between @FechaInicial and @FechaFinal Group by TEmpresas.Siglas" & vbCrLf &
             "Select Sum(Cargos) as Total Into dbo.TMovsReportesSuma From dbo.TMovsReportes"
+        ' El formato sembrado ya trae su procedimiento: la selección muestra sus condiciones.
+        Assert.Contains("FECHAINICIAL", n.Abrir(Personalizados & "reportes_personalizados.aspx"))
         ' Paso 2: un texto que no es el del procedimiento del formato se rechaza; el correcto se crea.
         n.Abrir(Personalizados & "nuevo_reporte_SQL.aspx?NumFormatoReporte=1")
         n.Enviar(New Dictionary(Of String, String) From {{"CProcedimiento", Proc}, {"CProcedimientoDetalle", "CREATE PROCEDURE dbo.Otro AS Select 1"}}, "BtnAceptar")
