@@ -62,6 +62,21 @@ Public Class ReportesTests
         Assert.Contains("Relacion_Creditos.rpt", n.Abrir("/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoReporte=5&FechaHasta=" & Hoy))
     End Sub
 
+    ' Reportes de empresa: el de cargos pasa sus totales al reporte; el de movimientos para Excel los muestra en la página.
+    <Fact>
+    Public Sub ReporteDeEmpresaMuestraSusCargosYMovimientos()
+        Dim n = Navegador.Administrador(), Hoy = Date.Today.ToString("dd/MM/yyyy")
+        Dim Sig = EmpresaConCargo(n, "150")
+        Dim Num = Regex.Match(n.Abrir("/privivan/empresas/listar_empresas.aspx?opcion=13"), "<td>(\d+)</td><td>\d+</td><td>" & Sig & "</td>").Groups(1).Value
+        Dim Reporte = "/privivan/reportes/repempresas/reporte_empresa.aspx?NumEs=1&Detallado=1&NumEmpresa=" & Num & "&FechaInicial=" & Hoy & "&FechaFinal=" & Hoy & "%2023:59&TipoReporte="
+        Dim Html = n.Abrir(Reporte & "5")
+        Assert.Contains("repcargo.rpt", Html)
+        Assert.Contains("TotalCargos</th><td>$150.00", Html)
+        Html = n.Abrir(Reporte & "13")
+        Assert.Contains("Empresa " & Sig, Html)
+        Assert.Matches("Cargo</td><td>[\d.]+</td><td>150", Html)
+    End Sub
+
     <Fact>
     Public Sub ListadoDeEmpresasMuestraSuReporteYTipos()
         Dim Html = Navegador.Administrador().Abrir("/privivan/reportes/listados/listado.aspx?NumEs=1&TipoReporte=0&Detallado=1&TipoEmpresa=1,2")
