@@ -64,7 +64,7 @@ Module Centro
         Dim Q = Ctx.Request.QueryString
         Using c As New SqliteConnection(Almacen)
             c.Open()
-            If Ruta.EndsWith("/ws/ws_datosbasicos.asmx") OrElse Ruta.EndsWith("/ws/ws_importacionmovimientos.asmx") OrElse Ruta.EndsWith("/ws/ws_lectura.asmx") Then
+            If Ruta.EndsWith("/ws/ws_datosbasicos.asmx") OrElse Ruta.EndsWith("/ws/ws_importacionmovimientos.asmx") OrElse Ruta.EndsWith("/ws/ws_lectura.asmx") OrElse Ruta.EndsWith("/ws/ws_reportespersonalizados.asmx") Then
                 Soap(Ctx, c)
             ElseIf Ruta = "/centro/remotogas/movil_remotogas.aspx" Then
                 Dim Forma = New StreamReader(Ctx.Request.InputStream).ReadToEnd()
@@ -148,6 +148,14 @@ Module Centro
             Case "EstadoVenta"
                 Dim Folio = Escalar(c, "Select NumMov From TMovs Where NumMov = @p0", P("NumMov"))
                 Resultado = If(Folio Is Nothing, "<Int>0</Int><NumError>1</NumError><Respuesta>VENTA NO ENCONTRADA</Respuesta>", "<Int>" & Folio & "</Int><NumError>0</NumError><Respuesta>OK</Respuesta>")
+            Case "ReportePersonalizado"
+                ' The centre's sales between the dates (parameters FechaInicial/FechaFinal), as a table named after the procedure.
+                Dim Valores As New Dictionary(Of String, String)
+                For Each Par As XmlElement In Metodo.GetElementsByTagName("Parametros", "http://tempuri.org/")
+                    If Par("Nombre", "http://tempuri.org/") IsNot Nothing Then Valores(Par("Nombre", "http://tempuri.org/").InnerText) = If(Par("Valor", "http://tempuri.org/") Is Nothing, "", Par("Valor", "http://tempuri.org/").InnerText)
+                Next
+                Resultado = Conjunto(c, Regex.Replace(P("Procedimiento"), "\W", ""), "Select Siglas, Fecha, Descripcion, Producto, Volumen, Precio, Monto From TMovs Where substr(Fecha, 1, 10) Between substr(@p0, 1, 10) and substr(@p1, 1, 10)",
+                                     If(Valores.ContainsKey("FechaInicial"), Valores("FechaInicial"), ""), If(Valores.ContainsKey("FechaFinal"), Valores("FechaFinal"), "")) & "<Respuesta>OK</Respuesta>"
             Case Else
                 Escribir(Ctx, 500, "text/xml", "")
                 Return

@@ -1,3 +1,5 @@
+Imports System.Diagnostics
+Imports System.IO
 Imports System.Text.RegularExpressions
 Imports Xunit
 
@@ -75,6 +77,35 @@ Public Class ReportesTests
         Html = n.Abrir(Reporte & "13")
         Assert.Contains("Empresa " & Sig, Html)
         Assert.Matches("Cargo</td><td>[\d.]+</td><td>150", Html)
+    End Sub
+
+    ' Reportes especiales: el selector abre el visor con el centro elegido; el visor pide las ventas al centro
+    ' (stubs/centro en 127.0.0.1:8737, el IPClientes del centro) y muestra su reporte con las fechas.
+    <Fact>
+    Public Sub ReporteEspecialPideLasVentasAlCentroElegido()
+        Dim n = Navegador.Administrador(), Hoy = Date.Today.ToString("dd/MM/yyyy")
+        Dim Sig = EmpresaConCargo(n, "10"), Numero = New Random().Next(30001, 60000).ToString
+        n.Abrir("/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx")
+        Dim Empresa = Regex.Match(n.Html, "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "CENTRO " & Sig}, {"CNumCentro", Numero}, {"CIP", "127.0.0.1"},
+                 {"CPuerto", "8737"}, {"CIpClientes", "127.0.0.1:8737"}, {"CNumEmpresa", Empresa}, {"CIPPrincipal", "127.0.0.1"}, {"CPrioridad", "1"}}, "BtnAceptar")
+        Dim Raiz = AppContext.BaseDirectory
+        Do Until File.Exists(Path.Combine(Raiz, "privivan.sln")) : Raiz = Path.GetDirectoryName(Raiz.TrimEnd("/"c)) : Loop
+        Dim Centro = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/centro/bin/Debug/net10.0/centro.dll") & """ 8737 """ &
+                                   Path.Combine(Path.GetTempPath(), "centro-" & Guid.NewGuid.ToString("N")) & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Try
+            Centro.StandardOutput.ReadLine()
+            n.Abrir("/privivan/reportes/reportesespeciales/reportes_especiales.aspx")
+            n.Enviar(New Dictionary(Of String, String) From {{"ddNumCentro", Numero}, {"CFechaInicial", Hoy}, {"CHoraInicial", "0000"},
+                     {"CFechaFinal", Hoy}, {"CHoraFinal", "2359"}}, "BtnAceptar")
+            Dim Ventana = Regex.Unescape(Regex.Match(n.Html, "window\.open\('([^']+)'").Groups(1).Value)
+            Assert.Contains("NumCentro=" & Numero, Ventana)
+            Dim Html = n.Abrir(Ventana)
+            Assert.Contains("RPVentasDesglosado.rpt", Html)
+            Assert.Contains(Hoy, Html)
+        Finally
+            Centro.Kill()
+        End Try
     End Sub
 
     <Fact>
