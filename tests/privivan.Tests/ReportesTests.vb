@@ -51,6 +51,20 @@ Public Class ReportesTests
         Assert.Matches(Sig1 & "</td><td>150", n.Html)
         Assert.Matches(Sig2 & "</td><td>70", n.Html)
     End Sub
+    ' Gráfica de un formato: su procedimiento (escrito en el paso 2) deja x, y en TMovsReportes; la página exporta el PDF
+    ' de la gráfica con esos puntos.
+    <Fact>
+    Public Sub ReportePersonalizadoGraficaExportaSusPuntos()
+        Dim n = Navegador.Administrador(), Hoy = Date.Today.ToString("dd/MM/yyyy")
+        Dim Sig = EmpresaConCargo(n, "90"), Proc = "RPGrafica" & DateTime.Now.Ticks.ToString
+        n.Abrir(Personalizados & "nuevo_reporte_SQL.aspx?NumFormatoReporte=1")
+        n.Enviar(New Dictionary(Of String, String) From {{"CProcedimiento", Proc}, {"CProcedimientoDetalle", "CREATE PROCEDURE dbo." & Proc & " (@FechaInicial datetime, @FechaFinal datetime)AS" & vbCrLf &
+                 "Select TEmpresas.Siglas as x, Sum(TMovs.Monto) as y Into dbo.TMovsReportes From TMovs, TEmpresas Where TMovs.NumEmpresa = TEmpresas.NumEmpresa and TMovs.TipoMov = 1 and TMovs.Fecha Between @FechaInicial and @FechaFinal Group by TEmpresas.Siglas"}}, "BtnAceptar")
+        n.Abrir(Personalizados & "reportes_personalizados.aspx")
+        Assert.Contains("Reporte_Personalizado_G.pdf", n.Abrir(Personalizados & "reporte_personalizado_g.aspx?TipoReporte=1&FECHAINICIAL=" & Hoy & "&FECHAFINAL=" & Hoy & "%2023:59"))
+        Assert.Contains(Sig, n.Abrir("/privivan/temporales/Reporte_Personalizado_G.pdf"))
+    End Sub
+
     ' Reporte de gasolinera "Cargos vs Abonos" entre dos fechas: los cargos de dos empresas nuevas entran en su total;
     ' la cartera de clientes corre ReporteCredito.
     <Fact>
