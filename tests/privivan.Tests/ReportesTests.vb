@@ -65,6 +65,16 @@ Public Class ReportesTests
         Assert.Contains(Sig, n.Abrir("/privivan/temporales/Reporte_Personalizado_G.pdf"))
     End Sub
 
+    ' Sincronizar: los formatos SQL y sus procedimientos pasan a otra base; la segunda vista los lista allá.
+    <Fact>
+    Public Sub SincronizarCopiaLosFormatosAOtraBase()
+        Dim n = Navegador.Administrador(), Pagina = Personalizados & "sincronziar_reportes_bd.aspx?BD=Sinc" & DateTime.Now.Ticks.ToString
+        Assert.Contains("RECIEN SE ACABA DE CREAR LA TABLA", n.Abrir(Pagina))
+        n.Enviar(New Dictionary(Of String, String), "BtnSincronizar")
+        Assert.Contains("SINCRONIZACION TERMINADA", n.Html)
+        Assert.Equal(2, Regex.Matches(n.Abrir(Pagina), ">Cargos por Empresa\s*</td>").Count)
+    End Sub
+
     ' Reporte de gasolinera "Cargos vs Abonos" entre dos fechas: los cargos de dos empresas nuevas entran en su total;
     ' la cartera de clientes corre ReporteCredito.
     <Fact>
