@@ -79,3 +79,6 @@ FROM TMovs M
 WHERE M.NumPosCarga > 0 AND M.TipoMov IN (2, 3) AND M.Fecha BETWEEN @FechaInicial AND @FechaFinal
 GROUP BY M.NumPosCarga, M.Producto
 GO
+-- Un formato de archivo de texto (columnas [Tabla.Campo,Largo,Decimales/]) para la exportación de movimientos.
+INSERT INTO TFormatosRepTexto (Nombre, Formato) VALUES ('MOVIMIENTOS', '[MOV.Fecha,16,0/][MOV.Monto,12,2/]')
+GO

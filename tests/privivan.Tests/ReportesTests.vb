@@ -75,6 +75,19 @@ Public Class ReportesTests
         Assert.Equal(2, Regex.Matches(n.Abrir(Pagina), ">Cargos por Empresa\s*</td>").Count)
     End Sub
 
+    ' Formato de archivo de texto (el sembrado): se cambian su nombre y sus columnas (las opciones elegidas de la lista).
+    <Fact>
+    Public Sub FormatoDeTextoGuardaNombreYColumnas()
+        Dim n = Navegador.Administrador(), Pagina = "/privivan/reportes/texto/formatos_texto/modifica_formato.aspx?NumFormato=1"
+        Dim Nombre = "MOVS " & DateTime.Now.Ticks.ToString
+        Assert.Contains("<option value=""[MOV.Fecha,16,0/]""", n.Abrir(Pagina))
+        n.Enviar(New Dictionary(Of String, String) From {{"CNombre", Nombre}, {"Columnas", "[MOV.Fecha,16,0/],[MOV.Volumen,10,2/]"}}, "BtnAceptar")
+        Assert.Contains("listar_formatos_texto.aspx", n.Url)
+        Dim Html = n.Abrir(Pagina)
+        Assert.Contains("value=""" & Nombre & """", Html)
+        Assert.Matches("<option value=""\[MOV.Fecha,16,0/\]"">[^<]*</option>\s*<option value=""\[MOV.Volumen,10,2/\]"">", Html)
+    End Sub
+
     ' Reporte de gasolinera "Cargos vs Abonos" entre dos fechas: los cargos de dos empresas nuevas entran en su total;
     ' la cartera de clientes corre ReporteCredito.
     <Fact>
