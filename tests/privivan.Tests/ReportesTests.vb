@@ -88,6 +88,18 @@ Public Class ReportesTests
         Assert.Matches("<option value=""\[MOV.Fecha,16,0/\]"">[^<]*</option>\s*<option value=""\[MOV.Volumen,10,2/\]"">", Html)
     End Sub
 
+    ' Paso 3 del asistente de columnas (formato sembrado 2): las casillas marcadas quedan como sumada / ordenada.
+    <Fact>
+    Public Sub Paso3MarcaColumnasSumadasYOrdenadas()
+        Dim n = Navegador.Administrador(), Pagina = Personalizados & "nuevo_reporte_personalizado3.aspx?NumFormatoReporte=2"
+        Assert.Contains("TMovs.Fecha", n.Abrir(Pagina))
+        n.Enviar(New Dictionary(Of String, String) From {{"DatosColumnas$ctl01$chkSumarizada", "on"}, {"DatosColumnas$ctl02$chkOrdenado", "on"}}, "BtnAceptar")
+        Assert.Contains("nuevo_reporte_personalizado5.aspx?NumFormatoReporte=2", n.Url)
+        Dim Html = n.Abrir(Pagina)
+        Assert.Matches("name=""DatosColumnas\$ctl01\$chkSumarizada"" checked", Html)
+        Assert.Matches("name=""DatosColumnas\$ctl02\$chkOrdenado"" checked", Html)
+    End Sub
+
     ' Reporte de gasolinera "Cargos vs Abonos" entre dos fechas: los cargos de dos empresas nuevas entran en su total;
     ' la cartera de clientes corre ReporteCredito.
     <Fact>
