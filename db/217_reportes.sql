@@ -1,8 +1,12 @@
 -- Reportes (issue 17): reportes de gasolinera (reporte_gasolinera.aspx) y reportes personalizados.
--- Un formato personalizado de tipo SQL recién dado de alta (paso 1): su procedimiento queda "SP" hasta que
--- el paso 2 (nuevo_reporte_SQL.aspx) lo escribe.
+-- Un formato personalizado de tipo SQL con su procedimiento (lo que dejan los pasos 1 y 2 del asistente), para que
+-- la seleccion de reportes personalizados tenga un reporte que correr.
+CREATE PROCEDURE dbo.RPCargosEmpresa (@FechaInicial datetime, @FechaFinal datetime)AS
+Select TEmpresas.Siglas, Sum(TMovs.Monto) as Cargos Into dbo.TMovsReportes From TMovs, TEmpresas Where TMovs.NumEmpresa = TEmpresas.NumEmpresa and TMovs.TipoMov = 1 and TMovs.Fecha Between @FechaInicial and @FechaFinal Group by TEmpresas.Siglas
+Select Sum(Cargos) as Total Into dbo.TMovsReportesSuma From dbo.TMovsReportes
+GO
 INSERT INTO TFormatosReportes (NumCentroWS, Descripcion, Detallado, Procedimiento, RepGas, RPT, SQL1, SQL2, TipoOpcion, TipoReporte, UrlWS)
-VALUES (0, 'Cargos por Empresa', 1, 'SP', 1, '', '', '', 0, 'SQL', '')
+VALUES (0, 'Cargos por Empresa', 1, 'RPCargosEmpresa', 1, '', '', '', 0, 'SQL', '')
 GO
 -- Saldo de cada empresa (abonos menos cargos y consumos) en TVirtualCredito, y sus facturas con adeudo en
 -- TVirtualFacturas, para Relacion_Creditos.rpt (cartera de clientes a una fecha).
@@ -74,4 +78,15 @@ SELECT M.NumPosCarga, M.Producto, TotalizadorInicial = Min(M.Totalizador), Total
 FROM TMovs M
 WHERE M.NumPosCarga > 0 AND M.TipoMov IN (2, 3) AND M.Fecha BETWEEN @FechaInicial AND @FechaFinal
 GROUP BY M.NumPosCarga, M.Producto
+GO
+-- Un formato de archivo de texto (columnas [Tabla.Campo,Largo,Decimales/]) para la exportación de movimientos.
+INSERT INTO TFormatosRepTexto (Nombre, Formato) VALUES ('MOVIMIENTOS', '[MOV.Fecha,16,0/][MOV.Monto,12,2/]')
+GO
+-- Un formato de columnas (pasos 1 y 2 del asistente de columnas): sus columnas reportadas, para el paso 3
+-- (nuevo_reporte_personalizado3.aspx: cuáles se suman y por cuáles se ordena).
+INSERT INTO TFormatosReportes (NumCentroWS, Descripcion, Detallado, Procedimiento, RepGas, RPT, SQL1, SQL2, TipoOpcion, TipoReporte, UrlWS)
+VALUES (0, 'Movimientos por Empresa', 1, '', 0, '', '', '', 0, 'COLUMNAS', '')
+GO
+INSERT INTO TFormatosReportesColumnas (NumColumnaReporte, NumFormatoReporte, Tabla, Columna, Reporteada, Sumarizada, Ordenado, OrdenColumna, TipoDato)
+VALUES (1, 2, 'TEmpresas', 'Siglas', 1, 0, 1, 1, 'varchar'), (2, 2, 'TMovs', 'Fecha', 1, 0, 0, 2, 'datetime'), (3, 2, 'TMovs', 'Monto', 1, 1, 0, 3, 'money')
 GO

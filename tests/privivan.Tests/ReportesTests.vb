@@ -1,3 +1,5 @@
+Imports System.Diagnostics
+Imports System.IO
 Imports System.Text.RegularExpressions
 Imports Xunit
 
@@ -29,6 +31,8 @@ Public Class ReportesTests
             "Select TEmpresas.Siglas, Sum(TMovs.Monto) as Cargos Into dbo.TMovsReportes From TMovs, TEmpresas" &
             " Where TMovs.NumEmpresa = TEmpresas.NumEmpresa and TMovs.TipoMov = 1 and TMovs.Fecha Between @FechaInicial and @FechaFinal Group by TEmpresas.Siglas" & vbCrLf &
             "Select Sum(Cargos) as Total Into dbo.TMovsReportesSuma From dbo.TMovsReportes"
+        ' El formato sembrado ya trae su procedimiento: la selección muestra sus condiciones.
+        Assert.Contains("FECHAINICIAL", n.Abrir(Personalizados & "reportes_personalizados.aspx"))
         ' Paso 2: un texto que no es el del procedimiento del formato se rechaza; el correcto se crea.
         n.Abrir(Personalizados & "nuevo_reporte_SQL.aspx?NumFormatoReporte=1")
         n.Enviar(New Dictionary(Of String, String) From {{"CProcedimiento", Proc}, {"CProcedimientoDetalle", "CREATE PROCEDURE dbo.Otro AS Select 1"}}, "BtnAceptar")
@@ -47,6 +51,55 @@ Public Class ReportesTests
         Assert.Matches(Sig1 & "</td><td>150", n.Html)
         Assert.Matches(Sig2 & "</td><td>70", n.Html)
     End Sub
+    ' Gráfica de un formato: su procedimiento (escrito en el paso 2) deja x, y en TMovsReportes; la página exporta el PDF
+    ' de la gráfica con esos puntos.
+    <Fact>
+    Public Sub ReportePersonalizadoGraficaExportaSusPuntos()
+        Dim n = Navegador.Administrador(), Hoy = Date.Today.ToString("dd/MM/yyyy")
+        Dim Sig = EmpresaConCargo(n, "90"), Proc = "RPGrafica" & DateTime.Now.Ticks.ToString
+        n.Abrir(Personalizados & "nuevo_reporte_SQL.aspx?NumFormatoReporte=1")
+        n.Enviar(New Dictionary(Of String, String) From {{"CProcedimiento", Proc}, {"CProcedimientoDetalle", "CREATE PROCEDURE dbo." & Proc & " (@FechaInicial datetime, @FechaFinal datetime)AS" & vbCrLf &
+                 "Select TEmpresas.Siglas as x, Sum(TMovs.Monto) as y Into dbo.TMovsReportes From TMovs, TEmpresas Where TMovs.NumEmpresa = TEmpresas.NumEmpresa and TMovs.TipoMov = 1 and TMovs.Fecha Between @FechaInicial and @FechaFinal Group by TEmpresas.Siglas"}}, "BtnAceptar")
+        n.Abrir(Personalizados & "reportes_personalizados.aspx")
+        Assert.Contains("Reporte_Personalizado_G.pdf", n.Abrir(Personalizados & "reporte_personalizado_g.aspx?TipoReporte=1&FECHAINICIAL=" & Hoy & "&FECHAFINAL=" & Hoy & "%2023:59"))
+        Assert.Contains(Sig, n.Abrir("/privivan/temporales/Reporte_Personalizado_G.pdf"))
+    End Sub
+
+    ' Sincronizar: los formatos SQL y sus procedimientos pasan a otra base; la segunda vista los lista allá.
+    <Fact>
+    Public Sub SincronizarCopiaLosFormatosAOtraBase()
+        Dim n = Navegador.Administrador(), Pagina = Personalizados & "sincronziar_reportes_bd.aspx?BD=Sinc" & DateTime.Now.Ticks.ToString
+        Assert.Contains("RECIEN SE ACABA DE CREAR LA TABLA", n.Abrir(Pagina))
+        n.Enviar(New Dictionary(Of String, String), "BtnSincronizar")
+        Assert.Contains("SINCRONIZACION TERMINADA", n.Html)
+        Assert.Equal(2, Regex.Matches(n.Abrir(Pagina), ">Cargos por Empresa\s*</td>").Count)
+    End Sub
+
+    ' Formato de archivo de texto (el sembrado): se cambian su nombre y sus columnas (las opciones elegidas de la lista).
+    <Fact>
+    Public Sub FormatoDeTextoGuardaNombreYColumnas()
+        Dim n = Navegador.Administrador(), Pagina = "/privivan/reportes/texto/formatos_texto/modifica_formato.aspx?NumFormato=1"
+        Dim Nombre = "MOVS " & DateTime.Now.Ticks.ToString
+        Assert.Contains("<option value=""[MOV.Fecha,16,0/]""", n.Abrir(Pagina))
+        n.Enviar(New Dictionary(Of String, String) From {{"CNombre", Nombre}, {"Columnas", "[MOV.Fecha,16,0/],[MOV.Volumen,10,2/]"}}, "BtnAceptar")
+        Assert.Contains("listar_formatos_texto.aspx", n.Url)
+        Dim Html = n.Abrir(Pagina)
+        Assert.Contains("value=""" & Nombre & """", Html)
+        Assert.Matches("<option value=""\[MOV.Fecha,16,0/\]"">[^<]*</option>\s*<option value=""\[MOV.Volumen,10,2/\]"">", Html)
+    End Sub
+
+    ' Paso 3 del asistente de columnas (formato sembrado 2): las casillas marcadas quedan como sumada / ordenada.
+    <Fact>
+    Public Sub Paso3MarcaColumnasSumadasYOrdenadas()
+        Dim n = Navegador.Administrador(), Pagina = Personalizados & "nuevo_reporte_personalizado3.aspx?NumFormatoReporte=2"
+        Assert.Contains("TMovs.Fecha", n.Abrir(Pagina))
+        n.Enviar(New Dictionary(Of String, String) From {{"DatosColumnas$ctl01$chkSumarizada", "on"}, {"DatosColumnas$ctl02$chkOrdenado", "on"}}, "BtnAceptar")
+        Assert.Contains("nuevo_reporte_personalizado5.aspx?NumFormatoReporte=2", n.Url)
+        Dim Html = n.Abrir(Pagina)
+        Assert.Matches("name=""DatosColumnas\$ctl01\$chkSumarizada"" checked", Html)
+        Assert.Matches("name=""DatosColumnas\$ctl02\$chkOrdenado"" checked", Html)
+    End Sub
+
     ' Reporte de gasolinera "Cargos vs Abonos" entre dos fechas: los cargos de dos empresas nuevas entran en su total;
     ' la cartera de clientes corre ReporteCredito.
     <Fact>
@@ -58,6 +111,50 @@ Public Class ReportesTests
         EmpresaConCargo(n, "150") : EmpresaConCargo(n, "70")
         Assert.True(Total() - Antes >= 220)
         Assert.Contains("Relacion_Creditos.rpt", n.Abrir("/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoReporte=5&FechaHasta=" & Hoy))
+    End Sub
+
+    ' Reportes de empresa: el de cargos pasa sus totales al reporte; el de movimientos para Excel los muestra en la página.
+    <Fact>
+    Public Sub ReporteDeEmpresaMuestraSusCargosYMovimientos()
+        Dim n = Navegador.Administrador(), Hoy = Date.Today.ToString("dd/MM/yyyy")
+        Dim Sig = EmpresaConCargo(n, "150")
+        Dim Num = Regex.Match(n.Abrir("/privivan/empresas/listar_empresas.aspx?opcion=13"), "<td>(\d+)</td><td>\d+</td><td>" & Sig & "</td>").Groups(1).Value
+        Dim Reporte = "/privivan/reportes/repempresas/reporte_empresa.aspx?NumEs=1&Detallado=1&NumEmpresa=" & Num & "&FechaInicial=" & Hoy & "&FechaFinal=" & Hoy & "%2023:59&TipoReporte="
+        Dim Html = n.Abrir(Reporte & "5")
+        Assert.Contains("repcargo.rpt", Html)
+        Assert.Contains("TotalCargos</th><td>$150.00", Html)
+        Html = n.Abrir(Reporte & "13")
+        Assert.Contains("Empresa " & Sig, Html)
+        Assert.Matches("Cargo</td><td>[\d.]+</td><td>150", Html)
+    End Sub
+
+    ' Reportes especiales: el selector abre el visor con el centro elegido; el visor pide las ventas al centro
+    ' (stubs/centro en 127.0.0.1:8737, el IPClientes del centro) y muestra su reporte con las fechas.
+    <Fact>
+    Public Sub ReporteEspecialPideLasVentasAlCentroElegido()
+        Dim n = Navegador.Administrador(), Hoy = Date.Today.ToString("dd/MM/yyyy")
+        Dim Sig = EmpresaConCargo(n, "10"), Numero = New Random().Next(30001, 60000).ToString
+        n.Abrir("/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx")
+        Dim Empresa = Regex.Match(n.Html, "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "CENTRO " & Sig}, {"CNumCentro", Numero}, {"CIP", "127.0.0.1"},
+                 {"CPuerto", "8737"}, {"CIpClientes", "127.0.0.1:8737"}, {"CNumEmpresa", Empresa}, {"CIPPrincipal", "127.0.0.1"}, {"CPrioridad", "1"}}, "BtnAceptar")
+        Dim Raiz = AppContext.BaseDirectory
+        Do Until File.Exists(Path.Combine(Raiz, "privivan.sln")) : Raiz = Path.GetDirectoryName(Raiz.TrimEnd("/"c)) : Loop
+        Dim Centro = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/centro/bin/Debug/net10.0/centro.dll") & """ 8737 """ &
+                                   Path.Combine(Path.GetTempPath(), "centro-" & Guid.NewGuid.ToString("N")) & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Try
+            Centro.StandardOutput.ReadLine()
+            n.Abrir("/privivan/reportes/reportesespeciales/reportes_especiales.aspx")
+            n.Enviar(New Dictionary(Of String, String) From {{"ddNumCentro", Numero}, {"CFechaInicial", Hoy}, {"CHoraInicial", "0000"},
+                     {"CFechaFinal", Hoy}, {"CHoraFinal", "2359"}}, "BtnAceptar")
+            Dim Ventana = Regex.Unescape(Regex.Match(n.Html, "window\.open\('([^']+)'").Groups(1).Value)
+            Assert.Contains("NumCentro=" & Numero, Ventana)
+            Dim Html = n.Abrir(Ventana)
+            Assert.Contains("RPVentasDesglosado.rpt", Html)
+            Assert.Contains(Hoy, Html)
+        Finally
+            Centro.Kill()
+        End Try
     End Sub
 
     <Fact>
