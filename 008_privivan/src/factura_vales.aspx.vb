@@ -218,7 +218,7 @@ Partial Public Class factura_vales
                 End If
                 CambioSerie()
             Catch
-                Session("Regresar") = "/privivan/facturacion/factura_tickets/factura_tickets.aspx?Opcion=" & Request("Opcion") & "&NumEmpresa=" & Request("NumEmpresa") & "&NumMov=" & Request("NumMov")
+                Session("Regresar") = "/privivan/facturacion/factura_vales/factura_vales.aspx?Opcion=" & Request("Opcion") & "&NumEmpresa=" & Request("NumEmpresa") & "&NumMov=" & Request("NumMov")
                 Response.Redirect("/privivan/facturacion/selecciona_serie.aspx")
             Finally
                 RsLocal.Close()
@@ -713,9 +713,10 @@ Partial Public Class factura_vales
                     If Left(msgFacElec, 2) = "00" Then
                         carpetaFE_PDF = Right(msgFacElec, msgFacElec.Length - 2)
                     End If
-                    If Left(msgFacElec, 2) = "01" Or Left(msgFacElec, 7) = "MENSAJE" Then
+                    If Left(msgFacElec, 2) = "01" Then
                         carpetaFE_PDF = "MENSAJE " & Right(msgFacElec, msgFacElec.Length - 2)
                     End If
+                    If Left(msgFacElec, 7) = "MENSAJE" Then carpetaFE_PDF = msgFacElec
                     Facturas.GenerarArchivoFactura(NumFactura, Trim(CDescripcionSerie.Text), msgFacElec, Request.ServerVariables("REMOTE_ADDR"))
             End Select
         Catch
@@ -735,7 +736,7 @@ Partial Public Class factura_vales
     Private Sub BtnCambiarSerie_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles BtnCambiarSerie.Click
         Session("NumSerie1") = ""
         Session("NumSerie2") = ""
-        Session("Regresar") = "/privivan/facturacion/factura_rapida/factura_rapida.aspx?NumEmpresa=" & Request("NumEmpresa")
+        Session("Regresar") = "/privivan/facturacion/factura_vales/factura_vales.aspx?NumEmpresa=" & Request("NumEmpresa")
         Response.Redirect("/privivan/facturacion/selecciona_serie.aspx")
     End Sub
 
@@ -1110,7 +1111,7 @@ FilaVacia:
 
         'Obtiene el ValeInicial
         Try
-            MiSQL = "Select isnull(Max(NumVale), 0) as ValeInicial From TVales Where estadovale>=0 and	TipoVale = " & CType(Me.DatosFactura.Items(Me.DatosFactura.Items.Count - 1).FindControl("CProducto"), DropDownList).SelectedItem.Value.ToString.Split("#"c)(0)
+            MiSQL = "Select isnull(Max(NumVale), 0) as ValeInicial From TVales Where estadovale>=4 and	TipoVale = " & CType(Me.DatosFactura.Items(Me.DatosFactura.Items.Count - 1).FindControl("CProducto"), DropDownList).SelectedItem.Value.ToString.Split("#"c)(0)
             CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             CMDLocal.CommandText = MiSQL
             RsLocal = CMDLocal.ExecuteReader()

@@ -9,7 +9,7 @@ Public Class FacturasTests
 
     ' Da de alta una serie (la página la guarda como electrónica) y la deja como no electrónica
     ' modificándola (sin facturación electrónica activada la lista de la fila sólo tiene NO); regresa su número.
-    Private Shared Function AltaSerie(ByVal n As Navegador, ByVal Serie As String, ByVal Folio As Integer) As String
+    Friend Shared Function AltaSerie(ByVal n As Navegador, ByVal Serie As String, ByVal Folio As Integer) As String
         n.Abrir(Configuracion)
         n.Enviar(New Dictionary(Of String, String) From {{"CSerieNueva", Serie}, {"CSerieBF", "F" & Serie}, {"CNumFacturaNueva", Folio.ToString}}, "BtnAlta")
         Dim Fila = Regex.Match(n.Html, "<tr[^>]*>(?:(?!</tr>).)*>" & Serie & "<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosSeries\$ctl\d+)\$ctl00", RegexOptions.Singleline)
@@ -19,7 +19,7 @@ Public Class FacturasTests
     End Function
 
     ' Una estación de trabajo nueva (adaptador terminado en 81) con dos series, y su entrada.
-    Private Shared Function EstacionConSeries(ByVal n As Navegador, ByVal Serie1 As String, ByVal Serie2 As String) As Navegador
+    Friend Shared Function EstacionConSeries(ByVal n As Navegador, ByVal Serie1 As String, ByVal Serie2 As String) As Navegador
         Dim Adaptador = "0000" & New Random().Next(10000000, 99999999).ToString & "0981"
         n.Abrir("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx")
         n.Enviar(New Dictionary(Of String, String) From {{"CIdentificador", Adaptador}, {"CDescripcion", "PC" & Adaptador}, {"CSerie1", Serie1}, {"CSerie2", Serie2}, {"CNumEs", "1"}}, "BtnAceptar")
@@ -28,7 +28,7 @@ Public Class FacturasTests
         Return Caja
     End Function
 
-    Private Shared Function Unica() As String
+    Friend Shared Function Unica() As String
         Return "S" & Guid.NewGuid.ToString("N").Substring(0, 6).ToUpper
     End Function
 

@@ -1,0 +1,70 @@
+Imports System.Text.RegularExpressions
+Imports Xunit
+
+' Facturas de tickets de crédito, de vales, de productos (PV), de depósito y débito, y de los tickets de contado de
+' una empresa, por HTTP contra el programa en marcha, con series no electrónicas (la facturación electrónica no
+' está activada).
+Public Class FacturasTicketsTests
+
+    ' Una empresa del tipo dado con razón social "<Clave> EMPRESA"; la caja la escoge en la selección de empresas de
+    ' la opción del menú y abre su factura. Regresa el número de la empresa.
+    Private Shared Function FacturarEmpresa(ByVal n As Navegador, ByVal Caja As Navegador, ByVal Clave As String, ByVal Tipo As String, ByVal Opcion As String) As String
+        n.Abrir("/privivan/empresas/alta_empresa.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", Clave & " EMPRESA"}, {"CSiglas", Clave}, {"CEstado", "14"},
+                                                         {"CRFC", "AAA" & New Random().Next(100000, 999999).ToString}, {"CTipoEmpresa", Tipo}}, "BtnAceptar")
+        Caja.Abrir("/privivan/facturacion/listar_empresas_factura.aspx?opcion=" & Opcion)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Clave}}, "BtnBuscar")
+        Dim Fila = Regex.Match(Caja.Html, "<td>(\d+)</td><td>" & Clave & " EMPRESA<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosEmpresa\$ctl\d+)\$ctl01", RegexOptions.Singleline)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila.Groups(2).Value & "$ctl01"}})
+        Return Fila.Groups(1).Value
+    End Function
+
+    ' Crea e imprime Cantidad vales del producto de vale 11 (quedan en almacén) y regresa el primero.
+    Private Shared Function CrearVales(ByVal n As Navegador, ByVal Cantidad As Integer) As Integer
+        n.Abrir("/privivan/vales/crear_vales.aspx")
+        Dim Inicial = CInt(Regex.Match(n.Html, "value=""(\d+)"" name=""CValeInicial""").Groups(1).Value)
+        n.Enviar(New Dictionary(Of String, String) From {{"CCantidad", Cantidad.ToString}, {"CValeFinal", (Inicial + Cantidad - 1).ToString}}, "BtnAceptar")
+        Return Inicial
+    End Function
+
+    ' Da de alta un combustible con su precio.
+    Private Shared Sub AltaCombustible(ByVal n As Navegador, ByVal Descripcion As String, ByVal Precio As String)
+        n.Abrir("/privivan/gasolinera/administracion/productos/alta_producto.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CCodigo", Descripcion}, {"CPrecio", Precio}, {"CDescripcion", Descripcion}, {"CUnidad", "LTS"}, {"CTipo", "1"}}, "BtnAceptar")
+    End Sub
+
+    ' Agrega un renglón de vales (del primero al último) a la factura de vales.
+    Private Shared Sub AgregarVales(ByVal Caja As Navegador, ByVal Inicial As Integer, ByVal Final As Integer)
+        Dim Fila = Regex.Match(Caja.Html, "name=""(DatosFactura\$ctl\d+)\$CCantidad""").Groups(1).Value
+        Caja.Enviar(New Dictionary(Of String, String) From {{Fila & "$CCantidad", (Final - Inicial + 1).ToString}, {Fila & "$CValeInicial", Inicial.ToString},
+                                                            {Fila & "$CValeFinal", Final.ToString}}, Fila & "$BtnAgregar")
+    End Sub
+
+    ' Factura de vales (menú opción 9) de contado: dos rangos de vales en almacén, su IVA y total; los vales quedan en
+    ' tránsito con la factura; con vales que no están en almacén no hay factura.
+    <Fact>
+    Public Sub FacturaDeVales()
+        Dim n = Navegador.Administrador(), A = FacturasTests.Unica()
+        Dim Serie = FacturasTests.AltaSerie(n, A, 40)
+        Dim Caja = FacturasTests.EstacionConSeries(n, Serie, Serie)
+        Dim Inicial = CrearVales(n, 5)
+        AltaCombustible(n, A, "20")
+        FacturarEmpresa(n, Caja, A, "0", "9")
+        Assert.Contains("/facturacion/factura_vales/factura_vales.aspx?opcion=9&NumEmpresa=", Caja.Url)
+        AgregarVales(Caja, Inicial, Inicial + 1)
+        AgregarVales(Caja, Inicial + 2, Inicial + 4)
+        Assert.Matches("id=""LIVA"">\$68\.97<(.|\n)*id=""LTotal"">\$500\.00<", Caja.Html)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CProductoX", Regex.Match(Caja.Html, "value=""([^""]*)"">" & A & "<").Groups(1).Value}}, "BtnRealizarFactura")
+        Assert.True(Caja.Url.Contains("/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF="), Uri.UnescapeDataString(Caja.Url))
+        Assert.Matches(">" & A & "</td><td><span[^>]*>41<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
+        n.Abrir("/privivan/vales/consultar_vales.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CCodigoBarras", "11" & (Inicial + 4).ToString.PadLeft(7, "0"c)}}, "BtnBuscarPorCodigo")
+        Assert.Equal("EN TRANSITO", Regex.Match(n.Html, "id=""LEstadoVale"">([^<]*)<").Groups(1).Value)
+        ' Los mismos vales otra vez: ya no están en almacén.
+        FacturarEmpresa(n, Caja, FacturasTests.Unica(), "0", "9")
+        AgregarVales(Caja, Inicial, Inicial + 1)
+        Caja.Enviar(New Dictionary(Of String, String), "BtnRealizarFactura")
+        Assert.Contains("err=1400", Caja.Url)
+    End Sub
+
+End Class
