@@ -725,9 +725,10 @@ Partial Class factura_credito_tickets
                     If Left(Factura, 2) = "00" Then
                         ArchivoFacturaElectro = Right(Factura, Factura.Length - 2)
                     End If
-                    If Left(Factura, 2) = "01" Or Left(Factura, 7) = "MENSAJE" Then
+                    If Left(Factura, 2) = "01" Then
                         ArchivoFacturaElectro = "MENSAJE " & Right(Factura, Factura.Length - 2)
                     End If
+                    If Left(Factura, 7) = "MENSAJE" Then ArchivoFacturaElectro = Factura
                     Facturas.GenerarArchivoFactura(ArchivoFac, Trim(CDescripcionSerie.Text), Factura, Request.ServerVariables("REMOTE_ADDR"))
             End Select
         Catch

@@ -12,12 +12,12 @@ Public Class CentrosTests
     Private Const PuertoCentro As String = "8735"
     Private Shared ReadOnly Azar As New Random
 
-    Private Shared Function Siglas() As String
+    Friend Shared Function Siglas() As String
         Return "C" & Guid.NewGuid.ToString("N").Substring(0, 7).ToUpper
     End Function
 
     ' Una empresa de crédito por alta_empresa.aspx y un centro suyo por alta_centro.aspx; devuelve el número.
-    Private Shared Function AltaCentro(ByVal n As Navegador, ByVal Sig As String, ByVal IPClientes As String) As String
+    Friend Shared Function AltaCentro(ByVal n As Navegador, ByVal Sig As String, ByVal IPClientes As String) As String
         n.Abrir("/privivan/empresas/alta_empresa.aspx")
         n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", "Empresa " & Sig}, {"CSiglas", Sig},
                  {"CRFC", "R" & Sig & "01"}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", "2"}}, "BtnAceptar")
@@ -36,7 +36,7 @@ Public Class CentrosTests
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(n.Html, "(DatosCentro\$ctl\d+\$ctl\d+)").Value}})
     End Sub
 
-    Private Shared Function IniciarCentro() As Process
+    Friend Shared Function IniciarCentro() As Process
         Dim Raiz = AppContext.BaseDirectory
         Do Until File.Exists(Path.Combine(Raiz, "privivan.sln")) : Raiz = Path.GetDirectoryName(Raiz.TrimEnd("/"c)) : Loop
         Dim Carpeta = Path.Combine(Path.GetTempPath(), "centro-" & Guid.NewGuid.ToString("N"))

@@ -67,4 +67,56 @@ Public Class FacturasTicketsTests
         Assert.Contains("err=1400", Caja.Url)
     End Sub
 
+    ' Escoge en la selección de empresas de la opción del menú la empresa de razón social dada y abre su factura.
+    Private Shared Sub Escoger(ByVal Caja As Navegador, ByVal RazonSocial As String, ByVal Opcion As String)
+        Caja.Abrir("/privivan/facturacion/listar_empresas_factura.aspx?opcion=" & Opcion)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", RazonSocial}}, "BtnBuscar")
+        Dim Fila = Regex.Match(Caja.Html, RazonSocial & "<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosEmpresa\$ctl\d+)\$ctl01", RegexOptions.Singleline).Groups(1).Value
+        Caja.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl01"}})
+    End Sub
+
+    ' Vende una pieza de ACEITE de contado ($85) y la carga a la empresa del centro (ventas basadas en tickets):
+    ' regresa el ticket de crédito de la empresa que queda, que apunta al de contado.
+    Private Shared Function TicketDeCredito(ByVal n As Navegador, ByVal Centro As String) As String
+        n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_contado.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "10#0"}, {"CVolumen", "1"}}, "BtnAceptar")
+        n.Abrir("/privivan/gasolinera/operacion/cancelarnotas/cancelar_notas.aspx")
+        n.Enviar(New Dictionary(Of String, String), "BtnTodas")
+        Dim Contado = Regex.Matches(n.Html, "<td>1</td><td>(\d+)</td><td>[^<]*</td><td>\$85\.00</td><td>[^<]*</td><td>DESP1</td><td>&nbsp;</td>")
+        Dim Folio = Contado(Contado.Count - 1).Groups(1).Value
+        n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets_centro.aspx?NumCentro=" & Centro)
+        n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Folio}}, "BtnBuscarFolio")
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "Venta Ticket"}}, "BtnAceptar")
+        Return Folio
+    End Function
+
+    ' Factura de crédito de tickets (menú opción 6) de una empresa de crédito: dos tickets de crédito (dados por el
+    ' folio del ticket de contado que cargan) en un renglón con su IVA y total; la factura queda por pagar, los
+    ' tickets facturados y la serie en su siguiente folio. Un ticket que no es de la empresa no se factura.
+    <Fact>
+    Public Sub FacturaCreditoDeTickets()
+        Dim Centro = CentrosTests.IniciarCentro()
+        Try
+            Dim n = Navegador.Administrador(), Sig = CentrosTests.Siglas()
+            Dim Serie = FacturasTests.AltaSerie(n, Sig, 70)
+            Dim Caja = FacturasTests.EstacionConSeries(n, Serie, Serie)
+            Dim Numero = CentrosTests.AltaCentro(n, Sig, "127.0.0.1:8735")
+            Dim Uno = TicketDeCredito(n, Numero), Dos = TicketDeCredito(n, Numero)
+            Escoger(Caja, "Empresa " & Sig, "6")
+            Assert.Contains("/facturacion/factura_credito/factura_credito_tickets.aspx?NumEmpresa=", Caja.Url)
+            Caja.Enviar(New Dictionary(Of String, String) From {{"CFolios", "999999"}}, "BtnFolios")
+            Assert.Contains("Estos Movimientos Ya estan Facturados", Caja.Html)
+            Caja.Enviar(New Dictionary(Of String, String) From {{"CFolios", Uno & "," & Dos}}, "BtnFolios")
+            Assert.Matches("id=""LIVA"">\$23\.45<(.|\n)*id=""LTotal"">\$170\.00<", Caja.Html)
+            Caja.Enviar(New Dictionary(Of String, String), "BtnRealizarFactura")
+            Assert.True(Caja.Url.Contains("/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF="), Uri.UnescapeDataString(Caja.Url))
+            Assert.Matches(">" & Sig & "</td><td><span[^>]*>71<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
+            Escoger(Caja, "Empresa " & Sig, "6")
+            Caja.Enviar(New Dictionary(Of String, String) From {{"CFolios", Uno}}, "BtnFolios")
+            Assert.Contains("Estos Movimientos Ya estan Facturados", Caja.Html)
+        Finally
+            Centro.Kill()
+        End Try
+    End Sub
+
 End Class
