@@ -649,9 +649,10 @@ Public Partial Class factura_tickets
                     If Left(ResFacturaCopia, 2) = "00" Then
                         NombreArchivoFacturElectronica = Right(ResFacturaCopia, ResFacturaCopia.Length - 2)
                     End If
-                    If Left(ResFacturaCopia, 2) = "01" Or Left(ResFacturaCopia, 7) = "MENSAJE" Then
+                    If Left(ResFacturaCopia, 2) = "01" Then
                         NombreArchivoFacturElectronica = "MENSAJE " & Right(ResFacturaCopia, ResFacturaCopia.Length - 2)
                     End If
+                    If Left(ResFacturaCopia, 7) = "MENSAJE" Then NombreArchivoFacturElectronica = ResFacturaCopia
 
                     Facturas.GenerarArchivoFactura(ResFactura, Trim(CDescripcionSerie.Text), ResFacturaCopia, Request.ServerVariables("REMOTE_ADDR"))
             End Select

@@ -75,15 +75,20 @@ Public Class FacturasTicketsTests
         Caja.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila & "$ctl01"}})
     End Sub
 
-    ' Vende una pieza de ACEITE de contado ($85) y la carga a la empresa del centro (ventas basadas en tickets):
-    ' regresa el ticket de crédito de la empresa que queda, que apunta al de contado.
-    Private Shared Function TicketDeCredito(ByVal n As Navegador, ByVal Centro As String) As String
+    ' Vende una pieza de ACEITE de contado ($85) y regresa el folio de su ticket.
+    Private Shared Function TicketDeContado(ByVal n As Navegador) As String
         n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_contado.aspx")
         n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "10#0"}, {"CVolumen", "1"}}, "BtnAceptar")
         n.Abrir("/privivan/gasolinera/operacion/cancelarnotas/cancelar_notas.aspx")
         n.Enviar(New Dictionary(Of String, String), "BtnTodas")
         Dim Contado = Regex.Matches(n.Html, "<td>1</td><td>(\d+)</td><td>[^<]*</td><td>\$85\.00</td><td>[^<]*</td><td>DESP1</td><td>&nbsp;</td>")
-        Dim Folio = Contado(Contado.Count - 1).Groups(1).Value
+        Return Contado(Contado.Count - 1).Groups(1).Value
+    End Function
+
+    ' Un ticket de contado cargado a la empresa del centro (ventas basadas en tickets): regresa su folio, por el que
+    ' se encuentra el ticket de crédito de la empresa que lo apunta.
+    Private Shared Function TicketDeCredito(ByVal n As Navegador, ByVal Centro As String) As String
+        Dim Folio = TicketDeContado(n)
         n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets_centro.aspx?NumCentro=" & Centro)
         n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Folio}}, "BtnBuscarFolio")
         n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "Venta Ticket"}}, "BtnAceptar")
@@ -117,6 +122,29 @@ Public Class FacturasTicketsTests
         Finally
             Centro.Kill()
         End Try
+    End Sub
+
+    ' Factura de tickets de contado (menú opción 5) a una empresa: dos tickets con su IVA y total; un folio que no
+    ' existe no deja facturar y se muestra; la factura queda pagada y los tickets facturados.
+    <Fact>
+    Public Sub FacturaDeTicketsDeContado()
+        Dim n = Navegador.Administrador(), A = FacturasTests.Unica()
+        Dim Serie = FacturasTests.AltaSerie(n, A, 90)
+        Dim Caja = FacturasTests.EstacionConSeries(n, Serie, Serie)
+        Dim Uno = TicketDeContado(n), Dos = TicketDeContado(n)
+        FacturarEmpresa(n, Caja, A, "0", "5")
+        Assert.Contains("/facturacion/factura_tickets/factura_tickets.aspx?opcion=5&NumEmpresa=", Caja.Url)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CFolios", Uno & ",999999"}}, "BtnFolios")
+        Assert.Contains("AL MENOS UNO NO SE PUEDE FACTURAR", Caja.Html)
+        Assert.Contains("id=""LTicketsNoEncontrados"">999999<", Caja.Html)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CFolios", Uno & "," & Dos}}, "BtnFolios")
+        Assert.Matches("id=""LIVA"">\$23\.45<(.|\n)*id=""LTotal"">\$170\.00<", Caja.Html)
+        Caja.Enviar(New Dictionary(Of String, String), "BtnRealizarFactura")
+        Assert.True(Caja.Url.Contains("/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF="), Uri.UnescapeDataString(Caja.Url))
+        Assert.Matches(">" & A & "</td><td><span[^>]*>91<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
+        FacturarEmpresa(n, Caja, FacturasTests.Unica(), "0", "5")
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CFolios", Dos}}, "BtnFolios")
+        Assert.Contains(">Ticket Facturado<", Caja.Html)
     End Sub
 
 End Class
