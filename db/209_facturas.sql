@@ -66,3 +66,27 @@ BEGIN
   UPDATE TEmpresas SET FechaUltFact = IsNull(@FechaFinal, GetDate()) WHERE NumEmpresa = @NumEmpresa
 END
 GO
+-- FacturaDebito: the invoice of a debit (prepaid) company's deposit (factura_deposito, without a product): as the
+-- page's own product branch does it, the deposit is a movement (TipoMov 7, 'Pago F <folio>') that raises the
+-- company's balance, an invoice paid on issue (TipoFactura 1) with one line of the concept and its IVA, and the
+-- series moves on to its next folio.
+CREATE PROCEDURE dbo.FacturaDebito @NumEs int, @NumEmpresa int, @NumUsuario int, @FechaEmision datetime, @NumSerie int, @NumFactura int,
+  @Monto money, @Concepto varchar(255), @TipoPago int, @InfoAdicional varchar(500)
+AS
+BEGIN
+  DECLARE @SaldoAnt money, @IVA money
+  SELECT @SaldoAnt = Saldo FROM TEmpresas WHERE NumEmpresa = @NumEmpresa
+  SET @IVA = dbo.DameIVA(@FechaEmision)
+  INSERT INTO TMovs (NumEs, NumEmpresa, NumDespachador, NumUsuario, TipoMov, Descripcion, SaldoAnt, Saldo, Monto, Producto, Volumen, NumFactura, NumSerie)
+  VALUES (@NumEs, @NumEmpresa, 0, @NumUsuario, 7, 'Pago F ' + Str(@NumFactura, 8), @SaldoAnt, @SaldoAnt + @Monto, @Monto, 0, 0, @NumFactura, @NumSerie)
+  INSERT INTO TFacturas (NumEmpresa, NumFactura, NumSerie, NumUsuario, Concepto, Fecha_Emision, Fecha_Real, Fecha_Pago, InfoAdicional, IVA, Monto,
+                         MontoPagado, SerieE, SerieElectronica, TipoFactura, TipoPago)
+  SELECT @NumEmpresa, @NumFactura, @NumSerie, @NumUsuario, @Concepto, @FechaEmision, GetDate(), GetDate(), @InfoAdicional, @IVA, @Monto,
+         @Monto, SerieBF, SerieElectronica, 1, @TipoPago
+  FROM TSeriesFact WHERE NumSerie = @NumSerie
+  INSERT INTO TArticulosFactura (NumFactura, NumSerie, Volumen, Descripcion, Precio, Monto, IEPS, TotalIEPS, TotalIVA)
+  VALUES (@NumFactura, @NumSerie, 1, @Concepto, @Monto, @Monto, 0, 0, @Monto / (1 + @IVA / 100) * (@IVA / 100))
+  UPDATE TEmpresas SET Saldo = @SaldoAnt + @Monto, FechaUltFact = GetDate() WHERE NumEmpresa = @NumEmpresa
+  UPDATE TSeriesFact SET NumFacturaSerie = @NumFactura + 1 WHERE NumSerie = @NumSerie
+END
+GO

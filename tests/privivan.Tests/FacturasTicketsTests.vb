@@ -147,4 +147,23 @@ Public Class FacturasTicketsTests
         Assert.Contains(">Ticket Facturado<", Caja.Html)
     End Sub
 
+    ' Factura de depósito (menú opción 2) de una empresa de débito: con más comentarios que los que pide la forma de
+    ' pago no hay factura; sin ellos queda pagada, la serie en su siguiente folio y el saldo de la empresa sube el
+    ' depósito.
+    <Fact>
+    Public Sub FacturaDeDeposito()
+        Dim n = Navegador.Administrador(), A = FacturasTests.Unica()
+        Dim Serie = FacturasTests.AltaSerie(n, A, 60)
+        Dim Caja = FacturasTests.EstacionConSeries(n, Serie, Serie)
+        FacturarEmpresa(n, Caja, A, "1", "2")
+        Assert.Contains("/facturacion/factura_deposito/factura_deposito.aspx?opcion=2&NumEmpresa=", Caja.Url)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CMonto", "1160"}, {"CConcepto", "DEPOSITO"}, {"CInfoAdicional", "BANCO,1234"}}, "BtnAceptar")
+        Assert.Contains("Complete la informacion en el campo Comentarios", Caja.Html)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CMonto", "1160"}, {"CConcepto", "DEPOSITO"}, {"CInfoAdicional", "BANCO"}}, "BtnAceptar")
+        Assert.True(Caja.Url.Contains("/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF="), Uri.UnescapeDataString(Caja.Url))
+        Assert.Matches(">" & A & "</td><td><span[^>]*>61<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", A}}, "BtnBuscar")
+        Assert.Matches(New Regex(A & " EMPRESA<(?:(?!</tr>).)*>1,160\.00<", RegexOptions.Singleline), Caja.Html)
+    End Sub
+
 End Class
