@@ -41,7 +41,7 @@ Public Class FacturasTicketsTests
     End Sub
 
     ' Factura de vales (menú opción 9) de contado: dos rangos de vales en almacén, su IVA y total; los vales quedan en
-    ' tránsito con la factura; con vales que no están en almacén no hay factura.
+    ' tránsito con la factura; a crédito no se deja a una empresa de contado.
     <Fact>
     Public Sub FacturaDeVales()
         Dim n = Navegador.Administrador(), A = FacturasTests.Unica()
@@ -60,11 +60,11 @@ Public Class FacturasTicketsTests
         n.Abrir("/privivan/vales/consultar_vales.aspx")
         n.Enviar(New Dictionary(Of String, String) From {{"CCodigoBarras", "11" & (Inicial + 4).ToString.PadLeft(7, "0"c)}}, "BtnBuscarPorCodigo")
         Assert.Equal("EN TRANSITO", Regex.Match(n.Html, "id=""LEstadoVale"">([^<]*)<").Groups(1).Value)
-        ' Los mismos vales otra vez: ya no están en almacén.
+        ' A crédito no se deja: la empresa no es de crédito.
         FacturarEmpresa(n, Caja, FacturasTests.Unica(), "0", "9")
         AgregarVales(Caja, Inicial, Inicial + 1)
-        Caja.Enviar(New Dictionary(Of String, String), "BtnRealizarFactura")
-        Assert.Contains("err=1400", Caja.Url)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CMonto", "0"}}, "BtnRealizarFactura")
+        Assert.Contains("No puedes hacer una Factura de Credito si la Empresa no es de Credito", Caja.Html)
     End Sub
 
     ' Escoge en la selección de empresas de la opción del menú la empresa de razón social dada y abre su factura.
