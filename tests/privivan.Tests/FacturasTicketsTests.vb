@@ -50,7 +50,7 @@ Public Class FacturasTicketsTests
         Dim Inicial = CrearVales(n, 5)
         AltaCombustible(n, A, "20")
         FacturarEmpresa(n, Caja, A, "0", "9")
-        Assert.Contains("/facturacion/factura_vales/factura_vales.aspx?opcion=9&NumEmpresa=", Caja.Url)
+        Assert.True(Caja.Url.Contains("/facturacion/factura_vales/factura_vales.aspx?opcion=9&NumEmpresa="), Uri.UnescapeDataString(Caja.Url))
         AgregarVales(Caja, Inicial, Inicial + 1)
         AgregarVales(Caja, Inicial + 2, Inicial + 4)
         Assert.Matches("id=""LIVA"">\$68\.97<(.|\n)*id=""LTotal"">\$500\.00<", Caja.Html)
