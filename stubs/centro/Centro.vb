@@ -3,7 +3,7 @@
 ' (verificar_centro, meter_venta_de_selvoto, verificar_producto_desde_selvoto, the remote user and identifier
 ' pages, WS_DatosBasicos.DatosBasicos, WS_ImportacionMovimientos.ImportarVenta/EstadoVenta,
 ' WS_Lectura.InfoEmpresa, the remotogas entry that redirigir_a_centro posts to), working on a SQLite store of its own (<folder>/centro.db, seeded with two client
-' companies on first start). A sale sent twice is refused with "VENTA YA INGRESADA".
+' companies, their drivers and vehicles and the driver and vehicle 0 that any company may pick, on first start). A sale sent twice is refused with "VENTA YA INGRESADA".
 ' Use: dotnet centro.dll <port> <folder>     (point TCentrosSelvoto.IPClientes at 127.0.0.1:<port>)
 Imports System.Data
 Imports System.IO
@@ -49,9 +49,9 @@ Module Centro
                 "Create Table TDeptos (NumDepto int, NumEmpresa int, Descripcion text);" &
                 "Insert Into TDeptos Values (1, 1, 'OPERACION'), (2, 1, 'VENTAS'), (3, 2, 'GENERAL');" &
                 "Create Table TConductores (NumConductor int, NumEmpresa int, NumDepto int, SobreNombre text, Nombre text, Identificador text);" &
-                "Insert Into TConductores Values (1, 1, 1, 'JUAN', 'JUAN PEREZ', 'C000000000000001'), (2, 1, 2, 'LUIS', 'LUIS GOMEZ', '');" &
+                "Insert Into TConductores Values (0, 0, 0, 'NINGUNO', 'NINGUNO', ''), (1, 1, 1, 'JUAN', 'JUAN PEREZ', 'C000000000000001'), (2, 1, 2, 'LUIS', 'LUIS GOMEZ', '');" &
                 "Create Table TVehiculos (NumVehiculo int, NumEmpresa int, NumDepto int, Placas text, Descripcion text, Identificador text);" &
-                "Insert Into TVehiculos Values (1, 1, 1, 'ABC123', 'CAMIONETA', ''), (2, 1, 2, 'XYZ789', 'SEDAN', '');" &
+                "Insert Into TVehiculos Values (0, 0, 0, 'NINGUNO', 'NINGUNO', ''), (1, 1, 1, 'ABC123', 'CAMIONETA', ''), (2, 1, 2, 'XYZ789', 'SEDAN', '');" &
                 "Create Table TProductos (Producto int, Codigo text, Descripcion text, Precio real, Tipo int);" &
                 "Insert Into TProductos Values (1, '1', 'MAGNA', 20, 1), (2, '2', 'PREMIUM', 22, 1), (3, '3', 'DIESEL', 21, 1);" &
                 "Create Table TUsuarios (Identificador text, Nombre text, SobreNombre text, OpcionesRemoto text);" &

@@ -36,6 +36,16 @@ Public Class CentrosTests
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(n.Html, "(DatosCentro\$ctl\d+\$ctl\d+)").Value}})
     End Sub
 
+    ' Un ticket de contado de $85.00 por ventas_manuales_contado.aspx; devuelve su folio (el más nuevo en cancelar_notas).
+    Private Shared Function Ticket(ByVal n As Navegador) As String
+        n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_contado.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "10#0"}, {"CVolumen", "1"}}, "BtnAceptar")
+        n.Abrir("/privivan/gasolinera/operacion/cancelarnotas/cancelar_notas.aspx")
+        n.Enviar(New Dictionary(Of String, String), "BtnTodas")
+        Dim Tickets = Regex.Matches(n.Html, "<td>1</td><td>(\d+)</td><td>[^<]*</td><td>\$85\.00</td><td>[^<]*</td><td>DESP1</td><td>&nbsp;</td>")
+        Return Tickets(Tickets.Count - 1).Groups(1).Value
+    End Function
+
     Private Shared Function IniciarCentro() As Process
         Dim Raiz = AppContext.BaseDirectory
         Do Until File.Exists(Path.Combine(Raiz, "privivan.sln")) : Raiz = Path.GetDirectoryName(Raiz.TrimEnd("/"c)) : Loop
@@ -110,12 +120,7 @@ Public Class CentrosTests
         Try
             Dim n = Navegador.Administrador(), Sig = Siglas()
             Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
-            n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_contado.aspx")
-            n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "10#0"}, {"CVolumen", "1"}}, "BtnAceptar")
-            n.Abrir("/privivan/gasolinera/operacion/cancelarnotas/cancelar_notas.aspx")
-            n.Enviar(New Dictionary(Of String, String), "BtnTodas")
-            Dim Tickets = Regex.Matches(n.Html, "<td>1</td><td>(\d+)</td><td>[^<]*</td><td>\$85\.00</td><td>[^<]*</td><td>DESP1</td><td>&nbsp;</td>")
-            Dim Folio = Tickets(Tickets.Count - 1).Groups(1).Value
+            Dim Folio = Ticket(n)
             Const Venta As String = "/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets_centro.aspx?NumCentro="
             n.Abrir(Venta & Numero)
             n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Folio}}, "BtnBuscarFolio")
@@ -125,6 +130,27 @@ Public Class CentrosTests
             ' El ticket ya cargado no se vuelve a encontrar.
             n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Folio}}, "BtnBuscarFolio")
             Assert.DoesNotContain("value=""85.00""", n.Html)
+        Finally
+            Centro.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub VentaDeTicketPorServiciosDelCentro()
+        Dim Centro = IniciarCentro()
+        Try
+            Dim n = Navegador.Administrador(), Sig = Siglas()
+            Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+            Dim Folio = Ticket(n)
+            n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets_centro_WS.aspx?NumCentro=" & Numero)
+            n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "CLIENTE A"}}, "BtnBuscar")
+            n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Folio}}, "BtnBuscarFolio")
+            n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "Venta Ticket"}}, "BtnAceptar")
+            Assert.Matches("Venta Manual: CLIENTE A DEL CENTRO, Monto:85.00, Numero de Movimiento:\d+, FolioCF:[1-9]", n.Html)
+            ' El ticket ya cargado no se vuelve a vender.
+            n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "CLIENTE A"}}, "BtnBuscar")
+            n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Folio}}, "BtnBuscarFolio")
+            Assert.Contains("Movimiento ya han sido Asignados a una Empresa", n.Html)
         Finally
             Centro.Kill()
         End Try
