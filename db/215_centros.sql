@@ -25,3 +25,31 @@ BEGIN
           @Descripcion, @Fecha, getdate())
 END
 GO
+-- A manual sale typed by hand to a company (the partner centres' sales, actualizar_folio_CR3, the undoing of a
+-- cancelled chip sale in cancelar_movimientos): a consumption (TipoMov 3) on pump 0 whose NumMovFact is its own
+-- number (cancelar_movimientos gives such a sale back with AbonoEmpresaMasivo), volume = amount / price, and the
+-- company's balance goes down by the amount. @Tipo as in VentaManualContado: 10 fuel, 20 other product (leaves
+-- display stand 1). The caller reads the new movement with Select @@IDENTITY.
+CREATE PROCEDURE dbo.VentaManual
+  @NumEs int, @NumEmpresa int, @NumDepto int, @NumConductor int, @NumVehiculo int, @NumUsuario int,
+  @Fecha datetime, @Monto money, @Descripcion varchar(100), @Producto int, @Tipo int
+AS
+BEGIN
+  DECLARE @Precio money, @Volumen decimal(18,4), @SaldoAnt money, @NumMov int
+  SELECT @Precio = Precio FROM TProductos WHERE Producto = @Producto
+  SET @Volumen = 0
+  IF @Precio > 0 SET @Volumen = round(@Monto / @Precio, 4)
+  SELECT @SaldoAnt = Saldo FROM TEmpresas WHERE NumEmpresa = @NumEmpresa
+  UPDATE TEmpresas SET Saldo = Saldo - @Monto, FechaUltCargo = @Fecha WHERE NumEmpresa = @NumEmpresa
+  INSERT INTO TMovs (NumEs, NumPosCarga, NumEmpresa, NumDepto, NumConductor, NumVehiculo, NumUsuario, TipoMov,
+                     Producto, Precio, Volumen, Monto, SaldoAnt, Saldo, Descripcion, Fecha, FechaIni)
+  VALUES (@NumEs, 0, @NumEmpresa, @NumDepto, @NumConductor, @NumVehiculo, @NumUsuario, 3,
+          @Producto, isnull(@Precio, 0), @Volumen, @Monto, isnull(@SaldoAnt, 0), isnull(@SaldoAnt, 0) - @Monto,
+          @Descripcion, @Fecha, getdate())
+  SET @NumMov = @@IDENTITY
+  UPDATE TMovs SET NumMovFact = @NumMov WHERE NumMov = @NumMov
+  IF @Tipo = 20
+    UPDATE TExistenciasProductos SET Existencia = Existencia - @Volumen
+    WHERE NumEs = @NumEs AND NumExhibidorProductos = 1 AND Producto = @Producto
+END
+GO

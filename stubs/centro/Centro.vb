@@ -52,8 +52,8 @@ Module Centro
                 "Insert Into TConductores Values (0, 0, 0, 'NINGUNO', 'NINGUNO', ''), (1, 1, 1, 'JUAN', 'JUAN PEREZ', 'C000000000000001'), (2, 1, 2, 'LUIS', 'LUIS GOMEZ', '');" &
                 "Create Table TVehiculos (NumVehiculo int, NumEmpresa int, NumDepto int, Placas text, Descripcion text, Identificador text);" &
                 "Insert Into TVehiculos Values (0, 0, 0, 'NINGUNO', 'NINGUNO', ''), (1, 1, 1, 'ABC123', 'CAMIONETA', ''), (2, 1, 2, 'XYZ789', 'SEDAN', '');" &
-                "Create Table TProductos (Producto int, Codigo text, Descripcion text, Precio real, Tipo int);" &
-                "Insert Into TProductos Values (1, '1', 'MAGNA', 20, 1), (2, '2', 'PREMIUM', 22, 1), (3, '3', 'DIESEL', 21, 1);" &
+                "Create Table TProductos (Producto int, Codigo text, Descripcion text, Precio real, PrecioFact real, Tipo int);" &
+                "Insert Into TProductos Values (1, '1', 'MAGNA', 20, 20, 1), (2, '2', 'PREMIUM', 22, 22, 1), (3, '3', 'DIESEL', 21, 21, 1);" &
                 "Create Table TUsuarios (Identificador text, Nombre text, SobreNombre text, OpcionesRemoto text);" &
                 "Create Table TMovs (NumMov integer primary key autoincrement, NumEs int, FolioSelvoto int, Siglas text, NumDepto int, NumConductor int, NumVehiculo int, Identificador text, Fecha text, Descripcion text, Producto text, Volumen real, Precio real, Monto real, CodigoCentro text)")
         End Using
@@ -116,11 +116,13 @@ Module Centro
         Dim Resultado As String
         Select Case Metodo.LocalName
             Case "DatosBasicos"
+                c.CreateFunction("Str", Function(v As Double, l As Integer, d As Integer) v.ToString("F" & d, Globalization.CultureInfo.InvariantCulture).PadLeft(l))
                 Dim Campos As String = "*"
                 If Metodo("CamposExtra", "http://tempuri.org/") IsNot Nothing Then
                     For Each Campo As XmlNode In Metodo("CamposExtra", "http://tempuri.org/").ChildNodes
                         Dim m = Regex.Match(Campo.InnerText, "^\s*(\w+)\s*=\s*(.*)$", RegexOptions.Singleline)
-                        Campos &= ", " & If(m.Success, m.Groups(2).Value & " As " & m.Groups(1).Value, Campo.InnerText)
+                        ' T-SQL text in SQLite: + joins strings, Str(numero, largo, decimales) is registered below.
+                        Campos &= ", " & If(m.Success, m.Groups(2).Value.Replace("+", "||") & " As " & m.Groups(1).Value, Campo.InnerText)
                     Next
                 End If
                 Dim Tabla As String = Regex.Replace(P("Tabla"), "\W", "")

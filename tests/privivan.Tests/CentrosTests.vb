@@ -155,4 +155,22 @@ Public Class CentrosTests
             Centro.Kill()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub VentaManualPorServiciosDelCentro()
+        Dim Centro = IniciarCentro()
+        Try
+            Dim n = Navegador.Administrador(), Sig = Siglas()
+            Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+            n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_combustibles_centro_WS.aspx?NumCentro=" & Numero)
+            n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "NO EXISTE"}}, "BtnBuscar")
+            Assert.Contains("No se Encontro Ninguna Empresa", n.Html)
+            n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "CLIENTE A"}}, "BtnBuscar")
+            n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "1"}, {"__EVENTTARGET", "CProducto"}})
+            n.Enviar(New Dictionary(Of String, String) From {{"CMonto", "200"}, {"CDescripcion", "Venta manual"}}, "BtnAceptar")
+            Assert.Matches("Venta Manual: CLIENTE A DEL CENTRO, Monto:200, Numero de Movimiento:\d+, FolioCR:[1-9]", n.Html)
+        Finally
+            Centro.Kill()
+        End Try
+    End Sub
 End Class
