@@ -2,8 +2,11 @@
 ' http://<IPClientes>/centro/... . It answers the direct HTTP pages and the SOAP methods the code calls
 ' (verificar_centro, meter_venta_de_selvoto, verificar_producto_desde_selvoto, the remote user and identifier
 ' pages, WS_DatosBasicos.DatosBasicos, WS_ImportacionMovimientos.ImportarVenta/EstadoVenta,
-' WS_Lectura.InfoEmpresa, the remotogas entry that redirigir_a_centro posts to), working on a SQLite store of its own (<folder>/centro.db, seeded with two client
-' companies, their drivers and vehicles and the driver and vehicle 0 that any company may pick, on first start). A sale sent twice is refused with "VENTA YA INGRESADA".
+' WS_Lectura.InfoEmpresa, the remotogas entry that redirigir_a_centro posts to), working on a SQLite store of
+' its own (<folder>/centro.db, seeded with two client companies, their drivers and vehicles and the driver and
+' vehicle 0 that any company may pick, on first start). A sale sent twice is refused with "VENTA YA INGRESADA"
+' (meter_venta_de_selvoto answers "Ok" / "Venta ya Ingresada": ventas_combustibles_centro compares them as
+' written, gas_venta_ticket in capitals).
 ' Use: dotnet centro.dll <port> <folder>     (point TCentrosSelvoto.IPClientes at 127.0.0.1:<port>)
 Imports System.Data
 Imports System.IO
@@ -77,10 +80,10 @@ Module Centro
                 If Codigo = "" Then
                     Escribir(Ctx, 200, "text/plain", "CODIGO VACIO")
                 ElseIf Escalar(c, "Select count(*) From TMovs Where CodigoCentro = @p0", Codigo) > 0 Then
-                    Escribir(Ctx, 200, "text/plain", "VENTA YA INGRESADA")
+                    Escribir(Ctx, 200, "text/plain", "Venta ya Ingresada")
                 Else
                     Ejecutar(c, "Insert Into TMovs (CodigoCentro, Descripcion, Fecha) Values (@p0, @p1, datetime('now'))", Codigo, Q("Descripcion"))
-                    Escribir(Ctx, 200, "text/plain", "OK")
+                    Escribir(Ctx, 200, "text/plain", "Ok")
                 End If
             ElseIf Ruta.EndsWith("/verificar_producto_desde_selvoto.aspx") Then
                 Escribir(Ctx, 200, "text/plain", If(Escalar(c, "Select count(*) From TProductos Where Codigo = @p0", Q("Codigo")) > 0, "1", "0"))

@@ -107,7 +107,12 @@ Public Class CentrosTests
         Dim n = Navegador.Administrador(), Sig = Siglas()
         Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
         n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1&M=1")
-        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(n.Html, Numero & "</td>.*?(DatosEmpresa\$ctl\d+\$ctl\d+)", RegexOptions.Singleline).Groups(1).Value}})
+        Dim Centro = IniciarCentro()
+        Try
+            n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(n.Html, Numero & "</td>.*?(DatosEmpresa\$ctl\d+\$ctl\d+)", RegexOptions.Singleline).Groups(1).Value}})
+        Finally
+            Centro.Kill()
+        End Try
         Assert.Contains("ventas_combustibles_centro_WS.aspx?NumCentro=" & Numero, n.Url)
         n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Numero)
         Assert.Contains("action=""http://127.0.0.1:" & PuertoCentro & "/centro/remotogas/movil_remotogas.aspx""", n.Html)
@@ -169,6 +174,27 @@ Public Class CentrosTests
             n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "1"}, {"__EVENTTARGET", "CProducto"}})
             n.Enviar(New Dictionary(Of String, String) From {{"CMonto", "200"}, {"CDescripcion", "Venta manual"}}, "BtnAceptar")
             Assert.Matches("Venta Manual: CLIENTE A DEL CENTRO, Monto:200, Numero de Movimiento:\d+, FolioCR:[1-9]", n.Html)
+        Finally
+            Centro.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub VentaManualDirectaAUnCentro()
+        Dim Centro = IniciarCentro()
+        Try
+            Dim n = Navegador.Administrador(), Sig = Siglas()
+            Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+            Const Venta As String = "/privivan/gasolinera/operacion/ventascombustibles/ventas_combustibles_centro.aspx?NumCentro="
+            n.Abrir(Venta & Numero)
+            Assert.Contains("El Producto si se Encuentra en el Centro CENTRO " & Sig, n.Html)
+            n.Enviar(New Dictionary(Of String, String) From {{"CMonto", "150"}, {"CDescripcion", "Venta directa"}}, "BtnAceptar")
+            Assert.Matches("Venta Manual: CENTRO " & Sig & ", Monto:150 Folio:\d+", n.Html)
+            ' Un producto que el centro no tiene no se vende.
+            n.Abrir(Venta & Numero)
+            n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "10#0#85.00#10"}, {"__EVENTTARGET", "CProducto"}})
+            n.Enviar(New Dictionary(Of String, String) From {{"CMonto", "85"}, {"CDescripcion", "Aceite"}}, "BtnAceptar")
+            Assert.Contains("Este Producto no esta dado de alta en el Centro Selvoto", n.Html)
         Finally
             Centro.Kill()
         End Try
