@@ -53,3 +53,26 @@ BEGIN
     WHERE NumEs = @NumEs AND NumExhibidorProductos = 1 AND Producto = @Producto
 END
 GO
+-- A sale made at this station for a partner centre's customer and finished here from the authorization code that
+-- the centre gave (ventas_manuales_centro): a consumption (TipoMov 3) of the centre's own company at pump
+-- @Bomba by dispatcher @Vendedor, product = the consumption key, @LitrosDescontados litres for
+-- @PesosDescontados, with the centre's folio and the odometer; the company's balance goes down by the amount.
+-- @SaldoPesos (the customer's balance at the centre) has no place here.
+CREATE PROCEDURE dbo.FinalizaVentaManualCentro
+  @NumEs int, @NumEmpresa int, @ClaveConsumo int, @SaldoPesos money, @PesosDescontados money,
+  @LitrosDescontados decimal(18,4), @Bomba int, @Vendedor int, @FolioCR int, @NumCentro int, @Fecha datetime,
+  @Odometro int
+AS
+BEGIN
+  DECLARE @Precio money, @SaldoAnt money
+  SET @Precio = 0
+  IF @LitrosDescontados > 0 SET @Precio = round(@PesosDescontados / @LitrosDescontados, 2)
+  SELECT @SaldoAnt = Saldo FROM TEmpresas WHERE NumEmpresa = @NumEmpresa
+  UPDATE TEmpresas SET Saldo = Saldo - @PesosDescontados, FechaUltCargo = @Fecha WHERE NumEmpresa = @NumEmpresa
+  INSERT INTO TMovs (NumEs, NumPosCarga, NumDespachador, NumEmpresa, NumCentro, TipoMov, Producto, Precio, Volumen, Monto,
+                     SaldoAnt, Saldo, Kilometraje, FolioCR, Descripcion, Fecha, FechaIni)
+  VALUES (@NumEs, @Bomba, @Vendedor, @NumEmpresa, @NumCentro, 3, @ClaveConsumo, @Precio, @LitrosDescontados, @PesosDescontados,
+          isnull(@SaldoAnt, 0), isnull(@SaldoAnt, 0) - @PesosDescontados, @Odometro, ltrim(str(@FolioCR)),
+          'VENTA MANUAL CENTRO', @Fecha, getdate())
+END
+GO

@@ -219,6 +219,7 @@ Public Class ventas_manuales_centro
                 dr.Read()
                 NumEmpresa = dr("NumEmpresa")
             Catch
+                dr.Close()
                 tr.Rollback()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=1303&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Cadena))
             Finally

@@ -199,4 +199,29 @@ Public Class CentrosTests
             Centro.Kill()
         End Try
     End Sub
+
+    ' Código de autorización de una venta manual hecha en un centro (ventas_manuales_centro): estación, centro,
+    ' clave de consumo, vendedor y bomba por 5, fecha, saldo, litros, pesos, odómetro, folio y la suma de control.
+    Private Shared Function CodigoCentro(ByVal NumEs As Integer, ByVal NumCentro As Integer) As String
+        Dim Codigo = (CLng(NumEs.ToString("0000") & NumCentro.ToString("000") & "01" & "01" & "2") * 5).ToString &
+                     "202601151030" & "00500" & "00000010" & "00000200" & "12345" & "0000777"
+        Dim Suma = 20419
+        For Each c In Codigo : Suma += AscW(c) : Next
+        Return Codigo & Suma.ToString("00000")
+    End Function
+
+    <Fact>
+    Public Sub FinalizarVentaManualDeCentroRevisaElCodigo()
+        Dim n = Navegador.Administrador()
+        Const Pagina As String = "/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_centro.aspx"
+        n.Abrir(Pagina)
+        Assert.Contains("ESTACION DE SERVICIO", n.Html)
+        Dim Codigo = CodigoCentro(1234, 501)
+        n.Enviar(New Dictionary(Of String, String) From {{"CCodAut2", Codigo.Substring(0, Codigo.Length - 1) & "0"}}, "BtnFinalizarVenta")
+        Assert.Contains("err=1301", n.Url)
+        ' Con la suma bien, el código es de otra estación (la 1234; la de la base es la 1).
+        n.Abrir(Pagina)
+        n.Enviar(New Dictionary(Of String, String) From {{"CCodAut2", Codigo}}, "BtnFinalizarVenta")
+        Assert.Contains("err=1302", n.Url)
+    End Sub
 End Class
