@@ -453,7 +453,7 @@ Public Class transferir_a_centro2
                 Throw New ArgumentException("Nombre de archivo no valido")
             End If
 
-            MiArchivo = Server.CreateObject("Scripting.FileSystemObject")
+            MiArchivo = New FileSystemObject
             Archivo = MiArchivo.CreateTextFile(RutaArchivo)
 
 

@@ -224,4 +224,18 @@ Public Class CentrosTests
         n.Enviar(New Dictionary(Of String, String) From {{"CCodAut2", Codigo}}, "BtnFinalizarVenta")
         Assert.Contains("err=1302", n.Url)
     End Sub
+
+    <Fact>
+    Public Sub TransferirEmpresaAUnCentroEscribeSuArchivo()
+        Dim n = Navegador.Administrador(), Sig = Siglas()
+        Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+        n.Abrir(Centros & "selvoto_transferir_depto_a_centro2.aspx")
+        Dim Empresa = Regex.Match(n.Html, "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"EmpresaOrigen", Empresa}, {"__EVENTTARGET", "EmpresaOrigen"}})
+        Assert.Contains("Empresa " & Sig, n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"RadioDestino", "1"}, {"CNumCentro", Numero}}, "BtnAceptar")
+        n.Abrir("/privivan/temporales/" & Sig & ".txt")
+        Assert.Contains("SIGLAS:" & Sig, n.Html)
+        Assert.Contains("Vehiculos", n.Html)
+    End Sub
 End Class
