@@ -2,8 +2,11 @@
 ' http://<IPClientes>/centro/... . It answers the direct HTTP pages and the SOAP methods the code calls
 ' (verificar_centro, meter_venta_de_selvoto, verificar_producto_desde_selvoto, the remote user and identifier
 ' pages, WS_DatosBasicos.DatosBasicos, WS_ImportacionMovimientos.ImportarVenta/EstadoVenta,
-' WS_Lectura.InfoEmpresa, the remotogas entry that redirigir_a_centro posts to), working on a SQLite store of its own (<folder>/centro.db, seeded with two client
-' companies on first start). A sale sent twice is refused with "VENTA YA INGRESADA".
+' WS_Lectura.InfoEmpresa, the remotogas entry that redirigir_a_centro posts to), working on a SQLite store of
+' its own (<folder>/centro.db, seeded with two client companies, their drivers and vehicles and the driver and
+' vehicle 0 that any company may pick, on first start). A sale sent twice is refused with "VENTA YA INGRESADA"
+' (meter_venta_de_selvoto answers "Ok" / "Venta ya Ingresada": ventas_combustibles_centro compares them as
+' written, gas_venta_ticket in capitals).
 ' Use: dotnet centro.dll <port> <folder>     (point TCentrosSelvoto.IPClientes at 127.0.0.1:<port>)
 Imports System.Data
 Imports System.IO
@@ -49,11 +52,11 @@ Module Centro
                 "Create Table TDeptos (NumDepto int, NumEmpresa int, Descripcion text);" &
                 "Insert Into TDeptos Values (1, 1, 'OPERACION'), (2, 1, 'VENTAS'), (3, 2, 'GENERAL');" &
                 "Create Table TConductores (NumConductor int, NumEmpresa int, NumDepto int, SobreNombre text, Nombre text, Identificador text);" &
-                "Insert Into TConductores Values (1, 1, 1, 'JUAN', 'JUAN PEREZ', 'C000000000000001'), (2, 1, 2, 'LUIS', 'LUIS GOMEZ', '');" &
+                "Insert Into TConductores Values (0, 0, 0, 'NINGUNO', 'NINGUNO', ''), (1, 1, 1, 'JUAN', 'JUAN PEREZ', 'C000000000000001'), (2, 1, 2, 'LUIS', 'LUIS GOMEZ', '');" &
                 "Create Table TVehiculos (NumVehiculo int, NumEmpresa int, NumDepto int, Placas text, Descripcion text, Identificador text);" &
-                "Insert Into TVehiculos Values (1, 1, 1, 'ABC123', 'CAMIONETA', ''), (2, 1, 2, 'XYZ789', 'SEDAN', '');" &
-                "Create Table TProductos (Producto int, Codigo text, Descripcion text, Precio real, Tipo int);" &
-                "Insert Into TProductos Values (1, '1', 'MAGNA', 20, 1), (2, '2', 'PREMIUM', 22, 1), (3, '3', 'DIESEL', 21, 1);" &
+                "Insert Into TVehiculos Values (0, 0, 0, 'NINGUNO', 'NINGUNO', ''), (1, 1, 1, 'ABC123', 'CAMIONETA', ''), (2, 1, 2, 'XYZ789', 'SEDAN', '');" &
+                "Create Table TProductos (Producto int, Codigo text, Descripcion text, Precio real, PrecioFact real, Tipo int);" &
+                "Insert Into TProductos Values (1, '1', 'MAGNA', 20, 20, 1), (2, '2', 'PREMIUM', 22, 22, 1), (3, '3', 'DIESEL', 21, 21, 1);" &
                 "Create Table TUsuarios (Identificador text, Nombre text, SobreNombre text, OpcionesRemoto text);" &
                 "Create Table TMovs (NumMov integer primary key autoincrement, NumEs int, FolioSelvoto int, Siglas text, NumDepto int, NumConductor int, NumVehiculo int, Identificador text, Fecha text, Descripcion text, Producto text, Volumen real, Precio real, Monto real, CodigoCentro text)")
         End Using
@@ -77,10 +80,10 @@ Module Centro
                 If Codigo = "" Then
                     Escribir(Ctx, 200, "text/plain", "CODIGO VACIO")
                 ElseIf Escalar(c, "Select count(*) From TMovs Where CodigoCentro = @p0", Codigo) > 0 Then
-                    Escribir(Ctx, 200, "text/plain", "VENTA YA INGRESADA")
+                    Escribir(Ctx, 200, "text/plain", "Venta ya Ingresada")
                 Else
                     Ejecutar(c, "Insert Into TMovs (CodigoCentro, Descripcion, Fecha) Values (@p0, @p1, datetime('now'))", Codigo, Q("Descripcion"))
-                    Escribir(Ctx, 200, "text/plain", "OK")
+                    Escribir(Ctx, 200, "text/plain", "Ok")
                 End If
             ElseIf Ruta.EndsWith("/verificar_producto_desde_selvoto.aspx") Then
                 Escribir(Ctx, 200, "text/plain", If(Escalar(c, "Select count(*) From TProductos Where Codigo = @p0", Q("Codigo")) > 0, "1", "0"))
@@ -116,11 +119,13 @@ Module Centro
         Dim Resultado As String
         Select Case Metodo.LocalName
             Case "DatosBasicos"
+                c.CreateFunction("Str", Function(v As Double, l As Integer, d As Integer) v.ToString("F" & d, Globalization.CultureInfo.InvariantCulture).PadLeft(l))
                 Dim Campos As String = "*"
                 If Metodo("CamposExtra", "http://tempuri.org/") IsNot Nothing Then
                     For Each Campo As XmlNode In Metodo("CamposExtra", "http://tempuri.org/").ChildNodes
                         Dim m = Regex.Match(Campo.InnerText, "^\s*(\w+)\s*=\s*(.*)$", RegexOptions.Singleline)
-                        Campos &= ", " & If(m.Success, m.Groups(2).Value & " As " & m.Groups(1).Value, Campo.InnerText)
+                        ' T-SQL text in SQLite: + joins strings, Str(numero, largo, decimales) is registered below.
+                        Campos &= ", " & If(m.Success, m.Groups(2).Value.Replace("+", "||") & " As " & m.Groups(1).Value, Campo.InnerText)
                     Next
                 End If
                 Dim Tabla As String = Regex.Replace(P("Tabla"), "\W", "")

@@ -36,6 +36,16 @@ Public Class CentrosTests
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(n.Html, "(DatosCentro\$ctl\d+\$ctl\d+)").Value}})
     End Sub
 
+    ' Un ticket de contado de $85.00 por ventas_manuales_contado.aspx; devuelve su folio (el más nuevo en cancelar_notas).
+    Private Shared Function Ticket(ByVal n As Navegador) As String
+        n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_contado.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "10#0"}, {"CVolumen", "1"}}, "BtnAceptar")
+        n.Abrir("/privivan/gasolinera/operacion/cancelarnotas/cancelar_notas.aspx")
+        n.Enviar(New Dictionary(Of String, String), "BtnTodas")
+        Dim Tickets = Regex.Matches(n.Html, "<td>1</td><td>(\d+)</td><td>[^<]*</td><td>\$85\.00</td><td>[^<]*</td><td>DESP1</td><td>&nbsp;</td>")
+        Return Tickets(Tickets.Count - 1).Groups(1).Value
+    End Function
+
     Friend Shared Function IniciarCentro() As Process
         Dim Raiz = AppContext.BaseDirectory
         Do Until File.Exists(Path.Combine(Raiz, "privivan.sln")) : Raiz = Path.GetDirectoryName(Raiz.TrimEnd("/"c)) : Loop
@@ -97,7 +107,12 @@ Public Class CentrosTests
         Dim n = Navegador.Administrador(), Sig = Siglas()
         Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
         n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1&M=1")
-        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(n.Html, Numero & "</td>.*?(DatosEmpresa\$ctl\d+\$ctl\d+)", RegexOptions.Singleline).Groups(1).Value}})
+        Dim Centro = IniciarCentro()
+        Try
+            n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(n.Html, Numero & "</td>.*?(DatosEmpresa\$ctl\d+\$ctl\d+)", RegexOptions.Singleline).Groups(1).Value}})
+        Finally
+            Centro.Kill()
+        End Try
         Assert.Contains("ventas_combustibles_centro_WS.aspx?NumCentro=" & Numero, n.Url)
         n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Numero)
         Assert.Contains("action=""http://127.0.0.1:" & PuertoCentro & "/centro/remotogas/movil_remotogas.aspx""", n.Html)
@@ -110,12 +125,7 @@ Public Class CentrosTests
         Try
             Dim n = Navegador.Administrador(), Sig = Siglas()
             Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
-            n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_contado.aspx")
-            n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "10#0"}, {"CVolumen", "1"}}, "BtnAceptar")
-            n.Abrir("/privivan/gasolinera/operacion/cancelarnotas/cancelar_notas.aspx")
-            n.Enviar(New Dictionary(Of String, String), "BtnTodas")
-            Dim Tickets = Regex.Matches(n.Html, "<td>1</td><td>(\d+)</td><td>[^<]*</td><td>\$85\.00</td><td>[^<]*</td><td>DESP1</td><td>&nbsp;</td>")
-            Dim Folio = Tickets(Tickets.Count - 1).Groups(1).Value
+            Dim Folio = Ticket(n)
             Const Venta As String = "/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets_centro.aspx?NumCentro="
             n.Abrir(Venta & Numero)
             n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Folio}}, "BtnBuscarFolio")
@@ -128,5 +138,104 @@ Public Class CentrosTests
         Finally
             Centro.Kill()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub VentaDeTicketPorServiciosDelCentro()
+        Dim Centro = IniciarCentro()
+        Try
+            Dim n = Navegador.Administrador(), Sig = Siglas()
+            Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+            Dim Folio = Ticket(n)
+            n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets_centro_WS.aspx?NumCentro=" & Numero)
+            n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "CLIENTE A"}}, "BtnBuscar")
+            n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Folio}}, "BtnBuscarFolio")
+            n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "Venta Ticket"}}, "BtnAceptar")
+            Assert.Matches("Venta Manual: CLIENTE A DEL CENTRO, Monto:85.00, Numero de Movimiento:\d+, FolioCF:[1-9]", n.Html)
+            ' El ticket ya cargado no se vuelve a vender.
+            n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "CLIENTE A"}}, "BtnBuscar")
+            n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Folio}}, "BtnBuscarFolio")
+            Assert.Contains("Movimiento ya han sido Asignados a una Empresa", n.Html)
+        Finally
+            Centro.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub VentaManualPorServiciosDelCentro()
+        Dim Centro = IniciarCentro()
+        Try
+            Dim n = Navegador.Administrador(), Sig = Siglas()
+            Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+            n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_combustibles_centro_WS.aspx?NumCentro=" & Numero)
+            n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "NO EXISTE"}}, "BtnBuscar")
+            Assert.Contains("No se Encontro Ninguna Empresa", n.Html)
+            n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "CLIENTE A"}}, "BtnBuscar")
+            n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "1"}, {"__EVENTTARGET", "CProducto"}})
+            n.Enviar(New Dictionary(Of String, String) From {{"CMonto", "200"}, {"CDescripcion", "Venta manual"}}, "BtnAceptar")
+            Assert.Matches("Venta Manual: CLIENTE A DEL CENTRO, Monto:200, Numero de Movimiento:\d+, FolioCR:[1-9]", n.Html)
+        Finally
+            Centro.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub VentaManualDirectaAUnCentro()
+        Dim Centro = IniciarCentro()
+        Try
+            Dim n = Navegador.Administrador(), Sig = Siglas()
+            Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+            Const Venta As String = "/privivan/gasolinera/operacion/ventascombustibles/ventas_combustibles_centro.aspx?NumCentro="
+            n.Abrir(Venta & Numero)
+            Assert.Contains("El Producto si se Encuentra en el Centro CENTRO " & Sig, n.Html)
+            n.Enviar(New Dictionary(Of String, String) From {{"CMonto", "150"}, {"CDescripcion", "Venta directa"}}, "BtnAceptar")
+            Assert.Matches("Venta Manual: CENTRO " & Sig & ", Monto:150 Folio:\d+", n.Html)
+            ' Un producto que el centro no tiene no se vende.
+            n.Abrir(Venta & Numero)
+            n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "10#0#85.00#10"}, {"__EVENTTARGET", "CProducto"}})
+            n.Enviar(New Dictionary(Of String, String) From {{"CMonto", "85"}, {"CDescripcion", "Aceite"}}, "BtnAceptar")
+            Assert.Contains("Este Producto no esta dado de alta en el Centro Selvoto", n.Html)
+        Finally
+            Centro.Kill()
+        End Try
+    End Sub
+
+    ' Código de autorización de una venta manual hecha en un centro (ventas_manuales_centro): estación, centro,
+    ' clave de consumo, vendedor y bomba por 5, fecha, saldo, litros, pesos, odómetro, folio y la suma de control.
+    Private Shared Function CodigoCentro(ByVal NumEs As Integer, ByVal NumCentro As Integer) As String
+        Dim Codigo = (CLng(NumEs.ToString("0000") & NumCentro.ToString("000") & "01" & "01" & "2") * 5).ToString &
+                     "202601151030" & "00500" & "00000010" & "00000200" & "12345" & "0000777"
+        Dim Suma = 20419
+        For Each c In Codigo : Suma += AscW(c) : Next
+        Return Codigo & Suma.ToString("00000")
+    End Function
+
+    <Fact>
+    Public Sub FinalizarVentaManualDeCentroRevisaElCodigo()
+        Dim n = Navegador.Administrador()
+        Const Pagina As String = "/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_centro.aspx"
+        n.Abrir(Pagina)
+        Assert.Contains("ESTACION DE SERVICIO", n.Html)
+        Dim Codigo = CodigoCentro(1234, 501)
+        n.Enviar(New Dictionary(Of String, String) From {{"CCodAut2", Codigo.Substring(0, Codigo.Length - 1) & "0"}}, "BtnFinalizarVenta")
+        Assert.Contains("err=1301", n.Url)
+        ' Con la suma bien, el código es de otra estación (la 1234; la de la base es la 1).
+        n.Abrir(Pagina)
+        n.Enviar(New Dictionary(Of String, String) From {{"CCodAut2", Codigo}}, "BtnFinalizarVenta")
+        Assert.Contains("err=1302", n.Url)
+    End Sub
+
+    <Fact>
+    Public Sub TransferirEmpresaAUnCentroEscribeSuArchivo()
+        Dim n = Navegador.Administrador(), Sig = Siglas()
+        Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+        n.Abrir(Centros & "selvoto_transferir_depto_a_centro2.aspx")
+        Dim Empresa = Regex.Match(n.Html, "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"EmpresaOrigen", Empresa}, {"__EVENTTARGET", "EmpresaOrigen"}})
+        Assert.Contains("Empresa " & Sig, n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"RadioDestino", "1"}, {"CNumCentro", Numero}}, "BtnAceptar")
+        n.Abrir("/privivan/temporales/" & Sig & ".txt")
+        Assert.Contains("SIGLAS:" & Sig, n.Html)
+        Assert.Contains("Vehiculos", n.Html)
     End Sub
 End Class
