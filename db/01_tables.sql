@@ -123,16 +123,19 @@ CREATE TABLE dbo.TCortesTurnoDetalles (
   NumDespachador int DEFAULT 0,
   NumDetalleCorteTurno int DEFAULT 0,
   Monto money DEFAULT 0,
+  R int DEFAULT 0,
   MontoR money DEFAULT 0
 )
 GO
 CREATE TABLE dbo.TCortesTurnoDetallesDesp (
   NumCorteTurno int DEFAULT 0,
   NumDespachador int DEFAULT 0,
+  FechaEdicion datetime,
   FechaFinal datetime,
   FechaInicial datetime,
   MontoR money DEFAULT 0,
   Producto int DEFAULT 0,
+  R int DEFAULT 0,
   VentaContado money DEFAULT 0,
   VentaContadoR money DEFAULT 0,
   VentaCredito money DEFAULT 0,
@@ -140,6 +143,7 @@ CREATE TABLE dbo.TCortesTurnoDetallesDesp (
   VentaDebito money DEFAULT 0,
   VentaDebitoR money DEFAULT 0,
   VentaTotal money DEFAULT 0,
+  Volumen decimal(18,4) DEFAULT 0,
   VolumenR decimal(18,4) DEFAULT 0
 )
 GO
@@ -560,7 +564,7 @@ CREATE TABLE dbo.TPosCarga (
   DisplayR2 varchar(20) DEFAULT '',
   EstadoActual int DEFAULT 0,
   EstadoPC int DEFAULT 0,
-  FechaCorte datetime,
+  FechaCorte datetime DEFAULT getdate(),
   FechaMov datetime,
   idPrepago varchar(20) DEFAULT '',
   Kilometraje decimal(18,4) DEFAULT 0,

@@ -78,6 +78,7 @@ Partial Public Class listar_cortes_turno_edicion_pc
         Dim Comando As String
         Comando = ""
         If Not Page.IsPostBack Then
+            If Request("Mensaje") = "1" Then Mensaje.alert("El Corte de Turno quedo Cerrado")
             If Session("FechaInicialCorte") = "" Then
                 CFechaInicial.Value = FormatDateTime(Now, DateFormat.ShortDate)
                 CFechaFinal.Value = FormatDateTime(Now, DateFormat.ShortDate)
@@ -211,7 +212,7 @@ Partial Public Class listar_cortes_turno_edicion_pc
     End Sub
     Private Sub DatosCortes_EditCommand(ByVal source As Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles DatosCortes.EditCommand
         If e.Item.Cells(0).Text > "0" Then
-            Response.Redirect("/privivan/gasolinera/administracion/corteturno/ed_corte_turno.aspx?NumCorteTurno=" + e.Item.Cells(0).Text + "&NumDespachador=" + e.Item.Cells(1).Text)
+            Response.Redirect("/privivan/gasolinera/administracion/corteturno/capturar_aceites.aspx?NumCorteTurno=" + e.Item.Cells(0).Text)
         End If
     End Sub
     Private Sub BtnBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBuscar.Click

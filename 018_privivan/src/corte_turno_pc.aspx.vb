@@ -414,7 +414,7 @@ Public Class corte_turno_pc
                                 "DetallesPosCarga=" & DetallesPosCarga.Text & _
                                 "&DetallesDesp=" & DetallesDesp.Text & _
                                 "&Detalles=" & Detalles.Text
-            Response.Redirect("/privivan/gasolinera/administracion/corteturno/listar_despachadores_iniciar_corte_masivo_sencillo.aspx?IrA=1")
+            Response.Redirect("/privivan/gasolinera/administracion/corteturno/listar_despachadores_iniciar_corte_masivo_sencillo2.aspx?IrA=1")
 
             BtnAplicarCorte.Visible = False
         End If
