@@ -219,3 +219,6 @@ BEGIN
   UPDATE TCortesTurnoPC SET CorteCerrado = 1, FechaEdicion = isnull(FechaEdicion, getdate()) WHERE NumCorteTurno = @NumCorteTurno
 END
 GO
+-- El dispensario de las posiciones de carga 1 y 2 de db/208_ventas.sql (despachadoresenPC).
+INSERT INTO TDispensarios (NumDispensario, NumEs, Descripcion) VALUES (1, 1, 'DISPENSARIO 1')
+GO

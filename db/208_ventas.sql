@@ -55,8 +55,9 @@ IF NOT EXISTS (SELECT * FROM TPosCarga WHERE NumEs = 1 AND NumPosCarga = 1)
 IF NOT EXISTS (SELECT * FROM TPosCarga WHERE NumEs = 1 AND NumPosCarga = 2)
   INSERT INTO TPosCarga (NumEs, NumPosCarga, Descripcion, EstadoActual, EstadoPC, Producto, DescripcionProducto, Precio, FechaMov)
   VALUES (1, 2, 'POSICION 2', 7, 2, 1, 'MAGNA', 20, dateadd(minute, -30, getdate()))
--- Their hose sells MAGNA (Producto1), as the cut by fuel position reads their products.
-UPDATE TPosCarga SET Producto1 = Producto WHERE NumEs = 1 AND Producto1 = 0
+-- Their hose sells MAGNA (Producto1), as the cut by fuel position reads their products; they are the two
+-- sides of dispenser 1 (db/207_despachadores.sql), as despachadoresenPC lists them.
+UPDATE TPosCarga SET Producto1 = Producto, NumDispensario = 1, NumLadoDisp = NumPosCarga WHERE NumEs = 1 AND Producto1 = 0
 GO
 IF NOT EXISTS (SELECT * FROM TDespachadores WHERE NumDesp > 0)
   INSERT INTO TDespachadores (Nombre, SobreNombre, EstadoOper, Identificador, NumExhibidorProductos, Saldo)

@@ -81,7 +81,7 @@ Public Class capturar_aceites_despachador
 
 #End Region
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Introducir aquí el código de usuario para inicializar la página
 
         Const cBusquedaDinero As Integer = 116 'Variable con el cual saber si tiene que ver el corte de dinero
@@ -158,12 +158,12 @@ Public Class capturar_aceites_despachador
             End If
         End If
 
-        LinkReporte.NavigateUrl = "reporte_movimientos_corte.aspx?NumCorteTurno=" & CNumCorteTurno.Text & "&NumDespachador=" & CNumDespachador.Text
         If Not (Page.IsPostBack) Then
             BtnRecibir2.Attributes.Add("onclick", "this.style.display = 'none';document.forma.BtnEspere2.style.display='inline';")
 
             CNumCorteTurno.Text = Request("NumCorteTurno")
             CNumDespachador.Text = Request("NumDespachador")
+            LinkReporte.NavigateUrl = "reporte_movimientos_corte.aspx?NumCorteTurno=" & CNumCorteTurno.Text & "&NumDespachador=" & CNumDespachador.Text
 
             Dim ConexionAsp As SqlClient.SqlConnection = Nothing
             Dim Comando As New SqlClient.SqlCommand

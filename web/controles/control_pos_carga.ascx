@@ -1,4 +1,4 @@
-<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="control_pos_carga.ascx.vb" Inherits="controles_control_pos_carga" %>
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="control_pos_carga.ascx.vb" Inherits="privivan.controles_control_pos_carga" %>
 <%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="cc1" %>
 <asp:UpdatePanel runat="server" ID="UpdatePanel1" RenderMode="Inline" UpdateMode="Always">
 <ContentTemplate>
