@@ -222,3 +222,9 @@ GO
 -- El dispensario de las posiciones de carga 1 y 2 de db/208_ventas.sql (despachadoresenPC).
 INSERT INTO TDispensarios (NumDispensario, NumEs, Descripcion) VALUES (1, 1, 'DISPENSARIO 1')
 GO
+-- Identificadores libres para los despachadores de las pruebas de cortes por posición de carga (CortesPCTests).
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000021', 0, 1, 0, 0)
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000022', 0, 1, 0, 0)
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000023', 0, 1, 0, 0)
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000024', 0, 1, 0, 0)
+GO
