@@ -143,7 +143,7 @@ CREATE TABLE dbo.TCortesTurnoDetallesDesp (
   VentaDebito money DEFAULT 0,
   VentaDebitoR money DEFAULT 0,
   VentaTotal money DEFAULT 0,
-  Volumen decimal(18,4) DEFAULT 0,
+  Volumen float DEFAULT 0,
   VolumenR decimal(18,4) DEFAULT 0
 )
 GO

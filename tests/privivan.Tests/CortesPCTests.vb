@@ -48,7 +48,7 @@ Public Class CortesPCTests
         Assert.Contains("capturar_aceites.aspx?NumCorteTurno=" & Num, n.Url)
         Assert.Matches("<td>DESP1</td><td>DESPACHADOR UNO</td><td>\d{4}-\d\d-\d\d [\d:]+</td>", n.Html)
         n.Abrir(Corte & "capturar_aceites_despachador.aspx?NumCorteTurno=" & Num & "&NumDespachador=1")
-        Assert.Contains("value=""" & Piezas & ".0000"" name=""" & Aceite.Groups(2).Value & """", n.Html)
+        Assert.Contains("value=""" & Piezas & """ name=""" & Aceite.Groups(2).Value & """", n.Html)
         Assert.Contains("value=""500"" size=""10"" name=""CEfectivo""", n.Html)
         n.Abrir(Corte & "capturar_aceites.aspx?NumCorteTurno=" & Num)
         n.Enviar(New Dictionary(Of String, String), "BtnCerrarCorte")
