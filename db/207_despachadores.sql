@@ -227,4 +227,5 @@ INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp,
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000022', 0, 1, 0, 0)
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000023', 0, 1, 0, 0)
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000024', 0, 1, 0, 0)
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('4000000000000025', 0, 1, 0, 0)
 GO

@@ -146,6 +146,21 @@ Public Class CortesPCTests
         Assert.Contains("$120.00", n.Html)
     End Sub
 
+    ' Corte por despachador con saldo (corte_turno2): sin descripción no se aplica; con ella su saldo queda en cero.
+    <Fact>
+    Public Sub CorteDeUnDespachadorConSaldo()
+        Dim n = Navegador.Administrador()
+        Dim D = EnTurno(n, "4000000000000025", "LAURA MEZA")(0)
+        n.Abrir("/privivan/despachadores/abono_cargo_despachador.aspx?NumDespachador=" & D)
+        n.Enviar(Campos("CMonto", "75", "CDescripcion", "FALTANTE", "TipoMovimiento", "2"), "BtnAceptar")
+        n.Abrir(Corte & "corte_turno2.aspx?DespAut=" & D)
+        Assert.Contains("value=""75.0000"" name=""DatosDespachadores$ctl01$Cantidad""", n.Html)
+        n.Enviar(New Dictionary(Of String, String), "DatosDespachadores$ctl01$ctl00")
+        Assert.Contains("Debe Asignar una Descripcion para el Movimiento", n.Html)
+        n.Enviar(Campos("DatosDespachadores$ctl01$Descripcion", "PAGO FALTANTE"), "DatosDespachadores$ctl01$ctl00")
+        Assert.Matches(">LAURA</td><td[^>]*>\$0\.00</td>", n.Html)
+    End Sub
+
     ' Terminar turno en masa: el despachador marcado pasa a descansar; uno con ventas sin corte no se puede marcar.
     <Fact>
     Public Sub TerminarElTurnoDeDespachadores()

@@ -8,6 +8,7 @@ Namespace Global.ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()>
 Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
     Inherits privivan.corte_turno2
+    Implements System.Web.SessionState.IRequiresSessionState
     Implements System.Web.IHttpAsyncHandler
 
     Private Shared __initialized As Boolean
