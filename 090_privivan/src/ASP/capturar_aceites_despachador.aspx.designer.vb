@@ -877,6 +877,7 @@ Namespace Global.ASP
             ctrl.ControlToValidate = "CCCantidadDinero"
             ctrl.Type = ValidationDataType.Double
             ctrl.MinimumValue = "0"
+            ctrl.MaximumValue = "922337203685477.5807"
             Return ctrl
         End Function
 
