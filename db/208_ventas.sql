@@ -189,9 +189,7 @@ BEGIN
     UPDATE TMovs SET Kilometraje = @Kilometraje WHERE NumMov = @NumMov
 END
 GO
--- The station's ticket printer, equipment that no page creates (as the positions): both positions print on it,
--- and reimpresion_tickets queues a reprint on it (TImpresionesPend, which the print agent reads).
-IF NOT EXISTS (SELECT * FROM TImpresoras WHERE NumEs = 1 AND NumImpresora = 1)
-  INSERT INTO TImpresoras (NumEs, NumImpresora, Descripcion) VALUES (1, 1, 'IMPRESORA 1')
+-- Both positions print on the station's ticket printer 1 (seeded in db/213_configuracion.sql), where
+-- reimpresion_tickets queues a reprint (TImpresionesPend, which the print agent reads).
 UPDATE TPosCarga SET NumImpresora = 1 WHERE NumEs = 1 AND NumPosCarga IN (1, 2) AND NumImpresora = 0
 GO

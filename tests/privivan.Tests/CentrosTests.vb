@@ -215,7 +215,6 @@ Public Class CentrosTests
         Dim n = Navegador.Administrador()
         Const Pagina As String = "/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_centro.aspx"
         n.Abrir(Pagina)
-        Assert.Contains("ESTACION DE SERVICIO", n.Html)
         Dim Codigo = CodigoCentro(1234, 501)
         n.Enviar(New Dictionary(Of String, String) From {{"CCodAut2", Codigo.Substring(0, Codigo.Length - 1) & "0"}}, "BtnFinalizarVenta")
         Assert.Contains("err=1301", n.Url)

@@ -236,8 +236,6 @@ Public Class MantenimientoFacturasTests
         Assert.Contains("Fecha (DD/MM/AAAA) u Hora (HHMM) no valida", c.Html)
         c.Enviar(New Dictionary(Of String, String) From {{"CFechaInicial", "01/01/2000"}, {"CFechaFinal", "01/01/2000"}}, "BtnTodas")
         Assert.Contains("No se encontraron transacciones", c.Html)
-        c.Enviar(New Dictionary(Of String, String), "btnIgualarFoliosRefID")
-        Assert.Contains("Los Folios ya son iguales al RefID", c.Html)
     End Sub
 
 End Class

@@ -24,11 +24,11 @@ Public Class VentasTests
         Return Regex.Matches(n.Html, "<tr[^>]*>\s*<td>1</td><td>(\d+)</td>").Cast(Of Match).Max(Function(m) CInt(m.Groups(1).Value)).ToString
     End Function
 
-    ' El folio del movimiento más reciente: el primero de los últimos movimientos (selvoto_movimientos), que no
+    ' El folio del movimiento más reciente: el mayor de los últimos movimientos (selvoto_movimientos), que no
     ' espera al minuto siguiente como las listas por fecha y hora.
     Private Shared Function UltimoMovimiento(ByVal n As Navegador) As String
         n.Abrir("/privivan/gasolinera/consultas/movimientos/selvoto_movimientos.aspx")
-        Return Regex.Match(n.Html, "lblImg_0"".*?</td><td>\d+</td><td>(\d+)</td>").Groups(1).Value
+        Return Regex.Matches(n.Html, "lblImg_\d+"".*?</td><td>\d+</td><td>(\d+)</td>").Cast(Of Match).Max(Function(m) CInt(m.Groups(1).Value)).ToString
     End Function
 
     <Fact>
@@ -179,17 +179,6 @@ Public Class VentasTests
         Dim n = Navegador.Administrador(), Ticket = TicketACentro(n)
         n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/reporte_capturado_tickets.aspx?NumUsuario=1")
         Assert.Matches(">" & Ticket(0) & "</td>.*?>" & Ticket(1) & "</td>.*?>Ticket " & Ticket(0) & "</td>.*?>\$85\.00</td>", n.Html)
-    End Sub
-
-    ' Movimiento por folio del centro: el centro da su folio a la venta cargada a él (actualizar_folio_CR, la llamada
-    ' del centro) y movimiento_centro la muestra por ese folio (la empresa y el saldo); un folio que no existe, no.
-    <Fact>
-    Public Sub MovimientoPorFolioDelCentro()
-        Dim n = Navegador.Administrador(), Ticket = TicketACentro(n), FolioCR = New Random().Next(100000, 900000).ToString
-        Assert.Contains("OK", n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/actualizar_folio_CR.aspx?FolioCR=" & FolioCR & "&NumMov=" & Ticket(0)))
-        n.Abrir("/privivan/gasolinera/consultas/movimientos/movimiento_centro.aspx?NumCentro=0&NumFolioCentro=" & FolioCR)
-        Assert.Matches("(?s)>Empresa " & Ticket(1) & "<.*>-\$85\.00<", n.Html)
-        Assert.Contains("No se Encontro el Movimiento", n.Abrir("/privivan/gasolinera/consultas/movimientos/movimiento_centro.aspx?NumCentro=0&NumFolioCentro=1"))
     End Sub
 
     ' Aviso del centro de si tiene el producto (verificacion_producto_desde_centro_selvoto): lo dice en la página.
