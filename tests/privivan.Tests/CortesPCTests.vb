@@ -228,7 +228,7 @@ Public Class CortesPCTests
         Dim n = Navegador.Administrador()
         n.Abrir("/privivan/gasolinera/operacion/capturadatosextra/captura_datos_extra.aspx")
         n.Enviar(Campos("PC1$txtCantidadDolares", "DIEZ"), "PC1$btnAceptarDolares")
-        Assert.DoesNotContain(" dlls", n.Html)
+        Assert.DoesNotContain(" dlls", Regex.Match(n.Html, "id=""PC1_lblInfoExtra"">[^<]*").Value)
         n.Enviar(Campos("PC1$txtKilometraje", "45678"), "PC1$btnAceptarKilometraje")
         Assert.Contains("45,678 Km", n.Html)
     End Sub

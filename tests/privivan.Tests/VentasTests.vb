@@ -147,11 +147,14 @@ Public Class VentasTests
     End Sub
 
     ' Carga una nota de contado nueva a la empresa de un centro nuevo (ventas_basadas_tickets_centro, con el centro de
-    ' stubs/centro en 127.0.0.1:8735, al que apunta su IPClientes); devuelve el folio de la nota y las siglas.
+    ' stubs/centro en un puerto libre de 127.0.0.1, al que apunta su IPClientes: un puerto fijo lo pueden tener otras
+    ' corridas de las pruebas en la misma máquina); devuelve el folio de la nota y las siglas.
     Private Shared Function TicketACentro(ByVal n As Navegador) As String()
         Dim Raiz = AppContext.BaseDirectory
         Do Until File.Exists(Path.Combine(Raiz, "privivan.sln")) : Raiz = Path.GetDirectoryName(Raiz.TrimEnd("/"c)) : Loop
-        Dim Centro = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/centro/bin/Debug/net10.0/centro.dll") & """ 8735 """ &
+        Dim Libre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        Libre.Start() : Dim Puerto = CType(Libre.LocalEndpoint, Net.IPEndPoint).Port.ToString : Libre.Stop()
+        Dim Centro = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/centro/bin/Debug/net10.0/centro.dll") & """ " & Puerto & " """ &
                                    Path.Combine(Path.GetTempPath(), "centro-" & Guid.NewGuid.ToString("N")) & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Try
             Centro.StandardOutput.ReadLine()
@@ -160,8 +163,8 @@ Public Class VentasTests
             n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", "Empresa " & Sig}, {"CSiglas", Sig}, {"CRFC", "R" & Sig & "01"}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", "2"}}, "BtnAceptar")
             n.Abrir("/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx")
             Dim Empresa = Regex.Match(n.Html, "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
-            n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "CENTRO " & Sig}, {"CNumCentro", Numero}, {"CIP", "127.0.0.1"}, {"CPuerto", "8735"},
-                     {"CIpClientes", "127.0.0.1:8735"}, {"CNumEmpresa", Empresa}, {"CIPPrincipal", "127.0.0.1"}, {"CPrioridad", "1"}}, "BtnAceptar")
+            n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "CENTRO " & Sig}, {"CNumCentro", Numero}, {"CIP", "127.0.0.1"}, {"CPuerto", Puerto},
+                     {"CIpClientes", "127.0.0.1:" & Puerto}, {"CNumEmpresa", Empresa}, {"CIPPrincipal", "127.0.0.1"}, {"CPrioridad", "1"}}, "BtnAceptar")
             VenderAceite(n, "1")
             Dim Folio = UltimoMovimiento(n)
             n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets_centro.aspx?NumCentro=" & Numero)
@@ -169,7 +172,7 @@ Public Class VentasTests
             n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "Ticket " & Folio}}, "BtnAceptar")
             Return {Folio, Sig}
         Finally
-            Centro.Kill()
+            If Not Centro.HasExited Then Centro.Kill()
         End Try
     End Function
 
@@ -179,6 +182,22 @@ Public Class VentasTests
         Dim n = Navegador.Administrador(), Ticket = TicketACentro(n)
         n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/reporte_capturado_tickets.aspx?NumUsuario=1")
         Assert.Matches(">" & Ticket(0) & "</td>.*?>" & Ticket(1) & "</td>.*?>Ticket " & Ticket(0) & "</td>.*?>\$85\.00</td>", n.Html)
+    End Sub
+
+    ' Movimiento por folio del centro (movimiento_centro): el centro mete una venta a la empresa de un centro nuevo con su
+    ' folio (actualizar_folio_CR3, la llamada del centro, que responde "00 <movimiento>") y el visor da ese movimiento
+    ' por centro y folio; el mismo folio sin el centro, no. No depende del centro de stubs/centro ni del "más reciente".
+    <Fact>
+    Public Sub MovimientoPorFolioDelCentro()
+        Dim n = Navegador.Administrador(), Centro = CentrosTests.AltaCentro(n, CentrosTests.Siglas(), "127.0.0.1:8735")
+        Dim Folio = New Random().Next(1000000, 9999999).ToString
+        Dim Respuesta = n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/actualizar_folio_CR3.aspx?NumCentro=" & Centro & "&FolioCR=" & Folio &
+                                "&Monto=85&Fecha=14/12/2026%2010:30&Descripcion=VENTA%20CENTRO&Producto=1&Tipo=10&NumUsuario=1")
+        Dim NumMov = Regex.Match(Respuesta, "^00 (\d+)").Groups(1).Value
+        Assert.NotEqual("", NumMov)
+        Const Visor As String = "/privivan/gasolinera/consultas/movimientos/movimiento_centro.aspx?NumCentro="
+        Assert.Contains("id=""LFolio"" style=""font-weight:bold;"">" & NumMov & "<", n.Abrir(Visor & Centro & "&NumFolioCentro=" & Folio))
+        Assert.Contains("No se Encontro el Movimiento", n.Abrir(Visor & "0&NumFolioCentro=" & Folio))
     End Sub
 
     ' Aviso del centro de si tiene el producto (verificacion_producto_desde_centro_selvoto): lo dice en la página.
