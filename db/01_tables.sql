@@ -927,3 +927,15 @@ CREATE TABLE dbo.TFacturaMensualNoFact (
   Monto money DEFAULT 0
 )
 GO
+-- Portal remoto (issue 16): tabla de trabajo de reportesempresas/bitacora.rpt, que llena dbo.BitacoraCombinada
+-- con la bitácora de una empresa (y sus movimientos, si es combinada) entre dos fechas.
+CREATE TABLE dbo.TVirtualBitacora (
+  NumEmpresa int DEFAULT 0,
+  NumDepto int DEFAULT 0,
+  NumConductor int DEFAULT 0,
+  NumVehiculo int DEFAULT 0,
+  Fecha datetime,
+  Descripcion varchar(100) DEFAULT '',
+  Monto money DEFAULT 0
+)
+GO

@@ -30,3 +30,18 @@ INSERT INTO TMovs (NumMov, NumEmpresa, NumDepto, NumVehiculo, NumEs, TipoMov, Pr
 VALUES (1602, 1600, 1601, 1602, 1, 3, 3, 15, 10, 150, -350, 'DIESEL', '2024-03-02 11:00', '2024-03-02 11:00', '2024-03-02 11:00')
 SET IDENTITY_INSERT TMovs OFF
 GO
+-- Bitácora de una empresa para reportesempresas/bitacora.rpt (reporte 14 del portal remoto, 17 de reporte_empresa):
+-- lo registrado en TBitacora para la empresa entre las dos fechas y, con @BitacoraCombinada = 1, junto con sus
+-- movimientos no cancelados (TMovs). Deja los renglones de la empresa en TVirtualBitacora; el reporte los filtra
+-- con sus parámetros NumEmpresa, NumConductor y NumVehiculo.
+CREATE PROCEDURE dbo.BitacoraCombinada @FechaInicial datetime, @FechaFinal datetime, @NumEmpresa int, @BitacoraCombinada int
+AS
+DELETE FROM dbo.TVirtualBitacora WHERE NumEmpresa = @NumEmpresa
+INSERT INTO dbo.TVirtualBitacora (NumEmpresa, NumDepto, NumConductor, NumVehiculo, Fecha, Descripcion, Monto)
+SELECT NumEmpresa, NumDepto, 0, NumVehiculo, Fecha, Descripcion, 0 FROM TBitacora
+WHERE NumEmpresa = @NumEmpresa AND Fecha BETWEEN @FechaInicial AND @FechaFinal
+IF @BitacoraCombinada = 1
+  INSERT INTO dbo.TVirtualBitacora (NumEmpresa, NumDepto, NumConductor, NumVehiculo, Fecha, Descripcion, Monto)
+  SELECT NumEmpresa, NumDepto, NumConductor, NumVehiculo, Fecha, Descripcion, Monto FROM TMovs
+  WHERE NumEmpresa = @NumEmpresa AND Cancelado = 0 AND Fecha BETWEEN @FechaInicial AND @FechaFinal
+GO

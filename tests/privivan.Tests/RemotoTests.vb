@@ -92,4 +92,18 @@ Public Class RemotoTests
         Assert.Matches("NumVehiculo</th><td>1602<", Visor)
     End Sub
 
+    ' La bitácora (reporte 14), combinada y de un vehículo elegido: corre dbo.BitacoraCombinada y abre bitacora.rpt.
+    <Fact>
+    Public Sub BitacoraDeLaEmpresa()
+        Dim n = Entrar()
+        n.Abrir("/privivan/remoto/reportesremoto/reportes_remoto.aspx?nada=0")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "TipoReporte_14"}, {"TipoReporte", "14"}})
+        Dim Link = Text.RegularExpressions.Regex.Match(n.Enviar(New Dictionary(Of String, String) From {{"CFechaInicial", "01/01/2024"}, {"CHoraInicial", "0000"},
+            {"CFechaFinal", "31/12/2099"}, {"CHoraFinal", "2359"}, {"CNumVehiculo", "1601"}, {"ChkBitacoraCombinada", "on"}}, "BtnAceptar"), "window.open\('([^']+)'").Groups(1).Value
+        Assert.Contains("BitacoraCombinada=1", Link)
+        Dim Visor = n.Abrir(Link.Replace(" ", "%20"))
+        Assert.Contains("bitacora.rpt", Visor)
+        Assert.Matches("NumVehiculo</th><td>1601<", Visor)
+    End Sub
+
 End Class
