@@ -238,4 +238,16 @@ Public Class MantenimientoFacturasTests
         Assert.Contains("No se encontraron transacciones", c.Html)
     End Sub
 
+    ' Nota de crédito (combo "Nota Credito (Cancelar)"): su serie es del servidor de facturación electrónica (no
+    ' activada, TSeriesNC vacía), así que regresa a la lista con el aviso y la factura queda como estaba.
+    <Fact>
+    Public Sub NotaDeCreditoSinSerie()
+        Dim c = Caja(), q = Liga(c, 19)
+        c.Abrir(Ruta & "Nota_Credito.aspx?" & q)
+        Assert.Contains("listar_solo_facturas.aspx?CarpetaEnFE_PDF=" & Now.ToString("yyyyMM") & "&", c.Url)
+        Assert.Contains("NO SE TIENE CONFIGURADO LA SERIE DE NOTA DE CREDITO POR DEFAULT", c.Html)
+        Assert.Matches("PMF19-0<(?:(?!</tr>).)*>\$1,000\.00</td><td>\$1,000\.00<", c.Html)
+        Assert.Matches("combo\(this,19,[^""]*"">\s*<option value=""-1"">[^<]*</option>\s*<option value=""154"">Nota Credito", c.Html)
+    End Sub
+
 End Class

@@ -23,6 +23,11 @@ function VerFactura(Archivo, Carpeta) {
 </script>
 </head>
 <body>
+<%If Session("mensaje") = "1" Then%><script language="javascript">
+      pag=window.showModalDialog('/privivan/comunes/mensajes.asp?mensaje1=<%=Session("mensaje1")%>&mensaje2=<%=Session("mensaje2")%>&mensaje3=<%=Session("mensaje3")%>&mensaje4=<%=Session("mensaje4")%>','message','dialogHeight: 290px; dialogWidth: 350px; dialogTop: 150px; dialogLeft: 150px; edge: Sunken; center: Yes; help: No; resizable: No; status: No;');
+</script><%
+  Session("mensaje") = "" : Session("mensaje1") = "" : Session("mensaje2") = "" : Session("mensaje3") = "" : Session("mensaje4") = ""
+End If%>
 <form id="forma" method="post" runat="server">
 <input type="hidden" id="idenvalidar" runat="server" />
 <input type="hidden" id="idenvalidar2" runat="server" />
