@@ -456,7 +456,7 @@ GO
 CREATE TABLE dbo.TIdentificadores (
   NumProp int DEFAULT 0,
   Firma bigint,
-  Identificador varchar(20) DEFAULT '',
+  Identificador varchar(20) DEFAULT '' PRIMARY KEY,
   TipoIden int DEFAULT 0,
   TLocalizacionId int DEFAULT 0
 )

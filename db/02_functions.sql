@@ -58,10 +58,14 @@ CREATE FUNCTION dbo.ProductosAutorizados (@NumRegistro int, @TipoRegistro char(1
 RETURNS varchar(200)
 AS
 BEGIN
-  DECLARE @S varchar(200)
+  DECLARE @S varchar(200), @P int
   SET @S = ''
-  SELECT @S = @S + CASE WHEN @S = '' THEN '' ELSE '|' END + ltrim(str(Producto))
-  FROM TProductosAut WHERE TipoRegistro = @TipoRegistro AND NumRegistro = @NumRegistro ORDER BY Producto
+  SELECT @P = min(Producto) FROM TProductosAut WHERE TipoRegistro = @TipoRegistro AND NumRegistro = @NumRegistro
+  WHILE @P IS NOT NULL
+  BEGIN
+    SET @S = @S + CASE WHEN @S = '' THEN '' ELSE '#' END + ltrim(str(@P))
+    SELECT @P = min(Producto) FROM TProductosAut WHERE TipoRegistro = @TipoRegistro AND NumRegistro = @NumRegistro AND Producto > @P
+  END
   RETURN @S
 END
 GO

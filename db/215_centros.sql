@@ -76,3 +76,27 @@ BEGIN
           'VENTA MANUAL CENTRO', @Fecha, getdate())
 END
 GO
+-- Data of CentrosTests (transferir_a_centro / importar_deptos2): a company whose department 'Foraneo' has a driver
+-- and two vehicles with their cards (location 5 driver, 6 vehicle) and authorized products, with no sale since 2020.
+DECLARE @Emp int, @Depto int, @Num int
+INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado) VALUES ('FLOTILLA TRANSFERIR PRUEBA', 'FLOTRA', 'FTP010101AA1', 2, 1, 1)
+SET @Emp = @@IDENTITY
+INSERT INTO TDeptos (NumEmpresa, Descripcion) VALUES (@Emp, 'Foraneo')
+SET @Depto = @@IDENTITY
+INSERT INTO TConductores (NumEmpresa, NumDepto, Nombre, SobreNombre, Identificador, EstadoOper, CargaMax, CreditoMax, FechaUltVenta, FechaCaducidad, DiasAut, DiasAutSem, HorasAut)
+VALUES (@Emp, @Depto, 'Conductor Foraneo Prueba', 'CFORANEO', '6310000000000001', 1, 300, 900, '2020-03-10', '2030-12-31', '1111111111111111111111111111111', '1111111', '111111111111111111111111')
+SET @Num = @@IDENTITY
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('6310000000000001', 0, 5, @Num, 0)
+INSERT INTO TProductosAut (TipoRegistro, NumRegistro, Producto) VALUES ('c', @Num, 1)
+INSERT INTO TVehiculos (NumEmpresa, NumDepto, Descripcion, Placas, Identificador, EstadoOper, CargaMax, CreditoMax, FechaUltVenta, FechaCaducidad, DiasAut, DiasAutSem, HorasAut)
+VALUES (@Emp, @Depto, 'Camion Foraneo Uno', 'TRA-001', '6300000000000001', 1, 500, 1500, '2020-03-10', '2030-12-31', '1111111111111111111111111111111', '1111111', '111111111111111111111111')
+SET @Num = @@IDENTITY
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('6300000000000001', 0, 6, @Num, 0)
+INSERT INTO TProductosAut (TipoRegistro, NumRegistro, Producto) VALUES ('v', @Num, 1)
+INSERT INTO TProductosAut (TipoRegistro, NumRegistro, Producto) VALUES ('v', @Num, 2)
+INSERT INTO TVehiculos (NumEmpresa, NumDepto, Descripcion, Placas, Identificador, EstadoOper, CargaMax, CreditoMax, FechaUltVenta, FechaCaducidad, DiasAut, DiasAutSem, HorasAut)
+VALUES (@Emp, @Depto, 'Camion Foraneo Dos', 'TRA-002', '6300000000000002', 1, 600, 1800, '2020-03-10', '2030-12-31', '1111111111111111111111111111111', '1111111', '111111111111111111111111')
+SET @Num = @@IDENTITY
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('6300000000000002', 0, 6, @Num, 0)
+INSERT INTO TProductosAut (TipoRegistro, NumRegistro, Producto) VALUES ('v', @Num, 3)
+GO

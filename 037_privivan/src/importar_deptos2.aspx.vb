@@ -564,8 +564,8 @@ Public Class importar_deptos2
                     mHoja.Parameters.AddWithValue("@Identificador", DatosConductor.Items(Rows1).Cells(0).Text)
                     mHoja.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
                     mHoja.Parameters.AddWithValue("@NumDepto", MdeptoConductor)
-                    mHoja.Parameters.AddWithValue("@SobreNombre", DatosConductor.Items(Rows1).Cells(3).Text)
-                    mHoja.Parameters.AddWithValue("@Nombre", DatosConductor.Items(Rows1).Cells(4).Text)
+                    mHoja.Parameters.AddWithValue("@SobreNombre", DatosConductor.Items(Rows1).Cells(4).Text)
+                    mHoja.Parameters.AddWithValue("@Nombre", DatosConductor.Items(Rows1).Cells(3).Text)
                     mHoja.Parameters.AddWithValue("@CargaMax", DatosConductor.Items(Rows1).Cells(5).Text)
                     mHoja.Parameters.AddWithValue("@CreditoMax", DatosConductor.Items(Rows1).Cells(6).Text)
                     mHoja.Parameters.AddWithValue("@EstadoOper", DatosConductor.Items(Rows1).Cells(7).Text)
@@ -717,8 +717,8 @@ Siguiente:
                     mHoja.Parameters.AddWithValue("@Identificador", DatosVehiculo.Items(Rows2).Cells(0).Text)
                     mHoja.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
                     mHoja.Parameters.AddWithValue("@NumDepto", MdeptoConductor)
-                    mHoja.Parameters.AddWithValue("@Placas", DatosVehiculo.Items(Rows2).Cells(3).Text)
-                    mHoja.Parameters.AddWithValue("@Descripcion", DatosVehiculo.Items(Rows2).Cells(4).Text)
+                    mHoja.Parameters.AddWithValue("@Placas", DatosVehiculo.Items(Rows2).Cells(4).Text)
+                    mHoja.Parameters.AddWithValue("@Descripcion", DatosVehiculo.Items(Rows2).Cells(3).Text)
                     mHoja.Parameters.AddWithValue("@CargaMax", DatosVehiculo.Items(Rows2).Cells(5).Text)
                     mHoja.Parameters.AddWithValue("@CreditoMax", DatosVehiculo.Items(Rows2).Cells(6).Text)
                     mHoja.Parameters.AddWithValue("@EstadoOper", DatosVehiculo.Items(Rows2).Cells(7).Text)
@@ -818,7 +818,7 @@ Siguiente2:
         Dim mArch As Object = Nothing
 
         Try
-            mFSO = Server.CreateObject("Scripting.FileSystemObject")
+            mFSO = New FileSystemObject
 
             'Abrimos el archivo
             mArch = mFSO.OpenTextFile(Server.MapPath(MArchivo), 8, True)

@@ -344,10 +344,20 @@ Partial Public Class transferir_a_centro
             objFile = Nothing
 
             ' Obtain an instance of the Scripting Library
-            objFSO = Server.CreateObject("Scripting.FileSystemObject")
+            objFSO = New FileSystemObject
             ' Create a new text file
             objFile = objFSO.CreateTextFile(rutaPhysical)
 
+            ' importar_deptos2 reads the company from these lines (as transferir_a_centro2 writes them).
+            Cadena = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @NumEmpresa"
+            Comando.CommandText = Cadena
+            Comando.Parameters.AddWithValue("@NumEmpresa", EmpresaOrigen.SelectedItem.Value)
+            Reader = Comando.ExecuteReader
+            Reader.Read()
+            objFile.writeLine("RAZONSOCIAL:" + Reader("RazonSocial"))
+            objFile.writeLine("SIGLAS:" + Reader("Siglas"))
+            objFile.writeLine("RFC:" + Reader("RFC"))
+            Reader.Close()
             objFile.writeLine("Departamento:" + DeptoOrigen.SelectedItem.Text)
             objFile.writeLine("Conductores")
 
@@ -356,7 +366,7 @@ Partial Public Class transferir_a_centro
             ' asterisks. Style 105 writes FechaCaducidad as dd-mm-yyyy, padded to 20 characters by
             ' Char(20). With + concatenation under the default null setting, a NULL in any field
             ' makes the whole line NULL.
-            Cadena = "Set DateFormat dmy Select 	SubString(Identificador,1,16)+','+ Str((Select Firma From TIdentificadores Where Identificador = TConductores.Identificador))+','+ SubString(Nombre,1,30)+','+ SubString(SobreNombre,1,15)+','+ Str(CargaMax, 10)+','+ Str(CreditoMax, 10)+','+ Str(EstadoOper, 1)+','+ Str(CargaMaxPeriodo, 10)+','+ Str(TipoPeriodo, 1)+','+ Str(SecDespacho, 1)+','+ Convert(Char(20),FechaCaducidad,105)+','+ Str(UnidadDeSaldo, 1)+','+ Str(TipoSaldo, 1)+','+ SubString(DiasAut, 1, 31)+','+ SubString(DiasAutSem, 1, 7)+','+ SubString(HorasAut, 1, 24)+','+ dbo.ProductosAutorizados(NumConductor, 'c') As Conductor From TConductores Where NumEmpresa=@NumEmpresa and NumDepto=@NumDepto and Identificador <> '0000000000000000'"
+            Cadena = "Set DateFormat dmy Select 	SubString(Identificador,1,16)+','+ Str((Select Firma From TIdentificadores Where Identificador = TConductores.Identificador))+','+ SubString((Select Descripcion From TDeptos Where NumDepto = TConductores.NumDepto),1,40)+','+ SubString(Nombre,1,30)+','+ SubString(SobreNombre,1,15)+','+ Str(CargaMax, 10)+','+ Str(CreditoMax, 10)+','+ Str(EstadoOper, 1)+','+ Str(CargaMaxPeriodo, 10)+','+ Str(TipoPeriodo, 1)+','+ Str(SecDespacho, 1)+','+ Convert(Char(20),FechaCaducidad,105)+','+ Str(UnidadDeSaldo, 1)+','+ Str(TipoSaldo, 1)+','+ SubString(DiasAut, 1, 31)+','+ SubString(DiasAutSem, 1, 7)+','+ SubString(HorasAut, 1, 24)+','+ dbo.ProductosAutorizados(NumConductor, 'c') As Conductor From TConductores Where NumEmpresa=@NumEmpresa and NumDepto=@NumDepto and Identificador <> '0000000000000000'"
             Comando.CommandTimeout = Variables.TimeOutCommand
             Comando.CommandText = Cadena
             Comando.Parameters.Clear()
@@ -375,7 +385,7 @@ Partial Public Class transferir_a_centro
             objFile.writeLine("Vehiculos")
             ' The vehicle query reuses the @NumEmpresa and @NumDepto values left on the command by
             ' the driver query, since Parameters is not cleared in between.
-            Cadena = "Set DateFormat dmy Select 	SubString(Identificador,1,16)+','+ Str((Select Firma From TIdentificadores Where Identificador = TVehiculos.Identificador))+','+ SubString(Descripcion,1,30)+','+ SubString(Placas,1,10)+','+ Str(CargaMax, 10)+','+ Str(CreditoMax, 10)+','+ Str(EstadoOper, 1)+','+ Str(CargaMaxPeriodo, 10)+','+ Str(TipoPeriodo, 1)+','+ Str(SecDespacho, 1)+','+ Convert(Char(20),FechaCaducidad,105)+','+ Str(UnidadDeSaldo, 1)+','+ Str(TipoSaldo, 1)+','+ SubString(DiasAut, 1, 31)+','+ SubString(DiasAutSem, 1, 7)+','+ SubString(HorasAut, 1, 24)+','+ dbo.ProductosAutorizados(NumVehiculo, 'v') As Vehiculo From TVehiculos Where NumEmpresa=@NumEmpresa and NumDepto=@NumDepto and Identificador <> '0000000000000000'"
+            Cadena = "Set DateFormat dmy Select 	SubString(Identificador,1,16)+','+ Str((Select Firma From TIdentificadores Where Identificador = TVehiculos.Identificador))+','+ SubString((Select Descripcion From TDeptos Where NumDepto = TVehiculos.NumDepto),1,40)+','+ SubString(Descripcion,1,30)+','+ SubString(Placas,1,10)+','+ Str(CargaMax, 10)+','+ Str(CreditoMax, 10)+','+ Str(EstadoOper, 1)+','+ Str(CargaMaxPeriodo, 10)+','+ Str(TipoPeriodo, 1)+','+ Str(SecDespacho, 1)+','+ Convert(Char(20),FechaCaducidad,105)+','+ Str(UnidadDeSaldo, 1)+','+ Str(TipoSaldo, 1)+','+ SubString(DiasAut, 1, 31)+','+ SubString(DiasAutSem, 1, 7)+','+ SubString(HorasAut, 1, 24)+','+ dbo.ProductosAutorizados(NumVehiculo, 'v') As Vehiculo From TVehiculos Where NumEmpresa=@NumEmpresa and NumDepto=@NumDepto and Identificador <> '0000000000000000'"
             Comando.CommandTimeout = Variables.TimeOutCommand
             Comando.CommandText = Cadena
             Reader = Comando.ExecuteReader
