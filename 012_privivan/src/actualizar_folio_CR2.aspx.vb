@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-Class actualizar_folio_CR2
+Public Class actualizar_folio_CR2
     Inherits System.Web.UI.Page
 
     Private Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init

@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-Class verificar_producto_desde_selvoto
+Public Class verificar_producto_desde_selvoto
     Inherits System.Web.UI.Page
 
     Private Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init

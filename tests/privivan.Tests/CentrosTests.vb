@@ -280,4 +280,29 @@ Public Class CentrosTests
         Assert.Contains("Camion Foraneo Dos", n.Html)
         Assert.Contains("TRA-002", n.Html)
     End Sub
+
+    ' Las páginas de texto que los centros remotos llaman en esta estación: un ticket de contado se consulta, se
+    ' carga a la empresa del centro (una segunda vez no), una venta manual del centro se mete y se encuentra por
+    ' su folio, el folio de un ticket cargado cambia y un producto se verifica por su código.
+    <Fact>
+    Public Sub PaginasQueLlamanLosCentrosRemotos()
+        Dim n = Navegador.Administrador(), Sig = Siglas()
+        Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+        Dim Folio = Ticket(n), FolioCR = Azar.Next(100000, 900000).ToString
+        Const Pagina As String = "/privivan/gasolinera/operacion/ventascombustibles/"
+        Assert.StartsWith("00 Monto=85.00:::", n.Abrir(Pagina & "consultar_movimiento.aspx?NumEs=1&NumMov=" & Folio))
+        Dim Venta = "actualizar_folio_CR2.aspx?NumUsuario=1&Monto=85&Fecha=15/01/2026 10:30&Descripcion=Ticket del centro&NumCentro=" & Numero & "&NumMov=" & Folio & "&FolioCR=" & FolioCR
+        Assert.Equal("00 OK", n.Abrir(Pagina & Venta))
+        Assert.Equal("05 MOVIMIENTO YA HAN SIDO ASIGNADOS A UNA EMPRESA.", n.Abrir(Pagina & Venta))
+        Assert.StartsWith("0", n.Abrir(Pagina & "consultar_movimiento.aspx?NumEs=1&NumMov=" & Folio))
+        Assert.DoesNotContain("Monto=", n.Html)
+        Dim NumMov = n.Abrir(Pagina & "actualizar_folio_CR3.aspx?NumUsuario=1&Monto=200&Fecha=15/01/2026 11:00&Descripcion=Venta del centro&Producto=1&Tipo=10&NumCentro=" & Numero & "&FolioCR=" & FolioCR)
+        Assert.Matches("^00 \d+$", NumMov)
+        Assert.Equal(NumMov.Substring(3), n.Abrir(Pagina & "consultar_mov.aspx?NumCentro=" & Numero & "&FolioCR=" & FolioCR))
+        Assert.Equal("MOV NO ENCONTRADO", n.Abrir(Pagina & "consultar_mov.aspx?NumCentro=" & Numero & "&FolioCR=1" & FolioCR))
+        Assert.Equal("OK", n.Abrir(Pagina & "actualizar_folio_CR.aspx?NumMov=" & Folio & "&FolioCR=2" & FolioCR))
+        Assert.Matches("^\d+$", n.Abrir(Pagina & "consultar_mov.aspx?NumCentro=0&FolioCR=2" & FolioCR))
+        Assert.StartsWith("00 Producto=1:::Descripcion=MAGNA:::Precio=", n.Abrir(Pagina & "verificar_producto_desde_selvoto.aspx?Codigo=1"))
+        Assert.StartsWith("01 ", n.Abrir(Pagina & "verificar_producto_desde_selvoto.aspx?Codigo=NOEXISTE"))
+    End Sub
 End Class

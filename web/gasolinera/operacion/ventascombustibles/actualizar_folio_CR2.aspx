@@ -1,1 +1,1 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeFile="actualizar_folio_CR2.aspx.vb" Inherits="privivan.actualizar_folio_CR2" %>
+<%@ Page Language="vb" AutoEventWireup="false" Inherits="privivan.actualizar_folio_CR2" %>
