@@ -100,3 +100,6 @@ SET @Num = @@IDENTITY
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('6300000000000002', 0, 6, @Num, 0)
 INSERT INTO TProductosAut (TipoRegistro, NumRegistro, Producto) VALUES ('v', @Num, 3)
 GO
+-- A free card for the user that CentrosTests creates and then provisions at a remote centre (alta_usuario_centro2).
+INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('6400000000000001', 0, 1, 0, 0)
+GO

@@ -28,7 +28,8 @@ Module Centro
         Almacen = "Data Source=" & Path.Combine(args(1), "centro.db")
         Crear()
         Dim Oyente As New HttpListener()
-        Oyente.Prefixes.Add("http://127.0.0.1:" & args(0) & "/")
+        ' Any host name: the tag provider's requests come to this port as to a proxy (web.config defaultProxy).
+        Oyente.Prefixes.Add("http://*:" & args(0) & "/")
         Oyente.Start()
         Console.WriteLine("centro en 127.0.0.1:" & args(0))
         Do
@@ -58,6 +59,7 @@ Module Centro
                 "Create Table TProductos (Producto int, Codigo text, Descripcion text, Precio real, PrecioFact real, Tipo int);" &
                 "Insert Into TProductos Values (1, '1', 'MAGNA', 20, 20, 1), (2, '2', 'PREMIUM', 22, 22, 1), (3, '3', 'DIESEL', 21, 21, 1);" &
                 "Create Table TUsuarios (Identificador text, Nombre text, SobreNombre text, OpcionesRemoto text);" &
+                "Insert Into TUsuarios Values ('1000000000000001', 'ADMINISTRADOR', 'ADMIN', '1111111111');" &
                 "Create Table TMovs (NumMov integer primary key autoincrement, NumEs int, FolioSelvoto int, Siglas text, NumDepto int, NumConductor int, NumVehiculo int, Identificador text, Fecha text, Descripcion text, Producto text, Volumen real, Precio real, Monto real, CodigoCentro text)")
         End Using
     End Sub
@@ -99,6 +101,10 @@ Module Centro
                     Ejecutar(c, "Insert Into TUsuarios Values (@p0, @p1, @p2, @p3)", Q("identificador"), Q("Nombre"), Q("SobreNombre"), Q("OpcionesRemoto"))
                     Escribir(Ctx, 200, "text/plain", "0 USUARIO DADO DE ALTA EN EL CENTRO")
                 End If
+            ElseIf Ruta = "/selvoto/verificar_id.aspx" Then
+                ' The tag provider (reached through the proxy of web.config): a tag of this centre's store is valid.
+                Dim Quien = Escalar(c, "Select 'CONDUCTOR' From TConductores Where Identificador = @p0 Union All Select 'VEHICULO' From TVehiculos Where Identificador = @p0 Union All Select 'USUARIO' From TUsuarios Where Identificador = @p0", Q("Identificador"))
+                Escribir(Ctx, 200, "text/plain", If(Quien Is Nothing, "IDENTIFICADOR NO REGISTRADO", "IDENTIFICADOR VALIDO, ENTREGADO PARA UN " & Quien))
             ElseIf Ruta.EndsWith("/identificadores/identificadores_remoto.aspx") Then
                 Dim Quien = Escalar(c, "Select 'CONDUCTOR: ' || Nombre From TConductores Where Identificador = @p0 Union All Select 'VEHICULO: ' || Placas From TVehiculos Where Identificador = @p0 Union All Select 'USUARIO: ' || Nombre From TUsuarios Where Identificador = @p0", Q("identificador"))
                 Escribir(Ctx, 200, "text/plain", If(Quien Is Nothing, "IDENTIFICADOR NO ENCONTRADO", "IDENTIFICADOR ASIGNADO A UN " & Quien))

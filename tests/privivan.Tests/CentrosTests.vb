@@ -305,4 +305,49 @@ Public Class CentrosTests
         Assert.StartsWith("00 Producto=1:::Descripcion=MAGNA:::Precio=", n.Abrir(Pagina & "verificar_producto_desde_selvoto.aspx?Codigo=1"))
         Assert.StartsWith("01 ", n.Abrir(Pagina & "verificar_producto_desde_selvoto.aspx?Codigo=NOEXISTE"))
     End Sub
+
+    ' Un usuario nuevo de esta estación se da de alta en un centro remoto, donde el administrador (su tarjeta está
+    ' en el almacén del centro) puede dar de alta usuarios; la segunda vez el centro ya lo tiene.
+    <Fact>
+    Public Sub AltaDeUsuarioEnUnCentroRemoto()
+        Dim Centro = IniciarCentro()
+        Try
+            Dim n = Navegador.Administrador(), Sig = Siglas()
+            Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+            n.Abrir("/privivan/usuarios/alta_usuario.aspx")
+            n.Enviar(New Dictionary(Of String, String) From {{"CIdentificador", "6400000000000001"}, {"CNombre", "USUARIO CENTRO " & Sig}, {"CSobreNombre", Sig},
+                     {"CDias", "5"}, {"CHoras", "0130"}, {"CClave", "x"}, {"OpcionesAut", "41"}, {"ProductosAut", "1"}}, "BtnAceptar")
+            Dim NumUsuario = Regex.Match(n.Abrir("/privivan/usuarios/listar_usuarios.aspx"), "<td>(\d+)</td><td>\d</td><td>" & Sig & "</td>").Groups(1).Value
+            n.Abrir("/privivan/usuarios/usuarioscentro/alta_usuario_centro2.aspx?NumUsuario=" & NumUsuario)
+            Assert.Contains("USUARIO CENTRO " & Sig, n.Html)
+            n.Enviar(New Dictionary(Of String, String) From {{"CNumCentro", Numero}, {"__EVENTTARGET", "CNumCentro"}})
+            Assert.Contains("Usuario puede dar de Alta a otros Usuarios en este Centro Selvoto", n.Html)
+            n.Enviar(New Dictionary(Of String, String), "BtnAsignarlo")
+            Assert.Contains("0 USUARIO DADO DE ALTA EN EL CENTRO", n.Html)
+            n.Enviar(New Dictionary(Of String, String), "BtnAsignarlo")
+            Assert.Contains("1 IDENTIFICADOR YA DADO DE ALTA EN EL CENTRO", n.Html)
+        Finally
+            Centro.Kill()
+        End Try
+    End Sub
+
+    ' Dónde está un identificador: en los centros remotos (el conductor JUAN PEREZ del almacén del centro) y con el
+    ' proveedor de identificadores (al que web.config llega por el centro de pruebas).
+    <Fact>
+    Public Sub IdentificadorEnLosCentrosYConElProveedor()
+        Dim Centro = IniciarCentro()
+        Try
+            Dim n = Navegador.Administrador(), Sig = Siglas()
+            Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+            n.Abrir("/privivan/gasolinera/consultas/identificadores/identificadores.aspx")
+            n.Enviar(New Dictionary(Of String, String) From {{"RadioBusqueda", "2"}, {"CBusquedaIden", "C000000000000001"}}, "BtnBuscar")
+            Assert.Matches("<td[^>]*>" & Numero & "</td><td[^>]*>CENTRO " & Sig & "</td><td[^>]*>IDENTIFICADOR ASIGNADO A UN CONDUCTOR: JUAN PEREZ</td>", n.Html)
+            n.Enviar(New Dictionary(Of String, String) From {{"RadioBusqueda", "3"}, {"CBusquedaIden", "C000000000000001"}}, "BtnBuscar")
+            Assert.Contains("IDENTIFICADOR VALIDO, ENTREGADO PARA UN CONDUCTOR", n.Html)
+            n.Enviar(New Dictionary(Of String, String) From {{"RadioBusqueda", "3"}, {"CBusquedaIden", "9999999999999999"}}, "BtnBuscar")
+            Assert.Contains("IDENTIFICADOR NO REGISTRADO", n.Html)
+        Finally
+            Centro.Kill()
+        End Try
+    End Sub
 End Class
