@@ -4,7 +4,8 @@
 ' pages, WS_DatosBasicos.DatosBasicos, WS_ImportacionMovimientos.ImportarVenta/EstadoVenta,
 ' WS_Lectura.InfoEmpresa, the remotogas entry that redirigir_a_centro posts to), working on a SQLite store of
 ' its own (<folder>/centro.db, seeded with two client companies, their drivers and vehicles and the driver and
-' vehicle 0 that any company may pick, on first start). A sale sent twice is refused with "VENTA YA INGRESADA"
+' vehicle 0 that any company may pick, and the station's administrator as a centre user who may create users, on
+' first start). It also answers the tag provider's verificar_id, which web.config sends here as to a proxy. A sale sent twice is refused with "VENTA YA INGRESADA"
 ' (meter_venta_de_selvoto answers "Ok" / "Venta ya Ingresada": ventas_combustibles_centro compares them as
 ' written, gas_venta_ticket in capitals).
 ' Use: dotnet centro.dll <port> <folder>     (point TCentrosSelvoto.IPClientes at 127.0.0.1:<port>)
