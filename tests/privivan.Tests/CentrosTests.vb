@@ -237,4 +237,117 @@ Public Class CentrosTests
         Assert.Contains("SIGLAS:" & Sig, n.Html)
         Assert.Contains("Vehiculos", n.Html)
     End Sub
+
+    ' Sube el archivo con el botón Siguiente de importar_deptos2, como lo manda el navegador (multipart).
+    Private Shared Sub Subir(ByVal n As Navegador, ByVal Contenido As String)
+        Dim Partes As New Net.Http.MultipartFormDataContent
+        For Each m As Match In Regex.Matches(n.Html, "<input[^>]*type=""hidden""[^>]*>")
+            Partes.Add(New Net.Http.StringContent(Net.WebUtility.HtmlDecode(Regex.Match(m.Value, "value=""([^""]*)""").Groups(1).Value)), Regex.Match(m.Value, "name=""([^""]*)""").Groups(1).Value)
+        Next
+        Partes.Add(New Net.Http.StringContent("Siguiente"), "BtnSiguiente")
+        Partes.Add(New Net.Http.ByteArrayContent(Text.Encoding.UTF8.GetBytes(Contenido)), "Archivo", "depto.txt")
+        Dim Respuesta = n.Cliente.PostAsync(n.Url, Partes).Result
+        n.Url = Respuesta.RequestMessage.RequestUri.ToString
+        n.Html = Respuesta.Content.ReadAsStringAsync.Result
+    End Sub
+
+    ' El departamento Foraneo de FLOTRA (db/215_centros.sql: un conductor y dos vehículos con chip) sale en un
+    ' archivo para un centro; la estación libera sus chips (liberar_chipst) y el archivo se importa en la empresa
+    ' que ya existe: los vehículos vuelven con su descripción, placas y chip.
+    <Fact>
+    Public Sub TransferirDepartamentoAUnCentroEImportarSuArchivo()
+        Dim n = Navegador.Administrador(), Sig = Siglas()
+        AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+        n.Abrir(Centros & "transferir_a_centro.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"EmpresaOrigen", Regex.Match(n.Html, "<option value=""(\d+)"">FLOTILLA TRANSFERIR PRUEBA<").Groups(1).Value}, {"__EVENTTARGET", "EmpresaOrigen"}})
+        n.Enviar(New Dictionary(Of String, String) From {{"DeptoOrigen", Regex.Match(n.Html, "<option value=""(\d+)"">Foraneo<").Groups(1).Value}, {"__EVENTTARGET", "DeptoOrigen"}})
+        Assert.Contains("TRA-002", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CNumCentro", Regex.Match(n.Html, "<option value=""(\d+)"">CENTRO " & Sig & "<").Groups(1).Value}, {"ChkSeguirUtilizando", "on"}, {"__EVENTTARGET", "ChkSeguirUtilizando"}})
+        n.Enviar(New Dictionary(Of String, String), "BtnAceptar")
+        Dim Archivo = n.Enviar(New Dictionary(Of String, String), "btnDescargarArchivo")
+        Assert.Contains("SIGLAS:FLOTRA", Archivo)
+        n.Abrir("/privivan/gasolinera/configuracion/identificadores/liberar_chipst.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(n.Html, ">FLOTRA<.*?(DatosEmpresa\$ctl\d+\$ctl\d+)", RegexOptions.Singleline).Groups(1).Value}})
+        n.Abrir(Centros & "importar_deptos2.aspx")
+        Subir(n, Archivo)
+        Assert.Contains("Razon Social ya Existe", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"RadioAccionRealizar", "2"}, {"__EVENTTARGET", "RadioAccionRealizar"}})
+        n.Enviar(New Dictionary(Of String, String), "BtnFinalizar")
+        Assert.Contains("Vehiculos Importados: 2 de 2", n.Html)
+        Assert.Contains("Conductores Importados: 1 de 1", n.Html)
+        n.Abrir("/privivan/gasolinera/consultas/identificadores/identificadores.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusquedaIden", "6300000000000002"}}, "BtnBuscar")
+        Assert.Contains("Camion Foraneo Dos", n.Html)
+        Assert.Contains("TRA-002", n.Html)
+    End Sub
+
+    ' Las páginas de texto que los centros remotos llaman en esta estación: un ticket de contado se consulta, se
+    ' carga a la empresa del centro (una segunda vez no), una venta manual del centro se mete y se encuentra por
+    ' su folio, el folio de un ticket cargado cambia y un producto se verifica por su código.
+    <Fact>
+    Public Sub PaginasQueLlamanLosCentrosRemotos()
+        Dim n = Navegador.Administrador(), Sig = Siglas()
+        Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+        Dim Folio = Ticket(n), FolioCR = Azar.Next(100000, 900000).ToString
+        Const Pagina As String = "/privivan/gasolinera/operacion/ventascombustibles/"
+        Assert.StartsWith("00 Monto=85.00:::", n.Abrir(Pagina & "consultar_movimiento.aspx?NumEs=1&NumMov=" & Folio))
+        Dim Venta = "actualizar_folio_CR2.aspx?NumUsuario=1&Monto=85&Fecha=15/01/2026 10:30&Descripcion=Ticket del centro&NumCentro=" & Numero & "&NumMov=" & Folio & "&FolioCR=" & FolioCR
+        Assert.Equal("00 OK", n.Abrir(Pagina & Venta))
+        Assert.Equal("05 MOVIMIENTO YA HAN SIDO ASIGNADOS A UNA EMPRESA.", n.Abrir(Pagina & Venta))
+        Assert.StartsWith("0", n.Abrir(Pagina & "consultar_movimiento.aspx?NumEs=1&NumMov=" & Folio))
+        Assert.DoesNotContain("Monto=", n.Html)
+        Dim NumMov = n.Abrir(Pagina & "actualizar_folio_CR3.aspx?NumUsuario=1&Monto=200&Fecha=15/01/2026 11:00&Descripcion=Venta del centro&Producto=1&Tipo=10&NumCentro=" & Numero & "&FolioCR=" & FolioCR)
+        Assert.Matches("^00 \d+$", NumMov)
+        Assert.Equal(NumMov.Substring(3), n.Abrir(Pagina & "consultar_mov.aspx?NumCentro=" & Numero & "&FolioCR=" & FolioCR))
+        Assert.Equal("MOV NO ENCONTRADO", n.Abrir(Pagina & "consultar_mov.aspx?NumCentro=" & Numero & "&FolioCR=1" & FolioCR))
+        Assert.Equal("OK", n.Abrir(Pagina & "actualizar_folio_CR.aspx?NumMov=" & Folio & "&FolioCR=2" & FolioCR))
+        Assert.Matches("^\d+$", n.Abrir(Pagina & "consultar_mov.aspx?NumCentro=0&FolioCR=2" & FolioCR))
+        Assert.StartsWith("00 Producto=1:::Descripcion=MAGNA:::Precio=", n.Abrir(Pagina & "verificar_producto_desde_selvoto.aspx?Codigo=1"))
+        Assert.StartsWith("01 ", n.Abrir(Pagina & "verificar_producto_desde_selvoto.aspx?Codigo=NOEXISTE"))
+    End Sub
+
+    ' Un usuario nuevo de esta estación se da de alta en un centro remoto, donde el administrador (su tarjeta está
+    ' en el almacén del centro) puede dar de alta usuarios; la segunda vez el centro ya lo tiene.
+    <Fact>
+    Public Sub AltaDeUsuarioEnUnCentroRemoto()
+        Dim Centro = IniciarCentro()
+        Try
+            Dim n = Navegador.Administrador(), Sig = Siglas()
+            Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+            n.Abrir("/privivan/usuarios/alta_usuario.aspx")
+            n.Enviar(New Dictionary(Of String, String) From {{"CIdentificador", "6400000000000001"}, {"CNombre", "USUARIO CENTRO " & Sig}, {"CSobreNombre", Sig},
+                     {"CDias", "5"}, {"CHoras", "0130"}, {"CClave", "x"}, {"OpcionesAut", "41"}, {"ProductosAut", "1"}}, "BtnAceptar")
+            Dim NumUsuario = Regex.Match(n.Abrir("/privivan/usuarios/listar_usuarios.aspx"), "<td>(\d+)</td><td>\d</td><td>" & Sig & "</td>").Groups(1).Value
+            n.Abrir("/privivan/usuarios/usuarioscentro/alta_usuario_centro2.aspx?NumUsuario=" & NumUsuario)
+            Assert.Contains("USUARIO CENTRO " & Sig, n.Html)
+            n.Enviar(New Dictionary(Of String, String) From {{"CNumCentro", Numero}, {"__EVENTTARGET", "CNumCentro"}})
+            Assert.Contains("Usuario puede dar de Alta a otros Usuarios en este Centro Selvoto", n.Html)
+            n.Enviar(New Dictionary(Of String, String), "BtnAsignarlo")
+            Assert.Contains("0 USUARIO DADO DE ALTA EN EL CENTRO", n.Html)
+            n.Enviar(New Dictionary(Of String, String), "BtnAsignarlo")
+            Assert.Contains("1 IDENTIFICADOR YA DADO DE ALTA EN EL CENTRO", n.Html)
+        Finally
+            Centro.Kill()
+        End Try
+    End Sub
+
+    ' Dónde está un identificador: en los centros remotos (el conductor JUAN PEREZ del almacén del centro) y con el
+    ' proveedor de identificadores (al que web.config llega por el centro de pruebas).
+    <Fact>
+    Public Sub IdentificadorEnLosCentrosYConElProveedor()
+        Dim Centro = IniciarCentro()
+        Try
+            Dim n = Navegador.Administrador(), Sig = Siglas()
+            Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+            n.Abrir("/privivan/gasolinera/consultas/identificadores/identificadores.aspx")
+            n.Enviar(New Dictionary(Of String, String) From {{"RadioBusqueda", "2"}, {"CBusquedaIden", "C000000000000001"}}, "BtnBuscar")
+            Assert.Matches("<td[^>]*>" & Numero & "</td><td[^>]*>CENTRO " & Sig & "</td><td[^>]*>IDENTIFICADOR ASIGNADO A UN CONDUCTOR: JUAN PEREZ</td>", n.Html)
+            n.Enviar(New Dictionary(Of String, String) From {{"RadioBusqueda", "3"}, {"CBusquedaIden", "C000000000000001"}}, "BtnBuscar")
+            Assert.Contains("IDENTIFICADOR VALIDO, ENTREGADO PARA UN CONDUCTOR", n.Html)
+            n.Enviar(New Dictionary(Of String, String) From {{"RadioBusqueda", "3"}, {"CBusquedaIden", "9999999999999999"}}, "BtnBuscar")
+            Assert.Contains("IDENTIFICADOR NO REGISTRADO", n.Html)
+        Finally
+            Centro.Kill()
+        End Try
+    End Sub
 End Class
