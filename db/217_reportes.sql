@@ -90,3 +90,37 @@ GO
 INSERT INTO TFormatosReportesColumnas (NumColumnaReporte, NumFormatoReporte, Tabla, Columna, Reporteada, Sumarizada, Ordenado, OrdenColumna, TipoDato)
 VALUES (1, 2, 'TEmpresas', 'Siglas', 1, 0, 1, 1, 'varchar'), (2, 2, 'TMovs', 'Fecha', 1, 0, 0, 2, 'datetime'), (3, 2, 'TMovs', 'Monto', 1, 1, 0, 3, 'money')
 GO
+-- Reportes especiales a Excel / texto (reporte_especial.aspx, ClassReporteEspecial): las ventas que el centro
+-- devolvió por RPVentasGeneral y que la página copió en dbo.RPVentasGeneral (Siglas, RazonSocial, TipoEmpresa,
+-- Fecha, Descripcion, Producto, Volumen, Precio, Monto), desglosadas por empresa y producto con los datos de la
+-- póliza en cada renglón, en dbo.TMovsReportesEXCEL (el selector la borra antes de cada reporte). Las fechas
+-- son días completos (el selector manda 00:00 en ambas). La segunda consulta da las columnas del archivo.
+CREATE PROCEDURE dbo.RPVentasDesglosadoEXCEL @FechaInicial datetime, @FechaFinal datetime, @TipoPoliza varchar(10), @NumPoliza int,
+    @ConceptoPoliza varchar(100), @FechaPoliza datetime
+AS
+SELECT FechaPoliza = CONVERT(varchar(10), @FechaPoliza, 103), TipoPoliza = @TipoPoliza, NumPoliza = @NumPoliza, ConceptoPoliza = @ConceptoPoliza,
+       V.Siglas, RazonSocial = IsNull(V.RazonSocial, ''), V.Producto, Volumen = Sum(V.Volumen), Monto = Sum(V.Monto)
+INTO dbo.TMovsReportesEXCEL
+FROM dbo.RPVentasGeneral V
+WHERE V.Fecha >= @FechaInicial AND V.Fecha < DATEADD(day, 1, @FechaFinal)
+GROUP BY V.Siglas, V.RazonSocial, V.Producto
+GO
+CREATE PROCEDURE dbo.RPVentasDesglosadoEXCELExcel
+AS
+SELECT * FROM dbo.TMovsReportesEXCEL ORDER BY Siglas, Producto
+GO
+-- Lo mismo para las empresas de un tipo de venta (@TipoVenta: el tipo de empresa más uno; 0 todas).
+CREATE PROCEDURE dbo.RPVentasDesglosadoEmpresasEXCEL @FechaInicial datetime, @FechaFinal datetime, @TipoVenta int, @TipoPoliza varchar(10),
+    @NumPoliza int, @ConceptoPoliza varchar(100), @FechaPoliza datetime
+AS
+SELECT FechaPoliza = CONVERT(varchar(10), @FechaPoliza, 103), TipoPoliza = @TipoPoliza, NumPoliza = @NumPoliza, ConceptoPoliza = @ConceptoPoliza,
+       V.Siglas, RazonSocial = IsNull(V.RazonSocial, ''), V.Producto, Volumen = Sum(V.Volumen), Monto = Sum(V.Monto)
+INTO dbo.TMovsReportesEXCEL
+FROM dbo.RPVentasGeneral V
+WHERE V.Fecha >= @FechaInicial AND V.Fecha < DATEADD(day, 1, @FechaFinal) AND (@TipoVenta = 0 OR V.TipoEmpresa + 1 = @TipoVenta)
+GROUP BY V.Siglas, V.RazonSocial, V.Producto
+GO
+CREATE PROCEDURE dbo.RPVentasDesglosadoEmpresasEXCELExcel
+AS
+SELECT * FROM dbo.TMovsReportesEXCEL ORDER BY Siglas, Producto
+GO

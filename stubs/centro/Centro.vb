@@ -2,7 +2,8 @@
 ' http://<IPClientes>/centro/... . It answers the direct HTTP pages and the SOAP methods the code calls
 ' (verificar_centro, meter_venta_de_selvoto, verificar_producto_desde_selvoto, the remote user and identifier
 ' pages, WS_DatosBasicos.DatosBasicos, WS_ImportacionMovimientos.ImportarVenta/EstadoVenta,
-' WS_Lectura.InfoEmpresa, the remotogas entry that redirigir_a_centro posts to), working on a SQLite store of
+' WS_Lectura.InfoEmpresa, WS_ReportesPersonalizados.ReportePersonalizado (the centre's sales between two dates),
+' the remotogas entry that redirigir_a_centro posts to), working on a SQLite store of
 ' its own (<folder>/centro.db, seeded with two client companies, their drivers and vehicles and the driver and
 ' vehicle 0 that any company may pick, on first start). A sale sent twice is refused with "VENTA YA INGRESADA"
 ' (meter_venta_de_selvoto answers "Ok" / "Venta ya Ingresada": ventas_combustibles_centro compares them as
@@ -154,12 +155,15 @@ Module Centro
                 Dim Folio = Escalar(c, "Select NumMov From TMovs Where NumMov = @p0", P("NumMov"))
                 Resultado = If(Folio Is Nothing, "<Int>0</Int><NumError>1</NumError><Respuesta>VENTA NO ENCONTRADA</Respuesta>", "<Int>" & Folio & "</Int><NumError>0</NumError><Respuesta>OK</Respuesta>")
             Case "ReportePersonalizado"
-                ' The centre's sales between the dates (parameters FechaInicial/FechaFinal), as a table named after the procedure.
+                ' The centre's sales between the dates (parameters FechaInicial/FechaFinal) with their company's name and type,
+                ' as a table named after the procedure (Fecha a datetime column).
                 Dim Valores As New Dictionary(Of String, String)
                 For Each Par As XmlElement In Metodo.GetElementsByTagName("Parametros", "http://tempuri.org/")
                     If Par("Nombre", "http://tempuri.org/") IsNot Nothing Then Valores(Par("Nombre", "http://tempuri.org/").InnerText) = If(Par("Valor", "http://tempuri.org/") Is Nothing, "", Par("Valor", "http://tempuri.org/").InnerText)
                 Next
-                Resultado = Conjunto(c, Regex.Replace(P("Procedimiento"), "\W", ""), "Select Siglas, Fecha, Descripcion, Producto, Volumen, Precio, Monto From TMovs Where substr(Fecha, 1, 10) Between substr(@p0, 1, 10) and substr(@p1, 1, 10)",
+                Dim Ventas As New DataTable(Regex.Replace(P("Procedimiento"), "\W", ""))
+                Ventas.Columns.Add("Fecha", GetType(DateTime))
+                Resultado = Conjunto(c, Ventas, "Select TMovs.Siglas, TEmpresas.RazonSocial, TEmpresas.TipoEmpresa, Fecha, Descripcion, Producto, Volumen, Precio, Monto From TMovs Left Join TEmpresas On TEmpresas.Siglas = TMovs.Siglas Where substr(Fecha, 1, 10) Between substr(@p0, 1, 10) and substr(@p1, 1, 10)",
                                      If(Valores.ContainsKey("FechaInicial"), Valores("FechaInicial"), ""), If(Valores.ContainsKey("FechaFinal"), Valores("FechaFinal"), "")) & "<Respuesta>OK</Respuesta>"
             Case Else
                 Escribir(Ctx, 500, "text/xml", "")
@@ -173,7 +177,12 @@ Module Centro
 
     ' A DataSet with one table, as <DS> (schema + diffgram) the way ASP.NET web services send it.
     Private Function Conjunto(ByVal c As SqliteConnection, ByVal Tabla As String, ByVal Sql As String, ParamArray Valores() As Object) As String
-        Dim Ds As New DataSet("NewDataSet"), T As New DataTable(Tabla)
+        Return Conjunto(c, New DataTable(Tabla), Sql, Valores)
+    End Function
+
+    ' The same, into a table whose columns may be typed beforehand.
+    Private Function Conjunto(ByVal c As SqliteConnection, ByVal T As DataTable, ByVal Sql As String, ParamArray Valores() As Object) As String
+        Dim Ds As New DataSet("NewDataSet")
         Using Cmd = Comando(c, Sql, Valores), Lector = Cmd.ExecuteReader()
             T.Load(Lector)
         End Using

@@ -54,6 +54,31 @@ Partial Public Class Session
         End Try
     End Sub
 
+    ' The table named by the last INSERT BULK statement; the bulk load data that follows goes into it.
+    Private _bulkTable As String
+
+    Public Sub BulkInsert(names As List(Of String), rows As List(Of Object()))
+        Current = Me
+        Try
+            If _bulkTable Is Nothing Then Throw New SqlError("Bulk load data was not preceded by INSERT BULK.")
+            Dim sql = "INSERT INTO " & SqlGen.Q(_bulkTable) & " (" & String.Join(", ", names.Select(Function(c) SqlGen.Q(c))) & ") VALUES (" & String.Join(", ", names.Select(Function(c, i) "@b" & i)) & ")"
+            SyncLock Db.Lock
+                If Db.OpenTransactions > 0 Then Db.EnsureUndoTriggers()
+                For Each row In rows
+                    Dim ps As New Dictionary(Of String, Object)
+                    For i = 0 To row.Length - 1 : ps("@b" & i) = row(i) : Next
+                    Db.Exec(sql, ps)
+                Next
+            End SyncLock
+            Output.Done(&H10, 0, rows.Count, False)
+        Catch ex As Exception
+            WriteError(ex)
+            Output.Done(2, 0, 0, False)
+        Finally
+            _bulkTable = Nothing
+        End Try
+    End Sub
+
     Public Sub RunRpc(procName As String, args As List(Of RpcParam))
         Current = Me
         LastError = Nothing
@@ -408,6 +433,9 @@ Partial Public Class Session
                 Db.Exec("DELETE FROM " & SqlGen.Q(name))
                 Db.Exec("DELETE FROM sqlite_sequence WHERE name = @n", New Dictionary(Of String, Object) From {{"@n", name}})
             Case TypeOf st Is ExecuteStatement : DoExecute(DirectCast(st, ExecuteStatement).ExecuteSpecification)
+            Case TypeOf st Is InsertBulkStatement
+                _bulkTable = Gen().TableName(DirectCast(st, InsertBulkStatement).To)
+                If Db.Columns(_bulkTable) Is Nothing Then Throw New SqlError("Invalid object name '" & _bulkTable & "'.", 208)
             Case TypeOf st Is PredicateSetStatement
                 Dim p = DirectCast(st, PredicateSetStatement)
                 If (p.Options And SetOptions.NoCount) <> 0 Then NoCount = p.IsOn
@@ -786,6 +814,15 @@ Partial Public Class Session
                 Dim rows = Regex.Split(m.Definition.Replace(vbCrLf, vbLf), "(?<=\n)").Where(Function(l) l <> "").Select(Function(l) New Object() {l.Replace(vbLf, vbCrLf)}).ToList()
                 SendResult(New List(Of ResultColumn) From {New ResultColumn() With {.Name = "Text", .Type = SqlType.Parse("nvarchar(255)")}}, rows)
                 Return 0L
+            Case "sp_tablecollations_100", "sp_tablecollations_90"
+                ' One row per column of the table (SqlBulkCopy reads the collation name of its text columns; NULL: the default).
+                Dim target = Values.ToText(args(0).Value).Replace("[", "").Replace("]", "")
+                target = target.Substring(target.LastIndexOf("."c) + 1)
+                Dim cols = Db.Columns(If(target.StartsWith("#"), TempName(target), target))
+                Dim rows = If(cols, New List(Of ColumnDef)).Select(Function(c, i) New Object() {CLng(i + 1), c.Name, Nothing, Nothing}).ToList()
+                SendResult(New List(Of ResultColumn) From {New ResultColumn() With {.Name = "colid", .Type = SqlType.Parse("int")}, New ResultColumn() With {.Name = "name", .Type = SqlType.Parse("nvarchar(128)")},
+                           New ResultColumn() With {.Name = "tds_collation", .Type = SqlType.Parse("varbinary(5)")}, New ResultColumn() With {.Name = "collation_name", .Type = SqlType.Parse("nvarchar(128)")}}, rows)
+                Return 0L
             Case "sp_rename", "sp_addextendedproperty", "sp_dboption", "sp_configure", "sp_recompile", "sp_updatestats", "sp_refreshview"
                 Return 0L
         End Select
@@ -812,7 +849,7 @@ Partial Public Class Session
     End Function
 
     Private Shared Function SameName(a As String, b As String) As Boolean
-        Return a.TrimStart("@"c).Equals(b.TrimStart("@"c), StringComparison.OrdinalIgnoreCase)
+        Return a.TrimStart("@"c).TrimEnd().Equals(b.TrimStart("@"c).TrimEnd(), StringComparison.OrdinalIgnoreCase)
     End Function
 
     Private Function BindParameters(name As String, ps As IList(Of ProcedureParameter), args As List(Of ProcArg)) As Frame

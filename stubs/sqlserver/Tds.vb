@@ -29,7 +29,7 @@ End Class
 
 ''' <summary>One client connection: reads request messages and writes token streams back.</summary>
 Public Class TdsConnection
-    Private Const PktSqlBatch As Byte = 1, PktRpc As Byte = 3, PktReply As Byte = 4, PktAttention As Byte = 6
+    Private Const PktSqlBatch As Byte = 1, PktRpc As Byte = 3, PktReply As Byte = 4, PktAttention As Byte = 6, PktBulk As Byte = 7
     Private Const PktTm As Byte = 14, PktLogin7 As Byte = 16, PktPrelogin As Byte = 18
     Public Shared ReadOnly Collation As Byte() = {&H9, &H4, &HD0, &H0, &H34}
 
@@ -56,7 +56,7 @@ Public Class TdsConnection
                 Select Case type
                     Case PktPrelogin : SendPrelogin()
                     Case PktLogin7 : HandleLogin(msg)
-                    Case PktSqlBatch, PktRpc, PktTm : HandleRequest(type, msg)
+                    Case PktSqlBatch, PktRpc, PktTm, PktBulk : HandleRequest(type, msg)
                     Case PktAttention
                         Dim w As New TokenWriter()
                         w.Done(&H20, 0, 0, False)
@@ -166,8 +166,8 @@ Public Class TdsConnection
         If _session Is Nothing Then Return
         If _resetRequested Then _session.Reset() : _resetRequested = False
         Dim r As New PacketReader(msg)
-        ' ALL_HEADERS (TDS 7.2+): a total length that counts itself.
-        If msg.Length >= 4 Then
+        ' ALL_HEADERS (TDS 7.2+): a total length that counts itself (bulk load data has none).
+        If msg.Length >= 4 AndAlso type <> PktBulk Then
             Dim total = BitConverter.ToInt32(msg, 0)
             If total >= 4 AndAlso total <= msg.Length Then r.Pos = total
         End If
@@ -180,6 +180,8 @@ Public Class TdsConnection
                     HandleRpc(r)
                 Case PktTm
                     HandleTm(r)
+                Case PktBulk
+                    HandleBulk(r)
             End Select
         Catch ex As Exception
             Console.Error.WriteLine("request error: " & ex.ToString())
@@ -198,6 +200,25 @@ Public Class TdsConnection
             Case Else : Throw New SqlError("Transaction request " & req & " is not supported.")
         End Select
         _session.Output.Done(0, 0, 0, False)
+    End Sub
+
+    ' Bulk load data (after an INSERT BULK batch): COLMETADATA (user type, flags, type info, name per column),
+    ' ROW tokens with the values as RPC parameters carry them, DONE.
+    Private Sub HandleBulk(r As PacketReader)
+        If r.U8() <> &H81 Then Throw New SqlError("Bulk load data must start with COLMETADATA.")
+        Dim types As New List(Of SqlType), names As New List(Of String)
+        For i = 1 To r.U16()
+            r.I32() : r.U16()
+            types.Add(r.ReadTypeInfo())
+            If types(types.Count - 1).Tds = &H23 OrElse types(types.Count - 1).Tds = &H63 OrElse types(types.Count - 1).Tds = &H22 Then Throw New SqlError("Bulk load of text/image columns is not supported.")
+            names.Add(r.UnicodeString(r.U8()))
+        Next
+        Dim rows As New List(Of Object())
+        While r.Pos < r.Length AndAlso r.Peek() = &HD1
+            r.U8()
+            rows.Add(types.Select(Function(t) r.ReadValue(t)).ToArray())
+        End While
+        _session.BulkInsert(names, rows)
     End Sub
 
     Private Sub HandleRpc(r As PacketReader)

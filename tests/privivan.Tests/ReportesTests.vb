@@ -128,22 +128,32 @@ Public Class ReportesTests
         Assert.Matches("Cargo</td><td>[\d.]+</td><td>150", Html)
     End Sub
 
-    ' Reportes especiales: el selector abre el visor con el centro elegido; el visor pide las ventas al centro
-    ' (stubs/centro en 127.0.0.1:8737, el IPClientes del centro) y muestra su reporte con las fechas.
-    <Fact>
-    Public Sub ReporteEspecialPideLasVentasAlCentroElegido()
-        Dim n = Navegador.Administrador(), Hoy = Date.Today.ToString("dd/MM/yyyy")
+    ' Un centro nuevo (de una empresa nueva) con IPClientes 127.0.0.1:8737, donde IniciarCentro arranca stubs/centro.
+    Private Shared Function AltaCentro(ByVal n As Navegador) As String
         Dim Sig = EmpresaConCargo(n, "10"), Numero = New Random().Next(30001, 60000).ToString
         n.Abrir("/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx")
         Dim Empresa = Regex.Match(n.Html, "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
         n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "CENTRO " & Sig}, {"CNumCentro", Numero}, {"CIP", "127.0.0.1"},
                  {"CPuerto", "8737"}, {"CIpClientes", "127.0.0.1:8737"}, {"CNumEmpresa", Empresa}, {"CIPPrincipal", "127.0.0.1"}, {"CPrioridad", "1"}}, "BtnAceptar")
+        Return Numero
+    End Function
+
+    Private Shared Function IniciarCentro() As Process
         Dim Raiz = AppContext.BaseDirectory
         Do Until File.Exists(Path.Combine(Raiz, "privivan.sln")) : Raiz = Path.GetDirectoryName(Raiz.TrimEnd("/"c)) : Loop
         Dim Centro = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/centro/bin/Debug/net10.0/centro.dll") & """ 8737 """ &
                                    Path.Combine(Path.GetTempPath(), "centro-" & Guid.NewGuid.ToString("N")) & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Centro.StandardOutput.ReadLine()
+        Return Centro
+    End Function
+
+    ' Reportes especiales: el selector abre el visor con el centro elegido; el visor pide las ventas al centro
+    ' (stubs/centro en 127.0.0.1:8737, el IPClientes del centro) y muestra su reporte con las fechas.
+    <Fact>
+    Public Sub ReporteEspecialPideLasVentasAlCentroElegido()
+        Dim n = Navegador.Administrador(), Hoy = Date.Today.ToString("dd/MM/yyyy")
+        Dim Numero = AltaCentro(n), Centro = IniciarCentro()
         Try
-            Centro.StandardOutput.ReadLine()
             n.Abrir("/privivan/reportes/reportesespeciales/reportes_especiales.aspx")
             n.Enviar(New Dictionary(Of String, String) From {{"ddNumCentro", Numero}, {"CFechaInicial", Hoy}, {"CHoraInicial", "0000"},
                      {"CFechaFinal", Hoy}, {"CHoraFinal", "2359"}}, "BtnAceptar")
@@ -152,6 +162,43 @@ Public Class ReportesTests
             Dim Html = n.Abrir(Ventana)
             Assert.Contains("RPVentasDesglosado.rpt", Html)
             Assert.Contains(Hoy, Html)
+        Finally
+            Centro.Kill()
+        End Try
+    End Sub
+
+    ' Reporte especial a Excel y a texto: ventas a dos empresas del centro (por sus servicios); el selector, con los
+    ' datos de la póliza, abre el visor, que copia las ventas del centro y escribe el archivo desglosado que se descarga.
+    <Fact>
+    Public Sub ReporteEspecialExcelYTextoDesglosaLasVentasDelCentro()
+        Dim n = Navegador.Administrador(), Hoy = Date.Today.ToString("dd/MM/yyyy")
+        Dim Numero = AltaCentro(n), Centro = IniciarCentro()
+        Try
+            For Each Cliente In {"CLIENTE A", "CLIENTE B"}
+                n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_combustibles_centro_WS.aspx?NumCentro=" & Numero)
+                n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Cliente}}, "BtnBuscar")
+                n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "1"}, {"__EVENTTARGET", "CProducto"}})
+                n.Enviar(New Dictionary(Of String, String) From {{"CMonto", If(Cliente = "CLIENTE A", "200", "60")}, {"CDescripcion", "Venta"}}, "BtnAceptar")
+            Next
+            ' Facturadores de ingresos a Excel: las dos empresas; movimientos de caja de las de crédito a texto: sólo la A
+            ' (CENA, de crédito en el centro).
+            Dim Archivo = Function(Tipo As String, Salida As String, Fecha As String)
+                              n.Abrir("/privivan/reportes/reportesespeciales/reportes_especiales.aspx")
+                              n.Enviar(New Dictionary(Of String, String) From {{"TipoReporte", Tipo}})
+                              n.Enviar(New Dictionary(Of String, String) From {{"rbOpcionesImpresion", Salida}})
+                              n.Enviar(New Dictionary(Of String, String) From {{"ddNumCentro", Numero}, {"CFechaInicial", Fecha}, {"CFechaFinal", Fecha}, {"ddTipoEmpresa", "2"},
+                                       {"txtNumPoliza", "7"}, {"txtConceptoPoliza", "VENTAS DEL DIA"}, {"txtFechaPoliza", Hoy}}, "BtnAceptar")
+                              Assert.Contains("EL REPORTE YA FUE GENERADO", n.Abrir(Regex.Unescape(Regex.Match(n.Html, "window\.open\('([^']+)'").Groups(1).Value)))
+                              Return n.Enviar(New Dictionary(Of String, String), "btnDescargaArchivo")
+                          End Function
+            Dim Excel = Archivo("0", "3", Hoy)
+            Assert.Contains(Hoy & vbTab & "Ig" & vbTab & "7" & vbTab & "VENTAS DEL DIA" & vbTab & "CENA" & vbTab & "CLIENTE A DEL CENTRO" & vbTab & "1" & vbTab & "10" & vbTab & "200", Excel)
+            Assert.Contains("CENB" & vbTab & "CLIENTE B DEL CENTRO" & vbTab & "1" & vbTab & "3" & vbTab & "60", Excel)
+            Dim Texto = Archivo("1", "4", Hoy)
+            Assert.Contains("Dr" & vbTab & "7" & vbTab & "VENTAS DEL DIA" & vbTab & "CENA" & vbTab & "CLIENTE A DEL CENTRO" & vbTab & "1" & vbTab & "10" & vbTab & "200", Texto)
+            Assert.DoesNotContain("CENB", Texto)
+            ' Un intervalo sin ventas: el archivo se genera vacío.
+            Assert.Equal("", Archivo("0", "3", "01/01/2020").Trim)
         Finally
             Centro.Kill()
         End Try
