@@ -205,6 +205,7 @@ GO
 CREATE TABLE dbo.TElementosFact (
   NumElementoFact int DEFAULT 0,
   Descripcion varchar(100) DEFAULT '',
+  Igual varchar(50) DEFAULT '',
   Tipo int DEFAULT 0
 )
 GO

@@ -88,7 +88,7 @@ Public Module Facturas
         ' A non-electronic series is reported as "ERROR", and nothing is printed.
         If SerieElectronica = 0 Then
             EscribirENBitacora("LLENDOME POR CONVENCIONAL...")
-            ImprimirFactura = "ERROR"
+            ImprimirFactura = ImprimirFacturaConvencional(SQLserver, NumFactura, NumSerie)
         Else
             ' A new invoice is queued for stamping; otherwise only the existing PDF name is looked
             ' up.
@@ -99,6 +99,126 @@ Public Module Facturas
                 ImprimirFactura = ReImprimirFacturaElectronica(SQLserver, NumFactura, NumSerie)
             End If
         End If
+    End Function
+
+    'Funcion que genera la cadena que se manda a imprimir de una factura convencional (serie no electrónica), con el
+    '  formato de factura de su serie (TTFormatoFactura, TPosFactura, TElementosFact).
+    'Códigos de error:
+    '0 - No se pudo conectar con la Base de Datos
+    '1 - Error al obtener el formato o los datos de la factura
+    'Error:<Elemento> - El elemento se empalma con el anterior de su renglón
+    'Otros: La cadena que se envio a imprimir como factura
+    Private Function ImprimirFacturaConvencional(ByVal SQLserver As String, ByVal NumFactura As Integer, ByVal NumSerie As Integer) As String
+        Dim cn As SqlConnection = Nothing
+        Dim cm As New SqlCommand
+        Dim dr As SqlDataReader = Nothing
+        Dim Datos As New DataTable
+        Dim Articulos As New DataTable
+        Dim Posiciones As New DataTable
+        Dim TamanoFact, NumArtFact, Inicio, IVADesglosado As Integer
+        Dim Cadena As String = ""
+        Dim Renglon, Valor, I As Integer
+        Dim TextChar As String
+        Dim LongCadena, ImporteTexto As Integer
+
+        Try
+            cn = New SqlConnection(SQLserver)
+            cn.Open()
+            cm.Connection = cn
+            cm.CommandTimeout = TimeOutCommand
+        Catch
+            ImprimirFacturaConvencional = "0"
+            Exit Function
+        End Try
+
+        Try
+            cm.CommandText = "Select * From TTFormatoFactura Where NumFormatoFactura = (Select NumFormatoFactura From TSeriesFact Where NumSerie = @NumSerie)"
+            cm.Parameters.AddWithValue("@NumSerie", NumSerie)
+            cm.Parameters.AddWithValue("@NumFactura", NumFactura)
+            dr = cm.ExecuteReader()
+            dr.Read()
+            TamanoFact = dr("TamanoFact")
+            NumArtFact = dr("NumArtFact")
+            Inicio = dr("Inicio")
+            IVADesglosado = dr("IVADesglosado")
+            cm.Parameters.AddWithValue("@NumFormatoFactura", dr("NumFormatoFactura"))
+            dr.Close()
+            cm.CommandText = "Exec DatosFacturaImpresion @NumFactura, @NumSerie"
+            Call New SqlDataAdapter(cm).Fill(Datos)
+            cm.CommandText = "Select * From TArticulosFactura Where NumFactura = @NumFactura and NumSerie = @NumSerie"
+            Call New SqlDataAdapter(cm).Fill(Articulos)
+            cm.CommandText = "Select Descripcion, Renglon, Columna, Tamano, Alineacion, Tipo, Igual From TPosFactura Inner Join TElementosFact on TPosFactura.NumElementoFact = TElementosFact.NumElementoFact" & _
+                " Where NumFormatoFactura = @NumFormatoFactura Order By Columna"
+            Call New SqlDataAdapter(cm).Fill(Posiciones)
+            If Datos.Rows.Count = 0 Then Throw New Exception("Factura no encontrada")
+        Catch
+            cn.Close()
+            ImprimirFacturaConvencional = "1"
+            Exit Function
+        End Try
+        cn.Close()
+        cn = Nothing
+
+        'Mandamos cod de inicializacion
+        If Inicio > 0 Then Cadena = Chr(Inicio)
+
+        For Renglon = 1 To TamanoFact
+            ' Valor is the column just past the last field written on this line.
+            Valor = 0
+            For Each Pos As DataRow In Posiciones.Rows
+                TextChar = Nothing
+                Select Case CInt(Pos("Tipo"))
+                    Case 1
+                        If Renglon = Pos("Renglon") Then TextChar = CampoFactura(Datos.Rows(0), Trim(Pos("Igual")))
+                        ' Without the IVA broken out, the amounts print only as their total.
+                        If IVADesglosado = 0 And (Trim(Pos("Igual")) = "Subtotal" Or Trim(Pos("Igual")) = "IVA") Then TextChar = Nothing
+                    Case 2
+                        I = Renglon - Pos("Renglon")
+                        If I >= 0 And I < Articulos.Rows.Count And I < NumArtFact Then TextChar = CampoFactura(Articulos.Rows(I), Trim(Pos("Igual")))
+                    Case 3
+                        If Renglon = Pos("Renglon") Then TextChar = Trim(Pos("Descripcion"))
+                End Select
+                If TextChar IsNot Nothing Then
+                    If Pos("Columna") < Valor Then
+                        ImprimirFacturaConvencional = "Error:" & Trim(Pos("Descripcion"))
+                        Exit Function
+                    End If
+                    Cadena = Cadena & Space(Pos("Columna") - Valor)
+                    Valor = Pos("Columna") + Pos("Tamano")
+                    LongCadena = Len(TextChar)
+                    ImporteTexto = Pos("Tamano")
+
+                    Select Case CInt(Pos("Alineacion"))
+                        Case 1      'Align Rigth
+                            If LongCadena < ImporteTexto Then
+                                Cadena = Cadena & Space(ImporteTexto - LongCadena) & TextChar
+                            Else
+                                Cadena = Cadena & Right(TextChar, ImporteTexto)
+                            End If
+                        Case 2      'Align Left
+                            If LongCadena < ImporteTexto Then
+                                Cadena = Cadena & TextChar & Space(ImporteTexto - LongCadena)
+                            Else
+                                Cadena = Cadena & Left(TextChar, ImporteTexto)
+                            End If
+                        Case Else
+                            'Not applied
+                    End Select
+                End If
+            Next
+            Cadena = Cadena + vbNewLine
+        Next
+
+        ImprimirFacturaConvencional = Cadena
+    End Function
+
+    ' Valor de un campo de la factura o de un renglón: importes con 2 decimales, fechas dd/MM/yyyy y el importe con letra.
+    Private Function CampoFactura(ByVal Fila As DataRow, ByVal Igual As String) As String
+        If IsDBNull(Fila(Igual)) Then Return ""
+        If Igual = "ImporteLetra" Then Return Trim(decimales(Format(Fila(Igual), "0.00")))
+        If TypeOf Fila(Igual) Is Date Then Return Format(Fila(Igual), "dd/MM/yyyy")
+        If TypeOf Fila(Igual) Is Decimal Or TypeOf Fila(Igual) Is Double Then Return FormatNumber(Fila(Igual), 2)
+        Return Trim(Fila(Igual).ToString)
     End Function
 
     'Funcion que manda a imprimir las facturas electronicas nuevas

@@ -1,4 +1,4 @@
-Imports System.Text.RegularExpressions
+﻿Imports System.Text.RegularExpressions
 Imports Xunit
 
 ' Facturación: series de facturas, su selección por estación de trabajo y las facturas, por HTTP contra el
@@ -126,7 +126,7 @@ Public Class FacturasTests
 
     ' Factura rápida (menú Factura Rapida) de una empresa de contado, con serie no electrónica: dos productos con su
     ' IVA y total; a crédito no se deja (la empresa no es de crédito); de contado queda la factura, el siguiente
-    ' folio de la serie y el archivo de la factura.
+    ' folio de la serie y el archivo de la factura impresa.
     <Fact>
     Public Sub FacturaRapidaDeContado()
         Dim n = Navegador.Administrador(), A = Unica()
@@ -144,7 +144,11 @@ Public Class FacturasTests
         Caja.Enviar(New Dictionary(Of String, String) From {{"CMonto", "320"}}, "BtnRealizarFactura")
         Assert.Contains("/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=", Caja.Url)
         Assert.Matches(">" & A & "</td><td><span[^>]*>301<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
-        Assert.Equal("ERROR", n.Abrir("/privivan/temporales/F" & A & ".txt").Trim)
+        ' El archivo tiene la factura impresa con el formato de la serie (el general): renglones, importe con letra,
+        ' subtotal, IVA y total.
+        Dim Impresa = n.Abrir("/privivan/temporales/F" & A & ".txt")
+        Assert.Matches("\n +3\.00  " & A & " +50\.00 +150\.00\r?\n", Impresa)
+        Assert.Matches("TRESCIENTOS +VEINTE +PESOS +00/100 M\.N\. +275\.86\r?\n +44\.14\r?\n +320\.00", Impresa)
     End Sub
 
     ' Factura de las ventas de contado de una empresa (menú opción 1): el periodo va de su última factura (su alta)
