@@ -39,6 +39,10 @@ INSERT INTO TElementosFact (NumElementoFact, Descripcion, Tipo, Igual) VALUES (2
 INSERT INTO TElementosFact (NumElementoFact, Descripcion, Tipo, Igual) VALUES (23, 'Precio Unitario', 2, 'Precio')
 INSERT INTO TElementosFact (NumElementoFact, Descripcion, Tipo, Igual) VALUES (24, 'Importe', 2, 'Monto')
 GO
+-- formato_factura saves a position by inserting it and updates it when the insert fails: one position per element
+-- and format.
+CREATE UNIQUE INDEX IX_TPosFactura ON dbo.TPosFactura (NumFormatoFactura, NumElementoFact)
+GO
 -- Format 0, the format of a series that has none chosen (the series pages store 0), for a letter page of 66 rows
 -- with 10 invoice lines. The "no series" row of un-invoiced sales (NumSerie 0) prints nothing.
 SET IDENTITY_INSERT TTFormatoFactura ON

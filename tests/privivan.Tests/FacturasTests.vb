@@ -151,6 +151,34 @@ Public Class FacturasTests
         Assert.Matches("TRESCIENTOS +VEINTE +PESOS +00/100 M\.N\. +275\.86\r?\n +44\.14\r?\n +320\.00", Impresa)
     End Sub
 
+    ' Renglón de un elemento en la forma del formato de factura: colocado (o no), renglón, columna, tamaño y alineación.
+    Private Shared Function Elemento(ByVal n As Navegador, ByVal Descripcion As String, ByVal Colocado As String, ByVal Renglon As String, ByVal Columna As String, ByVal Tamano As String, ByVal Alineacion As String) As Dictionary(Of String, String)
+        Dim Fila = Regex.Match(n.Html, ">" & Descripcion & "</span>(?:(?!</tr>).)*name=""(DatosElementosFact\$ctl\d+)\$ChkAgregarElemento""", RegexOptions.Singleline).Groups(1).Value
+        Return New Dictionary(Of String, String) From {{Fila & "$ChkAgregarElemento", Colocado}, {Fila & "$CRenglon", Renglon}, {Fila & "$CColumna", Columna},
+                                                      {Fila & "$CTamano", Tamano}, {Fila & "$CAlineacion", Alineacion}}
+    End Function
+
+    ' Formato de factura (el general, 0, el de las series sin formato escogido): un elemento que se empalma con otro de
+    ' su renglón lo avisa la vista previa; con el concepto y el folio puestos en otro lugar, la factura rápida de una
+    ' serie nueva sale impresa con ellos ahí.
+    <Fact>
+    Public Sub FormatoDeFacturaLoSigueLaImpresion()
+        Dim n = Navegador.Administrador(), A = Unica()
+        n.Abrir("/privivan/facturacion/formatos/formato_factura.aspx?NumFormatoFactura=0")
+        n.Enviar(Elemento(n, "Concepto", "on", "3", "65", "10", "2"), "BtnAceptar")
+        Assert.Contains("se esta empalmando una o varias cadenas de texto. Error en: Concepto", n.Url & n.Html)
+        Dim Campos = Elemento(n, "Concepto", "on", "4", "2", "30", "2")
+        For Each c In Elemento(n, "Folio", "on", "5", "40", "10", "2") : Campos.Add(c.Key, c.Value) : Next
+        n.Enviar(Campos, "BtnAceptar")
+        Assert.Contains("/privivan/facturacion/formatos/formatos.aspx?MostrarFactura=1", n.Url)
+        Dim Serie = AltaSerie(n, A, 40), Caja = EstacionConSeries(n, Serie, Serie)
+        FacturarEmpresa(n, Caja, A, "0", "4")
+        AgregarRenglon(Caja, "2", "ACEITE")
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CMonto", "170"}}, "BtnRealizarFactura")
+        Dim Impresa = n.Abrir("/privivan/temporales/F" & A & ".txt")
+        Assert.Matches("\n  2\.00 ACEITE \(85\.00\) +\r?\n {40}40 {28}\d\d/\d\d/\d{4}\r?\n", Impresa)
+    End Sub
+
     ' Factura de las ventas de contado de una empresa (menú opción 1): el periodo va de su última factura (su alta)
     ' a ahora; sin ventas de contado de la empresa en él, no hay factura.
     <Fact>
