@@ -179,6 +179,20 @@ Public Class FacturasTests
         Assert.Matches("\n  2\.00 ACEITE \(85\.00\) +\r?\n {40}40 {28}\d\d/\d\d/\d{4}\r?\n", Impresa)
     End Sub
 
+    ' Exportar formato (reporte de la gasolinera, tipo 22) con el formato de texto sembrado: los movimientos de hoy en un
+    ' archivo, un renglón por movimiento bajo los nombres de los campos; un formato que no existe no exporta.
+    <Fact>
+    Public Sub ExportarFormatoDeLosMovimientosDelDia()
+        Dim n = Navegador.Administrador(), Hoy = DateTime.Now.ToString("dd/MM/yyyy")
+        Dim Reporte = "/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoReporte=22&FechaInicial=" & Hoy & "&FechaFinal=" & Hoy & "%2023:59&NumFormato="
+        Dim Exportados = Regex.Match(n.Abrir(Reporte & "1"), ": (\d+) movimientos exportados del " & Hoy & " 00:00 al " & Hoy & " 23:59<br /><a href=""/privivan/temporales/Exporta_1.csv"">")
+        Assert.True(Exportados.Success, n.Html)
+        Dim Archivo = n.Abrir("/privivan/temporales/Exporta_1.csv").Trim.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.None)
+        Assert.StartsWith("MOV.Fecha,", Archivo(0).TrimStart(ChrW(&HFEFF)))
+        Assert.Equal(CInt(Exportados.Groups(1).Value) + 1, Archivo.Length)
+        Assert.Contains("No existe el Formato 999999", n.Abrir(Reporte & "999999"))
+    End Sub
+
     ' Factura de las ventas de contado de una empresa (menú opción 1): el periodo va de su última factura (su alta)
     ' a ahora; sin ventas de contado de la empresa en él, no hay factura.
     <Fact>
