@@ -1,4 +1,4 @@
-Imports System.Text.RegularExpressions
+﻿Imports System.Text.RegularExpressions
 Imports Xunit
 
 ' Facturación: series de facturas, su selección por estación de trabajo y las facturas, por HTTP contra el
@@ -126,7 +126,7 @@ Public Class FacturasTests
 
     ' Factura rápida (menú Factura Rapida) de una empresa de contado, con serie no electrónica: dos productos con su
     ' IVA y total; a crédito no se deja (la empresa no es de crédito); de contado queda la factura, el siguiente
-    ' folio de la serie y el archivo de la factura.
+    ' folio de la serie y el archivo de la factura impresa.
     <Fact>
     Public Sub FacturaRapidaDeContado()
         Dim n = Navegador.Administrador(), A = Unica()
@@ -144,7 +144,53 @@ Public Class FacturasTests
         Caja.Enviar(New Dictionary(Of String, String) From {{"CMonto", "320"}}, "BtnRealizarFactura")
         Assert.Contains("/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=", Caja.Url)
         Assert.Matches(">" & A & "</td><td><span[^>]*>301<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
-        Assert.Equal("ERROR", n.Abrir("/privivan/temporales/F" & A & ".txt").Trim)
+        ' El archivo tiene la factura impresa con el formato de la serie (el general): renglones, importe con letra,
+        ' subtotal, IVA y total.
+        Dim Impresa = n.Abrir("/privivan/temporales/F" & A & ".txt")
+        Assert.Matches("\n +3\.00  " & A & " +50\.00 +150\.00\r?\n", Impresa)
+        Assert.Matches("TRESCIENTOS +VEINTE +PESOS +00/100 M\.N\. +275\.86\r?\n +44\.14\r?\n +320\.00", Impresa)
+    End Sub
+
+    ' Renglón de un elemento en la forma del formato de factura: colocado (o no), renglón, columna, tamaño y alineación.
+    Private Shared Function Elemento(ByVal n As Navegador, ByVal Descripcion As String, ByVal Colocado As String, ByVal Renglon As String, ByVal Columna As String, ByVal Tamano As String, ByVal Alineacion As String) As Dictionary(Of String, String)
+        Dim Fila = Regex.Match(n.Html, ">" & Descripcion & "</span>(?:(?!</tr>).)*name=""(DatosElementosFact\$ctl\d+)\$ChkAgregarElemento""", RegexOptions.Singleline).Groups(1).Value
+        Return New Dictionary(Of String, String) From {{Fila & "$ChkAgregarElemento", Colocado}, {Fila & "$CRenglon", Renglon}, {Fila & "$CColumna", Columna},
+                                                      {Fila & "$CTamano", Tamano}, {Fila & "$CAlineacion", Alineacion}}
+    End Function
+
+    ' Formato de factura (el general, 0, el de las series sin formato escogido): un elemento que se empalma con otro de
+    ' su renglón lo avisa la vista previa; con el concepto y el folio puestos en otro lugar, la factura rápida de una
+    ' serie nueva sale impresa con ellos ahí.
+    <Fact>
+    Public Sub FormatoDeFacturaLoSigueLaImpresion()
+        Dim n = Navegador.Administrador(), A = Unica()
+        n.Abrir("/privivan/facturacion/formatos/formato_factura.aspx?NumFormatoFactura=0")
+        n.Enviar(Elemento(n, "Concepto", "on", "3", "65", "10", "2"), "BtnAceptar")
+        Assert.Contains("se esta empalmando una o varias cadenas de texto. Error en: Concepto", n.Url & n.Html)
+        Dim Campos = Elemento(n, "Concepto", "on", "4", "2", "30", "2")
+        For Each c In Elemento(n, "Folio", "on", "5", "40", "10", "2") : Campos.Add(c.Key, c.Value) : Next
+        n.Enviar(Campos, "BtnAceptar")
+        Assert.Contains("/privivan/facturacion/formatos/formatos.aspx?MostrarFactura=1", n.Url)
+        Dim Serie = AltaSerie(n, A, 40), Caja = EstacionConSeries(n, Serie, Serie)
+        FacturarEmpresa(n, Caja, A, "0", "4")
+        AgregarRenglon(Caja, "2", "ACEITE")
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CMonto", "170"}}, "BtnRealizarFactura")
+        Dim Impresa = n.Abrir("/privivan/temporales/F" & A & ".txt")
+        Assert.Matches("\n  2\.00 ACEITE \(85\.00\) +\r?\n {40}40 {28}\d\d/\d\d/\d{4}\r?\n", Impresa)
+    End Sub
+
+    ' Exportar formato (reporte de la gasolinera, tipo 22) con el formato de texto sembrado: los movimientos de hoy en un
+    ' archivo, un renglón por movimiento bajo los nombres de los campos; un formato que no existe no exporta.
+    <Fact>
+    Public Sub ExportarFormatoDeLosMovimientosDelDia()
+        Dim n = Navegador.Administrador(), Hoy = DateTime.Now.ToString("dd/MM/yyyy")
+        Dim Reporte = "/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoReporte=22&FechaInicial=" & Hoy & "&FechaFinal=" & Hoy & "%2023:59&NumFormato="
+        Dim Exportados = Regex.Match(n.Abrir(Reporte & "1"), ": (\d+) movimientos exportados del " & Hoy & " 00:00 al " & Hoy & " 23:59<br /><a href=""/privivan/temporales/Exporta_1.csv"">")
+        Assert.True(Exportados.Success, n.Html)
+        Dim Archivo = n.Abrir("/privivan/temporales/Exporta_1.csv").Trim.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.None)
+        Assert.StartsWith("MOV.Fecha,", Archivo(0).TrimStart(ChrW(&HFEFF)))
+        Assert.Equal(CInt(Exportados.Groups(1).Value) + 1, Archivo.Length)
+        Assert.Contains("No existe el Formato 999999", n.Abrir(Reporte & "999999"))
     End Sub
 
     ' Factura de las ventas de contado de una empresa (menú opción 1): el periodo va de su última factura (su alta)
