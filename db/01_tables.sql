@@ -517,7 +517,7 @@ CREATE TABLE dbo.TMovs (
   Fecha datetime DEFAULT getdate(),
   FechaFact datetime DEFAULT getdate(),
   FechaIni datetime DEFAULT getdate(),
-  FolioCR varchar(30) DEFAULT '',
+  FolioCR int DEFAULT 0,
   IEPS money DEFAULT 0,
   Kilometraje decimal(18,4) DEFAULT 0,
   Monto money DEFAULT 0,

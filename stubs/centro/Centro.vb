@@ -1,7 +1,7 @@
 ' Stand-in for a remote partner centre (TCentrosSelvoto): the other program that privivan reaches at
 ' http://<IPClientes>/centro/... . It answers the direct HTTP pages and the SOAP methods the code calls
-' (verificar_centro, meter_venta_de_selvoto, verificar_producto_desde_selvoto, the remote user and identifier
-' pages, WS_DatosBasicos.DatosBasicos, WS_ImportacionMovimientos.ImportarVenta/EstadoVenta,
+' (verificar_centro, meter_venta_de_selvoto, cancelar_movimientos_de_selvoto, verificar_producto_desde_selvoto,
+' the remote user and identifier pages, WS_DatosBasicos.DatosBasicos, WS_ImportacionMovimientos.ImportarVenta/EstadoVenta,
 ' WS_Lectura.InfoEmpresa, the remotogas entry that redirigir_a_centro posts to), working on a SQLite store of
 ' its own (<folder>/centro.db, seeded with two client companies, their drivers and vehicles and the driver and
 ' vehicle 0 that any company may pick, on first start). A sale sent twice is refused with "VENTA YA INGRESADA"
@@ -84,6 +84,15 @@ Module Centro
                 Else
                     Ejecutar(c, "Insert Into TMovs (CodigoCentro, Descripcion, Fecha) Values (@p0, @p1, datetime('now'))", Codigo, Q("Descripcion"))
                     Escribir(Ctx, 200, "text/plain", "Ok")
+                End If
+            ElseIf Ruta.EndsWith("/cancelar_movimientos_de_selvoto.aspx") Then
+                ' cancelar_movimientos sends the centre's folio times 41; a folio the centre does not hold is answered as not found.
+                Dim Folio = Val(Q("FolioCR")) / 41
+                If Escalar(c, "Select count(*) From TMovs Where NumMov = @p0", Folio) > 0 Then
+                    Ejecutar(c, "Delete From TMovs Where NumMov = @p0", Folio)
+                    Escribir(Ctx, 200, "text/plain", "OK")
+                Else
+                    Escribir(Ctx, 200, "text/plain", "NO SE ENCONTRO LA VENTA")
                 End If
             ElseIf Ruta.EndsWith("/verificar_producto_desde_selvoto.aspx") Then
                 Escribir(Ctx, 200, "text/plain", If(Escalar(c, "Select count(*) From TProductos Where Codigo = @p0", Q("Codigo")) > 0, "1", "0"))

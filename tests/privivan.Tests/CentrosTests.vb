@@ -37,7 +37,7 @@ Public Class CentrosTests
     End Sub
 
     ' Un ticket de contado de $85.00 por ventas_manuales_contado.aspx; devuelve su folio (el más nuevo en cancelar_notas).
-    Private Shared Function Ticket(ByVal n As Navegador) As String
+    Friend Shared Function Ticket(ByVal n As Navegador) As String
         n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_contado.aspx")
         n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "10#0"}, {"CVolumen", "1"}}, "BtnAceptar")
         n.Abrir("/privivan/gasolinera/operacion/cancelarnotas/cancelar_notas.aspx")

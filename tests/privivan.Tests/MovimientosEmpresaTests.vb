@@ -141,4 +141,32 @@ Public Class MovimientosEmpresaTests
         Assert.Contains("<option selected=""selected"" value=""1"">DEBITO</option>", n.Abrir("/privivan/empresas/modifica_empresa.aspx?NumEmpresa=" & NumEmpresa))
     End Sub
 
+    ' Una venta de ticket (un ticket de contado cargado a la empresa de un centro, VentaManualTicket en la bomba 0)
+    ' se cancela por su folio (el centro la cancela, aún sin folio del centro): el ticket vuelve a poder cargarse.
+    <Fact>
+    Public Sub CancelarVentaDeTicket()
+        Dim Centro = CentrosTests.IniciarCentro()
+        Try
+            Dim n = Navegador.Administrador(), Sig = CentrosTests.Siglas()
+            Dim Numero = CentrosTests.AltaCentro(n, Sig, "127.0.0.1:8735")
+            Dim Ticket = CentrosTests.Ticket(n)
+            Const Venta As String = "/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets_centro.aspx?NumCentro="
+            n.Abrir(Venta & Numero)
+            n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Ticket}}, "BtnBuscarFolio")
+            n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "Venta Ticket"}}, "BtnAceptar")
+            Dim Folio = Regex.Match(n.Html, "Monto:85.00, Folio:(\d+)").Groups(1).Value
+            n.Abrir(Cancelar)
+            n.Enviar(New Dictionary(Of String, String) From {{"CFolios", Folio}}, "BtnFolios")
+            Assert.Contains("Venta de Ticket a Centro Selvoto", n.Html)
+            n.Enviar(New Dictionary(Of String, String), "BtnCancelarNota")
+            n.Enviar(New Dictionary(Of String, String) From {{"CFolios", Folio}}, "BtnFolios")
+            Assert.Contains("Este Movimiento ya fue cancelado anteriormente", n.Html)
+            n.Abrir(Venta & Numero)
+            n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Ticket}}, "BtnBuscarFolio")
+            Assert.Contains("value=""85.00""", n.Html)
+        Finally
+            Centro.Kill()
+        End Try
+    End Sub
+
 End Class
