@@ -43,7 +43,7 @@ Public Class CentrosTests
         n.Abrir("/privivan/gasolinera/operacion/cancelarnotas/cancelar_notas.aspx")
         n.Enviar(New Dictionary(Of String, String), "BtnTodas")
         Dim Tickets = Regex.Matches(n.Html, "<td>1</td><td>(\d+)</td><td>[^<]*</td><td>\$85\.00</td><td>[^<]*</td><td>DESP1</td><td>&nbsp;</td>")
-        Return Tickets(Tickets.Count - 1).Groups(1).Value
+        Return Tickets.Cast(Of Match).Max(Function(m) CInt(m.Groups(1).Value)).ToString
     End Function
 
     Friend Shared Function IniciarCentro() As Process

@@ -142,7 +142,7 @@ Public Class MovimientosEmpresaTests
     End Sub
 
     ' Una venta de ticket (un ticket de contado cargado a la empresa de un centro, VentaManualTicket en la bomba 0)
-    ' se cancela por su folio (el centro la cancela, aún sin folio del centro): el ticket vuelve a poder cargarse.
+    ' se cancela por su folio (el centro la cancela, aún sin folio del centro): el ticket se vuelve a cargar.
     <Fact>
     Public Sub CancelarVentaDeTicket()
         Dim Centro = CentrosTests.IniciarCentro()
@@ -163,7 +163,8 @@ Public Class MovimientosEmpresaTests
             Assert.Contains("Este Movimiento ya fue cancelado anteriormente", n.Html)
             n.Abrir(Venta & Numero)
             n.Enviar(New Dictionary(Of String, String) From {{"CFolio", Ticket}}, "BtnBuscarFolio")
-            Assert.Contains("value=""85.00""", n.Html)
+            n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "Venta Ticket"}}, "BtnAceptar")
+            Assert.Matches("Monto:85.00, Folio:(?!" & Folio & "\b)\d+", n.Html)
         Finally
             Centro.Kill()
         End Try
