@@ -37,13 +37,13 @@ Public Class CentrosTests
     End Sub
 
     ' Un ticket de contado de $85.00 por ventas_manuales_contado.aspx; devuelve su folio (el más nuevo en cancelar_notas).
-    Private Shared Function Ticket(ByVal n As Navegador) As String
+    Friend Shared Function Ticket(ByVal n As Navegador) As String
         n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_contado.aspx")
         n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "10#0"}, {"CVolumen", "1"}}, "BtnAceptar")
         n.Abrir("/privivan/gasolinera/operacion/cancelarnotas/cancelar_notas.aspx")
         n.Enviar(New Dictionary(Of String, String), "BtnTodas")
         Dim Tickets = Regex.Matches(n.Html, "<td>1</td><td>(\d+)</td><td>[^<]*</td><td>\$85\.00</td><td>[^<]*</td><td>DESP1</td><td>&nbsp;</td>")
-        Return Tickets(Tickets.Count - 1).Groups(1).Value
+        Return Tickets.Cast(Of Match).Max(Function(m) CInt(m.Groups(1).Value)).ToString
     End Function
 
     Friend Shared Function IniciarCentro() As Process
