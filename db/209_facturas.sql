@@ -90,3 +90,7 @@ BEGIN
   UPDATE TSeriesFact SET NumFacturaSerie = @NumFactura + 1 WHERE NumSerie = @NumSerie
 END
 GO
+-- The product of the 1 % charge invoice (cobrar1porciento): its description is the charge line, its price the
+-- IVA of the charge invoice. Not for sale (Disponibles 0).
+INSERT INTO TProductos (Producto, Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, Unidad) VALUES (12, 'IVA1', 'DIFERENCIA DE IVA', 16, 0, 0, 0, 0, '')
+GO

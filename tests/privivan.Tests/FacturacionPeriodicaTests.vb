@@ -118,4 +118,25 @@ Public Class FacturacionPeriodicaTests
         Assert.DoesNotContain("<td>Cargo</td>", n.Html)
     End Sub
 
+    ' Cobro del 1 %: la empresa de crédito con una factura sin pagar; facturar su 1 % hace una factura nueva (tipo 8,
+    ' siguiente folio de la serie) y deja la factura marcada con ella; una empresa que no existe no se encuentra.
+    <Fact>
+    Public Sub CobroDelUnoPorCiento()
+        Dim n = Navegador.Administrador(), A = Unica()
+        Dim c = Caja(n, AltaSerie(n, A, 800))
+        EmpresaConCargo(n, A, "116")
+        c.Abrir("/privivan/facturacion/factura_automatica/factura_automatica.aspx")
+        c.Enviar(New Dictionary(Of String, String) From {{"CTipoEmpresa", "2"}, {"CFechaFinal", Now.AddDays(1).ToString("dd/MM/yyyy")}}, "BtnBuscarFacturas")
+        c.Enviar(New Dictionary(Of String, String) From {{Regex.Match(c.Html, ">" & A & " EMPRESA<(?:(?!</tr>).)*name=""(DatosFacturas\$ctl\d+\$ChkFacturar)""", RegexOptions.Singleline).Groups(1).Value, "on"}}, "BtnRealizarFacturas")
+        c.Abrir("/privivan/facturacion/cobrar1porciento/cobrar1porciento.aspx")
+        c.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "NO" & A}}, "BtnBuscar")
+        Assert.Contains("No se Encontro Ninguna Empresa", c.Html)
+        c.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", A}}, "BtnBuscar")
+        Assert.Matches(">" & A & "800</td><td>[^<]*</td><td>\$116\.00</td><td>\$116\.00</td><td>[^<]*</td><td>0\.0000</td><td></td>", c.Html)
+        c.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosFacturas$ctl02$ctl00"}})
+        Assert.Contains("Factura Realizada", c.Html)
+        Assert.Matches(">" & A & "800</td>(?:(?!</tr>).)*<td>801</td>", c.Html)
+        Assert.Matches(">" & A & "</td><td><span[^>]*>802<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
+    End Sub
+
 End Class
