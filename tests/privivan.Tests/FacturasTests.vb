@@ -162,4 +162,50 @@ Public Class FacturasTests
         Assert.DoesNotContain("BtnRealizarFactura", Caja.Html)
     End Sub
 
+    ' Factura de punto de venta (menú opción 8) de una empresa de contado: productos por cantidad*código, con su
+    ' total; un código que no existe no se agrega; la factura toma el siguiente folio de la serie.
+    <Fact>
+    Public Sub FacturaPuntoDeVenta()
+        Dim n = Navegador.Administrador(), A = Unica()
+        Dim NumA = AltaSerie(n, A, 400), Caja = EstacionConSeries(n, NumA, NumA)
+        n.Abrir("/privivan/gasolinera/administracion/productos/alta_producto.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CCodigo", A}, {"CPrecio", "50"}, {"CDescripcion", A}, {"CUnidad", "PZA"}}, "BtnAceptar")
+        FacturarEmpresa(n, Caja, A, "0", "8")
+        Assert.Contains("/facturacion/factura_pv/factura_pv.aspx?opcion=8&NumEmpresa=", Caja.Url)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CBuscarProducto", "2*10"}}, "BtnBuscar")
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CBuscarProducto", "ZZ" & A}}, "BtnBuscar")
+        Assert.Contains("No se encontro el Movimiento, o no es un Producto", Caja.Html)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CBuscarProducto", "3*" & A}}, "BtnBuscar")
+        Assert.Matches("<td>10</td><td>2\.00</td><td>ACEITE</td><td>\$85\.00</td><td>\$170\.00</td>", Caja.Html)
+        Assert.Matches("<td>" & A & "</td><td>3\.00</td><td>" & A & "</td><td>\$50\.00</td><td>\$150\.00</td>", Caja.Html)
+        Assert.Matches("<td>TOTAL</td><td>\$320\.00</td>", Caja.Html)
+        Caja.Enviar(New Dictionary(Of String, String), "BtnRealizarFactura")
+        Assert.Contains("/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=", Caja.Url)
+        Assert.Matches(">" & A & "</td><td><span[^>]*>401<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
+    End Sub
+
+    ' Lista de productos de la factura de punto de venta (ventana del botón Lista de Productos): elegir un producto
+    ' agrega su código a la búsqueda de la factura.
+    <Fact>
+    Public Sub ListaDeProductosDelPuntoDeVenta()
+        Dim n = Navegador.Administrador(), A = Unica()
+        Dim NumA = AltaSerie(n, A, 1), Caja = EstacionConSeries(n, NumA, NumA)
+        n.Abrir("/privivan/gasolinera/administracion/productos/alta_producto.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CCodigo", A}, {"CPrecio", "50"}, {"CDescripcion", A}, {"CUnidad", "PZA"}}, "BtnAceptar")
+        FacturarEmpresa(n, Caja, A, "0", "8")
+        Caja.Enviar(New Dictionary(Of String, String), "BtnListarProductos")
+        Dim Ruta = Regex.Match(Caja.Html, "window\.open\('([^']+)'").Groups(1).Value
+        Assert.StartsWith("/privivan/facturacion/factura_pv/listar_productos_pv.aspx?NumEs=", Ruta)
+        Caja.Abrir(Ruta)
+        ' Los productos van por descripción, siete por página: pasa de página hasta el del producto.
+        Dim Boton = Regex.Match(Caja.Html, ">" & A & "<(?:(?!</tr>).)*name=""(DatosProductos\$ctl\d+\$Button1)""", RegexOptions.Singleline)
+        For Pagina = 1 To 20
+            If Boton.Success Then Exit For
+            Caja.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(Caja.Html, "<span>\d+</span>(?:&nbsp;|\s)*<a href=""javascript:__doPostBack\(&#39;([^&]+)&#39;").Groups(1).Value}})
+            Boton = Regex.Match(Caja.Html, ">" & A & "<(?:(?!</tr>).)*name=""(DatosProductos\$ctl\d+\$Button1)""", RegexOptions.Singleline)
+        Next
+        Caja.Enviar(New Dictionary(Of String, String), Boton.Groups(1).Value)
+        Assert.Contains("window.opener.forma.CBuscarProducto.value + '" & A & "'", Caja.Html)
+    End Sub
+
 End Class

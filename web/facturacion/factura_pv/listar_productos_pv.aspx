@@ -1,4 +1,4 @@
-<%@ Page language="vb" AutoEventWireup="false" Inherits="privivan.listar_productos_pv" codeFile="listar_productos_pv.aspx.vb" Debug="true" EnableViewState="True" %>
+<%@ Page language="vb" AutoEventWireup="false" Inherits="privivan.listar_productos_pv" Debug="true" EnableViewState="True" %>
 <%@ Reference Page="~/comunes/sql.aspx" %>
 <%@ Import Namespace="msgBox" %>
 <%@ Import Namespace="mdDatos" %>
