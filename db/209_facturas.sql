@@ -94,3 +94,14 @@ GO
 -- IVA of the charge invoice. Not for sale (Disponibles 0).
 INSERT INTO TProductos (Producto, Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, Unidad) VALUES (12, 'IVA1', 'DIFERENCIA DE IVA', 16, 0, 0, 0, 0, '')
 GO
+-- FacturaMensualMarcar: after the monthly public-general invoice (factura_mensual_realizar), the product's cash
+-- sales of the period that the worksheet (factura_mensual) counts as still to invoice (not cancelled, not
+-- invoiced, not of the sale types 6, 7 and 8 it leaves out) are marked with that invoice.
+CREATE PROCEDURE dbo.FacturaMensualMarcar @Producto int, @NumFactura int, @NumSerie int, @FechaInicial datetime, @FechaFinal datetime
+AS
+BEGIN
+  UPDATE TMovs SET NumFactura = @NumFactura, NumSerie = @NumSerie
+  WHERE Producto = @Producto AND TipoMov = 2 AND Cancelado = 0 AND NumFactura = 0 AND IsNull(TipoVenta, 0) NOT IN (6, 7, 8)
+    AND Fecha >= @FechaInicial AND Fecha < @FechaFinal
+END
+GO

@@ -1,3 +1,4 @@
+Imports System.Net
 Imports System.Text.RegularExpressions
 Imports Xunit
 
@@ -137,6 +138,39 @@ Public Class FacturacionPeriodicaTests
         Assert.Contains("Factura Realizada", c.Html)
         Assert.Matches(">" & A & "800</td>(?:(?!</tr>).)*<td>801</td>", c.Html)
         Assert.Matches(">" & A & "</td><td><span[^>]*>802<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
+    End Sub
+
+    ' Factura mensual al público en general (liga de lo sugerido en la hoja): un renglón del combustible con los litros
+    ' del monto al precio de factura; al realizarla la serie sigue (una sola vez aunque la forma se envíe de nuevo) y
+    ' la hoja ya no sugiere nada por facturar.
+    <Fact>
+    Public Sub FacturaMensualAlPublicoEnGeneral()
+        Dim n = Navegador.Administrador(), A = Unica(), Hoy = Now.ToString("dd/MM/yyyy"), Manana = Now.AddDays(1).ToString("dd/MM/yyyy")
+        Dim c = Caja(n, AltaSerie(n, A, 60))
+        n.Abrir("/privivan/gasolinera/administracion/productos/consulta_productos.aspx?Producto=2")
+        n.Enviar(New Dictionary(Of String, String), "BtnModificar")
+        n.Enviar(New Dictionary(Of String, String) From {{"CPrecio", "20"}, {"CPrecioFact", "20"}, {"CClavePemex", "7"}}, "BtnGuardar")
+        VentaManualDeContado(n, "2#1", "10")
+        Const Hoja = "/privivan/facturacion/factura_mensual/factura_mensual.aspx"
+        c.Abrir(Hoja)
+        c.Enviar(New Dictionary(Of String, String) From {{"CProducto", "2"}, {"CFechaInicial", Hoy}, {"CFechaFinal", Manana}}, "BtnBuscarMovimientos")
+        Dim Liga = Regex.Match(c.Html, "id=""LSugerido""><a href='([^']+)'>([\d,.]+)<")
+        Dim Monto = CDbl(Liga.Groups(2).Value)
+        c.Abrir("/privivan/facturacion/factura_mensual/" & WebUtility.HtmlDecode(Liga.Groups(1).Value))
+        Assert.Contains(">XAXX010101000<", c.Html)
+        Assert.Matches("id=""DatosFactura_ctl01_LCantidad_0"">" & Regex.Escape(Math.Round(Monto / 20, 2).ToString) & "<(.|\n)*id=""DatosFactura_ctl01_LProducto_0"">PREMIUM<", c.Html)
+        Assert.Matches("id=""LTotal"">\$" & Monto.ToString("#,##0.00", Globalization.CultureInfo.InvariantCulture) & "<", c.Html)
+        Dim Forma = c.Html, Pagina = c.Url
+        c.Enviar(New Dictionary(Of String, String), "BtnRealizarFactura")
+        Assert.Contains("/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=", c.Url)
+        ' La misma forma enviada otra vez (regresar en el navegador) no hace otra factura.
+        c.Html = Forma : c.Url = Pagina
+        c.Enviar(New Dictionary(Of String, String), "BtnRealizarFactura")
+        Assert.Contains("/facturacion/listar_empresas_factura.aspx?opcion=4", c.Url)
+        Assert.Matches(">" & A & "</td><td><span[^>]*>61<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
+        c.Abrir(Hoja)
+        c.Enviar(New Dictionary(Of String, String) From {{"CProducto", "2"}, {"CFechaInicial", Hoy}, {"CFechaFinal", Manana}}, "BtnBuscarMovimientos")
+        Assert.Matches("id=""LSugerido"">0\.00<", c.Html)
     End Sub
 
 End Class
