@@ -105,3 +105,8 @@ BEGIN
     AND Fecha >= @FechaInicial AND Fecha < @FechaFinal
 END
 GO
+-- An occasional customer (TipoEmpresa 3) for the tests of its edit page (ed_empresa_facturacion): its new-company
+-- page (alta_empresa_facturacion) is not in the program. RFC as the pages keep it: 13 characters and a 5-character
+-- suffix.
+INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado) VALUES ('CLIENTE ESPORADICO PRUEBA', 'ESPORADICO', 'EPR010101AA1 00001', 3, 1, 14)
+GO
