@@ -82,7 +82,7 @@ Public Class FacturasTicketsTests
         n.Abrir("/privivan/gasolinera/operacion/cancelarnotas/cancelar_notas.aspx")
         n.Enviar(New Dictionary(Of String, String), "BtnTodas")
         Dim Contado = Regex.Matches(n.Html, "<td>1</td><td>(\d+)</td><td>[^<]*</td><td>\$85\.00</td><td>[^<]*</td><td>DESP1</td><td>&nbsp;</td>")
-        Return Contado(Contado.Count - 1).Groups(1).Value
+        Return Contado.Cast(Of Match).Max(Function(m) CLng(m.Groups(1).Value)).ToString
     End Function
 
     ' Un ticket de contado cargado a la empresa del centro (ventas basadas en tickets): regresa su folio, por el que
