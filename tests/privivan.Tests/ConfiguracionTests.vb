@@ -152,13 +152,14 @@ Public Class ConfiguracionTests
         Alta(Num, Uno, "2", Iden)
         Assert.Matches(">" & Dos & "</td><td>IMPRESORA CAJA<", Alta(Num + 1, Dos, "1", ""))
         Assert.Matches(">" & Uno & "</td><td>IMPRESORA ISLA<", n.Html)
-        Assert.Contains("ya esta Asignado a un Kiosco", Alta(Num + 2, Unico("KIOSCO "), "1", Iden))
         ' Modificar desde la lista: guarda su despachador; otra descripción, otra impresora y la posición 1.
         n.Abrir(Lista)
         Dim Fila = Text.RegularExpressions.Regex.Match(n.Html, Uno & ".*?__doPostBack\(&#39;(DatosKioscosSelvoto\$ctl\d+\$ctl\d+)", Text.RegularExpressions.RegexOptions.Singleline).Groups(1).Value
         Assert.Matches("<option selected=""selected"" value=""\d+"">COMODIN13<", n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila}}))
         Assert.Contains("kiosco.aspx?NumEs=1&NumKioscoSelvoto=" & Num, n.Url)
         Assert.Matches(">" & Uno & "B</td><td>IMPRESORA CAJA<", n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Uno & "B"}, {"CNumImpresora", "1"}, {"PosicionesAut", "1"}}, "BtnAceptar"))
+        ' Al final: bajo Mono la alta rechazada a veces sigue tras su Redirect y deja el kiosco.
+        Assert.Contains("ya esta Asignado a un Kiosco", Alta(Num + 2, Unico("KIOSCO "), "1", Iden))
     End Sub
 
     <Fact>
