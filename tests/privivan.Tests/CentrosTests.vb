@@ -238,19 +238,6 @@ Public Class CentrosTests
         Assert.Contains("Vehiculos", n.Html)
     End Sub
 
-    ' Sube el archivo con el botón Siguiente de importar_deptos2, como lo manda el navegador (multipart).
-    Private Shared Sub Subir(ByVal n As Navegador, ByVal Contenido As String)
-        Dim Partes As New Net.Http.MultipartFormDataContent
-        For Each m As Match In Regex.Matches(n.Html, "<input[^>]*type=""hidden""[^>]*>")
-            Partes.Add(New Net.Http.StringContent(Net.WebUtility.HtmlDecode(Regex.Match(m.Value, "value=""([^""]*)""").Groups(1).Value)), Regex.Match(m.Value, "name=""([^""]*)""").Groups(1).Value)
-        Next
-        Partes.Add(New Net.Http.StringContent("Siguiente"), "BtnSiguiente")
-        Partes.Add(New Net.Http.ByteArrayContent(Text.Encoding.UTF8.GetBytes(Contenido)), "Archivo", "depto.txt")
-        Dim Respuesta = n.Cliente.PostAsync(n.Url, Partes).Result
-        n.Url = Respuesta.RequestMessage.RequestUri.ToString
-        n.Html = Respuesta.Content.ReadAsStringAsync.Result
-    End Sub
-
     ' El departamento Foraneo de FLOTRA (db/215_centros.sql: un conductor y dos vehículos con chip) sale en un
     ' archivo para un centro; la estación libera sus chips (liberar_chipst) y el archivo se importa en la empresa
     ' que ya existe: los vehículos vuelven con su descripción, placas y chip.
@@ -269,7 +256,7 @@ Public Class CentrosTests
         n.Abrir("/privivan/gasolinera/configuracion/identificadores/liberar_chipst.aspx")
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Regex.Match(n.Html, ">FLOTRA<.*?(DatosEmpresa\$ctl\d+\$ctl\d+)", RegexOptions.Singleline).Groups(1).Value}})
         n.Abrir(Centros & "importar_deptos2.aspx")
-        Subir(n, Archivo)
+        n.Enviar(New Dictionary(Of String, String), "BtnSiguiente", "depto.txt", Archivo)
         Assert.Contains("Razon Social ya Existe", n.Html)
         n.Enviar(New Dictionary(Of String, String) From {{"RadioAccionRealizar", "2"}, {"__EVENTTARGET", "RadioAccionRealizar"}})
         n.Enviar(New Dictionary(Of String, String), "BtnFinalizar")

@@ -42,6 +42,13 @@ Public Class FacturacionPeriodicaTests
         Return Regex.Match(n.Url, "NumEmpresa=(\d+)").Groups(1).Value
     End Function
 
+    ' Busca las empresas de crédito por facturar hasta mañana en la facturación automática: la casilla de la empresa A.
+    Private Shared Function FilaAutomatica(ByVal c As Navegador, ByVal A As String) As String
+        c.Abrir("/privivan/facturacion/factura_automatica/factura_automatica.aspx")
+        c.Enviar(New Dictionary(Of String, String) From {{"CTipoEmpresa", "2"}, {"CFechaFinal", Now.AddDays(1).ToString("dd/MM/yyyy")}}, "BtnBuscarFacturas")
+        Return Regex.Match(c.Html, ">" & A & " EMPRESA<(?:(?!</tr>).)*name=""(DatosFacturas\$ctl\d+\$ChkFacturar)""", RegexOptions.Singleline).Groups(1).Value
+    End Function
+
     ' Facturación automática (menú) de empresas de crédito: lista las que tienen movimientos sin facturar hasta el
     ' corte, y factura la marcada con su cargo; el siguiente folio de la serie y el archivo de la factura quedan.
     <Fact>
@@ -49,9 +56,7 @@ Public Class FacturacionPeriodicaTests
         Dim n = Navegador.Administrador(), A = Unica()
         Dim c = Caja(n, AltaSerie(n, A, 700))
         EmpresaConCargo(n, A, "116")
-        c.Abrir("/privivan/facturacion/factura_automatica/factura_automatica.aspx")
-        c.Enviar(New Dictionary(Of String, String) From {{"CTipoEmpresa", "2"}, {"CFechaFinal", Now.AddDays(1).ToString("dd/MM/yyyy")}}, "BtnBuscarFacturas")
-        Dim Fila = Regex.Match(c.Html, ">" & A & " EMPRESA<(?:(?!</tr>).)*name=""(DatosFacturas\$ctl\d+\$ChkFacturar)""", RegexOptions.Singleline).Groups(1).Value
+        Dim Fila = FilaAutomatica(c, A)
         Assert.Matches(">" & A & " EMPRESA</td><td>Factura de Credito hasta: [^<]*<br /> Cargos \$116\.00</td><td>116\.0000<", c.Html)
         c.Enviar(New Dictionary(Of String, String) From {{Fila, "on"}}, "BtnRealizarFacturas")
         Assert.Contains("Facturas realizadas", c.Html)
@@ -126,9 +131,7 @@ Public Class FacturacionPeriodicaTests
         Dim n = Navegador.Administrador(), A = Unica()
         Dim c = Caja(n, AltaSerie(n, A, 800))
         EmpresaConCargo(n, A, "116")
-        c.Abrir("/privivan/facturacion/factura_automatica/factura_automatica.aspx")
-        c.Enviar(New Dictionary(Of String, String) From {{"CTipoEmpresa", "2"}, {"CFechaFinal", Now.AddDays(1).ToString("dd/MM/yyyy")}}, "BtnBuscarFacturas")
-        c.Enviar(New Dictionary(Of String, String) From {{Regex.Match(c.Html, ">" & A & " EMPRESA<(?:(?!</tr>).)*name=""(DatosFacturas\$ctl\d+\$ChkFacturar)""", RegexOptions.Singleline).Groups(1).Value, "on"}}, "BtnRealizarFacturas")
+        c.Enviar(New Dictionary(Of String, String) From {{FilaAutomatica(c, A), "on"}}, "BtnRealizarFacturas")
         c.Abrir("/privivan/facturacion/cobrar1porciento/cobrar1porciento.aspx")
         c.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "NO" & A}}, "BtnBuscar")
         Assert.Contains("No se Encontro Ninguna Empresa", c.Html)

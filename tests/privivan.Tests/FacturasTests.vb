@@ -208,15 +208,22 @@ Public Class FacturasTests
         Assert.DoesNotContain("BtnRealizarFactura", Caja.Html)
     End Sub
 
+    ' La caja con la serie A (desde el folio dado) en la factura de punto de venta (opción 8) de la empresa de contado A,
+    ' con el producto A a $50.
+    Private Shared Function PuntoDeVenta(ByVal n As Navegador, ByVal A As String, ByVal Folio As Integer) As Navegador
+        Dim NumA = AltaSerie(n, A, Folio), Caja = EstacionConSeries(n, NumA, NumA)
+        n.Abrir("/privivan/gasolinera/administracion/productos/alta_producto.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CCodigo", A}, {"CPrecio", "50"}, {"CDescripcion", A}, {"CUnidad", "PZA"}}, "BtnAceptar")
+        FacturarEmpresa(n, Caja, A, "0", "8")
+        Return Caja
+    End Function
+
     ' Factura de punto de venta (menú opción 8) de una empresa de contado: productos por cantidad*código, con su
     ' total; un código que no existe no se agrega; la factura toma el siguiente folio de la serie.
     <Fact>
     Public Sub FacturaPuntoDeVenta()
         Dim n = Navegador.Administrador(), A = Unica()
-        Dim NumA = AltaSerie(n, A, 400), Caja = EstacionConSeries(n, NumA, NumA)
-        n.Abrir("/privivan/gasolinera/administracion/productos/alta_producto.aspx")
-        n.Enviar(New Dictionary(Of String, String) From {{"CCodigo", A}, {"CPrecio", "50"}, {"CDescripcion", A}, {"CUnidad", "PZA"}}, "BtnAceptar")
-        FacturarEmpresa(n, Caja, A, "0", "8")
+        Dim Caja = PuntoDeVenta(n, A, 400)
         Assert.Contains("/facturacion/factura_pv/factura_pv.aspx?opcion=8&NumEmpresa=", Caja.Url)
         Caja.Enviar(New Dictionary(Of String, String) From {{"CBuscarProducto", "2*10"}}, "BtnBuscar")
         Caja.Enviar(New Dictionary(Of String, String) From {{"CBuscarProducto", "ZZ" & A}}, "BtnBuscar")
@@ -235,10 +242,7 @@ Public Class FacturasTests
     <Fact>
     Public Sub ListaDeProductosDelPuntoDeVenta()
         Dim n = Navegador.Administrador(), A = Unica()
-        Dim NumA = AltaSerie(n, A, 1), Caja = EstacionConSeries(n, NumA, NumA)
-        n.Abrir("/privivan/gasolinera/administracion/productos/alta_producto.aspx")
-        n.Enviar(New Dictionary(Of String, String) From {{"CCodigo", A}, {"CPrecio", "50"}, {"CDescripcion", A}, {"CUnidad", "PZA"}}, "BtnAceptar")
-        FacturarEmpresa(n, Caja, A, "0", "8")
+        Dim Caja = PuntoDeVenta(n, A, 1)
         Caja.Enviar(New Dictionary(Of String, String), "BtnListarProductos")
         Dim Ruta = Regex.Match(Caja.Html, "window\.open\('([^']+)'").Groups(1).Value
         Assert.StartsWith("/privivan/facturacion/factura_pv/listar_productos_pv.aspx?NumEs=", Ruta)

@@ -31,8 +31,10 @@ Public Class Navegador
         Return Leer(Cliente.GetAsync(If(Ruta.StartsWith("http"), Ruta, Base & Ruta)).Result)
     End Function
 
-    ' Envía la forma de la última página abierta: sus campos (los de la página, con los dados encima) y el botón.
-    Public Function Enviar(ByVal Campos As Dictionary(Of String, String), Optional ByVal Boton As String = Nothing) As String
+    ' Envía la forma de la última página abierta: sus campos (los de la página, con los dados encima) y el botón;
+    ' en una forma multipart, el archivo elegido (NombreArchivo, Contenido) si se da.
+    Public Function Enviar(ByVal Campos As Dictionary(Of String, String), Optional ByVal Boton As String = Nothing,
+                           Optional ByVal NombreArchivo As String = Nothing, Optional ByVal Contenido As String = "") As String
         Dim Valores As New Dictionary(Of String, String), Archivos As New List(Of String)
         For Each m As Match In Regex.Matches(Html, "<input[^>]*>", RegexOptions.IgnoreCase)
             Dim Nombre = Atributo(m.Value, "name"), Tipo = Atributo(m.Value, "type").ToLower
@@ -54,7 +56,7 @@ Public Class Navegador
         ' Una forma multipart/form-data va como la manda el navegador: con cada archivo, vacío si no se eligió.
         Dim Partes As New MultipartFormDataContent
         For Each v In Valores : Partes.Add(New StringContent(v.Value), v.Key) : Next
-        For Each a In Archivos : Partes.Add(New ByteArrayContent(New Byte() {}), a, """""") : Next
+        For Each a In Archivos : Partes.Add(New ByteArrayContent(Text.Encoding.UTF8.GetBytes(Contenido)), a, If(NombreArchivo, """""")) : Next
         Return Leer(Cliente.PostAsync(Destino, Partes).Result)
     End Function
 

@@ -1,4 +1,3 @@
-Imports System.Net.Http
 Imports Xunit
 
 ' Usuarios, estaciones de trabajo y páginas de administración, por HTTP contra el programa en marcha.
@@ -148,13 +147,9 @@ Public Class UsuariosTests
     Public Sub SubirArchivoDesdeElMenuDeConfiguracion()
         Dim n = Navegador.Administrador()
         Assert.Contains("src=""/privivan/subirarchivo.aspx""", n.Abrir("/privivan/comunes/subir_vellaro0.aspx"))
-        n.Abrir("/privivan/subirarchivo.aspx")
         Dim Subir = Function(Nombre As String)
-                        Dim Forma As New MultipartFormDataContent
-                        Forma.Add(New StringContent(System.Text.RegularExpressions.Regex.Match(n.Html, "id=""__VIEWSTATE"" value=""([^""]*)""").Groups(1).Value), "__VIEWSTATE")
-                        Forma.Add(New StringContent("Aceptar"), "BtnAceptar")
-                        Forma.Add(New ByteArrayContent(System.Text.Encoding.ASCII.GetBytes("hola")), "Archivo", Nombre)
-                        Return n.Cliente.PostAsync(Navegador.Base & "/privivan/subirarchivo.aspx", Forma).Result.Content.ReadAsStringAsync.Result
+                        n.Abrir("/privivan/subirarchivo.aspx")
+                        Return n.Enviar(New Dictionary(Of String, String), "BtnAceptar", Nombre, "hola")
                     End Function
         Assert.Contains(">Archivo Cargado<", Subir("prueba14.txt"))
         Assert.Contains(">Tipo de Archivo no Permitido<", Subir("prueba14.exe"))

@@ -74,19 +74,6 @@ Public Class VehiculosTests
         Assert.Contains("$750.00", n.Html)
     End Sub
 
-    ' Sube el archivo con el botón Siguiente de importar_empresas, como lo manda el navegador (multipart).
-    Private Shared Sub Subir(ByVal n As Navegador, ByVal Contenido As String)
-        Dim Partes As New Net.Http.MultipartFormDataContent
-        For Each m As Match In Regex.Matches(n.Html, "<input[^>]*type=""hidden""[^>]*>")
-            Partes.Add(New Net.Http.StringContent(Net.WebUtility.HtmlDecode(Regex.Match(m.Value, "value=""([^""]*)""").Groups(1).Value)), Regex.Match(m.Value, "name=""([^""]*)""").Groups(1).Value)
-        Next
-        Partes.Add(New Net.Http.StringContent("Siguiente"), "BtnSiguiente")
-        Partes.Add(New Net.Http.ByteArrayContent(Text.Encoding.UTF8.GetBytes(Contenido)), "Archivo", "empresas.txt")
-        Dim Respuesta = n.Cliente.PostAsync(n.Url, Partes).Result
-        n.Url = Respuesta.RequestMessage.RequestUri.ToString
-        n.Html = Respuesta.Content.ReadAsStringAsync.Result
-    End Sub
-
     <Fact>
     Public Sub ImportarEmpresasDeUnArchivo()
         Dim n = Navegador.Administrador(), S = Guid.NewGuid.ToString("N").Substring(0, 5).ToUpper
@@ -94,7 +81,7 @@ Public Class VehiculosTests
         n.Enviar(New Dictionary(Of String, String), "BtnSiguiente")
         Assert.Contains("0 Empresas para Importar", n.Html)
         n.Abrir("/privivan/gasolinera/administracion/importarempresas/importar_empresas.aspx")
-        Subir(n, """IMPORTADA UNO " & S & """,""I1" & S & """,""Calle 1"",""Centro"",""Merida"",""1"",""97000"",""9991"",""0"",""IU" & S & "01"",""2""" & vbCrLf &
+        n.Enviar(New Dictionary(Of String, String), "BtnSiguiente", "empresas.txt", """IMPORTADA UNO " & S & """,""I1" & S & """,""Calle 1"",""Centro"",""Merida"",""1"",""97000"",""9991"",""0"",""IU" & S & "01"",""2""" & vbCrLf &
                  """IMPORTADA DOS " & S & """,""I2" & S & """,""Calle 2"",""Centro"",""Merida"",""1"",""97000"",""9992"",""0"",""ID" & S & "01"",""1""" & vbCrLf)
         Assert.Contains("2 Empresas para Importar", n.Html)
         n.Enviar(New Dictionary(Of String, String), "BtnFinalizar")
