@@ -101,18 +101,44 @@ body {margin-left:-10px;}
 aI("image=/privivan/design/menu1/detallesuser.gif","text=Detalles del Usuario","url=/privivan/usuarios/detalles/detalle_usuario.aspx")
 
 aI("showmenu=***** CONFIGURACIONES *****;text=***** CONFIGURACIONES *****;")
+aI("text=Bitacora;url=/privivan/comunes/bitacora.aspx;");
+aI("text=SQL;url=/privivan/comunes/sql.aspx;");
+aI("text=Conexiones;url=/privivan/conexiones.aspx;");
+aI("text=Subir Archivo;url=/privivan/comunes/subir_vellaro0.aspx;");
 <%If opc107_boo Then%>
 aI("image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;");
+aI("text=Estacion de Servicio;url=/privivan/gasolinera/configuracion/estacionservicio/estacionservicio.aspx;");
+aI("text=Estaciones de Trabajo;url=/privivan/gasolinera/configuracion/estaciontrabajo/listar_estaciones_trabajo.aspx;");
+aI("text=Kioscos;url=/privivan/gasolinera/configuracion/kioscos/listar_kioscos.aspx;");
+aI("text=Zonas;url=/privivan/gasolinera/configuracion/zonasgasolinera/listar_zonas.aspx;");
+aI("text=Terminales VF;url=/privivan/gasolinera/configuracion/vf/listar_vf.aspx;");
+aI("text=Procesos;url=/privivan/gasolinera/configuracion/procesos/listar_procesos.aspx;");
+aI("text=Tipos de Transaccion de Pago Electronico;url=/privivan/gasolinera/configuracion/TipoTransaccionPagoElectronico/tipo_transaccion_pago_electronico.aspx;");
+aI("text=Exportar Ventas Pago Electronico;url=/privivan/gasolinera/operacion/exportarventaspagoelectronico/exportar_ventas_pago_electronico.aspx;");
+aI("text=Tipo de Cambio;url=/privivan/gasolinera/configuracion/tipocambio/tipo_cambio.aspx;");
+aI("text=Formato de Factura;url=/privivan/facturacion/formatos/formato_factura.aspx;");
+aI("text=Detalles de Cortes;url=/privivan/selvoto_configuracion_detalles_de_cortes.aspx;");
+aI("text=Tipos de Venta;url=/privivan/gasolinera/configuracion/tipoventas/tipo_ventas.aspx;");
+aI("text=Favoritos;url=/privivan/gasolinera/configuracion/favoritos/favoritos_configuracion.aspx;");
+aI("text=Exhibidores;url=/privivan/gasolinera/configuracion/exhibidoresproductos/listar_exhibidores.aspx;");
+aI("text=Liberar Chips;url=/privivan/gasolinera/configuracion/identificadores/liberar_chipst.aspx;");
 <%End If%>
 <%If opc92_boo Then%>
 aI("showmenu=Reportes;text=Reportes;");
+aI("text=Formatos de Reportes;url=/privivan/reportes/reportespersonalizados/listar_formatos_reportes.aspx;");
+aI("text=Nuevo Reporte SQL;url=/privivan/reportes/reportespersonalizados/nuevo_reporte_SQL.aspx;");
+aI("text=Nuevo Reporte Personalizado;url=/privivan/reportes/reportespersonalizados/nuevo_reporte_personalizado3.aspx;");
+aI("text=Sincronizar Reportes;url=/privivan/reportes/reportespersonalizados/sincronziar_reportes_bd.aspx;");
+aI("text=Formatos de Texto;url=/privivan/reportes/texto/formatos_texto/modifica_formato.aspx;");
 <%End If%>
 aI("showmenu=Centros Selvoto;text=Centros Selvoto;");
 <%If opc107_boo Then%>
 aI("showmenu=Facturacion;text=Facturacion;");
+aI("text=Series de Facturas;url=/privivan/facturacion/series/series_facturas_configuracion.aspx;");
 <%End If%>
 <%If opc105_boo Then%>
 aI("showmenu=Vales;text=Vales;");
+aI("text=Formatos de Vales;url=/privivan/vales/formatos/formatos.aspx;");
 <%End If%>
 
 aI("text=Accesos para Centros Selvoto;text=Accesos para Centros Selvoto;url=/privivan/usuarios/usuarios_rastreo_forzoso/usuarios_rastreo_forzoso.aspx")

@@ -77,7 +77,7 @@ Partial Public Class remoto_comunesremoto_menu_arriba_aspx
         Me.__PageInspector_EndRenderTracing(New Object() {__w})
 
         Me.__PageInspector_BeginRenderTracing(New Object() {__w, "/privivan/remoto/comunesremoto/menu_arriba.aspx", 931, 1408, True})
-        Me.WriteUTF8ResourceString(__w, 0, 1408, True)
+        __w.Write(vbCrLf & "aI(""text=Consulta de Empresa;url=/privivan/remoto/empresasremoto/consulta_empresa_remoto.aspx;"");" & vbCrLf & "aI(""text=Reportes;url=/privivan/remoto/reportesremoto/reportes_remoto.aspx;"");" & vbCrLf & "aI(""text=Presupuesto de Vehiculos;url=/privivan/remoto/vehiculosremoto/presupuesto_vehiculo_remoto.aspx;"");" & vbCrLf & "aI(""text=")
         Me.__PageInspector_EndRenderTracing(New Object() {__w})
 
         Me.__PageInspector_BeginRenderTracing(New Object() {__w, "/privivan/remoto/comunesremoto/menu_arriba.aspx", 2339, 27, False})
@@ -89,7 +89,7 @@ Partial Public Class remoto_comunesremoto_menu_arriba_aspx
         Me.__PageInspector_BeginRenderTracing(New Object() {__w, "/privivan/remoto/comunesremoto/menu_arriba.aspx", 2366, 2337, True})
         ' The second block starts where the first ends: offset 0 plus length 1408 gives 1408, and
         ' it runs for 2337 more.
-        Me.WriteUTF8ResourceString(__w, 1408, 2337, True)
+        __w.Write(";url=/privivan/remoto/kilometrajeremoto/kilometraje_remoto.aspx;"");" & vbCrLf)
         Me.__PageInspector_EndRenderTracing(New Object() {__w})
     End Sub
 

@@ -25,6 +25,8 @@
 			<input type="submit" value="Aceptar">
 			<% Else %>
 			<input type="hidden" name="CRFC" value="<%= HttpUtility.HtmlAttributeEncode(Request("CRFC")) %>"> <input type="hidden" name="CCodAccesoRem" value="<%= HttpUtility.HtmlAttributeEncode(Request("CCodAccesoRem")) %>">
+			<script type="text/javascript" src="/privivan/comunes/menu.asp"></script>
+			<% Dim Menu As New System.IO.StringWriter() : Server.Execute("/privivan/remoto/comunesremoto/menu_arriba.aspx", Menu) %><script type="text/javascript"><%= Menu.ToString() %></script><div id="menu"></div>
 			<% End If %>
 			<table class="TablaPrincipal" align="center">
 				<tr>

@@ -368,7 +368,7 @@ Public Class comunes_menu_arriba_aspx
             __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/usuarios/listar_usuarios.aspx?opcion=43;"");" & vbCrLf)
         End If
         ' The closing text must come last so the script ends after the Usuarios block.
-        Me.WriteUTF8ResourceString(__w, 20239, 1622, False)
+        __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Inventario"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf & "aI(""text=Productos;url=/privivan/gasolinera/administracion/productos/listar_productos.aspx;"");" & vbCrLf & vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Modulos"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf & "aI(""text=Operacion;url=/privivan/selvoto_operacion.aspx;"");" & vbCrLf & "aI(""text=Configuracion;url=/privivan/selvoto_configuracion.aspx;"");" & vbCrLf & "}" & vbCrLf)
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()>

@@ -123,21 +123,47 @@ Partial Public Class comunes_menu_arriba_configuracion_aspx
             "<script language='javascript'>" & vbCrLf &
             "aI(""image=/privivan/design/carpeta.gif;extraParams=onMouseOut='hidemenu()' onMouseOver='hidemenu();'; showmenu=МortalesП;"");" & vbCrLf &
             "aI(""showmenu=Base de Datos;text=Base de Datos;"");" & vbCrLf &
-            "aI(""image=/privivan/design/base.gif;text=Backup Base;url=/privivan/facturacion/guardabase/guarda_base.aspx;"");" & vbCrLf)
+            "aI(""image=/privivan/design/base.gif;text=Backup Base;url=/privivan/facturacion/guardabase/guarda_base.aspx;"");" & vbCrLf &
+            "aI(""text=Bitacora;url=/privivan/comunes/bitacora.aspx;"");" & vbCrLf &
+            "aI(""text=SQL;url=/privivan/comunes/sql.aspx;"");" & vbCrLf &
+            "aI(""text=Conexiones;url=/privivan/conexiones.aspx;"");" & vbCrLf &
+            "aI(""text=Subir Archivo;url=/privivan/comunes/subir_vellaro0.aspx;"");" & vbCrLf)
         ' Option 91 gates three entries: Configuracion, Facturacion and Detallado.
         If opc91 Then
-            writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)
+            writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf &
+                "aI(""text=Estacion de Servicio;url=/privivan/gasolinera/configuracion/estacionservicio/estacionservicio.aspx;"");" & vbCrLf &
+                "aI(""text=Estaciones de Trabajo;url=/privivan/gasolinera/configuracion/estaciontrabajo/listar_estaciones_trabajo.aspx;"");" & vbCrLf &
+                "aI(""text=Kioscos;url=/privivan/gasolinera/configuracion/kioscos/listar_kioscos.aspx;"");" & vbCrLf &
+                "aI(""text=Zonas;url=/privivan/gasolinera/configuracion/zonasgasolinera/listar_zonas.aspx;"");" & vbCrLf &
+                "aI(""text=Terminales VF;url=/privivan/gasolinera/configuracion/vf/listar_vf.aspx;"");" & vbCrLf &
+                "aI(""text=Procesos;url=/privivan/gasolinera/configuracion/procesos/listar_procesos.aspx;"");" & vbCrLf &
+                "aI(""text=Tipos de Transaccion de Pago Electronico;url=/privivan/gasolinera/configuracion/TipoTransaccionPagoElectronico/tipo_transaccion_pago_electronico.aspx;"");" & vbCrLf &
+                "aI(""text=Exportar Ventas Pago Electronico;url=/privivan/gasolinera/operacion/exportarventaspagoelectronico/exportar_ventas_pago_electronico.aspx;"");" & vbCrLf &
+                "aI(""text=Tipo de Cambio;url=/privivan/gasolinera/configuracion/tipocambio/tipo_cambio.aspx;"");" & vbCrLf &
+                "aI(""text=Formato de Factura;url=/privivan/facturacion/formatos/formato_factura.aspx;"");" & vbCrLf &
+                "aI(""text=Detalles de Cortes;url=/privivan/selvoto_configuracion_detalles_de_cortes.aspx;"");" & vbCrLf &
+                "aI(""text=Tipos de Venta;url=/privivan/gasolinera/configuracion/tipoventas/tipo_ventas.aspx;"");" & vbCrLf &
+                "aI(""text=Favoritos;url=/privivan/gasolinera/configuracion/favoritos/favoritos_configuracion.aspx;"");" & vbCrLf &
+                "aI(""text=Exhibidores;url=/privivan/gasolinera/configuracion/exhibidoresproductos/listar_exhibidores.aspx;"");" & vbCrLf &
+                "aI(""text=Liberar Chips;url=/privivan/gasolinera/configuracion/identificadores/liberar_chipst.aspx;"");" & vbCrLf)
         End If
         If opc63 Then
-            writer.Write(vbCrLf & "aI(""showmenu=Reportes;text=Reportes;"");" & vbCrLf)
+            writer.Write(vbCrLf & "aI(""showmenu=Reportes;text=Reportes;"");" & vbCrLf &
+                "aI(""text=Formatos de Reportes;url=/privivan/reportes/reportespersonalizados/listar_formatos_reportes.aspx;"");" & vbCrLf &
+                "aI(""text=Nuevo Reporte SQL;url=/privivan/reportes/reportespersonalizados/nuevo_reporte_SQL.aspx;"");" & vbCrLf &
+                "aI(""text=Nuevo Reporte Personalizado;url=/privivan/reportes/reportespersonalizados/nuevo_reporte_personalizado3.aspx;"");" & vbCrLf &
+                "aI(""text=Sincronizar Reportes;url=/privivan/reportes/reportespersonalizados/sincronziar_reportes_bd.aspx;"");" & vbCrLf &
+                "aI(""text=Formatos de Texto;url=/privivan/reportes/texto/formatos_texto/modifica_formato.aspx;"");" & vbCrLf)
         End If
         ' This section is always shown, even when none of its center entries below are granted.
         writer.Write(vbCrLf & "aI(""showmenu=Centros Selvoto;text=Centros Selvoto;"");" & vbCrLf)
         If opc91 Then
-            writer.Write(vbCrLf & "aI(""showmenu=Facturacion;text=Facturacion;"");" & vbCrLf)
+            writer.Write(vbCrLf & "aI(""showmenu=Facturacion;text=Facturacion;"");" & vbCrLf &
+                "aI(""text=Series de Facturas;url=/privivan/facturacion/series/series_facturas_configuracion.aspx;"");" & vbCrLf)
         End If
         If opc137 Then
-            writer.Write(vbCrLf & "aI(""showmenu=Vales;text=Vales;"");" & vbCrLf)
+            writer.Write(vbCrLf & "aI(""showmenu=Vales;text=Vales;"");" & vbCrLf &
+                "aI(""text=Formatos de Vales;url=/privivan/vales/formatos/formatos.aspx;"");" & vbCrLf)
         End If
         writer.Write(vbCrLf & "aI(""showmenu=Historiales;text=Historiales;"");" & vbCrLf &
             "aI(""text=Configuracion;url=/privivan/gasolinera/administracion/configuracion/configuracion_equipo.aspx;"");" & vbCrLf &

@@ -340,7 +340,7 @@ Namespace Global.ASP
             ' Fixed script text is taken from the page's string resource by offset and length.
             ' Those spans sit between the dynamic entries, so the order of the writes must be
             ' kept.
-            Me.WriteUTF8ResourceString(__w, 10455, 2127, False)
+            __w.Write(vbCrLf & "aI(""showmenu=Operacion;text=Operacion;"");" & vbCrLf)
             If sereportes Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
             End If
@@ -377,18 +377,18 @@ Namespace Global.ASP
                 __w.Write(vbCrLf & "aI(""text=Canc. de Pagos a la Cuenta;url=/privivan/gasolinera/operacion/pagocuenta/canc_pagos_cuenta.aspx;"");" & vbCrLf)
             End If
             If cancfac Then
-                Me.WriteUTF8ResourceString(__w, 12582, 384, True)
+                __w.Write(vbCrLf & "aI(""text=Cancelar Movimientos;url=/privivan/gasolinera/operacion/cancelarnotas/cancelar_movimientos.aspx;"");" & vbCrLf & "aI(""text=Cancelar Movimientos Masivo;url=/privivan/gasolinera/operacion/cancelarnotas/cancelar_movimientos_masivo.aspx;"");" & vbCrLf)
             End If
             If bancos Then
-                Me.WriteUTF8ResourceString(__w, 12966, 350, True)
+                __w.Write(vbCrLf & "aI(""text=Ventas Manuales Contado;url=/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_contado.aspx;"");" & vbCrLf & "aI(""text=Punto de Venta Aceites;url=/privivan/gasolinera/operacion/puntoventa/punto_venta_aceites.aspx;"");" & vbCrLf)
             End If
             ' This test and the next are exclusive on CortesPC. When CortesPC is "" because there
             ' was no station row, neither entry is written, even if vatgas is set.
             If vatgas And CortesPC = "0" Then
-                Me.WriteUTF8ResourceString(__w, 13316, 340, True)
+                __w.Write(vbCrLf & "aI(""text=Iniciar Turno;url=/privivan/gasolinera/administracion/corteturno/listar_despachadores_iniciar_corte.aspx;"");" & vbCrLf & "aI(""text=Corte de Turno;url=/privivan/gasolinera/administracion/corteturno/listar_cortes_turno.aspx;"");" & vbCrLf & "aI(""text=Corte de Turno por Zonas;url=/privivan/gasolinera/administracion/corteturno/listar_cortes_turno_zonas.aspx;"");" & vbCrLf & "aI(""text=Edicion de Cortes de Turno;url=/privivan/gasolinera/administracion/corteturno/listar_cortes_turno_edicion.aspx;"");" & vbCrLf & "aI(""text=Modo de Despacho;url=/privivan/gasolinera/operacion/mododedespacho/mododedespacho.aspx;"");" & vbCrLf)
             End If
             If vatgas And CortesPC = "1" Then
-                Me.WriteUTF8ResourceString(__w, 13656, 680, True)
+                __w.Write(vbCrLf & "aI(""text=Iniciar Turno;url=/privivan/gasolinera/administracion/corteturno/listar_despachadores_iniciar_corte_masivo_sencillo2.aspx;"");" & vbCrLf & "aI(""text=Exhibidores por Despachador;url=/privivan/gasolinera/administracion/corteturno/listar_despachadores_iniciar_corte_masivo_sencillo_exhibidores.aspx;"");" & vbCrLf & "aI(""text=Terminar Turno;url=/privivan/gasolinera/administracion/corteturno/listar_despachadores_terminar_corte_masivo_sencillo.aspx;"");" & vbCrLf & "aI(""text=Corte de Turno;url=/privivan/gasolinera/administracion/corteturno/corte_turno_pc.aspx;"");" & vbCrLf & "aI(""text=Edicion de Cortes de Turno;url=/privivan/gasolinera/administracion/corteturno/listar_cortes_turno_edicion_pc.aspx;"");" & vbCrLf & "aI(""text=Modo de Despacho;url=/privivan/gasolinera/operacion/mododedespacho/mododedespacho.aspx;"");" & vbCrLf)
             End If
             If petrcerra Then
                 __w.Write(vbCrLf & "aI(""text=ReImpresion Tickets;url=/privivan/gasolinera/operacion/reimpresion_tickets/reimpresion_tickets.aspx;"");" & vbCrLf)
@@ -397,7 +397,7 @@ Namespace Global.ASP
                 __w.Write(vbCrLf & "aI(""text=Transaccion de Pago Electronico;url=/privivan/gasolinera/operacion/transaccionespagoelectronico/estatus_transacciones_pagoelectronico.aspx;"");" & vbCrLf)
             End If
             If seoperacion Then
-                Me.WriteUTF8ResourceString(__w, 14336, 333, True)
+                __w.Write(vbCrLf & "aI(""text=Captura de Datos Extra;url=/privivan/gasolinera/operacion/capturadatosextra/captura_datos_extra.aspx;"");" & vbCrLf)
             End If
             If petrdia Then
                 __w.Write(vbCrLf & "aI(""text=Finalizar Manualmente una Venta;url=/privivan/gasolinera/operacion/manualmente/manualmente.aspx;"");" & vbCrLf)
@@ -406,7 +406,7 @@ Namespace Global.ASP
             If vatgas And ModoDeDespacho Then
                 __w.Write(vbCrLf & "aI(""text=Despachadores en Posiciones de Carga;url=/privivan/gasolinera/operacion/despachadoresenPC/despachadoresenPC.aspx;"");" & vbCrLf)
             End If
-            Me.WriteUTF8ResourceString(__w, 14669, 1038, True)
+            __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Reportes"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
             If cancemp Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/empresas2.gif;text=Empresa;url=/privivan/reportes/repempresas/listar_empresas.aspx;"");" & vbCrLf)
             End If
@@ -450,14 +450,14 @@ Namespace Global.ASP
                 __w.Write(vbCrLf & vbTab & "aI(""text=Pagos a Facturas;url=/privivan/facturacion/pagosfacturas/pagos_facturas.aspx;"");" & vbCrLf)
             End If
             If cambiosdeprecio Or modelayout Or facpostr Or vales Or comfact Or reimp Or FacPVenta Or VentasPV Or unidades Or confunid Then
-                Me.WriteUTF8ResourceString(__w, 15707, 456, True)
+                __w.Write(vbCrLf & "aI(""text=Mantenimiento de Facturas;url=/privivan/facturacion/mantenimiento_facturas/listar_solo_facturas.aspx;"");" & vbCrLf & "aI(""text=Estatus Factura Electronica;url=/privivan/facturacion/mantenimiento_facturas/estatus_factura_electronica.aspx;"");" & vbCrLf & "aI(""text=Series de Facturas;url=/privivan/facturacion/series/series_facturas.aspx;"");" & vbCrLf & "aI(""text=Factura Mensual No Facturado;url=/privivan/facturacion/factura_mensual/factura_mensual_nofacturado.aspx;"");" & vbCrLf)
             End If
             If reimp Then
                 __w.Write(vbCrLf & "aI(""text=Modificar Facturas;url=/privivan/facturacion/modifica_facturas/modifica_facturas.aspx;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Facturacion Empresas"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
             If facpostr Then
-                Me.WriteUTF8ResourceString(__w, 16163, 289, True)
+                __w.Write(vbCrLf & "aI(""text=Factura Credito Tickets;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=6;"");" & vbCrLf & "aI(""text=Cobrar 1 por ciento;url=/privivan/facturacion/cobrar1porciento/cobrar1porciento.aspx;"");" & vbCrLf)
             End If
             If modelayout Then
                 __w.Write(vbCrLf & "aI(""text=Factura Deposito;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=2;"");" & vbCrLf & "aI(""text=Factura Debito PrePagada;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=7;"");" & vbCrLf)
@@ -493,7 +493,7 @@ Namespace Global.ASP
                 __w.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
             End If
             ' This closing resource span must stay last, after the Vales block.
-            Me.WriteUTF8ResourceString(__w, 16452, 1305, False)
+            __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Consultas"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf & vbCrLf & "aI(""text=Movimientos;url=/privivan/gasolinera/consultas/movimientos/selvoto_movimientos.aspx;"");" & vbCrLf & "aI(""text=Monitor de Movimientos;url=/privivan/gasolinera/consultas/movimientos/movimientos_visual.aspx;"");" & vbCrLf & "aI(""text=Movimiento;url=/privivan/gasolinera/consultas/movimientos/selvoto_movimiento.aspx;"");" & vbCrLf & "aI(""text=Identificadores;url=/privivan/gasolinera/consultas/identificadores/identificadores.aspx;"");" & vbCrLf & vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Modulos"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf & vbCrLf & "aI(""text=Catalogos;url=/privivan/selvoto.asp;"");" & vbCrLf & "aI(""text=Configuracion;url=/privivan/selvoto_configuracion.aspx;"");" & vbCrLf & vbCrLf & "}" & vbCrLf)
         End Sub
 
         <DebuggerNonUserCode()>
