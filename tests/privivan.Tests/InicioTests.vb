@@ -29,4 +29,62 @@ Public Class InicioTests
         Assert.Contains("reportes_personalizados.aspx?NumEs=1", Respuesta.Headers.Location.ToString)
     End Sub
 
+    ' Las entradas escritas en los menús (donde estaba el recurso que falta) llevan a páginas que responden:
+    ' desde el inicio, sus Módulos (catálogos y configuración) y el portal remoto de una empresa.
+    <Fact>
+    Public Sub EntradasDeLosMenusLlevanASusPaginas()
+        Dim n = Navegador.Administrador()
+        Dim Menu = n.Html
+        ' Los turnos y cortes según la estación corte por posición de carga (OpcionesEstacion, carácter 5) o no.
+        If Menu.Contains("corte_turno_pc.aspx") Then
+            Revisar(n, Menu, "gasolinera/administracion/corteturno/listar_despachadores_iniciar_corte_masivo_sencillo2 " &
+                "gasolinera/administracion/corteturno/listar_despachadores_iniciar_corte_masivo_sencillo_exhibidores " &
+                "gasolinera/administracion/corteturno/listar_despachadores_terminar_corte_masivo_sencillo " &
+                "gasolinera/administracion/corteturno/corte_turno_pc gasolinera/administracion/corteturno/listar_cortes_turno_edicion_pc")
+        Else
+            Assert.Contains("url=/privivan/gasolinera/administracion/corteturno/listar_cortes_turno_zonas.aspx;", Menu)
+            Revisar(n, Menu, "gasolinera/administracion/corteturno/listar_despachadores_iniciar_corte gasolinera/administracion/corteturno/listar_cortes_turno " &
+                "gasolinera/administracion/corteturno/listar_cortes_turno_edicion")
+        End If
+        Revisar(n, Menu, "gasolinera/operacion/cancelarnotas/cancelar_movimientos gasolinera/operacion/cancelarnotas/cancelar_movimientos_masivo " &
+            "gasolinera/operacion/ventascombustibles/ventas_manuales_contado gasolinera/operacion/puntoventa/punto_venta_aceites " &
+            "gasolinera/operacion/mododedespacho/mododedespacho " &
+            "gasolinera/operacion/capturadatosextra/captura_datos_extra facturacion/mantenimiento_facturas/listar_solo_facturas " &
+            "facturacion/mantenimiento_facturas/estatus_factura_electronica facturacion/series/series_facturas " &
+            "facturacion/factura_mensual/factura_mensual_nofacturado facturacion/listar_empresas_factura.aspx?opcion=6 " &
+            "facturacion/cobrar1porciento/cobrar1porciento gasolinera/consultas/movimientos/selvoto_movimientos " &
+            "gasolinera/consultas/movimientos/movimientos_visual gasolinera/consultas/movimientos/selvoto_movimiento " &
+            "gasolinera/consultas/identificadores/identificadores selvoto.asp selvoto_configuracion")
+        Revisar(n, n.Abrir("/privivan/selvoto.asp"), "gasolinera/administracion/productos/listar_productos selvoto_operacion")
+        Menu = n.Abrir("/privivan/selvoto_configuracion.aspx")
+        Assert.Contains("url=/privivan/gasolinera/operacion/exportarventaspagoelectronico/exportar_ventas_pago_electronico.aspx;", Menu)
+        Revisar(n, Menu, "comunes/bitacora comunes/sql conexiones comunes/subir_vellaro0 gasolinera/configuracion/estacionservicio/estacionservicio " &
+            "gasolinera/configuracion/estaciontrabajo/listar_estaciones_trabajo gasolinera/configuracion/kioscos/listar_kioscos " &
+            "gasolinera/configuracion/zonasgasolinera/listar_zonas gasolinera/configuracion/vf/listar_vf gasolinera/configuracion/procesos/listar_procesos " &
+            "gasolinera/configuracion/TipoTransaccionPagoElectronico/tipo_transaccion_pago_electronico gasolinera/configuracion/tipocambio/tipo_cambio " &
+            "facturacion/formatos/formato_factura selvoto_configuracion_detalles_de_cortes gasolinera/configuracion/tipoventas/tipo_ventas " &
+            "gasolinera/configuracion/favoritos/favoritos_configuracion gasolinera/configuracion/exhibidoresproductos/listar_exhibidores " &
+            "gasolinera/configuracion/identificadores/liberar_chipst reportes/reportespersonalizados/listar_formatos_reportes " &
+            "reportes/reportespersonalizados/nuevo_reporte_SQL reportes/reportespersonalizados/nuevo_reporte_personalizado3 " &
+            "reportes/reportespersonalizados/sincronziar_reportes_bd reportes/texto/formatos_texto/modifica_formato " &
+            "facturacion/series/series_facturas_configuracion vales/formatos/formatos")
+        Revisar(n, n.Abrir("/privivan/comunes/menu_arriba_configuracion.aspx"), "comunes/bitacora vales/formatos/formatos")
+        ' La empresa del portal de db/216_remoto.sql entra con su RFC y su código; la entrada de kilometraje lleva su nombre.
+        n = New Navegador
+        n.Abrir("/privivan/remoto/selvoto_remoto.aspx?nada=0&Bandera=1")
+        n.Enviar(New Dictionary(Of String, String) From {{"CRFC", "TRE160101AB1"}, {"CCodAccesoRem", "R16CLAVE"}})
+        Assert.Contains("aI(""text=Odometro;url=/privivan/remoto/kilometrajeremoto/kilometraje_remoto.aspx;"");", n.Html)
+        Revisar(n, n.Html, "remoto/empresasremoto/consulta_empresa_remoto remoto/reportesremoto/reportes_remoto " &
+            "remoto/vehiculosremoto/presupuesto_vehiculo_remoto remoto/kilometrajeremoto/kilometraje_remoto")
+    End Sub
+
+    ' Cada página (ruta bajo /privivan/, .aspx si no trae otra) está en el menú y responde (no 404).
+    Private Shared Sub Revisar(ByVal n As Navegador, ByVal Menu As String, ByVal Paginas As String)
+        For Each Pagina In Paginas.Split(" "c)
+            Dim Url = "/privivan/" & Pagina & If(Pagina.Contains("."), "", ".aspx")
+            Assert.Contains("url=" & Url & ";", Menu)
+            Assert.NotEqual(Net.HttpStatusCode.NotFound, n.Cliente.GetAsync(Navegador.Base & Url).Result.StatusCode)
+        Next
+    End Sub
+
 End Class
