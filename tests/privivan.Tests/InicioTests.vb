@@ -51,7 +51,7 @@ Public Class InicioTests
             "gasolinera/operacion/mododedespacho/mododedespacho " &
             "gasolinera/operacion/capturadatosextra/captura_datos_extra facturacion/mantenimiento_facturas/listar_solo_facturas " &
             "facturacion/mantenimiento_facturas/estatus_factura_electronica facturacion/series/series_facturas " &
-            "facturacion/factura_mensual/factura_mensual_nofacturado facturacion/listar_empresas_factura.aspx?opcion=6 " &
+            "facturacion/factura_mensual/factura_mensual_nofacturado gasolinera/operacion/cancelarnotas/cancelar_notas facturacion/listar_empresas_factura.aspx?opcion=6 " &
             "facturacion/cobrar1porciento/cobrar1porciento gasolinera/consultas/movimientos/selvoto_movimientos " &
             "gasolinera/consultas/movimientos/movimientos_visual gasolinera/consultas/movimientos/selvoto_movimiento " &
             "gasolinera/consultas/identificadores/identificadores selvoto.asp selvoto_configuracion")

@@ -450,7 +450,7 @@ Namespace Global.ASP
                 __w.Write(vbCrLf & vbTab & "aI(""text=Pagos a Facturas;url=/privivan/facturacion/pagosfacturas/pagos_facturas.aspx;"");" & vbCrLf)
             End If
             If cambiosdeprecio Or modelayout Or facpostr Or vales Or comfact Or reimp Or FacPVenta Or VentasPV Or unidades Or confunid Then
-                __w.Write(vbCrLf & "aI(""text=Mantenimiento de Facturas;url=/privivan/facturacion/mantenimiento_facturas/listar_solo_facturas.aspx;"");" & vbCrLf & "aI(""text=Estatus Factura Electronica;url=/privivan/facturacion/mantenimiento_facturas/estatus_factura_electronica.aspx;"");" & vbCrLf & "aI(""text=Series de Facturas;url=/privivan/facturacion/series/series_facturas.aspx;"");" & vbCrLf & "aI(""text=Factura Mensual No Facturado;url=/privivan/facturacion/factura_mensual/factura_mensual_nofacturado.aspx;"");" & vbCrLf)
+                __w.Write(vbCrLf & "aI(""text=Mantenimiento de Facturas;url=/privivan/facturacion/mantenimiento_facturas/listar_solo_facturas.aspx;"");" & vbCrLf & "aI(""text=Estatus Factura Electronica;url=/privivan/facturacion/mantenimiento_facturas/estatus_factura_electronica.aspx;"");" & vbCrLf & "aI(""text=Series de Facturas;url=/privivan/facturacion/series/series_facturas.aspx;"");" & vbCrLf & "aI(""text=Factura Mensual No Facturado;url=/privivan/facturacion/factura_mensual/factura_mensual_nofacturado.aspx;"");" & vbCrLf & "aI(""text=Cancelar Notas;url=/privivan/gasolinera/operacion/cancelarnotas/cancelar_notas.aspx;"");" & vbCrLf)
             End If
             If reimp Then
                 __w.Write(vbCrLf & "aI(""text=Modificar Facturas;url=/privivan/facturacion/modifica_facturas/modifica_facturas.aspx;"");" & vbCrLf)
