@@ -374,7 +374,7 @@ Public Class listar_empresas_factura
                 Case 6
                     Response.Redirect("/privivan/facturacion/factura_credito/factura_credito_tickets.aspx?opcion=" & Request.Item("opcion") & "&NumEmpresa=" & e.Item.Cells(0).Text)
                 Case 7
-                    Response.Redirect("/privivan/facturacion/factura_deposito/factura_debito.aspx?opcion=" & Request.Item("opcion") & "&NumEmpresa=" & e.Item.Cells(0).Text)
+                    Response.Redirect("/privivan/facturacion/factura_deposito/factura_deposito.aspx?opcion=" & Request.Item("opcion") & "&NumEmpresa=" & e.Item.Cells(0).Text)
                 Case 8
                     Response.Redirect("/privivan/facturacion/factura_pv/factura_pv.aspx?opcion=" & Request.Item("opcion") & "&NumEmpresa=" & e.Item.Cells(0).Text)
                 Case 9
