@@ -88,4 +88,54 @@ Public Class EmpresasTests
         Assert.Contains("<span id=""lblSaldoPorFacturar"">0.00<", n.Html)
     End Sub
 
+    ' Consulta (opción 15): los datos de cada empresa elegida; una empresa que no existe va a la página de error.
+    <Fact>
+    Public Sub ConsultaDeEmpresas()
+        Dim n = Navegador.Administrador(), A = Siglas(), B = Siglas()
+        Alta(n, A)
+        Alta(n, B)
+        Elegir(n, 15, A)
+        Assert.Contains(">Empresa " & A & "<", n.Html)
+        Assert.Contains(">General<", n.Html)
+        Elegir(n, 15, B)
+        Assert.Contains(">R" & B & "01 AB1<", n.Html)
+        n.Abrir("/privivan/empresas/consulta_empresa.aspx?NumEmpresa=999999")
+        Assert.Contains("err=160", n.Url)
+    End Sub
+
+    ' Alta de una empresa esporádica desde la selección de empresas para facturar; unas siglas repetidas no.
+    <Fact>
+    Public Sub AltaDeEmpresaEsporadica()
+        Dim n = Navegador.Administrador(), A = Siglas(), B = Siglas()
+        Dim Esporadica = Function(Razon As String, Sig As String)
+                             n.Abrir("/privivan/facturacion/listar_empresas_factura.aspx?opcion=4")
+                             n.Enviar(New Dictionary(Of String, String), "BtnAlta")
+                             Return n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", Razon}, {"CSiglas", Sig}, {"CRFC", "R" & Razon.Substring(11)}, {"CEstado", "14"}}, "BtnAceptar")
+                         End Function
+        Esporadica("Esporadica " & A, A)
+        Esporadica("Esporadica " & B, B)
+        Esporadica("Esporadica X" & B, A)
+        Assert.Contains("SIGLAS YA EXISTE", n.Html)
+        For Each Sig In {A, B}
+            n.Abrir("/privivan/facturacion/listar_empresas_factura.aspx?opcion=4")
+            n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Sig}, {"Esporadicos", "on"}}, "BtnBuscar")
+            Assert.Contains(">Esporadica " & Sig & "<", n.Html)
+        Next
+    End Sub
+
+    ' Factura Débito PrePagada (opción 7) de una empresa de débito: la factura de depósito de la empresa (que pasa por
+    ' la selección de serie de la estación y vuelve a sí misma).
+    <Fact>
+    Public Sub FacturaDebitoPrePagadaAbreLaFacturaDeDeposito()
+        Dim n = Navegador.Administrador(), Sig = Siglas(), Serie = FacturasTests.AltaSerie(n, FacturasTests.Unica(), 1)
+        Dim Caja = FacturasTests.EstacionConSeries(n, Serie, Serie)
+        Alta(n, Sig, "1")
+        Caja.Abrir("/privivan/facturacion/listar_empresas_factura.aspx?opcion=7")
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Sig}}, "BtnBuscar")
+        Dim Fila = Text.RegularExpressions.Regex.Match(Caja.Html, "__doPostBack\(&#39;(DatosEmpresa\$ctl\d+\$ctl01)")
+        Caja.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila.Groups(1).Value}})
+        Assert.Contains("/facturacion/factura_deposito/factura_deposito.aspx?opcion=", Caja.Url)
+        Assert.Contains("Empresa " & Sig, Caja.Html)
+    End Sub
+
 End Class
