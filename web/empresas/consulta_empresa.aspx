@@ -35,6 +35,12 @@
         DatosEmpresa(CInt(Val(Request("NumEmpresa"))))
         DatosDeptos(CInt(Val(Request("NumEmpresa"))))
     End Sub
+
+    ' La página de departamentos que eligió el paginador (el de la base la toma del portal).
+    Protected Overrides Sub OnPreRender(ByVal e As EventArgs)
+        DatosDeptos(CInt(Val(Request("NumEmpresa"))))
+        MyBase.OnPreRender(e)
+    End Sub
 </script>
 <html>
 	<head>
