@@ -201,7 +201,8 @@ Public Class ventas_manuales_centro
                 If dr("Suma") > 0 Then
                     dr.Close()
                     tr.Rollback()
-                    Response.Redirect(Application("PaginaError") + "?back=-1&err=1306&error=" + Codificar.QuitarCambioDeLinea(Err.Description, "")) 'ya existe el folio
+                    Response.Redirect(Application("PaginaError") + "?back=-1&err=1306&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""), False) 'ya existe el folio
+                    Exit Sub
                 End If
             Catch
                 tr.Rollback()

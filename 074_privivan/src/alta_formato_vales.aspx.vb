@@ -229,7 +229,8 @@ Public Class alta_formato_vales
                     Comm.Parameters.AddWithValue("@Alineacion", Alineacion)
                     Comm.ExecuteNonQuery()
                 Catch
-                    Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ConsultaSQL))
+                    Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ConsultaSQL), False)
+                    Exit Sub
                 End Try
             End If
         Next

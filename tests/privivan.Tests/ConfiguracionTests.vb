@@ -158,7 +158,7 @@ Public Class ConfiguracionTests
         Assert.Matches("<option selected=""selected"" value=""\d+"">COMODIN13<", n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila}}))
         Assert.Contains("kiosco.aspx?NumEs=1&NumKioscoSelvoto=" & Num, n.Url)
         Assert.Matches(">" & Uno & "B</td><td>IMPRESORA CAJA<", n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Uno & "B"}, {"CNumImpresora", "1"}, {"PosicionesAut", "1"}}, "BtnAceptar"))
-        ' Al final: bajo Mono la alta rechazada a veces sigue tras su Redirect y deja el kiosco.
+        ' Un identificador ya asignado a otro kiosco se rechaza.
         Assert.Contains("ya esta Asignado a un Kiosco", Alta(Num + 2, Unico("KIOSCO "), "1", Iden))
     End Sub
 

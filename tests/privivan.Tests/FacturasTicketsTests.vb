@@ -60,6 +60,12 @@ Public Class FacturasTicketsTests
         n.Abrir("/privivan/vales/consultar_vales.aspx")
         n.Enviar(New Dictionary(Of String, String) From {{"CCodigoBarras", "11" & (Inicial + 4).ToString.PadLeft(7, "0"c)}}, "BtnBuscarPorCodigo")
         Assert.Equal("EN TRANSITO", Regex.Match(n.Html, "id=""LEstadoVale"">([^<]*)<").Groups(1).Value)
+        ' Los mismos vales otra vez: ya no están en almacén (err 1400) y no se hace otra factura.
+        FacturarEmpresa(n, Caja, A, "0", "9")
+        AgregarVales(Caja, Inicial, Inicial + 1)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CProductoX", Regex.Match(Caja.Html, "value=""([^""]*)"">" & A & "<").Groups(1).Value}}, "BtnRealizarFactura")
+        Assert.Contains("err=1400", Caja.Url)
+        Assert.Matches(">" & A & "</td><td><span[^>]*>41<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
         ' A crédito no se deja: la empresa no es de crédito.
         FacturarEmpresa(n, Caja, FacturasTests.Unica(), "0", "9")
         AgregarVales(Caja, Inicial, Inicial + 1)

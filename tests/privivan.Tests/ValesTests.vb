@@ -115,6 +115,13 @@ Public Class ValesTests
         Assert.EndsWith("/privivan/vales/formatos/formatos.aspx", New Uri(n.Url).AbsolutePath)
         n.Abrir("/privivan/vales/formatos/formato_vales.aspx?NumFormatoVale=" & Numero)
         Assert.Equal("5", Valor(1, "CColumna"))
+        ' Un renglón que no es número va a la página de error y el formato no se guarda.
+        n.Abrir("/privivan/vales/formatos/formatos.aspx")
+        n.Enviar(New Dictionary(Of String, String), "BtnAlta")
+        n.Enviar(New Dictionary(Of String, String) From {{"CFormatoVale", Nombre & "X"}, {"CTamanoVale", "2"}, {"CInicio", "27,64"},
+            {Elemento(1, "ChkAgregarElemento"), "on"}, {Elemento(1, "CRenglon"), "x"}, {Elemento(1, "CColumna"), "0"}, {Elemento(1, "CTamano"), "10"}, {Elemento(1, "CAlineacion"), "1"}}, "BtnAceptar")
+        Assert.Contains("error.aspx?back=-1&err=-1", n.Url)
+        Assert.DoesNotContain(Nombre & "X<", n.Abrir("/privivan/vales/formatos/formatos.aspx"))
     End Sub
 
     <Fact>
