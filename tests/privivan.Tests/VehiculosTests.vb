@@ -1,3 +1,4 @@
+Imports System.Net
 Imports System.Text.RegularExpressions
 Imports Xunit
 
@@ -21,6 +22,66 @@ Public Class VehiculosTests
         n.Abrir("/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=" & Opcion)
         n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Siglas}}, "BtnBuscar")
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosEmpresa", ">" & Siglas & "<")}})
+    End Sub
+
+    ' Alta de un vehículo desde el botón Alta de la lista de vehículos de la empresa (opción 32).
+    Private Shared Function Alta(ByVal n As Navegador, ByVal Siglas As String, ByVal Ident As String, ByVal Descripcion As String) As String
+        VehiculosDe(n, 32, Siglas)
+        n.Enviar(New Dictionary(Of String, String), "BtnAlta")
+        Return n.Enviar(New Dictionary(Of String, String) From {{"CIdentificador", Ident}, {"CDescripcion", Descripcion}, {"CPlacas", Ident.Substring(12)}, {"CCreditoMax", "300"}}, "BtnAceptar")
+    End Function
+
+    ' Baja (opción 31) del vehículo de la empresa: su identificador vuelve a quedar libre.
+    Private Shared Sub Baja(ByVal n As Navegador, ByVal Siglas As String, ByVal Descripcion As String)
+        VehiculosDe(n, 31, Siglas)
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosVehiculo", ">" & Descripcion & "<")}})
+        Assert.DoesNotContain(">" & Descripcion & "<", n.Html)
+    End Sub
+
+    Private Shared Function Unico() As String
+        Return "V" & Guid.NewGuid.ToString("N").Substring(0, 6).ToUpper
+    End Function
+
+    <Fact>
+    Public Sub AltaDeVehiculosEligiendoSuEmpresa()
+        Dim n = Navegador.Administrador(), D = Unico()
+        Assert.Contains("url=/privivan/vehiculos/listar_alta_vehiculo.aspx", n.Abrir("/privivan/comunes/menu_arriba.aspx"))
+        For Each Ident In {"6A00000000000001", "6A00000000000002", "6A00000000000001"}
+            n.Abrir("/privivan/vehiculos/listar_alta_vehiculo.aspx")
+            n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "FLODES"}}, "BtnBuscar")
+            n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosEmpresa", ">FLODES<")}})
+            Assert.Contains("alta_vehiculo.aspx?NumEmpresa=", n.Url)
+            n.Enviar(New Dictionary(Of String, String) From {{"CIdentificador", Ident}, {"CDescripcion", D & Ident.Substring(15)}, {"CCreditoMax", "250"}}, "BtnAceptar")
+        Next
+        Assert.Contains("No Existe el Identificador o Esta Asignado", n.Html)
+        VehiculosDe(n, 34, "FLODES")
+        Assert.Contains("<td>" & D & "1</td><td>$250.00</td><td>General</td>", n.Html)
+        Assert.Contains(">6A00000000000002<", n.Html)
+        Baja(n, "FLODES", D & "1")
+        Baja(n, "FLODES", D & "2")
+    End Sub
+
+    <Fact>
+    Public Sub ModificacionYConsultaDeUnVehiculo()
+        Dim n = Navegador.Administrador(), D = Unico()
+        Alta(n, "FLODES", "6A00000000000003", D)
+        n.Abrir("/privivan/gasolinera/consultas/identificadores/identificadores.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusquedaIden", "6A00000000000003"}}, "BtnBuscar")
+        n.Abrir(WebUtility.HtmlDecode(Regex.Match(n.Html, "href='(/privivan/vehiculos/modifica_vehiculo.aspx\?tipo=3[^']*)'").Groups(1).Value))
+        n.Enviar(New Dictionary(Of String, String) From {{"CIdentificador", "6000000000000001"}}, "BtnAceptar")
+        Assert.Contains("No Existe el Identificador o Esta Asignado", n.Html)
+        VehiculosDe(n, 32, "FLODES")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosVehiculo", ">" & D & "<")}})
+        n.Enviar(New Dictionary(Of String, String) From {{"CIdentificador", "6A00000000000004"}, {"CDescripcion", D & "M"}, {"CCargaMax", "80"}, {"ProductosAut$2", "3"}}, "BtnAceptar")
+        Assert.Contains("listar_vehiculos.aspx?opcion=32", n.Url)
+        VehiculosDe(n, 34, "FLODES")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosVehiculo", ">" & D & "M<")}})
+        Assert.Contains(">6A00000000000004</span>", n.Html)
+        Assert.Contains(">80.00</span>", n.Html)
+        Assert.Contains(">DIESEL</span>", n.Html)
+        Baja(n, "FLODES", D & "M")
+        Assert.Contains("Alta de Vehiculo", Alta(n, "FLODES", "6A00000000000003", D))
+        Baja(n, "FLODES", D)
     End Sub
 
     <Fact>
