@@ -85,6 +85,45 @@ Public Class VehiculosTests
     End Sub
 
     <Fact>
+    Public Sub PresupuestoDeUnVehiculoConSuComprobante()
+        Dim n = Navegador.Administrador(), D = Unico()
+        Alta(n, "FLODES", "6A00000000000005", D)
+        VehiculosDe(n, 93, "FLODES")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosVehiculo", ">" & D & "<")}})
+        Assert.Contains("presupuesto_vehiculo.aspx?tipo=1", n.Url)
+        n.Enviar(New Dictionary(Of String, String) From {{"CPresupuestoManual", "1234.5"}, {"ChkImprimir", "on"}}, "BtnAceptar")
+        Assert.Contains("comprobante_presupuesto.aspx?Tipo=2", n.Url)
+        Assert.Contains("$300.00", n.Html)
+        Assert.Contains("$1,234.50", n.Html)
+        VehiculosDe(n, 34, "FLODES")
+        Assert.Contains("<td>" & D & "</td><td>$1,234.50</td>", n.Html)
+        Baja(n, "FLODES", D)
+    End Sub
+
+    <Fact>
+    Public Sub ModificacionMasivaDeVehiculosDeUnaEmpresa()
+        Dim n = Navegador.Administrador(), D = Unico()
+        Alta(n, "FLODES", "6A00000000000006", D & "1")
+        Alta(n, "FLODES", "6A00000000000007", D & "2")
+        n.Abrir("/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=32&M=1")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "FLODES"}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosEmpresa", ">FLODES<")}})
+        Assert.Contains("modifica_vehiculos.aspx?opcion=32", n.Url)
+        n.Enviar(New Dictionary(Of String, String) From {{"CCreditoMax", "777"}}, "BtnAceptar")
+        Assert.Contains("Marque los Vehiculos", n.Html)
+        Dim Marcas As New Dictionary(Of String, String) From {{"CCreditoMax", "777"}}
+        For Each V In {D & "1", D & "2"}
+            Marcas(Regex.Match(n.Html, "name=""([^""]+ChkVehiculo)""[^<]*</td><td>\d+</td><td>[^<]*</td><td>" & V & "<").Groups(1).Value) = "on"
+        Next
+        n.Enviar(Marcas, "BtnAceptar")
+        Assert.Contains("Operacion Completada con Exito", n.Html)
+        Assert.Matches(D & "1</td><td>General</td><td>1</td><td>0.00</td><td>0.00</td><td>777.00</td>", n.Html)
+        Assert.Matches(D & "2</td><td>General</td><td>1</td><td>0.00</td><td>0.00</td><td>777.00</td>", n.Html)
+        Baja(n, "FLODES", D & "1")
+        Baja(n, "FLODES", D & "2")
+    End Sub
+
+    <Fact>
     Public Sub SuspenderYActivarVehiculoDeUnaEmpresa()
         Dim n = Navegador.Administrador()
         VehiculosDe(n, 33, "FLOVEH")
