@@ -500,8 +500,7 @@ Partial Public Class factura_vales
                     ConexLocal = Nothing
                     Response.Redirect(Application("PaginaError") & "?back=-1&err=1400&ref=" & Me.DatosFactura.Items(Counter).Cells(8).Text & _
                         "&ref2=" & nValeinicial.ToString & "&ref3=" & nValeFinal.ToString & _
-                        "&error=NO SE PUEDE FACTURAR YA QUE NO TODOS LOS VALES QUE SE DESEAN FACTURAR ESTAN EN ALMACEN LISTOS PARA SER FACTURADOS. VERIFIQUE QUE LOS VALES ESTEN CREADOS ó CREELOS EN LA OPCION CREAR VALES LOCALIZADA EN EL MENU PRINCIPAL DE SELVOTO OPERACION, SOBRE EL SUBMENU VALES", False)
-                    Exit Sub
+                        "&error=NO SE PUEDE FACTURAR YA QUE NO TODOS LOS VALES QUE SE DESEAN FACTURAR ESTAN EN ALMACEN LISTOS PARA SER FACTURADOS. VERIFIQUE QUE LOS VALES ESTEN CREADOS ó CREELOS EN LA OPCION CREAR VALES LOCALIZADA EN EL MENU PRINCIPAL DE SELVOTO OPERACION, SOBRE EL SUBMENU VALES")
                 End If
                 RsLocal.Close()
             Catch

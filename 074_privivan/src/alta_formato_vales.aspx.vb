@@ -229,8 +229,7 @@ Public Class alta_formato_vales
                     Comm.Parameters.AddWithValue("@Alineacion", Alineacion)
                     Comm.ExecuteNonQuery()
                 Catch
-                    Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ConsultaSQL), False)
-                    Exit Sub
+                    Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ConsultaSQL))
                 End Try
             End If
         Next

@@ -200,8 +200,7 @@ Public Class alta_kiosco
                 SQL = Registros("Identificador")
                 Registros.Close()
                 transaccion.Rollback()
-                Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=El Codigo de el Identificador ya esta Asignado a un Kiosco Selvoto&error=" & QuitarCambioDeLinea(Err.Description, SQL), False)
-                Exit Sub
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=El Codigo de el Identificador ya esta Asignado a un Kiosco Selvoto&error=" & QuitarCambioDeLinea(Err.Description, SQL))
             Catch
                 Registros.Close()
             End Try
