@@ -91,13 +91,14 @@ Public Class ConductoresTests
         Assert.Contains("<td>ELSA " & Sig & "</td><td>$800.00</td>", n.Html)
         Lista(n, "34", Sig)
         Elegir(n, "ELSA " & Sig)
-        Assert.Contains("consulta_conductor.aspx", n.Url)
+        Assert.Contains("modifica_conductor.aspx", n.Url)
         Assert.Matches("value=""800\.0000""[^>]*disabled", n.Html)
         Assert.DoesNotContain("BtnAceptar", n.Html)
         Baja(n, Sig, "ELSA " & Sig)
     End Sub
 
-    ' La búsqueda de conductor del selector abre la lista de todas las empresas (listar_solo_conductores).
+    ' La búsqueda de conductor del selector abre la lista de todas las empresas (listar_solo_conductores, que pasa
+    ' a listar_conductores con Solo=1).
     <Fact>
     Public Sub SuspenderYActivarConductorBuscadoEnTodasLasEmpresas()
         Dim n = Navegador.Administrador(), Sig = Siglas()
@@ -105,7 +106,7 @@ Public Class ConductoresTests
         Alta(n, Sig, "06", "FELIX " & Sig)
         n.Abrir("/privivan/conductores/listar_empresas_conductor.aspx?opcion=33")
         n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda2", "FELIX " & Sig}}, "BtnBuscarConductor")
-        Assert.Contains("listar_solo_conductores.aspx?opcion=33", n.Url)
+        Assert.Contains("listar_conductores.aspx?Solo=1&opcion=33", n.Url)
         Elegir(n, "FELIX " & Sig)
         Assert.Contains("Operacion Completada con Exito", n.Html)
         Assert.Matches("<td>\d+</td><td>0</td><td>FELIX</td>", n.Html)

@@ -221,7 +221,7 @@ Public Class VehiculosTests
         Assert.Contains("/privivan/conductores/listar_conductores.aspx?opcion=34&NumEmpresa=", n.Url)
         n.Abrir("/privivan/conductores/listar_empresas_conductor.aspx?opcion=34")
         n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda2", "CGENERAL"}}, "BtnBuscarConductor")
-        Assert.Contains("/privivan/conductores/listar_solo_conductores.aspx?opcion=34", n.Url)
+        Assert.Contains("/privivan/conductores/listar_conductores.aspx?Solo=1&opcion=34", n.Url)
     End Sub
 
 End Class

@@ -7,10 +7,12 @@
     ' Conductores de una empresa (de listar_empresas_conductor), como listar_vehiculos lo hace con sus vehículos:
     ' buscar (o leer la tarjeta), dar de baja (31), suspender / activar (33) o ir a la consulta (34), la
     ' modificación (32) o el presupuesto (93) de uno; el botón Alta abre alta_conductor. La opción viene en la liga.
-    ' listar_solo_conductores es la misma lista sobre los conductores de todas las empresas (Solo).
-    Dim Solo As Boolean = False
+    ' Con Solo=1 en la liga (de listar_solo_conductores, la búsqueda de conductor de listar_empresas_conductor, como
+    ' listar_solo_vehiculos) es la misma lista sobre los conductores de todas las empresas, sin la empresa.
+    Dim Solo As Boolean
 
     Sub Page_Load(ByVal sender As Object, ByVal e As EventArgs)
+        Solo = (Request.QueryString("Solo") = "1")
         Try 'Validar Liga
             Session("CadenaLID") = Identificador.ObtenerCadenaLID(Request.ServerVariables("REMOTE_ADDR"))
             Session("idenvalidar") = Identificador.ObtenerIdentificador(Application("Conexion"), Session("IDSession"), Session("idenvalidar"), Request("idenvalidar2"), TipoIdentificador.DeUsoUnico)
@@ -146,12 +148,8 @@
             Select Case Request("opcion")
                 Case "31"
                     BajaConductor()
-                Case "34"
-                    Response.Redirect("/privivan/conductores/consulta_conductor.aspx" & Liga)
-                Case "32"
-                    Response.Redirect("/privivan/conductores/modifica_conductor.aspx" & Liga)
-                Case "93"
-                    Response.Redirect("/privivan/conductores/presupuesto_conductor.aspx" & Liga)
+                Case "34", "32", "93"
+                    Response.Redirect("/privivan/conductores/modifica_conductor.aspx" & Liga & "&opcion=" & Request("opcion"))
                 Case "33"
                     SuspenderActivar()
             End Select

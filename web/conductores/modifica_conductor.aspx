@@ -3,14 +3,15 @@
 <%@ Import Namespace="System.Data" %>
 <%@ Import Namespace="System.Data.SqlClient" %>
 <script runat="server">
-    ' Un conductor: modificación (opción 32) desde listar_conductores (tipo=1), listar_solo_conductores (tipo=2) o
-    ' identificadores (tipo=3), a donde vuelve. Los mismos datos que alta_conductor; un identificador nuevo debe
-    ' estar libre (TLocalizacionId <= 1): el anterior queda libre y el nuevo pasa a 5 con el conductor.
-    ' consulta_conductor (34) muestra los mismos datos sin cambiarlos; presupuesto_conductor (93) solo cambia el
+    ' Un conductor desde listar_conductores (tipo=1, tipo=2 con Solo) o identificadores (tipo=3), a donde vuelve.
+    ' La opción viene en la liga (opcion, sin ella 32): modificación (32) de los mismos datos que alta_conductor,
+    ' donde un identificador nuevo debe estar libre (TLocalizacionId <= 1): el anterior queda libre y el nuevo pasa
+    ' a 5 con el conductor; consulta (34) de los mismos datos sin cambiarlos; presupuesto (93), donde solo cambian el
     ' disponible (CreditoMax) y su unidad.
     Dim Opcion As Integer = 32
 
     Sub Page_Load(ByVal sender As Object, ByVal e As EventArgs)
+        If Request.QueryString("opcion") = "34" Or Request.QueryString("opcion") = "93" Then Opcion = CInt(Request.QueryString("opcion"))
         Try
             Session("CadenaLID") = Identificador.ObtenerCadenaLID(Request.ServerVariables("REMOTE_ADDR"))
             Session("idenvalidar") = Identificador.ObtenerIdentificador(Application("Conexion"), Session("IDSession"), Session("idenvalidar"), Request("idenvalidar2"), 1)
@@ -109,7 +110,7 @@
     Function Regresar() As String
         Select Case Request("tipo")
             Case "2"
-                Return "/privivan/conductores/listar_solo_conductores.aspx?opcion=" & Opcion & "&idenvalidar=" & idenvalidar.Value
+                Return "/privivan/conductores/listar_conductores.aspx?Solo=1&opcion=" & Opcion & "&idenvalidar=" & idenvalidar.Value
             Case "3"
                 Return "/privivan/gasolinera/consultas/identificadores/identificadores.aspx?idenvalidar=" & idenvalidar.Value
             Case Else
