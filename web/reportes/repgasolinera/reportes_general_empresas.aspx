@@ -1,0 +1,52 @@
+<%@ Page Language="VB" AutoEventWireup="false" Inherits="privivan.reportes_gasolinera" %>
+<%@ Register TagPrefix="cc1" Namespace="BunnyBear" Assembly="msgBox" %>
+<html>
+<head>
+    <title>Selvoto Flotillas - Reportes de Credito y Debito</title>
+</head>
+<body>
+    <form id="forma" method="post" runat="server">
+        <cc1:msgBox id="Mensaje" runat="server" />
+        <input id="idenvalidar" type="hidden" runat="server" />
+        <input id="idenvalidar2" type="hidden" runat="server" />
+        <input id="adaptador" type="hidden" runat="server" />
+        <input id="opcion" type="hidden" runat="server" />
+        Reportes de Credito y Debito
+        <asp:TextBox ID="CNumEs" runat="server" Visible="False"></asp:TextBox>
+        <asp:Label ID="LUsuario" runat="server"></asp:Label>
+        <asp:Label ID="LRazonSocialEs" runat="server"></asp:Label>
+        <asp:RadioButtonList ID="TipoReporte" runat="server">
+            <asp:ListItem Value="0">Ventas por Empresas</asp:ListItem>
+            <asp:ListItem Value="5">Cartera de Clientes</asp:ListItem>
+            <asp:ListItem Value="31">Cartera de Clientes Diferencial</asp:ListItem>
+            <asp:ListItem Value="6">Relacion de Debitos</asp:ListItem>
+            <asp:ListItem Value="7">Pagos de Facturas</asp:ListItem>
+            <asp:ListItem Value="12">Saldos</asp:ListItem>
+            <asp:ListItem Value="13">Cargos vs Abonos</asp:ListItem>
+            <asp:ListItem Value="23">Estados de Cuenta</asp:ListItem>
+        </asp:RadioButtonList>
+        Fecha Inicial <input id="CFechaInicial" type="text" runat="server" />
+        <asp:TextBox ID="CHoraInicial" runat="server" MaxLength="4">0000</asp:TextBox>
+        Fecha Final <input id="CFechaFinal" type="text" runat="server" />
+        <asp:TextBox ID="CHoraFinal" runat="server" MaxLength="4">2359</asp:TextBox>
+        Hasta <input id="CFechaHasta" type="text" runat="server" />
+        Empresa Inicial <asp:TextBox ID="CEmpresaInicial" runat="server"></asp:TextBox>
+        Empresa Final <asp:TextBox ID="CEmpresaFinal" runat="server"></asp:TextBox>
+        Tipo de Empresa <asp:CheckBoxList ID="TipoEmpresa" runat="server" DataTextField="Descripcion" DataValueField="TipoEmpresa" RepeatDirection="Horizontal"></asp:CheckBoxList>
+        <asp:CheckBoxList ID="CargosYAbonos" runat="server" RepeatDirection="Horizontal">
+            <asp:ListItem Value="0" Selected="True">Abonos</asp:ListItem>
+            <asp:ListItem Value="1" Selected="True">Cargos</asp:ListItem>
+        </asp:CheckBoxList>
+        Posiciones de Carga <asp:ListBox ID="PosCarga" runat="server" SelectionMode="Multiple" DataTextField="Descripcion" DataValueField="NumPosCarga"></asp:ListBox>
+        Despachador <asp:DropDownList ID="CNumDespachador" runat="server" DataTextField="SobreNombre" DataValueField="NumDesp"></asp:DropDownList>
+        Resumen <asp:DropDownList ID="CResumen" runat="server">
+            <asp:ListItem Value="1">Inicial</asp:ListItem>
+            <asp:ListItem Value="2">Contado</asp:ListItem>
+            <asp:ListItem Value="3">Operacion</asp:ListItem>
+        </asp:DropDownList>
+        <asp:CheckBox ID="ChkDetallado" runat="server" Text="Detallado" Checked="True"></asp:CheckBox>
+        <asp:Button ID="BtnAceptar" runat="server" Text="Aceptar"></asp:Button>
+        <asp:Button ID="BtnCancelar" runat="server" Text="Cancelar"></asp:Button>
+    </form>
+</body>
+</html>
