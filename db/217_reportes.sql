@@ -85,7 +85,7 @@ GO
 -- Un formato de columnas (pasos 1 y 2 del asistente de columnas): sus columnas reportadas, para el paso 3
 -- (nuevo_reporte_personalizado3.aspx: cuáles se suman y por cuáles se ordena).
 INSERT INTO TFormatosReportes (NumCentroWS, Descripcion, Detallado, Procedimiento, RepGas, RPT, SQL1, SQL2, TipoOpcion, TipoReporte, UrlWS)
-VALUES (0, 'Movimientos por Empresa', 1, '', 0, '', '', '', 0, 'COLUMNAS', '')
+VALUES (0, 'Movimientos por Empresa', 1, '', 0, '', '', '', 0, 'TMovs', '')
 GO
 INSERT INTO TFormatosReportesColumnas (NumColumnaReporte, NumFormatoReporte, Tabla, Columna, Reporteada, Sumarizada, Ordenado, OrdenColumna, TipoDato)
 VALUES (1, 2, 'TEmpresas', 'Siglas', 1, 0, 1, 1, 'varchar'), (2, 2, 'TMovs', 'Fecha', 1, 0, 0, 2, 'datetime'), (3, 2, 'TMovs', 'Monto', 1, 1, 0, 3, 'money')

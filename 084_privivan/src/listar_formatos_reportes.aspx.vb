@@ -247,6 +247,6 @@ Partial Public Class listar_formatos_reportes
 
 
     Private Sub BtnSincornizar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSincornizar.Click
-        Response.Redirect("/privivan/reportes/reportespersonalizados/sincronizar_reportes.aspx")
+        Response.Redirect("/privivan/reportes/reportespersonalizados/sincronziar_reportes_bd.aspx?BD=" & Session("BD"))
     End Sub
 End Class

@@ -217,4 +217,132 @@ Public Class ReportesTests
         Assert.Contains("Facturas_Diarias_OrdenFacturas.rpt", Html)
         Assert.Matches("FechaFinal</th><td>31/12/2026", Html)
     End Sub
+
+    ' La ventana que abre un selector de reportes (su window.open), ya abierta; "" si no abrió ninguna.
+    Private Shared Function Ventana(ByVal n As Navegador) As String
+        Dim Url = Regex.Unescape(Regex.Match(n.Html, "window\.open\('([^']+)'").Groups(1).Value)
+        Return If(Url = "", "", n.Abrir(Url.Replace(" ", "%20")))
+    End Function
+
+    ' Selector de reportes de vales: vales en tránsito de las empresas de una nueva; una fecha imposible no abre el visor.
+    <Fact>
+    Public Sub ReportesValesAbreElVisorConLasEmpresasElegidas()
+        Dim n = Navegador.Administrador(), Sig = EmpresaConCargo(n, "10"), Pagina = "/privivan/reportes/repvales/reportes_vales.aspx"
+        n.Abrir(Pagina)
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoReporte", "3"}, {"CFechaInicial", "31/31/2026"}}, "BtnAceptar")
+        Assert.Contains("alert(""Fecha no valida"")", n.Html)
+        Assert.Equal("", Ventana(n))
+        n.Abrir(Pagina)
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoReporte", "3"}, {"CValeFinal", "50"}, {"CEmpresaInicial", Sig}, {"CEmpresaFinal", Sig}}, "BtnAceptar")
+        Dim Html = Ventana(n)
+        Assert.Contains("vales_transito.rpt", Html)
+        Assert.Contains("EmpresaInicial</th><td>" & Sig, Html)
+        Assert.Contains("ValeFinal</th><td>50", Html)
+    End Sub
+
+    ' Selector de reportes de facturas: facturas vencidas de una empresa nueva; un número de clientes no numérico se rechaza.
+    <Fact>
+    Public Sub ReportesFacturasAbreLasVencidasDeLaEmpresa()
+        Dim n = Navegador.Administrador(), Sig = EmpresaConCargo(n, "10")
+        Dim Num = Regex.Match(n.Abrir("/privivan/reportes/facturas/reportes_facturas.aspx"), "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoReporte", "3"}, {"CConsumio", "x"}}, "BtnAceptar")
+        Assert.Contains("alert(""Numero no valido"")", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoReporte", "2"}, {"CConsumio", "10"}, {"CNumEmpresa", Num}}, "BtnAceptar")
+        Dim Html = Ventana(n)
+        Assert.Contains("Facturas_Vencidas.rpt", Html)
+        Assert.Contains("Emp_Seleccionadas</th><td>" & Num, Html)
+    End Sub
+
+    ' Selector de listados: los vehículos de una empresa nueva; el de empresas sin tipo de empresa se rechaza.
+    <Fact>
+    Public Sub ListadosAbreElListadoDeLaEmpresa()
+        Dim n = Navegador.Administrador(), Sig = EmpresaConCargo(n, "10")
+        Dim Num = Regex.Match(n.Abrir("/privivan/reportes/listados/listados.aspx"), "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoReporte", "0"}}, "BtnAceptar")
+        Assert.Contains("alert(""Seleccione un tipo de empresa"")", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoReporte", "7"}, {"CNumEmpresa", Num}}, "BtnAceptar")
+        Dim Html = Ventana(n)
+        Assert.Contains("listado_vehiculos.rpt", Html)
+        Assert.Contains("NumEmpresa</th><td>" & Num, Html)
+    End Sub
+
+    ' Selectores de gasolinera y de crédito y débito: cargos contra abonos de hoy (con el cargo de una empresa nueva) y ventas
+    ' de la empresa; una hora imposible no abre el visor.
+    <Fact>
+    Public Sub ReportesGasolineraYCreditoAbrenSuReporte()
+        Dim n = Navegador.Administrador(), Sig = EmpresaConCargo(n, "150")
+        n.Abrir("/privivan/reportes/repgasolinera/reportes_gasolinera.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoReporte", "2"}, {"CHoraFinal", "9999"}}, "BtnAceptar")
+        Assert.Contains("alert(""Fecha no valida"")", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoReporte", "2"}, {"CHoraFinal", "2359"}}, "BtnAceptar")
+        Assert.True(CDec(Regex.Match(Ventana(n), "repmov_general.rpt.*TotalCargos</th><td>\$([\d,.]+)", RegexOptions.Singleline).Groups(1).Value) >= 150)
+        n.Abrir("/privivan/reportes/repgasolinera/reportes_general_empresas.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoReporte", "0"}, {"CEmpresaInicial", Sig}, {"CEmpresaFinal", Sig}}, "BtnAceptar")
+        Dim Html = Ventana(n)
+        Assert.Contains("Reporte_Movimientos_Diario.rpt", Html)
+        Assert.Contains("EmpresaFinal</th><td>" & Sig, Html)
+    End Sub
+
+    ' Reportes > Empresa: la búsqueda encuentra la empresa nueva y "Reportes" abre su selección; una búsqueda sin empresas avisa.
+    <Fact>
+    Public Sub EmpresaDeLosReportesSeBuscaYSeElige()
+        Dim n = Navegador.Administrador(), Sig = EmpresaConCargo(n, "10")
+        n.Abrir("/privivan/reportes/repempresas/listar_empresas.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "NO" & Sig}}, "BtnBuscar")
+        Assert.Contains("alert(""No se encontraron empresas"")", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Sig}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosEmpresa$ctl02$ctl00"}})
+        Assert.Contains("reportes_empresa.aspx?NumEmpresa=", n.Url)
+        Assert.Contains("Empresa " & Sig, n.Html)
+    End Sub
+
+    ' Selección de reportes de una empresa: el de cargos lleva los de la empresa; una fecha imposible no abre el visor y una
+    ' empresa que no existe se avisa.
+    <Fact>
+    Public Sub ReportesDeEmpresaAbreSusCargos()
+        Dim n = Navegador.Administrador(), Sig = EmpresaConCargo(n, "150")
+        Dim Num = Regex.Match(n.Abrir("/privivan/empresas/listar_empresas.aspx?opcion=13"), "<td>(\d+)</td><td>\d+</td><td>" & Sig & "</td>").Groups(1).Value
+        Assert.Contains("Empresa no encontrada", n.Abrir("/privivan/reportes/repempresas/reportes_empresa.aspx?NumEmpresa=0"))
+        n.Abrir("/privivan/reportes/repempresas/reportes_empresa.aspx?NumEmpresa=" & Num)
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoReporte", "5"}, {"CFechaFinal", "x"}}, "BtnAceptar")
+        Assert.Contains("alert(""Fecha no valida"")", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoReporte", "5"}, {"CFechaFinal", Date.Today.ToString("dd/MM/yyyy")}}, "BtnAceptar")
+        Dim Html = Ventana(n)
+        Assert.Contains("repcargo.rpt", Html)
+        Assert.Contains("TotalCargos</th><td>$150.00", Html)
+    End Sub
+
+    ' Paso 1 de un reporte personalizado: sin descripción no se guarda; uno SQL sigue al paso del procedimiento; al
+    ' modificarlo a columnas de movimientos sigue al paso 3. Sincronizar abre la sincronización con la base elegida.
+    <Fact>
+    Public Sub Paso1GuardaElFormatoYSigueSegunSuTipo()
+        Dim n = Navegador.Administrador(), Nombre = "ZRP " & DateTime.Now.Ticks.ToString
+        n.Abrir(Personalizados & "listar_formatos_reportes.aspx")
+        n.Enviar(New Dictionary(Of String, String), "BtnAlta")
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", " "}}, "BtnAceptar")
+        Assert.Contains("alert(""Escriba la descripcion del reporte"")", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Nombre}, {"CTipoReporte", "SQL"}, {"CRepGas", "0"}}, "BtnAceptar")
+        Assert.Contains("nuevo_reporte_SQL.aspx?NumFormatoReporte=", n.Url)
+        Assert.Contains(Nombre, n.Html)
+        Dim Num = Regex.Match(n.Url, "NumFormatoReporte=(\d+)").Groups(1).Value
+        Assert.Contains("value=""" & Nombre & """", n.Abrir(Personalizados & "nuevo_reporte_personalizado.aspx?NumFormatoReporte=" & Num))
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Nombre & " M"}, {"CTipoReporte", "TMovs"}}, "BtnAceptar")
+        Assert.Contains("nuevo_reporte_personalizado3.aspx?NumFormatoReporte=" & Num, n.Url)
+        Assert.Matches(Nombre & " M\s*</td><td>TMovs", n.Abrir(Personalizados & "listar_formatos_reportes.aspx"))
+        n.Abrir(Personalizados & "reportes_personalizados.aspx")
+        n.Abrir(Personalizados & "listar_formatos_reportes.aspx")
+        n.Enviar(New Dictionary(Of String, String), "BtnSincornizar")
+        Assert.Contains("sincronziar_reportes_bd.aspx?BD=Selvoto", n.Url)
+    End Sub
+
+    ' Lista de formatos de texto: un formato nuevo (dado de alta en modifica_formato) aparece y abre su modificación.
+    <Fact>
+    Public Sub FormatosDeTextoListaElNuevoYLoAbre()
+        Dim n = Navegador.Administrador(), Nombre = "TXT " & DateTime.Now.Ticks.ToString
+        n.Abrir("/privivan/reportes/texto/formatos_texto/modifica_formato.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CNombre", Nombre}, {"Columnas", "[MOV.Fecha,16,0/]"}}, "BtnAceptar")
+        Dim Liga = Regex.Match(n.Html, "href=""([^""]+)"">" & Nombre & "<").Groups(1).Value
+        Assert.Contains("modifica_formato.aspx?NumFormato=", Liga)
+        Assert.Contains("value=""" & Nombre & """", n.Abrir(Liga))
+    End Sub
 End Class
