@@ -296,14 +296,16 @@ Public Class ReportesTests
         Assert.Contains("Empresa " & Sig, n.Html)
     End Sub
 
-    ' Selección de reportes de una empresa: el de cargos lleva los de la empresa; una fecha imposible no abre el visor y una
+    ' Selección de reportes de una empresa (desde la lista de empresas): el de cargos lleva los de la empresa; una fecha imposible no abre el visor y una
     ' empresa que no existe se avisa.
     <Fact>
     Public Sub ReportesDeEmpresaAbreSusCargos()
         Dim n = Navegador.Administrador(), Sig = EmpresaConCargo(n, "150")
-        Dim Num = Regex.Match(n.Abrir("/privivan/empresas/listar_empresas.aspx?opcion=13"), "<td>(\d+)</td><td>\d+</td><td>" & Sig & "</td>").Groups(1).Value
         Assert.Contains("Empresa no encontrada", n.Abrir("/privivan/reportes/repempresas/reportes_empresa.aspx?NumEmpresa=0"))
-        n.Abrir("/privivan/reportes/repempresas/reportes_empresa.aspx?NumEmpresa=" & Num)
+        ' "Reportes" de la lista de empresas.
+        n.Abrir("/privivan/empresas/listar_empresas.aspx?opcion=13")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Sig}}, "BtnBuscar")
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosEmpresa$ctl02$ctl00"}})
         n.Enviar(New Dictionary(Of String, String) From {{"TipoReporte", "5"}, {"CFechaFinal", "x"}}, "BtnAceptar")
         Assert.Contains("alert(""Fecha no valida"")", n.Html)
         n.Enviar(New Dictionary(Of String, String) From {{"TipoReporte", "5"}, {"CFechaFinal", Date.Today.ToString("dd/MM/yyyy")}}, "BtnAceptar")
