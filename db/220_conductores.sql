@@ -13,7 +13,3 @@ INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp,
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('6100000000000111', 0, 1, 0, 0)
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('6100000000000112', 0, 1, 0, 0)
 GO
--- El presupuesto disponible de conductores (y vehículos) es la opción 93 de los menús: el administrador la tiene.
-IF NOT EXISTS (SELECT * FROM TOpcionesAut WHERE NumUsuario = 1 AND Opcion = 93)
-  INSERT INTO TOpcionesAut (NumUsuario, Opcion) VALUES (1, 93)
-GO
