@@ -217,7 +217,7 @@ Partial Class reporte_empresa
 
                 Dim OBJCON As Object
                 Dim FSO As Object
-                Dim Archivo As String = "\privivan\temporales\MovimientosEmpresa.txt"
+                Dim Archivo As String = "/privivan/temporales/MovimientosEmpresa.txt"
                 Dim Cadena, Formato As String
                 Dim ArrayFormato As Array
                 Dim DatosCampos, DescCampo, Datos As Array 'Declacion de Arrays de lectura.
@@ -275,7 +275,7 @@ Partial Class reporte_empresa
                                             "TEmpresas.NumEmpresa = " & NumEmpresa
 
 
-                FSO = Server.CreateObject("Scripting.FileSystemObject") 'Crea Objeto
+                FSO = New FileSystemObject 'Crea Objeto
                 OBJCON = FSO.CreateTextFile(Server.MapPath(Archivo))
 
                 comandoEXE.CommandTimeout = Variables.TimeOutCommand

@@ -193,9 +193,9 @@ Partial Class reporte_gasolinera
                         Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
                     End Try
 
-                    sPath = "\privivan\temporales\MovimientosGasolinera.txt"
+                    sPath = "/privivan/temporales/MovimientosGasolinera.txt"
 
-                    fs = Server.CreateObject("Scripting.FileSystemObject")
+                    fs = New FileSystemObject
 
                     a = fs.CreateTextFile(Server.MapPath(sPath))
 
@@ -205,6 +205,7 @@ Partial Class reporte_gasolinera
                     cursor1 = myCmd1.ExecuteReader
                     cursor1.Read()
                     a.writeLine(cursor1("NumEs").ToString() & " ," & cursor1("Siglas") & "  ," & cursor1("RazonSocial"))
+                    cursor1.Close()
                     a.writeLine("-------------------------------------------------------------------------------------------------------------------------")
                     a.writeLine()
                     a.writeLine("Fecha              ,Folio  ,Vehiculo  ,Conductor      ,Descripcion    ,Producto  ,Volumen   ,Monto     ,Kilometraje,Depto         ,NumFactura,RFC Empresa")

@@ -77,7 +77,7 @@ Public Class formatos1
                 ' Backslashes become forward slashes so the mapped file path can be passed in the
                 ' URL.
                 Response.Write("<script>" & _
-                "window.open('/privivan/radecexe/wfm.dll/Archivo?archivo=" & Replace(Server.MapPath("\privivan\temporales\FacturaPrevia.txt"), "\", "/") & "','FacturaPrevia','resizable=no,width=1024,height=700,left=0,top=0');" & _
+                "window.open('/privivan/radecexe/wfm.dll/Archivo?archivo=" & Replace(Server.MapPath("/privivan/temporales/FacturaPrevia.txt"), "\", "/") & "','FacturaPrevia','resizable=no,width=1024,height=700,left=0,top=0');" & _
                              "</script>")
             End If
 

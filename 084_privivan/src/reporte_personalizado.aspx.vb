@@ -410,12 +410,12 @@ Public Class reporte_personalizado
                         Next
                     Next
                 Case "Texto"
-                    Dim Archivo As String = "\privivan\temporales\MovimientosGasolinera.txt"
+                    Dim Archivo As String = "/privivan/temporales/MovimientosGasolinera.txt"
 
                     'Se escribe el archivo de MOVIMIENTOS
                     Dim fso
                     Dim f
-                    fso = Server.CreateObject("Scripting.FileSystemObject")
+                    fso = New FileSystemObject
                     f = fso.CreateTextFile(Server.MapPath(Archivo))
                     While MyDataReader.Read
                         f.writeLine(MyDataReader("Movim"))
@@ -454,12 +454,12 @@ Salir:
     Private Sub LinkTexto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LinkTexto.Click
         Dim i As Integer
         Dim z As Integer
-        Dim Archivo As String = "\privivan\temporales\MovimientosGasolinera.txt"
+        Dim Archivo As String = "/privivan/temporales/MovimientosGasolinera.txt"
 
         'Se escribe el archivo de MOVIMIENTOS
         Dim fso
         Dim f
-        fso = Server.CreateObject("Scripting.FileSystemObject")
+        fso = New FileSystemObject
         f = fso.CreateTextFile(Server.MapPath(Archivo))
 
         For i = 0 To Datos.Items.Count - 1

@@ -172,8 +172,9 @@ Public Class CentrosTests
             Assert.Contains("No se Encontro Ninguna Empresa", n.Html)
             n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "CLIENTE A"}}, "BtnBuscar")
             n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "1"}, {"__EVENTTARGET", "CProducto"}})
-            n.Enviar(New Dictionary(Of String, String) From {{"CMonto", "200"}, {"CDescripcion", "Venta manual"}}, "BtnAceptar")
+            n.Enviar(New Dictionary(Of String, String) From {{"CMonto", "200"}, {"CDescripcion", "Venta manual"}, {"ChkImprimir", "on"}}, "BtnAceptar")
             Assert.Matches("Venta Manual: CLIENTE A DEL CENTRO, Monto:200, Numero de Movimiento:\d+, FolioCR:[1-9]", n.Html)
+            Assert.Contains("$200.00", n.Abrir(Regex.Match(n.Html, "window.open\('(/privivan/comunes/comprobante_cargo_abono\.aspx\?NumMov=\d+)'").Groups(1).Value))
         Finally
             Centro.Kill()
         End Try
@@ -232,8 +233,8 @@ Public Class CentrosTests
         Dim Empresa = Regex.Match(n.Html, "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
         n.Enviar(New Dictionary(Of String, String) From {{"EmpresaOrigen", Empresa}, {"__EVENTTARGET", "EmpresaOrigen"}})
         Assert.Contains("Empresa " & Sig, n.Html)
-        n.Enviar(New Dictionary(Of String, String) From {{"RadioDestino", "1"}, {"CNumCentro", Numero}}, "BtnAceptar")
-        n.Abrir("/privivan/temporales/" & Sig & ".txt")
+        n.Enviar(New Dictionary(Of String, String) From {{"RadioDestino", "1"}, {"CNumCentro", Numero}, {"ChkConfirmacion", "on"}}, "BtnAceptar")
+        n.Abrir(Regex.Match(n.Html, "window.open\('(/privivan/radecexe/wfm\.dll/Archivo\?archivo=[^']+" & Sig & "\.txt)'").Groups(1).Value)
         Assert.Contains("SIGLAS:" & Sig, n.Html)
         Assert.Contains("Vehiculos", n.Html)
     End Sub
@@ -304,8 +305,10 @@ Public Class CentrosTests
             n.Abrir("/privivan/usuarios/alta_usuario.aspx")
             n.Enviar(New Dictionary(Of String, String) From {{"CIdentificador", "6400000000000001"}, {"CNombre", "USUARIO CENTRO " & Sig}, {"CSobreNombre", Sig},
                      {"CDias", "5"}, {"CHoras", "0130"}, {"CClave", "x"}, {"OpcionesAut", "41"}, {"ProductosAut", "1"}}, "BtnAceptar")
-            Dim NumUsuario = Regex.Match(n.Abrir("/privivan/usuarios/listar_usuarios.aspx"), "<td>(\d+)</td><td>\d</td><td>" & Sig & "</td>").Groups(1).Value
-            n.Abrir("/privivan/usuarios/usuarioscentro/alta_usuario_centro2.aspx?NumUsuario=" & NumUsuario)
+            n.Abrir("/privivan/usuarios/usuarioscentro/alta_usuario_centro.aspx")
+            Assert.Contains("No se Encontro Ningun Usuario", n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "NO " & Sig}}, "BtnBuscar"))
+            n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Sig}}, "BtnBuscar")
+            n.Abrir("/privivan/usuarios/usuarioscentro/" & Regex.Match(n.Html, "href=""(alta_usuario_centro2\.aspx\?NumUsuario=\d+)""").Groups(1).Value)
             Assert.Contains("USUARIO CENTRO " & Sig, n.Html)
             n.Enviar(New Dictionary(Of String, String) From {{"CNumCentro", Numero}, {"__EVENTTARGET", "CNumCentro"}})
             Assert.Contains("Usuario puede dar de Alta a otros Usuarios en este Centro Selvoto", n.Html)

@@ -75,6 +75,21 @@ Public Class CortesPCTests
         Assert.DoesNotContain("Cerrar Corte", Renglon(n.Html, "CORTE PC IMPRIMIR").Value)
     End Sub
 
+    ' Reporte del corte por posiciones (reporte_inicial_pc): la ventana que abre el corte aplicado tiene lo vendido en
+    ' la posición; el Reporte Inicial, antes de otro corte, la posición elegida.
+    <Fact>
+    Public Sub ReporteDelCortePorPosiciones()
+        Dim n = Navegador.Administrador()
+        Dim Num = Cortar(n, "CORTE PC REPORTE")
+        Dim Ventana = Regex.Match(n.Abrir(Corte & "listar_despachadores_iniciar_corte_masivo_sencillo2.aspx?IrA=1"), "window.open\('([^']+)'").Groups(1).Value
+        Assert.Matches("Reporte de Corte de Turno.*<td>1</td><td>ACEITE</td><td>[1-9][\d.]*</td><td>[1-9][\d.]*</td>", n.Abrir(Ventana).Replace(vbLf, ""))
+        n.Abrir(Corte & "capturar_aceites.aspx?NumCorteTurno=" & Num)
+        n.Enviar(New Dictionary(Of String, String), "BtnCerrarCorte")
+        n.Abrir(Corte & "corte_turno_pc.aspx")
+        Ventana = Regex.Match(n.Enviar(Campos("PosCargas", "1"), "btnReporteInicial"), "window.open\('([^']+)'").Groups(1).Value
+        Assert.Contains("<span id=""LPosCargas"">1</span>", n.Abrir(Ventana))
+    End Sub
+
     ' Movimientos de un despachador en un corte (el enlace de la captura del corte).
     <Fact>
     Public Sub MovimientosDeUnCorte()
@@ -119,7 +134,11 @@ Public Class CortesPCTests
     <Fact>
     Public Sub EdicionDeUnCorteDeTurno()
         Dim n = Navegador.Administrador()
-        Dim Num = EnTurno(n, "4000000000000021", "PEDRO CRUZ")(1)
+        Dim T = EnTurno(n, "4000000000000021", "PEDRO CRUZ"), Num = T(1)
+        n.Abrir(Corte & "listar_cortes_turno_edicion.aspx")
+        Dim RI = Regex.Match(n.Html, "<td>" & Num & "</td><td>" & T(0) & "</td>.*?window.open\('([^']+)'").Groups(1).Value
+        Assert.Contains(".aspx"" + location.search", New Navegador().Abrir(RI))
+        Assert.Matches("corte_antes.rpt.*NumDesp.*\b" & T(0) & "\b", n.Abrir(RI.Replace("_ed.asp?", ".aspx?")))
         n.Abrir(Corte & "listar_cortes_turno_edicion.aspx")
         n.Enviar(New Dictionary(Of String, String), Regex.Match(n.Html, "<td>" & Num & "</td><td>\d+</td><td>PEDRO</td>.*?name=""([^""]+)""", RegexOptions.Singleline).Groups(1).Value)
         Assert.Contains("ed_corte_turno.aspx?NumCorteTurno=" & Num, n.Url)
@@ -137,10 +156,13 @@ Public Class CortesPCTests
     Public Sub RecibirElCorteDeUnDespachadorPorZonas()
         Dim n = Navegador.Administrador()
         Dim Num = EnTurno(n, "4000000000000022", "ROSA DIAZ")(1)
+        Dim Recibir = "corte_turno_zonas.aspx?NumCorteTurno=" & Num & """"
+        Assert.Contains(Recibir, n.Abrir(Corte & "listar_cortes_turno_zonas.aspx"))
         n.Abrir(Corte & "corte_turno_zonas.aspx?NumCorteTurno=" & Num)
         Assert.Contains("ROSA", n.Html)
         n.Enviar(Campos("CDinero", "100", "CVales", "20", "CTotal", "120", "CDescripcion", "ZONA"), "BtnRecibir")
         Assert.Contains("listar_cortes_turno_zonas.aspx", n.Url)
+        Assert.DoesNotContain(Recibir, n.Html)
         n.Abrir(Corte & "ed_corte_turno.aspx?NumCorteTurno=" & Num)
         Assert.Contains("value=""100.0000"" name=""CDinero""", n.Html)
         Assert.Contains("$120.00", n.Html)
@@ -153,12 +175,15 @@ Public Class CortesPCTests
         Dim D = EnTurno(n, "4000000000000025", "LAURA MEZA")(0)
         n.Abrir("/privivan/despachadores/abono_cargo_despachador.aspx?NumDespachador=" & D)
         n.Enviar(Campos("CMonto", "75", "CDescripcion", "FALTANTE", "TipoMovimiento", "2"), "BtnAceptar")
-        n.Abrir(Corte & "corte_turno2.aspx?DespAut=" & D)
+        n.Abrir(Corte & "corte_turno1.aspx")
+        Assert.Contains("Seleccione los despachadores", n.Enviar(Campos(), "BtnSiguiente"))
+        n.Enviar(Campos("DespAut", D), "BtnSiguiente")
         Assert.Contains("value=""75.0000"" name=""DatosDespachadores$ctl01$Cantidad""", n.Html)
         n.Enviar(New Dictionary(Of String, String), "DatosDespachadores$ctl01$ctl00")
         Assert.Contains("Debe Asignar una Descripcion para el Movimiento", n.Html)
         n.Enviar(Campos("DatosDespachadores$ctl01$Descripcion", "PAGO FALTANTE"), "DatosDespachadores$ctl01$ctl00")
         Assert.Matches(">LAURA</td><td[^>]*>\$0\.00</td>", n.Html)
+        Assert.Contains("<option value=""" & D & """>LAURA</option>", n.Enviar(Campos(), "BtnAtras"))
     End Sub
 
     ' Terminar turno en masa: el despachador marcado pasa a descansar; uno con ventas sin corte no se puede marcar.

@@ -171,6 +171,7 @@ Public Class FacturasTests
         For Each c In Elemento(n, "Folio", "on", "5", "40", "10", "2") : Campos.Add(c.Key, c.Value) : Next
         n.Enviar(Campos, "BtnAceptar")
         Assert.Contains("/privivan/facturacion/formatos/formatos.aspx?MostrarFactura=1", n.Url)
+        Assert.Contains(vbLf & "  CONSUMO DE COMBUSTIBLE", n.Abrir(Regex.Match(n.Html, "window.open\('(/privivan/radecexe/wfm\.dll/Archivo\?archivo=[^']+FacturaPrevia\.txt)'").Groups(1).Value))
         Dim Serie = AltaSerie(n, A, 40), Caja = EstacionConSeries(n, Serie, Serie)
         FacturarEmpresa(n, Caja, A, "0", "4")
         AgregarRenglon(Caja, "2", "ACEITE")

@@ -101,7 +101,7 @@ Public Class ReportesTests
     End Sub
 
     ' Reporte de gasolinera "Cargos vs Abonos" entre dos fechas: los cargos de dos empresas nuevas entran en su total;
-    ' la cartera de clientes corre ReporteCredito.
+    ' la cartera de clientes corre ReporteCredito; las ventas por empresas en archivo se descargan (wfm.dll).
     <Fact>
     Public Sub ReporteDeGasolineraTotalizaLosCargosEntreDosFechas()
         Dim n = Navegador.Administrador(), Hoy = Date.Today.ToString("dd/MM/yyyy")
@@ -110,6 +110,8 @@ Public Class ReportesTests
         Dim Antes = Total()
         EmpresaConCargo(n, "150") : EmpresaConCargo(n, "70")
         Assert.True(Total() - Antes >= 220)
+        Dim Descarga = Regex.Match(n.Abrir(Reporte.Replace("TipoReporte=13", "TipoReporte=0&Archivo=1")), "location='([^']+)'").Groups(1).Value
+        Assert.Contains("1 ,ES1  ,ESTACION DE SERVICIO", n.Abrir(Descarga))
         Assert.Contains("Relacion_Creditos.rpt", n.Abrir("/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoReporte=5&FechaHasta=" & Hoy))
     End Sub
 

@@ -209,4 +209,15 @@ Public Class VentasTests
         Assert.Contains("El Producto NO se Encuentra dado de alta en el Centro Selvoto", n.Abrir(Verificacion & "0"))
     End Sub
 
+    ' Menú de operación: "Pagos a la Cuenta" abre el pago de facturas (lo que no toman las facturas va a la cuenta) y
+    ' "Canc. de Pagos a la Cuenta" el ajuste de movimientos (que cancela un pago a la cuenta).
+    <Fact>
+    Public Sub PagosALaCuentaDesdeElMenu()
+        Dim n = Navegador.Administrador(), Menu = n.Abrir("/privivan/comunes/menu_arriba_operacion.aspx")
+        For Each Entrada In {"Pagos a la Cuenta|Aplicar Pagos a Facturas", "Canc. de Pagos a la Cuenta|Ajuste de Saldo por Facturar"}
+            Dim Url = Regex.Match(Menu, "text=" & Regex.Escape(Entrada.Split("|"c)(0)) & ";url=([^;]+);").Groups(1).Value
+            Assert.Contains("id=""Titulo"">" & Entrada.Split("|"c)(1), n.Abrir(Url))
+        Next
+    End Sub
+
 End Class

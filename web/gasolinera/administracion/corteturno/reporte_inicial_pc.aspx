@@ -6,8 +6,8 @@
     ' Ventana del reporte del corte por posiciones de carga, que abren corte_turno_pc (Reporte Inicial, antes del
     ' corte) y, tras aplicar el corte, corte_turno_pc y corte_turno_pc2 (por Session("IrA")): las ventas de las
     ' posiciones (Session PosCargas, "TODAS" o una lista) de la estación (Session NumEs) entre Session FechaInicial
-    ' (sin ella, el último corte de esas posiciones) y Session FechaFinal, por posición y producto; con
-    ' DetallesDesp=1 también por despachador.
+    ' y Session FechaFinal, por posición y producto; con DetallesDesp=1 también por despachador. El Reporte Inicial
+    ' (Session Titulo vacío; su llamador no pone FechaInicial) empieza en el último corte de esas posiciones.
     Sub Page_Load(ByVal sender As Object, ByVal e As EventArgs)
         Response.Expires = 0
         Dim Posiciones As String = "", Numero As Integer
@@ -26,7 +26,7 @@
         Try
             Using Ad As New SqlDataAdapter(Sql, CStr(Application("Conexion")))
                 Ad.SelectCommand.Parameters.AddWithValue("@NumEs", CStr(Session("NumEs")))
-                Ad.SelectCommand.Parameters.AddWithValue("@FechaInicial", If(CStr(Session("FechaInicial")) = "", DBNull.Value, Session("FechaInicial")))
+                Ad.SelectCommand.Parameters.AddWithValue("@FechaInicial", If(CStr(Session("Titulo")) = "", DBNull.Value, Session("FechaInicial")))
                 Ad.SelectCommand.Parameters.AddWithValue("@FechaFinal", CStr(Session("FechaFinal")))
                 Ad.Fill(Datos)
             End Using
@@ -34,7 +34,7 @@
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
         LTitulo.Text = Session("Titulo")
-        LPeriodo.Text = Session("FechaInicial") & " - " & Session("FechaFinal")
+        LPeriodo.Text = If(CStr(Session("Titulo")) = "", "", Session("FechaInicial")) & " - " & Session("FechaFinal")
         LPosCargas.Text = Session("PosCargas")
         LTotal.Text = FormatCurrency(If(Datos.Rows.Count = 0, 0, Datos.Compute("Sum(Monto)", "")), 2)
         DatosVentas.DataSource = Datos
