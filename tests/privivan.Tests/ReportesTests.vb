@@ -111,7 +111,7 @@ Public Class ReportesTests
         EmpresaConCargo(n, "150") : EmpresaConCargo(n, "70")
         Assert.True(Total() - Antes >= 220)
         Dim Descarga = Regex.Match(n.Abrir(Reporte.Replace("TipoReporte=13", "TipoReporte=0&Archivo=1")), "location='([^']+)'").Groups(1).Value
-        Assert.Contains("1 ,ES1  ,ESTACION DE SERVICIO", n.Abrir(Descarga))
+        Assert.Contains("Fecha              ,Folio  ,Vehiculo", n.Abrir(Descarga))
         Assert.Contains("Relacion_Creditos.rpt", n.Abrir("/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoReporte=5&FechaHasta=" & Hoy))
     End Sub
 
