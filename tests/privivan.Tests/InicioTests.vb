@@ -42,8 +42,8 @@ Public Class InicioTests
                 "gasolinera/administracion/corteturno/listar_despachadores_terminar_corte_masivo_sencillo " &
                 "gasolinera/administracion/corteturno/corte_turno_pc gasolinera/administracion/corteturno/listar_cortes_turno_edicion_pc")
         Else
-            Assert.Contains("url=/privivan/gasolinera/administracion/corteturno/listar_cortes_turno_zonas.aspx;", Menu)
             Revisar(n, Menu, "gasolinera/administracion/corteturno/listar_despachadores_iniciar_corte gasolinera/administracion/corteturno/listar_cortes_turno " &
+                "gasolinera/administracion/corteturno/corte_turno1 gasolinera/administracion/corteturno/listar_cortes_turno_zonas " &
                 "gasolinera/administracion/corteturno/listar_cortes_turno_edicion")
         End If
         Revisar(n, Menu, "gasolinera/operacion/cancelarnotas/cancelar_movimientos gasolinera/operacion/cancelarnotas/cancelar_movimientos_masivo " &
