@@ -229,6 +229,7 @@ Public Class alta_formato_vales
                     Comm.Parameters.AddWithValue("@Alineacion", Alineacion)
                     Comm.ExecuteNonQuery()
                 Catch
+                    Transaccion.Rollback()
                     Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ConsultaSQL))
                 End Try
             End If
