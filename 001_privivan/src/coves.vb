@@ -62,7 +62,8 @@ Public Module coves
             Return "-1"
         End Try
 
-        Dis = Serve.CreateObject("Scripting.FileSystemObject")
+        ' Fault mended: Server.CreateObject needs COM, which Mono lacks; VB's CreateObject makes the class of this ProgId.
+        Dis = CreateObject("Scripting.FileSystemObject")
         Dim AA As Object = Dis.CreateTextFile(Serve.MapPath(Nombre))
 
         ''GENERA VENTAS

@@ -124,7 +124,8 @@ Partial Public Class Cancelar_Factura
                 End If
             Case "3", "7"
                 sconsulta = "Set DateFormat dmy " & "Exec CancelarFacturaContado " & NumEs.ToString() + "," + NumEmpresa.ToString() + "," + NumUsuario.ToString() + ",'" + Fecha + "'," + NumSerie.ToString() + "," + NumFactura.ToString()
-            Case "5"
+            ' Fault mended: a credit voucher invoice (6, factura_vales) had no case, so nothing was cancelled.
+            Case "5", "6"
                 sconsulta = "Set DateFormat dmy " & "Exec CancelarFacturaVales " & NumEs.ToString() + "," + NumEmpresa.ToString() + "," + NumUsuario.ToString() + ",'" + Fecha + "'," + NumSerie.ToString() + "," + NumFactura.ToString()
             Case "8"
                 sconsulta = "Set DateFormat dmy " & "Exec CancelarFacturaUnoPorciento " & NumEs.ToString() + "," + NumEmpresa.ToString() + "," + NumUsuario.ToString() + ",'" + Fecha + "'," + NumSerie.ToString() + "," + NumFactura.ToString()

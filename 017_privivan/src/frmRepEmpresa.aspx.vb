@@ -275,7 +275,8 @@ Partial Class reporte_empresa
                                             "TEmpresas.NumEmpresa = " & NumEmpresa
 
 
-                FSO = Server.CreateObject("Scripting.FileSystemObject") 'Crea Objeto
+                ' Fault mended: Server.CreateObject needs COM, which Mono lacks; VB's CreateObject makes the class of this ProgId.
+                FSO = CreateObject("Scripting.FileSystemObject") 'Crea Objeto
                 OBJCON = FSO.CreateTextFile(Server.MapPath(Archivo))
 
                 comandoEXE.CommandTimeout = Variables.TimeOutCommand

@@ -97,7 +97,8 @@ Public Class alta_centro
         End If
     End Sub
 
-    Private Sub BtnCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    ' Fault mended: no markup joined this handler, so Cancelar did nothing; it handles its button as BtnAceptar_Click does.
+    Private Sub BtnCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancelar.Click
         'Manda a la Pagina de Configuración
         Response.Redirect("/privivan/selvoto_configuracion.aspx")
     End Sub

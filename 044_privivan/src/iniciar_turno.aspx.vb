@@ -206,7 +206,8 @@ Public Class iniciar_turno
                     Despachadores = Split(CNumDespachador.Text, ",", -1)
                     For i = 0 To UBound(Despachadores)
 
-                        Sql = "Insert Into TCortesTurno (NumEs, Descripcion, NumDespachador) Values (@NumEs, '', @NumDespachador)"
+                        ' Fault mended: the shift was opened but the dispatcher stayed resting (EstadoOper 2); the other pages take 1 as on shift.
+                        Sql = "Insert Into TCortesTurno (NumEs, Descripcion, NumDespachador) Values (@NumEs, '', @NumDespachador) Update TDespachadores Set EstadoOper = 1 Where NumDesp = @NumDespachador"
                         Comm.Parameters.Clear()
                         Comm.Parameters.Add("@NumEs", SqlDbType.Int).Value = CNumEs.Text
                         Comm.Parameters.Add("@NumDespachador", SqlDbType.Int).Value = Despachadores(i).ToString
@@ -530,7 +531,8 @@ Public Class iniciar_turno
         '------------------------------------------ 
         Try
             ' This row opens the shift with an empty description.
-            Sql = "Insert Into TCortesTurno (NumEs, Descripcion, NumDespachador) Values (@NumEs, '', @NumDespachador)"
+            ' Fault mended: the dispatcher on shift is EstadoOper 1, as the other pages read it.
+            Sql = "Insert Into TCortesTurno (NumEs, Descripcion, NumDespachador) Values (@NumEs, '', @NumDespachador) Update TDespachadores Set EstadoOper = 1 Where NumDesp = @NumDespachador"
             Comm.Parameters.Clear()
             Comm.Parameters.Add("@NumEs", SqlDbType.Int).Value = CNumEs.Text
             Comm.Parameters.Add("@NumDespachador", SqlDbType.Int).Value = CNumDespachador.Text

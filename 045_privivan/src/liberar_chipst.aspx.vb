@@ -67,13 +67,14 @@ Partial Class liberar_chipst
         End Try
 
         Try 'Ejecutando la consulta
+            ' Fault mended: chips that never sold have a NULL last sale, so their row was greyed as without drivers/vehicles and nothing was freed.
             Query = "Declare @MesesAtras int, @FechaAtras datetime " & _
                     "Set @MesesAtras = " & MesesAtras.ToString & " " & _
                     "Set @FechaAtras = DATEADD(month, -@MesesAtras, getdate()) " & _
                     "Select NumEmpresa, Siglas, RazonSocial, RFC, Direccion=Left(Direccion,12), EstadoOper, " & _
                     " TipoEmpresa=(Select left(Descripcion,2) From TTipoEmpresa Where TipoEmpresa = TEmpresas.TipoEmpresa), " & _
-                    "Cond = (Select Str(COUNT(*))+' Conductor(es), '+CONVERT(char(10),MAX(FechaUltVenta), 21) From TConductores Where NumEmpresa = TEmpresas.NumEmpresa and identificador <> '0000000000000000'), " & _
-                    "Vehi = (Select Str(COUNT(*))+' Vehiculo(s), '+CONVERT(char(10),MAX(FechaUltVenta), 21) From TVehiculos   Where NumEmpresa = TEmpresas.NumEmpresa and identificador <> '0000000000000000') " & _
+                    "Cond = (Select Str(COUNT(*))+' Conductor(es), '+CONVERT(char(10),MAX(IsNull(FechaUltVenta, '1900-01-01')), 21) From TConductores Where NumEmpresa = TEmpresas.NumEmpresa and identificador <> '0000000000000000'), " & _
+                    "Vehi = (Select Str(COUNT(*))+' Vehiculo(s), '+CONVERT(char(10),MAX(IsNull(FechaUltVenta, '1900-01-01')), 21) From TVehiculos   Where NumEmpresa = TEmpresas.NumEmpresa and identificador <> '0000000000000000') " & _
                     "From TEmpresas  " & _
                     "Where	NumEmpresa > 0 and " & _
                     "((Select COUNT(*) From TConductores Where NumEmpresa = TEmpresas.NumEmpresa and FechaUltVenta > @FechaAtras and identificador <> '0000000000000000') = 0 and  " & _

@@ -195,7 +195,8 @@ Partial Class reporte_gasolinera
 
                     sPath = "\privivan\temporales\MovimientosGasolinera.txt"
 
-                    fs = Server.CreateObject("Scripting.FileSystemObject")
+                    ' Fault mended: Server.CreateObject needs COM, which Mono lacks; VB's CreateObject makes the class of this ProgId.
+                    fs = CreateObject("Scripting.FileSystemObject")
 
                     a = fs.CreateTextFile(Server.MapPath(sPath))
 

@@ -476,9 +476,8 @@ Public Class series_facturas_configuracion
     End Sub
 
     ''' <summary>
-    ''' Adds a new series for the station in CNumEs. It is always stored as electronic
-    ''' (SerieElectronica 1) with format 0, which matches the NO APLICA format the grid shows for
-    ''' electronic series.
+    ''' Adds a new series for the station in CNumEs, electronic or not as the Electronica list
+    ''' says, with format 0.
     ''' </summary>
     Private Sub BtnAlta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAlta.Click
         Dim MiConexion As SqlConnection = Nothing
@@ -499,8 +498,10 @@ Public Class series_facturas_configuracion
 
         Try
             MiSQL = "Insert Into TSeriesFact (NumEs, Descripcion, NumFacturaSerie, NumFormatoFactura, SerieElectronica, SerieBF, MetodoFacturacionE) Values (" & _
-                    "@NumEs, @Descripcion, @NumFacturaSerie, 0, 1, @SerieBF, @MetodoFacturacionE)"
+                    "@NumEs, @Descripcion, @NumFacturaSerie, 0, @SerieElectronica, @SerieBF, @MetodoFacturacionE)"
             MiComando.Parameters.Clear()
+            ' Fault mended: the series was stored as electronic (1) whatever the Electronica list said.
+            MiComando.Parameters.AddWithValue("@SerieElectronica", CSerieElectronica.SelectedItem.Value)
             MiComando.Parameters.AddWithValue("@NumEs", CNumEs.Text)
             MiComando.Parameters.AddWithValue("@Descripcion", CSerieNueva.Text)
             MiComando.Parameters.AddWithValue("@NumFacturaSerie", CNumFacturaNueva.Text)

@@ -376,9 +376,9 @@ Partial Public Class corte_empresas
                 Try
                     ' The branch only decides which procedure zeroes the current balance and which
                     ' posts the new one. Both amounts go in as positive magnitudes through Abs.
-                    ' For example, desired 200 with current 50 gives 150 > 0, so the first branch
-                    ' runs.
-                    If CDbl(txtSaldoDeseado.Text) - CDbl(lblSaldoPorFacturar.Text) > 0 Then
+                    ' Fault mended: the branch went by the desired amount less the current one, so a
+                    ' target above a balance owed (50 to 200) left a credit; the current balance's sign decides.
+                    If CDbl(lblSaldoPorFacturar.Text) < 0 Then
                         'Cargo a Empresa dejar saldo a CERO
                         'Abono a Empresa saldo nuevo
                         Ins = "Set DateFormat dmy " & _

@@ -187,7 +187,8 @@ Partial Public Class Reporte_Rapido_Remoto
             Cmd.CommandText = Consulta
             Dr = Cmd.ExecuteReader()
             Dr.Read()
-            Ventas = Dr.Item("Ventas")
+            ' Fault mended: a company without sales has a NULL sum, which sent the statement to the error page.
+            If Not IsDBNull(Dr.Item("Ventas")) Then Ventas = Dr.Item("Ventas")
             LVentas.Text = FormatCurrency(Ventas.ToString)
             '---------------------------------------------------------------------------------
         Catch

@@ -18,11 +18,12 @@ Partial Class importar_empresas
 
     ' Siglas que ninguna empresa tiene: las del archivo, o con un número al final si ya existen.
     Private Function BuscaSiglas(ByVal CadenaConexion As String, ByVal Siglas As String) As String
-        Dim Propuesta As String = Trim(Siglas)
+        ' Fault mended: the import cuts the siglas to 10 characters, so a longer proposal was cut back to siglas that exist.
+        Dim Propuesta As String = Left(Trim(Siglas), 10)
         Dim N As Integer = 0
         While Not ConsultaValor(CadenaConexion, "Select Count(*) From TEmpresas Where Siglas = @Valor", Propuesta) = 0
             N += 1
-            Propuesta = Trim(Siglas) & N.ToString
+            Propuesta = Left(Trim(Siglas), 10 - N.ToString.Length) & N.ToString
         End While
         Return Propuesta
     End Function

@@ -415,7 +415,8 @@ Public Class reporte_personalizado
                     'Se escribe el archivo de MOVIMIENTOS
                     Dim fso
                     Dim f
-                    fso = Server.CreateObject("Scripting.FileSystemObject")
+                    ' Fault mended: Server.CreateObject needs COM, which Mono lacks; VB's CreateObject makes the class of this ProgId.
+                    fso = CreateObject("Scripting.FileSystemObject")
                     f = fso.CreateTextFile(Server.MapPath(Archivo))
                     While MyDataReader.Read
                         f.writeLine(MyDataReader("Movim"))
@@ -459,7 +460,7 @@ Salir:
         'Se escribe el archivo de MOVIMIENTOS
         Dim fso
         Dim f
-        fso = Server.CreateObject("Scripting.FileSystemObject")
+        fso = CreateObject("Scripting.FileSystemObject")
         f = fso.CreateTextFile(Server.MapPath(Archivo))
 
         For i = 0 To Datos.Items.Count - 1

@@ -157,6 +157,9 @@ Partial Public Class listar_kioscos
             Cmd.CommandTimeout = Variables.TimeOutCommand
             Cmd.CommandText = Sql
             Cmd.ExecuteNonQuery()
+            ' Fault mended: the kiosk's positions kept its number, and the add and edit pages offer only free (0) ones.
+            Cmd.CommandText = "Update TPosCarga Set NumKioscoSelvoto = 0 Where NumKioscoSelvoto = @NumKioscoSelvoto and NumEs = @NumEs"
+            Cmd.ExecuteNonQuery()
         Catch
             ' Response.Redirect ends the request, so after this rollback the log insert and the
             ' commit never run.

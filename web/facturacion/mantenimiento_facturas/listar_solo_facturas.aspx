@@ -8,7 +8,8 @@ function combo(c, NumFactura, NumSerie, TipoFactura, TipoBusqueda, Factura, NumE
           '&FacturaInicial=' + document.getElementById('CFacturaInicial').value + '&FacturaFinal=' + document.getElementById('CFacturaFinal').value;
   var r = '/privivan/facturacion/mantenimiento_facturas/';
   switch (c.value) {
-    case '81': if (TipoFactura == 5) { location.href = r + 'Cancelar_Factura_Vales.aspx?' + q; break; }
+    // Fault mended: the credit voucher invoice (6) went to Cancelar_Factura; vouchers, cash (5) or credit (6), cancel here.
+    case '81': if (TipoFactura == 5 || TipoFactura == 6) { location.href = r + 'Cancelar_Factura_Vales.aspx?' + q; break; }
                if (confirm('Cancelar la factura ' + Factura + '?')) location.href = r + 'Cancelar_Factura.aspx?' + q + '&serie_factura=' + Factura + '&tipofactura=' + TipoFactura + '&desmarcar=0&pagina=' + Pagina; break;
     case '90': if (confirm('Cancelar la factura ' + Factura + ' y liberar sus ventas?')) location.href = r + 'Cancelar_Factura.aspx?' + q + '&serie_factura=' + Factura + '&tipofactura=' + TipoFactura + '&desmarcar=1&pagina=' + Pagina; break;
     case '83': location.href = r + 'reimpresion_factura.aspx?' + q + '&Serie_Factura=' + Factura + '&NuevoFolio=' + (confirm('Reimprimir con nuevo folio?') ? '1' : '0'); break;

@@ -4,7 +4,10 @@
 <%@ Import Namespace="System.Data.SqlClient" %>
 <script runat="server">
     ' The pieces of the operation menu's script that this markup writes; their include is not in the repository.
-    Dim contenidoIntranet, contenidoTitulo, contenidoRestoMenu, contenidoRestoMenu2, opcionesValesRemoto, menuFacturacion, contenidoMenu3, contenidoFinal As String
+    Dim contenidoIntranet, contenidoRestoMenu, contenidoRestoMenu2, opcionesValesRemoto, menuFacturacion, contenidoMenu3 As String
+    ' Fault mended: the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp ("</scr" & "ipt>" keeps this block open).
+    Dim contenidoTitulo As String = "<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></scr" & "ipt>" & vbCrLf & "<script language=""JavaScript"">"
+    Dim contenidoFinal As String = vbCrLf & "</scr" & "ipt>"
 </script>
 <% response.write(contenidoIntranet)
     'DECLARACION DE VARIABLES
