@@ -217,7 +217,8 @@ Partial Class reporte_empresa
 
                 Dim OBJCON As Object
                 Dim FSO As Object
-                Dim Archivo As String = "\privivan\temporales\MovimientosEmpresa.txt"
+                ' Fault mended: MapPath takes a virtual path with "/"; under Mono the Windows "\" one fails to map.
+                Dim Archivo As String = "/privivan/temporales/MovimientosEmpresa.txt"
                 Dim Cadena, Formato As String
                 Dim ArrayFormato As Array
                 Dim DatosCampos, DescCampo, Datos As Array 'Declacion de Arrays de lectura.

@@ -148,7 +148,8 @@ Public Class ventas_manuales_centro
                 NumCentro = CCodAut2.Text.Length - 45
                 Numero2 = Left(CCodAut2.Text, NumCentro)
                 Numero1 = CDbl(Numero2) / 5
-                Numero2 = Numero1.ToString
+                ' Fault mended: the number lost the leading zeros of the 4-digit station (0001), which shifted every field after it.
+                Numero2 = Numero1.ToString("000000000000")
                 Linea2 = Right(CCodAut2.Text, 45)
             Catch
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))

@@ -193,7 +193,8 @@ Partial Class reporte_gasolinera
                         Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
                     End Try
 
-                    sPath = "\privivan\temporales\MovimientosGasolinera.txt"
+                    ' Fault mended: MapPath takes a virtual path with "/"; under Mono the Windows "\" one fails to map.
+                    sPath = "/privivan/temporales/MovimientosGasolinera.txt"
 
                     ' Fault mended: Server.CreateObject needs COM, which Mono lacks; VB's CreateObject makes the class of this ProgId.
                     fs = CreateObject("Scripting.FileSystemObject")
@@ -209,6 +210,8 @@ Partial Class reporte_gasolinera
                     a.writeLine("-------------------------------------------------------------------------------------------------------------------------")
                     a.writeLine()
                     a.writeLine("Fecha              ,Folio  ,Vehiculo  ,Conductor      ,Descripcion    ,Producto  ,Volumen   ,Monto     ,Kilometraje,Depto         ,NumFactura,RFC Empresa")
+                    ' Fault mended: the station's reader stayed open, so the movements' query on the same command failed.
+                    cursor1.Close()
 
                     SQL = "Set DateFormat dmy Select convert(char(19),fecha,20)+','+str(nummov,7)+','+substring(tvehiculos.placas,1,15) +','+substring(tconductores.sobrenombre,1,15)+','+substring(tmovs.descripcion,1,15)"
                     SQL = SQL & " +','+substring(tproductos.descripcion,1,10)+','+str(volumen,10,2) +','+str(monto,10,2)+','+str(isnull(kilometraje,0),10,0)+','+substring(Tdeptos.descripcion,1,15)"

@@ -410,7 +410,8 @@ Public Class reporte_personalizado
                         Next
                     Next
                 Case "Texto"
-                    Dim Archivo As String = "\privivan\temporales\MovimientosGasolinera.txt"
+                    ' Fault mended: MapPath takes a virtual path with "/"; under Mono the Windows "\" one fails to map.
+                    Dim Archivo As String = "/privivan/temporales/MovimientosGasolinera.txt"
 
                     'Se escribe el archivo de MOVIMIENTOS
                     Dim fso
@@ -455,7 +456,7 @@ Salir:
     Private Sub LinkTexto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LinkTexto.Click
         Dim i As Integer
         Dim z As Integer
-        Dim Archivo As String = "\privivan\temporales\MovimientosGasolinera.txt"
+        Dim Archivo As String = "/privivan/temporales/MovimientosGasolinera.txt"
 
         'Se escribe el archivo de MOVIMIENTOS
         Dim fso

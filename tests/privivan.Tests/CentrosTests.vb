@@ -17,13 +17,13 @@ Public Class CentrosTests
     End Function
 
     ' Una empresa de crédito por alta_empresa.aspx y un centro suyo por alta_centro.aspx; devuelve el número.
-    Friend Shared Function AltaCentro(ByVal n As Navegador, ByVal Sig As String, ByVal IPClientes As String) As String
+    Friend Shared Function AltaCentro(ByVal n As Navegador, ByVal Sig As String, ByVal IPClientes As String, Optional ByVal Maximo As Integer = 30000) As String
         n.Abrir("/privivan/empresas/alta_empresa.aspx")
         n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", "Empresa " & Sig}, {"CSiglas", Sig},
                  {"CRFC", "R" & Sig & "01"}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", "2"}}, "BtnAceptar")
         n.Abrir(Centros & "alta_centro.aspx")
         Dim Empresa = Regex.Match(n.Html, "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
-        Dim Numero = Azar.Next(100, 30000).ToString
+        Dim Numero = Azar.Next(100, Maximo).ToString
         n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "CENTRO " & Sig}, {"CNumCentro", Numero}, {"CIP", "127.0.0.1"},
                  {"CPuerto", PuertoCentro}, {"CIpClientes", IPClientes}, {"CNumEmpresa", Empresa}, {"CIPPrincipal", "127.0.0.1"}, {"CPrioridad", "1"}}, "BtnAceptar")
         Return Numero
@@ -54,6 +54,15 @@ Public Class CentrosTests
         p.StandardOutput.ReadLine()
         Return p
     End Function
+
+    ' Cancelar de la alta de centro regresa a la configuración sin dar de alta.
+    <Fact>
+    Public Sub AltaDeCentroSeCancela()
+        Dim n = Navegador.Administrador()
+        n.Abrir(Centros & "alta_centro.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "CENTRO CANCELADO"}}, "BtnCancelar")
+        Assert.EndsWith("/privivan/selvoto_configuracion.aspx", n.Url)
+    End Sub
 
     <Fact>
     Public Sub AltaDeCentroLoListaYLoConsulta()
@@ -202,9 +211,9 @@ Public Class CentrosTests
 
     ' Código de autorización de una venta manual hecha en un centro (ventas_manuales_centro): estación, centro,
     ' clave de consumo, vendedor y bomba por 5, fecha, saldo, litros, pesos, odómetro, folio y la suma de control.
-    Private Shared Function CodigoCentro(ByVal NumEs As Integer, ByVal NumCentro As Integer) As String
+    Private Shared Function CodigoCentro(ByVal NumEs As Integer, ByVal NumCentro As Integer, Optional ByVal Folio As Integer = 777) As String
         Dim Codigo = (CLng(NumEs.ToString("0000") & NumCentro.ToString("000") & "01" & "01" & "2") * 5).ToString &
-                     "202601151030" & "00500" & "00000010" & "00000200" & "12345" & "0000777"
+                     "202601151030" & "00500" & "00000010" & "00000200" & "12345" & Folio.ToString("0000000")
         Dim Suma = 20419
         For Each c In Codigo : Suma += AscW(c) : Next
         Return Codigo & Suma.ToString("00000")
@@ -222,6 +231,11 @@ Public Class CentrosTests
         n.Abrir(Pagina)
         n.Enviar(New Dictionary(Of String, String) From {{"CCodAut2", Codigo}}, "BtnFinalizarVenta")
         Assert.Contains("err=1302", n.Url)
+        ' La estación de la base (0001: sus ceros no se pierden) y un centro suyo: la venta se registra con su folio.
+        Dim Numero = AltaCentro(n, Siglas(), "127.0.0.1:" & PuertoCentro, 1000), Folio = Azar.Next(1000000, 9999999)
+        n.Abrir(Pagina)
+        Assert.Contains("Venta Registrada Satisfactoriamente", n.Enviar(New Dictionary(Of String, String) From {{"CCodAut2", CodigoCentro(1, CInt(Numero), Folio)}}, "BtnFinalizarVenta"))
+        Assert.Matches("^\d+$", n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/consultar_mov.aspx?NumCentro=" & Numero & "&FolioCR=" & Folio))
     End Sub
 
     <Fact>

@@ -160,6 +160,12 @@ Public Class ConfiguracionTests
         Assert.Matches(">" & Uno & "B</td><td>IMPRESORA CAJA<", n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Uno & "B"}, {"CNumImpresora", "1"}, {"PosicionesAut", "1"}}, "BtnAceptar"))
         ' Al final: bajo Mono la alta rechazada a veces sigue tras su Redirect y deja el kiosco.
         Assert.Contains("ya esta Asignado a un Kiosco", Alta(Num + 2, Unico("KIOSCO "), "1", Iden))
+        ' Baja de Uno (un kiosco cambiado este mes no muestra la liga Eliminar de su renglón; el botón responde): su
+        ' posición 1 queda libre y la alta la ofrece otra vez.
+        n.Abrir(Lista)
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Text.RegularExpressions.Regex.Replace(Fila, "ctl\d+$", "ctl00")}})
+        Assert.DoesNotContain(">" & Uno & "B<", n.Html)
+        Assert.Contains("<option value=""1"">POSICION 1</option>", n.Enviar(New Dictionary(Of String, String), "BtnAlta"))
     End Sub
 
     <Fact>

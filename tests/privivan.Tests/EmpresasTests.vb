@@ -73,8 +73,10 @@ Public Class EmpresasTests
         Assert.Matches("<td>\d+</td><td>1</td><td>" & Sig, n.Html)
     End Sub
 
+    ' Corte de saldo a un saldo deseado mayor que el de la empresa: lo por facturar hasta la fecha queda en cero y el
+    ' saldo nuevo (un minuto después) queda como cargo.
     <Fact>
-    Public Sub CorteDeSaldoDejaEnCeroLoPorFacturar()
+    Public Sub CorteDeSaldoDejaLoPorFacturarEnElSaldoDeseado()
         Dim n = Navegador.Administrador(), Sig = Siglas()
         Alta(n, Sig, "2")
         Elegir(n, 13, Sig)
@@ -84,8 +86,23 @@ Public Class EmpresasTests
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosEmpresa$ctl02$ctl00"}})
         n.Enviar(New Dictionary(Of String, String) From {{"CHoraHasta", "2359"}}, "BtnActualizar")
         Assert.Contains("<span id=""lblSaldoPorFacturar"">300.00<", n.Html)
-        n.Enviar(New Dictionary(Of String, String) From {{"txtSaldoDeseado", "0"}}, "btnAjustarSaldoPorFacturar")
+        n.Enviar(New Dictionary(Of String, String) From {{"txtSaldoDeseado", "500"}}, "btnAjustarSaldoPorFacturar")
         Assert.Contains("<span id=""lblSaldoPorFacturar"">0.00<", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"CFechaHasta", Now.AddDays(2).ToString("dd/MM/yyyy")}, {"CHoraHasta", "2359"}}, "BtnActualizar")
+        Assert.Contains("<span id=""lblSaldoPorFacturar"">500.00<", n.Html)
+    End Sub
+
+    ' Importar empresas: unas siglas de 10 letras que ya existen se cambian por otras que caben en 10.
+    <Fact>
+    Public Sub ImportarEmpresaConSiglasQueYaExisten()
+        Dim n = Navegador.Administrador(), Sig = Siglas() & "XY"
+        Alta(n, Sig)
+        n.Abrir("/privivan/gasolinera/administracion/importarempresas/importar_empresas.aspx")
+        n.Enviar(New Dictionary(Of String, String), "BtnSiguiente", "empresas.txt", """IMPORTADA " & Sig & """,""" & Sig & """,""Calle 1"",""Centro"",""Merida"",""1"",""97000"",""9991"",""0"",""RI" & Sig & """,""2""")
+        Assert.Contains("Se Importaron 1 de 1 empresas", n.Enviar(New Dictionary(Of String, String), "BtnFinalizar"))
+        n.Abrir("/privivan/empresas/listar_empresas.aspx?opcion=15")
+        n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Sig.Substring(0, 9) & "1"}}, "BtnBuscar")
+        Assert.Contains("IMPORTADA " & Sig, n.Html)
     End Sub
 
 End Class

@@ -7,14 +7,11 @@ Public Class FacturasTests
 
     Private Const Configuracion As String = "/privivan/facturacion/series/series_facturas_configuracion.aspx"
 
-    ' Da de alta una serie (la página la guarda como electrónica) y la deja como no electrónica
-    ' modificándola (sin facturación electrónica activada la lista de la fila sólo tiene NO); regresa su número.
+    ' Da de alta una serie (sin facturación electrónica activada la lista Electronica sólo tiene NO: no electrónica,
+    ' la que ofrecen las páginas de facturas); regresa su número.
     Friend Shared Function AltaSerie(ByVal n As Navegador, ByVal Serie As String, ByVal Folio As Integer) As String
         n.Abrir(Configuracion)
         n.Enviar(New Dictionary(Of String, String) From {{"CSerieNueva", Serie}, {"CSerieBF", "F" & Serie}, {"CNumFacturaNueva", Folio.ToString}}, "BtnAlta")
-        Dim Fila = Regex.Match(n.Html, "<tr[^>]*>(?:(?!</tr>).)*>" & Serie & "<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosSeries\$ctl\d+)\$ctl00", RegexOptions.Singleline)
-        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila.Groups(1).Value & "$ctl00"}})
-        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Fila.Groups(1).Value & "$ctl00"}})
         Return Regex.Match(n.Abrir("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx"), "<option value=""(\d+)"">" & Serie & "\s").Groups(1).Value
     End Function
 
@@ -38,7 +35,7 @@ Public Class FacturasTests
         n.Abrir(Configuracion)
         n.Enviar(New Dictionary(Of String, String) From {{"CSerieNueva", A}, {"CSerieBF", "FA"}, {"CNumFacturaNueva", "100"}}, "BtnAlta")
         n.Enviar(New Dictionary(Of String, String) From {{"CSerieNueva", B}, {"CSerieBF", "FB"}, {"CNumFacturaNueva", "500"}}, "BtnAlta")
-        Assert.Matches(">" & A & "</span></td><td><span[^>]*>100</span></td><td><span[^>]*>SI (&#39;|')FA(&#39;|') BUZONFISCAL<", n.Html)
+        Assert.Matches(">" & A & "</span></td><td><span[^>]*>100</span></td><td><span[^>]*>NO<", n.Html)
         Dim FilaB = Regex.Match(n.Html, ">" & B & "<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosSeries\$ctl\d+)\$ctl00", RegexOptions.Singleline).Groups(1).Value
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", FilaB & "$ctl00"}})
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", FilaB & "$ctl00"}, {FilaB & "$CNumFacturaSerie", "650"}})

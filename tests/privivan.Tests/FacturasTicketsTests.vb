@@ -8,7 +8,7 @@ Public Class FacturasTicketsTests
 
     ' Una empresa del tipo dado con razón social "<Clave> EMPRESA"; la caja la escoge en la selección de empresas de
     ' la opción del menú y abre su factura. Regresa el número de la empresa.
-    Private Shared Function FacturarEmpresa(ByVal n As Navegador, ByVal Caja As Navegador, ByVal Clave As String, ByVal Tipo As String, ByVal Opcion As String) As String
+    Friend Shared Function FacturarEmpresa(ByVal n As Navegador, ByVal Caja As Navegador, ByVal Clave As String, ByVal Tipo As String, ByVal Opcion As String) As String
         n.Abrir("/privivan/empresas/alta_empresa.aspx")
         n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", Clave & " EMPRESA"}, {"CSiglas", Clave}, {"CEstado", "14"},
                                                          {"CRFC", "AAA" & New Random().Next(100000, 999999).ToString}, {"CTipoEmpresa", Tipo}}, "BtnAceptar")
@@ -20,7 +20,7 @@ Public Class FacturasTicketsTests
     End Function
 
     ' Crea e imprime Cantidad vales del producto de vale 11 (quedan en almacén) y regresa el primero.
-    Private Shared Function CrearVales(ByVal n As Navegador, ByVal Cantidad As Integer) As Integer
+    Friend Shared Function CrearVales(ByVal n As Navegador, ByVal Cantidad As Integer) As Integer
         n.Abrir("/privivan/vales/crear_vales.aspx")
         Dim Inicial = CInt(Regex.Match(n.Html, "value=""(\d+)"" name=""CValeInicial""").Groups(1).Value)
         n.Enviar(New Dictionary(Of String, String) From {{"CCantidad", Cantidad.ToString}, {"CValeFinal", (Inicial + Cantidad - 1).ToString}}, "BtnAceptar")
@@ -28,13 +28,13 @@ Public Class FacturasTicketsTests
     End Function
 
     ' Da de alta un combustible con su precio.
-    Private Shared Sub AltaCombustible(ByVal n As Navegador, ByVal Descripcion As String, ByVal Precio As String)
+    Friend Shared Sub AltaCombustible(ByVal n As Navegador, ByVal Descripcion As String, ByVal Precio As String)
         n.Abrir("/privivan/gasolinera/administracion/productos/alta_producto.aspx")
         n.Enviar(New Dictionary(Of String, String) From {{"CCodigo", Descripcion}, {"CPrecio", Precio}, {"CDescripcion", Descripcion}, {"CUnidad", "LTS"}, {"CTipo", "1"}}, "BtnAceptar")
     End Sub
 
     ' Agrega un renglón de vales (del primero al último) a la factura de vales.
-    Private Shared Sub AgregarVales(ByVal Caja As Navegador, ByVal Inicial As Integer, ByVal Final As Integer)
+    Friend Shared Sub AgregarVales(ByVal Caja As Navegador, ByVal Inicial As Integer, ByVal Final As Integer)
         Dim Fila = Regex.Match(Caja.Html, "name=""(DatosFactura\$ctl\d+)\$CCantidad""").Groups(1).Value
         Caja.Enviar(New Dictionary(Of String, String) From {{Fila & "$CCantidad", (Final - Inicial + 1).ToString}, {Fila & "$CValeInicial", Inicial.ToString},
                                                             {Fila & "$CValeFinal", Final.ToString}}, Fila & "$BtnAgregar")

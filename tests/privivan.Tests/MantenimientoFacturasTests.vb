@@ -178,6 +178,26 @@ Public Class MantenimientoFacturasTests
         Assert.Contains("Factura cancelada o no encontrada", Uri.UnescapeDataString(c.Url))
     End Sub
 
+    ' Factura de vales a crédito (tipo 6, de factura_vales): Cancelar del combo de la lista la manda a
+    ' Cancelar_Factura_Vales, como la de contado (5); Cancelar y liberar sus ventas (Cancelar_Factura) la cancela.
+    <Fact>
+    Public Sub CancelacionDeFacturaDeValesACredito()
+        Dim n = Navegador.Administrador(), A = FacturasTests.Unica()
+        Dim Serie = FacturasTests.AltaSerie(n, A, 1), Caja = FacturasTests.EstacionConSeries(n, Serie, Serie)
+        Dim Vale = FacturasTicketsTests.CrearVales(n, 1)
+        FacturasTicketsTests.AltaCombustible(n, A, "20")
+        FacturasTicketsTests.FacturarEmpresa(n, Caja, A, "2", "9")
+        FacturasTicketsTests.AgregarVales(Caja, Vale, Vale)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CMonto", "0"}, {"CProductoX", Regex.Match(Caja.Html, "value=""([^""]*)"">" & A & "<").Groups(1).Value}}, "BtnRealizarFactura")
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CNumDepto", Regex.Match(Caja.Html, "value=""(\d+)"">General<").Groups(1).Value}}, "BtnRealizarFactura")
+        Dim q = Liga(Caja, 1)
+        Assert.Contains("&tipofactura=6&", q)
+        Assert.Contains("TipoFactura == 6) { location.href = r + 'Cancelar_Factura_Vales.aspx?'", Caja.Html)
+        Caja.Abrir(Ruta & "Cancelar_Factura.aspx?desmarcar=1&" & q)
+        Liga(Caja, 1)
+        Assert.Matches("combo\(this,1,[^""]*"">\s*<option value=""-1"">[^<]*</option>\s*<option value=""89"">Consultar</option>\s*</select>", Caja.Html)
+    End Sub
+
     ' Reimpresión de un rango de la serie (menú ReImpresion Facturas): tal cual, y con folio nuevo (las originales
     ' quedan canceladas y en rojo al buscarlas otra vez).
     <Fact>

@@ -40,6 +40,22 @@ Public Class MovimientosEmpresaTests
         Assert.DoesNotContain(">FLOCHP<", n.Abrir(Pagina))
     End Sub
 
+    ' Una empresa importada de un archivo de departamento (importar_deptos2) con un vehículo de chip que nunca vendió:
+    ' su chip se libera.
+    <Fact>
+    Public Sub LiberarChipQueNuncaVendio()
+        Dim n = Navegador.Administrador(), Sig = Siglas(), Chip = "65" & New Random().Next(10000000, 99999999).ToString & "000001"
+        n.Abrir("/privivan/gasolinera/administracion/centrosradec/importar_deptos2.aspx")
+        n.Enviar(New Dictionary(Of String, String), "BtnSiguiente", "depto.txt", "RAZONSOCIAL:Empresa " & Sig & vbCrLf & "SIGLAS:" & Sig & vbCrLf & "RFC:R" & Sig & vbCrLf &
+                 "CODIGOPOSTAL:0" & vbCrLf & "CREDITOMAXIMO:0" & vbCrLf & "DIASCREDITOFACT:0" & vbCrLf & "NUMFACTVENCIDAS:0" & vbCrLf & "Conductores" & vbCrLf & "Vehiculos" & vbCrLf &
+                 Chip & ",0,General,Camion " & Sig & ",P" & Sig & ",100,1000,1,0,0,0,31/12/2030,0,0,1111111111111111111111111111111,1111111,111111111111111111111111,1" & vbCrLf)
+        Assert.Contains("Vehiculos Importados: 1 de 1", n.Enviar(New Dictionary(Of String, String), "BtnFinalizar"))
+        Dim Pagina = "/privivan/gasolinera/configuracion/identificadores/liberar_chipst.aspx"
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Abrir(Pagina), "DatosEmpresa", ">" & Sig & "<")}})
+        Assert.Contains("PROCESO REALIZADO CORRECTAMENTE", n.Html)
+        Assert.DoesNotContain(">" & Sig & "<", n.Abrir(Pagina))
+    End Sub
+
     <Fact>
     Public Sub MarcarYDesmarcarMovimientoFacturado()
         Dim n = Navegador.Administrador(), Sig = Siglas()

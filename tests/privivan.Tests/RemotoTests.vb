@@ -65,6 +65,8 @@ Public Class RemotoTests
         Assert.Contains(">TRANSPORTES REMOTO SA<", n.Html)
         Assert.Contains(">R16-001<", n.Html)
         Assert.Contains(">R16-002<", n.Html)
+        ' Un periodo sin ventas (su suma es nula) da el estado en ceros, no la página de error.
+        Assert.Contains(">TRANSPORTES REMOTO SA<", n.Abrir("/privivan/remoto/reportesremoto/reportesremoto/Reporte_Rapido_Remoto.aspx?FechaInicial=01/01/2000&FechaFinal=31/12/2000&Detallado=0&NumEs=1&NumEmpresa=1600&TipoReporte=12"))
         n.Abrir("/privivan/remoto/reportesremoto/reportesremoto/Reporte_Rapido_Remoto.aspx?FechaInicial=01/01/2024&FechaFinal=31/12/2024&Detallado=0&NumEs=1&NumEmpresa=99999&TipoReporte=12")
         Assert.Contains("err=160", n.Url)
     End Sub

@@ -75,6 +75,17 @@ Public Class ReportesTests
         Assert.Equal(2, Regex.Matches(n.Abrir(Pagina), ">Cargos por Empresa\s*</td>").Count)
     End Sub
 
+    ' Las líneas del menú de configuración (aI(...)) de sincronizar y del reporte SQL nuevo corren como guion, no se ven como texto.
+    <Fact>
+    Public Sub MenuDeConfiguracionDeSincronizarYDelReporteSQL()
+        Dim n = Navegador.Administrador()
+        For Each Pagina In {"sincronziar_reportes_bd.aspx", "nuevo_reporte_SQL.aspx"}
+            Dim Html = n.Abrir(Personalizados & Pagina)
+            Assert.Contains("aI(""showmenu=Centros Selvoto;text=Centros Selvoto;"");", Html)
+            Assert.DoesNotContain("aI(", Regex.Replace(Html, "<script[^>]*>.*?</script>", "", RegexOptions.Singleline))
+        Next
+    End Sub
+
     ' Formato de archivo de texto (el sembrado): se cambian su nombre y sus columnas (las opciones elegidas de la lista).
     <Fact>
     Public Sub FormatoDeTextoGuardaNombreYColumnas()
@@ -111,6 +122,15 @@ Public Class ReportesTests
         EmpresaConCargo(n, "150") : EmpresaConCargo(n, "70")
         Assert.True(Total() - Antes >= 220)
         Assert.Contains("Relacion_Creditos.rpt", n.Abrir("/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoReporte=5&FechaHasta=" & Hoy))
+    End Sub
+
+    ' Ventas por empresas en archivo de texto: la página escribe MovimientosGasolinera.txt (con el FileSystemObject del
+    ' programa) y lo pasa a su programa de archivos.
+    <Fact>
+    Public Sub ReporteDeGasolineraEnArchivoDeTexto()
+        Dim n = Navegador.Administrador(), Hoy = Date.Today.ToString("dd/MM/yyyy")
+        Assert.Contains("wfm.dll/Archivo?archivo=", n.Abrir("/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoReporte=0&Archivo=1&FechaInicial=" & Hoy & "&FechaFinal=" & Hoy & "%2023:59"))
+        Assert.Contains("Fecha              ,Folio  ,Vehiculo", n.Abrir("/privivan/temporales/MovimientosGasolinera.txt"))
     End Sub
 
     ' Reportes de empresa: el de cargos pasa sus totales al reporte; el de movimientos para Excel los muestra en la página.

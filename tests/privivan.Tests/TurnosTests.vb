@@ -34,6 +34,8 @@ Public Class TurnosTests
         Dim n = Navegador.Administrador()
         Dim D1 = Alta(n, "4000000000000011", "JUAN PEREZ"), D2 = Alta(n, "4000000000000012", "LUIS GOMEZ")
         Assert.Contains("los despachadores seleccionados", Iniciar(n, D1 & "," & D2))
+        ' En turno (EstadoOper 1): la venta manual de contado los ofrece.
+        Assert.Matches("value=""" & D1 & """>JUAN<(.|\n)*value=""" & D2 & """>LUIS<", n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_contado.aspx"))
         n.Abrir(Corte & "listar_cortes_turno.aspx?DespAut=" & D1 & "," & D2)
         Assert.Matches("<td>JUAN PEREZ</td><td>JUAN</td><td>[^<]*</td><td>\$0\.00</td><td>\d{4}-\d\d-\d\d [\d:]+</td><td>\d+</td>", n.Html)
         ' Corte de uno con su dinero entregado; el otro con "Recibir" de la lista.
