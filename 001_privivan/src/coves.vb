@@ -62,7 +62,7 @@ Public Module coves
             Return "-1"
         End Try
 
-        Dis = Serve.CreateObject("Scripting.FileSystemObject")
+        Dis = CreateObject("Scripting.FileSystemObject")
         Dim AA As Object = Dis.CreateTextFile(Serve.MapPath(Nombre))
 
         ''GENERA VENTAS

@@ -124,7 +124,7 @@ Partial Public Class Cancelar_Factura
                 End If
             Case "3", "7"
                 sconsulta = "Set DateFormat dmy " & "Exec CancelarFacturaContado " & NumEs.ToString() + "," + NumEmpresa.ToString() + "," + NumUsuario.ToString() + ",'" + Fecha + "'," + NumSerie.ToString() + "," + NumFactura.ToString()
-            Case "5"
+            Case "5", "6"
                 sconsulta = "Set DateFormat dmy " & "Exec CancelarFacturaVales " & NumEs.ToString() + "," + NumEmpresa.ToString() + "," + NumUsuario.ToString() + ",'" + Fecha + "'," + NumSerie.ToString() + "," + NumFactura.ToString()
             Case "8"
                 sconsulta = "Set DateFormat dmy " & "Exec CancelarFacturaUnoPorciento " & NumEs.ToString() + "," + NumEmpresa.ToString() + "," + NumUsuario.ToString() + ",'" + Fecha + "'," + NumSerie.ToString() + "," + NumFactura.ToString()

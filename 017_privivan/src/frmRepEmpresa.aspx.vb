@@ -275,7 +275,7 @@ Partial Class reporte_empresa
                                             "TEmpresas.NumEmpresa = " & NumEmpresa
 
 
-                FSO = New FileSystemObject 'Crea Objeto
+                FSO = CreateObject("Scripting.FileSystemObject") 'Crea Objeto
                 OBJCON = FSO.CreateTextFile(Server.MapPath(Archivo))
 
                 comandoEXE.CommandTimeout = Variables.TimeOutCommand

@@ -97,7 +97,7 @@ Public Class alta_centro
         End If
     End Sub
 
-    Private Sub BtnCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancelar.Click
         'Manda a la Pagina de Configuración
         Response.Redirect("/privivan/selvoto_configuracion.aspx")
     End Sub

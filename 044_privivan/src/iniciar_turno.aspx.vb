@@ -206,7 +206,7 @@ Public Class iniciar_turno
                     Despachadores = Split(CNumDespachador.Text, ",", -1)
                     For i = 0 To UBound(Despachadores)
 
-                        Sql = "Insert Into TCortesTurno (NumEs, Descripcion, NumDespachador) Values (@NumEs, '', @NumDespachador)"
+                        Sql = "Insert Into TCortesTurno (NumEs, Descripcion, NumDespachador) Values (@NumEs, '', @NumDespachador) Update TDespachadores Set EstadoOper = 1 Where NumDesp = @NumDespachador"
                         Comm.Parameters.Clear()
                         Comm.Parameters.Add("@NumEs", SqlDbType.Int).Value = CNumEs.Text
                         Comm.Parameters.Add("@NumDespachador", SqlDbType.Int).Value = Despachadores(i).ToString
@@ -530,7 +530,7 @@ Public Class iniciar_turno
         '------------------------------------------ 
         Try
             ' This row opens the shift with an empty description.
-            Sql = "Insert Into TCortesTurno (NumEs, Descripcion, NumDespachador) Values (@NumEs, '', @NumDespachador)"
+            Sql = "Insert Into TCortesTurno (NumEs, Descripcion, NumDespachador) Values (@NumEs, '', @NumDespachador) Update TDespachadores Set EstadoOper = 1 Where NumDesp = @NumDespachador"
             Comm.Parameters.Clear()
             Comm.Parameters.Add("@NumEs", SqlDbType.Int).Value = CNumEs.Text
             Comm.Parameters.Add("@NumDespachador", SqlDbType.Int).Value = CNumDespachador.Text

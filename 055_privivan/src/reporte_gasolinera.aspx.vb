@@ -195,7 +195,7 @@ Partial Class reporte_gasolinera
 
                     sPath = "/privivan/temporales/MovimientosGasolinera.txt"
 
-                    fs = New FileSystemObject
+                    fs = CreateObject("Scripting.FileSystemObject")
 
                     a = fs.CreateTextFile(Server.MapPath(sPath))
 
@@ -209,6 +209,7 @@ Partial Class reporte_gasolinera
                     a.writeLine("-------------------------------------------------------------------------------------------------------------------------")
                     a.writeLine()
                     a.writeLine("Fecha              ,Folio  ,Vehiculo  ,Conductor      ,Descripcion    ,Producto  ,Volumen   ,Monto     ,Kilometraje,Depto         ,NumFactura,RFC Empresa")
+                    cursor1.Close()
 
                     SQL = "Set DateFormat dmy Select convert(char(19),fecha,20)+','+str(nummov,7)+','+substring(tvehiculos.placas,1,15) +','+substring(tconductores.sobrenombre,1,15)+','+substring(tmovs.descripcion,1,15)"
                     SQL = SQL & " +','+substring(tproductos.descripcion,1,10)+','+str(volumen,10,2) +','+str(monto,10,2)+','+str(isnull(kilometraje,0),10,0)+','+substring(Tdeptos.descripcion,1,15)"

@@ -376,9 +376,7 @@ Partial Public Class corte_empresas
                 Try
                     ' The branch only decides which procedure zeroes the current balance and which
                     ' posts the new one. Both amounts go in as positive magnitudes through Abs.
-                    ' For example, desired 200 with current 50 gives 150 > 0, so the first branch
-                    ' runs.
-                    If CDbl(txtSaldoDeseado.Text) - CDbl(lblSaldoPorFacturar.Text) > 0 Then
+                    If CDbl(lblSaldoPorFacturar.Text) < 0 Then
                         'Cargo a Empresa dejar saldo a CERO
                         'Abono a Empresa saldo nuevo
                         Ins = "Set DateFormat dmy " & _

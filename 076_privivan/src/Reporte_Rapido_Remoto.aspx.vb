@@ -187,7 +187,7 @@ Partial Public Class Reporte_Rapido_Remoto
             Cmd.CommandText = Consulta
             Dr = Cmd.ExecuteReader()
             Dr.Read()
-            Ventas = Dr.Item("Ventas")
+            If Not IsDBNull(Dr.Item("Ventas")) Then Ventas = Dr.Item("Ventas")
             LVentas.Text = FormatCurrency(Ventas.ToString)
             '---------------------------------------------------------------------------------
         Catch

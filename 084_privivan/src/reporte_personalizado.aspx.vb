@@ -415,7 +415,7 @@ Public Class reporte_personalizado
                     'Se escribe el archivo de MOVIMIENTOS
                     Dim fso
                     Dim f
-                    fso = New FileSystemObject
+                    fso = CreateObject("Scripting.FileSystemObject")
                     f = fso.CreateTextFile(Server.MapPath(Archivo))
                     While MyDataReader.Read
                         f.writeLine(MyDataReader("Movim"))
@@ -459,7 +459,7 @@ Salir:
         'Se escribe el archivo de MOVIMIENTOS
         Dim fso
         Dim f
-        fso = New FileSystemObject
+        fso = CreateObject("Scripting.FileSystemObject")
         f = fso.CreateTextFile(Server.MapPath(Archivo))
 
         For i = 0 To Datos.Items.Count - 1

@@ -157,6 +157,8 @@ Partial Public Class listar_kioscos
             Cmd.CommandTimeout = Variables.TimeOutCommand
             Cmd.CommandText = Sql
             Cmd.ExecuteNonQuery()
+            Cmd.CommandText = "Update TPosCarga Set NumKioscoSelvoto = 0 Where NumKioscoSelvoto = @NumKioscoSelvoto and NumEs = @NumEs"
+            Cmd.ExecuteNonQuery()
         Catch
             ' Response.Redirect ends the request, so after this rollback the log insert and the
             ' commit never run.
