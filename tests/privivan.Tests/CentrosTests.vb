@@ -237,6 +237,10 @@ Public Class CentrosTests
         n.Abrir(Pagina)
         Assert.Contains("Venta Registrada Satisfactoriamente", n.Enviar(New Dictionary(Of String, String) From {{"CCodAut2", CodigoCentro(1, CInt(Numero), Folio)}}, "BtnFinalizarVenta"))
         Assert.Matches("^\d+$", n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/consultar_mov.aspx?NumCentro=" & Numero & "&FolioCR=" & Folio))
+        ' El mismo folio otra vez: la página de error 1306.
+        n.Abrir(Pagina)
+        n.Enviar(New Dictionary(Of String, String) From {{"CCodAut2", CodigoCentro(1, CInt(Numero), Folio)}}, "BtnFinalizarVenta")
+        Assert.Contains("err=1306", n.Url)
     End Sub
 
     <Fact>
