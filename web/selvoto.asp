@@ -10,6 +10,14 @@
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=1100&error=" + Codificar.QuitarCambioDeLinea(Err.Description))
         End Try
+        ' Una respuesta de ObtenerIdentificador que no es el identificador de un usuario (firma que no corresponde,
+        ' terminal antigua, identificador sin usuario) se muestra como en selvoto_configuracion: error 1200.
+        Dim Usuario As New System.Data.SqlClient.SqlCommand("Select SobreNombre From TUsuarios Where Identificador=@Identificador", New System.Data.SqlClient.SqlConnection(Application("Conexion")))
+        Usuario.Parameters.AddWithValue("@Identificador", If(CStr(Session("idenvalidar")), ""))
+        Usuario.Connection.Open()
+        Dim SobreNombre As Object = Usuario.ExecuteScalar()
+        Usuario.Connection.Close()
+        If SobreNombre Is Nothing Then Response.Redirect(Application("PaginaError") + "?back=0&err=1200&error=" + Codificar.QuitarCambioDeLinea(Session("idenvalidar")))
         If Request("mensaje") = "1" Then
             LMensajes.Text = Server.HtmlEncode(Session("mensaje1") & " " & Session("mensaje2") & " " & Session("mensaje3") & " " & Session("mensaje4"))
             Session("mensaje1") = "" : Session("mensaje2") = "" : Session("mensaje3") = "" : Session("mensaje4") = ""

@@ -16,7 +16,12 @@
             If Coves.NumUsuarioCOVES > 0 Then Response.Redirect("/privivan/reportes/reportespersonalizados/reportes_personalizados.aspx?NumEs=" & Val(Request("NumEs")))
             LRespuesta.Text = Server.HtmlEncode(Coves.SobreNombre)
         End If
-        If Request("IDAdaptador") Is Nothing Then Return
+        If Request("IDAdaptador") Is Nothing Then
+            ' Las páginas vuelven aquí al guardar o al negar un permiso: una estación que ya entró sigue al
+            ' inicio, con sus menús y los mensajes que le dejaron.
+            If Session("IDSession") IsNot Nothing AndAlso Request("SobreNombre") Is Nothing Then Response.Redirect("/privivan/selvoto_operacion.aspx" & If(Request("mensaje") = "1", "?mensaje=1", ""))
+            Return
+        End If
         Dim Respuesta As String = New ClassSelvoto().IniciarSession(Application("Conexion"), Request("IDAdaptador"), Request("Identificador1"), _
                                                     Request("Identificador2"), Request("NombrePC"), Request("FechaTC"), Request("Firma"))
         If Left(Respuesta, 2) = "00" Then
