@@ -156,6 +156,8 @@ Public Class ServiciosTests
     <Fact>
     Public Sub AbrirCovesEntregaLaSesionDeLaEstacion()
         Dim n = Navegador.Administrador()
-        Assert.StartsWith("0000000000000081"" />", n.Abrir("/privivan/abrir_coves.aspx"))
+        Dim Pagina = n.Abrir("/privivan/abrir_coves.aspx")
+        Assert.Contains("<form method=""post"" action=""/coves/"">", Pagina)
+        Assert.Contains("<input type=""hidden"" name=""IDSession"" value=""0000000000000081"" />", Pagina)
     End Sub
 End Class

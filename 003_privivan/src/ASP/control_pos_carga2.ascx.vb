@@ -10,12 +10,6 @@ Namespace Global.ASP
 
         Private Shared __initialized As Boolean
 
-        Protected WithEvents lblNow As Label
-
-        Protected WithEvents btnFecha As Button
-
-        Protected WithEvents UpdatePanel1 As UpdatePanel
-
         <System.Diagnostics.DebuggerNonUserCode()>
         Public Sub New()
             MyBase.New()
