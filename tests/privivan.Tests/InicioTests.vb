@@ -1,3 +1,5 @@
+Imports System.Linq
+Imports System.Text.RegularExpressions
 Imports Xunit
 
 ' Entrada de una estación de trabajo por el programa terminal y las páginas de inicio, por HTTP contra el
@@ -27,6 +29,58 @@ Public Class InicioTests
         Dim Cliente As New System.Net.Http.HttpClient(New System.Net.Http.HttpClientHandler With {.AllowAutoRedirect = False})
         Dim Respuesta = Cliente.GetAsync(Navegador.Base & "/privivan/selvoto.aspx?SobreNombre=COVES&Clave=coves&NumEs=1").Result
         Assert.Contains("reportes_personalizados.aspx?NumEs=1", Respuesta.Headers.Location.ToString)
+    End Sub
+
+    ' Una firma que no es la de la terminal, o un identificador sin usuario: las páginas de inicio lo muestran en la
+    ' página de error (1200) con la respuesta de ObtenerIdentificador.
+    <Fact>
+    Public Sub EntradaConFirmaAjenaOIdentificadorSinUsuarioVaAlError1200()
+        Dim n As New Navegador
+        n.Abrir(Regex.Replace(Navegador.Entrada("0000000000000081", "1000000000000001", "PC1"), "Firma=\w+", "Firma=ABCD"))
+        Assert.Contains("/privivan/comunes/error.aspx?back=0&err=1200", n.Url)
+        Assert.Contains("04 NECESITA ENTRAR A EL SISTEMA POR MEDIO DE EL PROGRAMA TERMINAL VELLARO", n.Html)
+        n = New Navegador
+        n.Abrir(Navegador.Entrada("0000000000000081", "1000000000000099", "PC1"))
+        Assert.Contains("err=1200&error=1000000000000099", n.Url)
+        n.Abrir("/privivan/selvoto.asp")
+        Assert.Contains("err=1200&error=1000000000000099", n.Url)
+    End Sub
+
+    ' Las páginas vuelven a /privivan/selvoto.aspx al cancelar o al negar un permiso: sigue al inicio con sus menús y
+    ' mensajes; selvoto_configuracion abre comunes/mensajes.asp con los suyos. Un usuario sin las opciones 69 ni 91.
+    <Fact>
+    Public Sub PermisoNegadoVuelveAlInicioConSusMensajes()
+        Dim n = Navegador.Administrador()
+        n.Abrir("/privivan/gasolinera/administracion/productos/compras_productos.aspx")
+        n.Enviar(New Dictionary(Of String, String), "BtnCancelar")
+        Assert.EndsWith("/privivan/selvoto_operacion.aspx", n.Url)
+        Assert.Contains("aI(""", n.Html)
+        n.Abrir("/privivan/usuarios/alta_usuario.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"CIdentificador", "3230000000000001"}, {"CNombre", "INES SIN PRODUCTOS"}, {"CSobreNombre", "INES"},
+                 {"CDias", "5"}, {"CHoras", "0130"}, {"CClave", "x"}, {"OpcionesAut", "44"}, {"ProductosAut", "1"}}, "BtnAceptar")
+        Dim u As New Navegador
+        u.Abrir(Navegador.Entrada("0000000000000081", "3230000000000001", "PC1"))
+        u.Abrir("/privivan/gasolinera/administracion/productos/consulta_productos.aspx")
+        Assert.EndsWith("/privivan/selvoto_operacion.aspx?mensaje=1", u.Url)
+        Assert.Contains("Privilegio Denegado: Consulta de Producto", u.Html)
+        Assert.Contains("aI(""", u.Html)
+        u.Abrir("/privivan/gasolinera/configuracion/zonasgasolinera/listar_zonas.aspx")
+        Dim Mensajes = u.Abrir("/privivan/comunes/mensajes.asp?" & Regex.Match(u.Html, "direccion=""([^""]*)""").Groups(1).Value)
+        Assert.Contains("<p>Usuario no tiene Privilegios</p>", Mensajes)
+        Assert.Contains("<p>Privilegio Denegado: Dispensarios</p>", Mensajes)
+    End Sub
+
+    ' Imágenes de /privivan/design/ (en blanco): la pantalla de las bombas (control_pos_carga en captura_datos_extra) y el kiosco.
+    <Fact>
+    Public Sub ImagenesDeLaPantallaDeBombasYDelKiosco()
+        Dim n = Navegador.Administrador()
+        Dim Paginas = n.Abrir("/privivan/gasolinera/operacion/capturadatosextra/captura_datos_extra.aspx") & n.Abrir("/privivan/kiosco.aspx")
+        Dim Imagenes = Regex.Matches(Paginas, "/privivan/design/[\w/.]+\.(?:gif|jpg|png|bmp)").Cast(Of Match).Select(Function(m) m.Value).Distinct.ToList
+        Assert.Contains("/privivan/design/imagenes/numeros/0G.jpg", Imagenes)
+        Assert.Contains("/privivan/design/GasPremia.gif", Imagenes)
+        For Each Imagen In Imagenes
+            Assert.StartsWith("image/", n.Cliente.GetAsync(Navegador.Base & Imagen).Result.Content.Headers.ContentType.MediaType)
+        Next
     End Sub
 
 End Class

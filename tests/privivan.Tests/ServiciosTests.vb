@@ -1,3 +1,4 @@
+Imports System.Linq
 Imports System.Net
 Imports System.Net.Http
 Imports System.Text
@@ -159,5 +160,45 @@ Public Class ServiciosTests
         Dim Pagina = n.Abrir("/privivan/abrir_coves.aspx")
         Assert.Contains("<form method=""post"" action=""/coves/"">", Pagina)
         Assert.Contains("<input type=""hidden"" name=""IDSession"" value=""0000000000000081"" />", Pagina)
+    End Sub
+
+    ' Exportar ventas de pago electrónico a un centro (opción 91): las ventas de la empresa del tipo 1 (SIGGO) pagadas
+    ' con la dependencia 1 (CENA) van a la empresa CENA del centro (stubs/centro); con el centro fuera de línea, el
+    ' error en la página. Las ventas las escribe el control de las bombas: aquí, la consola SQL.
+    <Fact>
+    Public Sub ExportarVentasDePagoElectronicoAlCentro()
+        Const Tipo = "/privivan/gasolinera/configuracion/TipoTransaccionPagoElectronico/Tipo_transaccion_pago_electronico_m.aspx?TipoTransaccion=1"
+        Dim n = Navegador.Administrador(), Sig = CentrosTests.Siglas()
+        TiposDeTransaccion(n)
+        CentrosTests.AltaCentro(n, Sig, "127.0.0.1:8735")
+        n.Abrir(Tipo)
+        Dim Empresa = Regex.Match(n.Html, "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
+        n.Enviar(Campos("__EVENTTARGET", "chkExportarMovimientos", "chkExportarMovimientos", "on", "ddNumEmpresa", Empresa, "ddTipoVenta", "0"))
+        n.Enviar(Campos("txtSiglasEmpCentro", "CENA"), "btnAlta")
+        n.Abrir(Tipo)
+        n.Enviar(Campos("__EVENTTARGET", "DatosDependencias$ctl01$ctl00"))
+        n.Enviar(Campos("__EVENTTARGET", "DatosDependencias$ctl01$ctl00", "DatosDependencias$ctl01$txtDescripcion", "CENA"))
+        UsuariosTests.Consola(n)
+        For Each Monto In {"111.50", "222.25"}
+            n.Enviar(Campos("CSQL", "Insert Into TMovs (NumEs, NumEmpresa, TipoMov, TipoVenta, Producto, Precio, Volumen, Monto, Descripcion, Fecha) Values (1, " & Empresa &
+                            ", 3, 0, 1, 20.5, 5, " & Monto & ", '1234', getdate()) Insert Into TTransaccionesPagoElectronico (TipoTransaccion, NumMov, NumDependencia, Estado) " &
+                            "Values (1, @@IDENTITY, 1, 3)", "BtnPlay.x", "1", "BtnPlay.y", "1"))
+        Next
+        n.Abrir("/privivan/gasolinera/operacion/exportarventaspagoelectronico/exportar_ventas_pago_electronico.aspx")
+        Dim Fechas = Campos("CFechaInicial", Now.AddDays(-1).ToString("dd/MM/yyyy"), "CHoraInicial", "0000", "CFechaFinal", Now.AddDays(1).ToString("dd/MM/yyyy"), "CHoraFinal", "2359")
+        Assert.Matches("id=""lblMensaje""[^>]*>[^<]+<", n.Enviar(Fechas, "BtnBuscar"))
+        Dim Centro = CentrosTests.IniciarCentro()
+        Try
+            Dim Ventas = Regex.Matches(n.Enviar(Fechas, "BtnBuscar"), "name=""(DatosTicketsExportar\$ctl\d+\$ChkExportar)""").Cast(Of Match).Select(Function(m) m.Groups(1).Value)
+            Assert.Contains(">CLIENTE A DEL CENTRO<", n.Html)
+            Assert.Equal(2, Ventas.Count)
+            n.Enviar(Ventas.ToDictionary(Function(v) v, Function(v) "on"), "btnExportar")
+        Finally
+            Centro.Kill()
+        End Try
+        Assert.Equal(2, Regex.Matches(n.Html, "ChkExportar"" disabled=""disabled""").Count)
+        UsuariosTests.Consola(n)
+        n.Enviar(Campos("CSQL", "Select Cancelado, FolioCR From TMovs Where NumEmpresa = " & Empresa, "BtnPlay.x", "1", "BtnPlay.y", "1"))
+        Assert.Equal(2, Regex.Matches(n.Html, "<td>1</td><td>[1-9]\d*</td>").Count)
     End Sub
 End Class
