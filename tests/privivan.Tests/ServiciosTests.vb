@@ -173,8 +173,8 @@ Public Class ServiciosTests
         CentrosTests.AltaCentro(n, Sig, "127.0.0.1:8735")
         n.Abrir(Tipo)
         Dim Empresa = Regex.Match(n.Html, "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
-        n.Enviar(Campos("__EVENTTARGET", "chkExportarMovimientos", "chkExportarMovimientos", "on", "ddNumEmpresa", Empresa, "ddTipoVenta", "0"))
-        n.Enviar(Campos("txtSiglasEmpCentro", "CENA"), "btnAlta")
+        n.Enviar(Campos("__EVENTTARGET", "ddNumEmpresa", "ddNumEmpresa", Empresa, "ddTipoVenta", "0"))
+        n.Enviar(Campos("chkExportarMovimientos", "on", "txtSiglasEmpCentro", "CENA"), "btnAlta")
         n.Abrir(Tipo)
         n.Enviar(Campos("__EVENTTARGET", "DatosDependencias$ctl01$ctl00"))
         n.Enviar(Campos("__EVENTTARGET", "DatosDependencias$ctl01$ctl00", "DatosDependencias$ctl01$txtDescripcion", "CENA"))
