@@ -163,11 +163,12 @@ INSERT INTO TTPago (TipoPago, Descripcion, Comentarios) VALUES (3, 'TRANSFERENCI
 INSERT INTO TTPago (TipoPago, Descripcion, Comentarios) VALUES (4, 'TARJETA', '')
 INSERT INTO TTPago (TipoPago, Descripcion, Comentarios) VALUES (99, 'OTROS', '')
 GO
-INSERT INTO TTFactura (TipoFactura, Descripcion) VALUES (1, 'CREDITO')
-INSERT INTO TTFactura (TipoFactura, Descripcion) VALUES (2, 'CONTADO')
+INSERT INTO TTFactura (TipoFactura, Descripcion) VALUES (1, 'CONTADO')
+INSERT INTO TTFactura (TipoFactura, Descripcion) VALUES (2, 'CREDITO')
 INSERT INTO TTFactura (TipoFactura, Descripcion) VALUES (3, 'VALES')
 INSERT INTO TTFactura (TipoFactura, Descripcion) VALUES (4, 'PUNTO DE VENTA')
 INSERT INTO TTFactura (TipoFactura, Descripcion) VALUES (5, 'VALES')
+INSERT INTO TTFactura (TipoFactura, Descripcion) VALUES (6, 'VALES CREDITO')
 INSERT INTO TTFactura (TipoFactura, Descripcion) VALUES (8, 'UNO POR CIENTO')
 GO
 INSERT INTO TTEstadoPC (EstadoPC, Descripcion) VALUES (0, 'SIN COMUNICACION')
@@ -210,8 +211,8 @@ INSERT INTO TTipoVenta (TipoVenta, Descripcion, TipoRegistro) VALUES (1, 'CREDIT
 GO
 SET IDENTITY_INSERT TProductos ON
 INSERT INTO TProductos (Producto, Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, Unidad) VALUES (0, '0', 'NINGUNO', 0, 0, 0, 0, 0, '')
-INSERT INTO TProductos (Producto, Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, Unidad) VALUES (1, '1', 'MAGNA', 0, 0, 1, 0, 0, 'LTS')
-INSERT INTO TProductos (Producto, Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, Unidad) VALUES (2, '2', 'PREMIUM', 0, 0, 1, 0, 0, 'LTS')
-INSERT INTO TProductos (Producto, Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, Unidad) VALUES (3, '3', 'DIESEL', 0, 0, 1, 0, 0, 'LTS')
+INSERT INTO TProductos (Producto, Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, Unidad) VALUES (1, '1', 'MAGNA', 20, 20, 1, 0, 0, 'LTS')
+INSERT INTO TProductos (Producto, Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, Unidad) VALUES (2, '2', 'PREMIUM', 22, 22, 1, 0, 0, 'LTS')
+INSERT INTO TProductos (Producto, Codigo, Descripcion, Precio, PrecioFact, Tipo, Disponibles, FolioVales, Unidad) VALUES (3, '3', 'DIESEL', 21, 21, 1, 0, 0, 'LTS')
 SET IDENTITY_INSERT TProductos OFF
 GO

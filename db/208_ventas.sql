@@ -47,14 +47,14 @@ BEGIN
   SET IDENTITY_INSERT TSeriesFact OFF
 END
 GO
--- The fuel positions come from the dispensers' controller, not from a page: two positions of station 1,
--- the second one left in the middle of a sale (EstadoActual 7) as a controller leaves it when it stops.
+-- The fuel positions come from the dispensers' controller, not from a page: two positions of station 1, both
+-- at rest (a sale left in the middle, EstadoActual 7, is what a controller leaves when it stops).
 IF NOT EXISTS (SELECT * FROM TPosCarga WHERE NumEs = 1 AND NumPosCarga = 1)
   INSERT INTO TPosCarga (NumEs, NumPosCarga, Descripcion, EstadoActual, EstadoPC, Producto, DescripcionProducto, Precio, FechaMov)
   VALUES (1, 1, 'POSICION 1', 1, 1, 1, 'MAGNA', 20, getdate())
 IF NOT EXISTS (SELECT * FROM TPosCarga WHERE NumEs = 1 AND NumPosCarga = 2)
   INSERT INTO TPosCarga (NumEs, NumPosCarga, Descripcion, EstadoActual, EstadoPC, Producto, DescripcionProducto, Precio, FechaMov)
-  VALUES (1, 2, 'POSICION 2', 7, 2, 1, 'MAGNA', 20, dateadd(minute, -30, getdate()))
+  VALUES (1, 2, 'POSICION 2', 1, 1, 1, 'MAGNA', 20, getdate())
 -- Their hose sells MAGNA (Producto1), as the cut by fuel position reads their products; they are the two
 -- sides of dispenser 1 (db/207_despachadores.sql), as despachadoresenPC lists them.
 UPDATE TPosCarga SET Producto1 = Producto, NumDispensario = 1, NumLadoDisp = NumPosCarga WHERE NumEs = 1 AND Producto1 = 0
@@ -156,6 +156,9 @@ BEGIN
           isnull(@NumCentro, 0), @TipoMov, @Producto, @Precio, @LitrosEntregados, @Cantidad, @Totalizador,
           isnull(@SaldoAnt, 0), isnull(@SaldoAnt, 0) - @Cantidad, 'VENTA FINALIZADA MANUALMENTE', getdate(), getdate())
   SET @NumMov = @@IDENTITY
+  -- The vehicle and the driver whose identifiers authorized the sale used them now (liberar_chipst reads it).
+  UPDATE TVehiculos SET FechaUltVenta = getdate() WHERE NumVehiculo = @NumVehiculo AND NumVehiculo > 0
+  UPDATE TConductores SET FechaUltVenta = getdate() WHERE NumConductor = @NumConductor AND NumConductor > 0
   UPDATE TPosCarga SET EstadoActual = 1, NumMov = @NumMov, Monto = @Cantidad, Volumen = @LitrosEntregados, FechaMov = getdate()
   WHERE NumEs = @NumEs AND NumPosCarga = @NumPosCarga
 END

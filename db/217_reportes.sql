@@ -85,10 +85,74 @@ GO
 -- Un formato de columnas (pasos 1 y 2 del asistente de columnas): sus columnas reportadas, para el paso 3
 -- (nuevo_reporte_personalizado3.aspx: cuáles se suman y por cuáles se ordena).
 INSERT INTO TFormatosReportes (NumCentroWS, Descripcion, Detallado, Procedimiento, RepGas, RPT, SQL1, SQL2, TipoOpcion, TipoReporte, UrlWS)
-VALUES (0, 'Movimientos por Empresa', 1, '', 0, '', '', '', 0, 'COLUMNAS', '')
+VALUES (0, 'Movimientos por Empresa', 1, '', 0, '', '', '', 0, 'TMovs', '')
 GO
-INSERT INTO TFormatosReportesColumnas (NumColumnaReporte, NumFormatoReporte, Tabla, Columna, Reporteada, Sumarizada, Ordenado, OrdenColumna, TipoDato)
-VALUES (1, 2, 'TEmpresas', 'Siglas', 1, 0, 1, 1, 'varchar'), (2, 2, 'TMovs', 'Fecha', 1, 0, 0, 2, 'datetime'), (3, 2, 'TMovs', 'Monto', 1, 1, 0, 3, 'money')
+-- Its table is TMovs (reporte_personalizado runs dbo.ReportePersonalizadoMovs); the date is a condition between
+-- two dates (condicion_reporte) and shows as day and time.
+INSERT INTO TFormatosReportesColumnas (NumColumnaReporte, NumFormatoReporte, Tabla, Columna, Reporteada, Sumarizada, Ordenado, OrdenColumna, TipoDato,
+                                       Condicion, TipoCondicion, FormatoDateTime)
+VALUES (1, 2, 'TEmpresas', 'Siglas', 1, 0, 1, 1, 'varchar', 0, '', ''), (2, 2, 'TMovs', 'Fecha', 1, 0, 0, 2, 'datetime', 1, 'Between', 'dd/MM/yyyy HH:mm'),
+       (3, 2, 'TMovs', 'Monto', 1, 1, 0, 3, 'money', 0, '', '')
+GO
+-- Custom column reports (reporte_personalizado.aspx, formats whose table is TMovs or TFacturas): the format's
+-- reported columns (Tabla.Columna in OrdenColumna order) of the movements / invoices of database @BD, with the
+-- rows its conditions give (Tabla.Columna TipoCondicion ValorCondicion, as condicion_reporte leaves them, dates
+-- dd/mm/yyyy) and of company @NumEmpresa when one is given, ordered by its ordered columns, go to
+-- dbo.TMovsReportes; the sums of its summed numeric columns to dbo.TMovsReportesSuma.
+CREATE PROCEDURE dbo.ReportePersonalizado @TipoReporte int, @BD varchar(100), @NumEmpresa int, @Tabla varchar(20), @Desde varchar(2000)
+AS
+BEGIN
+  DECLARE @Tbl varchar(50), @Col varchar(100), @Tipo varchar(20), @Reporteada int, @Sumarizada int, @Ordenado int,
+          @Condicion int, @TipoCondicion varchar(20), @Valor varchar(100)
+  DECLARE @Columnas varchar(4000), @Sumas varchar(4000), @Orden varchar(4000), @Where varchar(4000), @Sql varchar(8000)
+  SET @Columnas = ''
+  SET @Sumas = ''
+  SET @Orden = ''
+  SET @Where = ' WHERE 1 = 1'
+  IF @NumEmpresa > 0 SET @Where = @Where + ' AND ' + @Tabla + '.NumEmpresa = ' + ltrim(str(@NumEmpresa))
+  DECLARE Columnas CURSOR FOR
+    SELECT LTrim(RTrim(Tabla)), LTrim(RTrim(Columna)), LTrim(RTrim(TipoDato)), Reporteada, Sumarizada, Ordenado, Condicion, LTrim(RTrim(TipoCondicion)), ValorCondicion
+    FROM TFormatosReportesColumnas WHERE NumFormatoReporte = @TipoReporte ORDER BY OrdenColumna
+  OPEN Columnas
+  FETCH NEXT FROM Columnas INTO @Tbl, @Col, @Tipo, @Reporteada, @Sumarizada, @Ordenado, @Condicion, @TipoCondicion, @Valor
+  WHILE @@FETCH_STATUS = 0
+  BEGIN
+    IF @Reporteada = 1
+      SET @Columnas = @Columnas + CASE WHEN @Columnas = '' THEN '' ELSE ', ' END + @Tbl + '.' + @Col
+    IF @Reporteada = 1 AND @Sumarizada = 1 AND @Tipo IN ('int', 'smallint', 'tinyint', 'bigint', 'money', 'smallmoney', 'decimal', 'numeric', 'float', 'real')
+      SET @Sumas = @Sumas + CASE WHEN @Sumas = '' THEN '' ELSE ', ' END + @Col + ' = Sum(' + @Col + ')'
+    IF @Ordenado = 1
+      SET @Orden = @Orden + CASE WHEN @Orden = '' THEN ' ORDER BY ' ELSE ', ' END + @Tbl + '.' + @Col
+    IF @Condicion = 1 AND IsNull(@Valor, '') <> ''
+      SET @Where = @Where + ' AND ' + @Tbl + '.' + @Col + ' ' + @TipoCondicion +
+                   CASE WHEN @TipoCondicion IN ('IN', 'NOT IN') THEN ' (' + @Valor + ')' ELSE ' ''' + @Valor + '''' END
+    FETCH NEXT FROM Columnas INTO @Tbl, @Col, @Tipo, @Reporteada, @Sumarizada, @Ordenado, @Condicion, @TipoCondicion, @Valor
+  END
+  CLOSE Columnas
+  DEALLOCATE Columnas
+  IF OBJECT_ID('dbo.TMovsReportes') IS NOT NULL DROP TABLE dbo.TMovsReportes
+  IF OBJECT_ID('dbo.TMovsReportesSuma') IS NOT NULL DROP TABLE dbo.TMovsReportesSuma
+  IF IsNull(@BD, '') = '' SET @BD = db_name()
+  SET @Sql = 'SET DATEFORMAT dmy SELECT ' + @Columnas + ' INTO dbo.TMovsReportes FROM ' + Replace(@Desde, '@BD', @BD) + @Where + @Orden
+  EXEC (@Sql)
+  IF @Sumas <> ''
+  BEGIN
+    SET @Sql = 'SELECT ' + @Sumas + ' INTO dbo.TMovsReportesSuma FROM dbo.TMovsReportes'
+    EXEC (@Sql)
+  END
+END
+GO
+-- The movements, with their company, department, driver, vehicle, product, dispatcher and station.
+CREATE PROCEDURE dbo.ReportePersonalizadoMovs @TipoReporte int, @BD varchar(100), @NumEmpresa int
+AS
+EXEC dbo.ReportePersonalizado @TipoReporte, @BD, @NumEmpresa, 'TMovs',
+  '@BD.dbo.TMovs TMovs LEFT JOIN @BD.dbo.TEmpresas TEmpresas ON TEmpresas.NumEmpresa = TMovs.NumEmpresa LEFT JOIN @BD.dbo.TDeptos TDeptos ON TDeptos.NumDepto = TMovs.NumDepto LEFT JOIN @BD.dbo.TConductores TConductores ON TConductores.NumConductor = TMovs.NumConductor LEFT JOIN @BD.dbo.TVehiculos TVehiculos ON TVehiculos.NumVehiculo = TMovs.NumVehiculo LEFT JOIN @BD.dbo.TProductos TProductos ON TProductos.Producto = TMovs.Producto LEFT JOIN @BD.dbo.TDespachadores TDespachadores ON TDespachadores.NumDesp = TMovs.NumDespachador LEFT JOIN @BD.dbo.TEstaciones TEstaciones ON TEstaciones.NumEs = TMovs.NumEs'
+GO
+-- The invoices, with their company.
+CREATE PROCEDURE dbo.ReportePersonalizadoFacts @TipoReporte int, @BD varchar(100), @NumEmpresa int
+AS
+EXEC dbo.ReportePersonalizado @TipoReporte, @BD, @NumEmpresa, 'TFacturas',
+  '@BD.dbo.TFacturas TFacturas LEFT JOIN @BD.dbo.TEmpresas TEmpresas ON TEmpresas.NumEmpresa = TFacturas.NumEmpresa'
 GO
 -- Reportes especiales a Excel / texto (reporte_especial.aspx, ClassReporteEspecial): las ventas que el centro
 -- devolvió por RPVentasGeneral y que la página copió en dbo.RPVentasGeneral (Siglas, RazonSocial, TipoEmpresa,

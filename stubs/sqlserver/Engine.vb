@@ -76,8 +76,19 @@ Public Class Database
         Exec("DROP VIEW IF EXISTS sysobjects")
         Exec("CREATE VIEW sysobjects AS SELECT name COLLATE TSQL AS name, name AS id, name AS object_id, CASE type WHEN 'table' THEN 'U' ELSE 'V' END AS xtype, " &
              "CASE type WHEN 'table' THEN 'U' ELSE 'V' END AS type, 0 AS uid, NULL AS crdate FROM sqlite_master " &
-             "WHERE type IN ('table','view') AND name NOT LIKE 'sqlite%' AND name NOT LIKE '\_\_%' ESCAPE '\' AND name NOT IN ('sysobjects', 'information_schema_tables') " &
+             "WHERE type IN ('table','view') AND name NOT LIKE 'sqlite%' AND name NOT LIKE '\_\_%' ESCAPE '\' AND name NOT IN ('sysobjects', 'information_schema_tables', 'syscolumns', 'systypes') " &
              "UNION ALL SELECT name, name, name, kind, kind, 0, NULL FROM __tsql_modules")
+        ' syscolumns and systypes: each column of each table or view, with the xtype of its declared type.
+        Dim types = {"bigint", "127", "binary", "173", "bit", "104", "char", "175", "datetime", "61", "decimal", "106", "float", "62", "image", "34",
+                     "int", "56", "money", "60", "nchar", "239", "ntext", "99", "numeric", "108", "nvarchar", "231", "real", "59", "smalldatetime", "58",
+                     "smallint", "52", "smallmoney", "122", "text", "35", "tinyint", "48", "uniqueidentifier", "36", "varbinary", "165", "varchar", "167"}
+        Dim rows = Enumerable.Range(0, types.Length \ 2).Select(Function(i) "('" & types(2 * i) & "', " & types(2 * i + 1) & ")")
+        Exec("DROP VIEW IF EXISTS systypes")
+        Exec("CREATE VIEW systypes AS SELECT column1 COLLATE TSQL AS name, column2 AS xtype, column2 AS xusertype FROM (VALUES " & String.Join(", ", rows) & ")")
+        Exec("DROP VIEW IF EXISTS syscolumns")
+        Exec("CREATE VIEW syscolumns AS SELECT m.name AS id, p.name COLLATE TSQL AS name, p.cid + 1 AS colid, 1 - p.[notnull] AS isnullable, " &
+             "(SELECT xtype FROM systypes WHERE name = CASE WHEN p.type = 'INTEGER' THEN 'int' WHEN instr(p.type, '(') > 0 THEN substr(p.type, 1, instr(p.type, '(') - 1) ELSE p.type END) AS xtype " &
+             "FROM sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type IN ('table','view') AND m.name NOT LIKE 'sqlite%' AND m.name NOT LIKE '\_\_%' ESCAPE '\' AND m.name NOT IN ('sysobjects', 'information_schema_tables', 'syscolumns', 'systypes')")
         Exec("DROP VIEW IF EXISTS information_schema_tables")
         Exec("CREATE VIEW information_schema_tables AS SELECT '" & name & "' AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, name AS TABLE_NAME, " &
              "CASE type WHEN 'U' THEN 'BASE TABLE' ELSE 'VIEW' END AS TABLE_TYPE FROM sysobjects WHERE type IN ('U', 'V')")

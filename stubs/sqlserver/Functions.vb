@@ -189,6 +189,30 @@ Public Module Values
         End Select
     End Function
 
+    ''' <summary>A value stored into a column of type t by INSERT / UPDATE: text is converted as SQL Server converts it
+    ''' ('' is 0 for int and money) or refused with SQL Server's error; char(n) is padded with blanks.</summary>
+    Public Function Store(v As Object, t As SqlType) As Object
+        If TypeOf v Is String AndAlso t IsNot Nothing Then
+            Dim s = CStr(v).Trim()
+            If t.Name.Contains("money") Then
+                Dim d As Decimal
+                If s <> "" AndAlso Not Decimal.TryParse(s.TrimStart("$"c), NumberStyles.Float Or NumberStyles.AllowThousands, Inv, d) Then
+                    Throw New SqlError("Cannot convert a char value to money. The char value has incorrect syntax.", 293)
+                End If
+                v = d
+            ElseIf t.IsInteger AndAlso Not (t.Name = "bit" AndAlso (s.Equals("true", StringComparison.OrdinalIgnoreCase) OrElse s.Equals("false", StringComparison.OrdinalIgnoreCase))) Then
+                Dim n As Long
+                If s <> "" AndAlso Not Long.TryParse(s, NumberStyles.AllowLeadingSign, Inv, n) Then
+                    Throw New SqlError("Conversion failed when converting the varchar value '" & CStr(v) & "' to data type " & t.Name & ".", 245)
+                End If
+                v = n
+            ElseIf t.Name = "decimal" AndAlso s = "" Then
+                Throw New SqlError("Error converting data type varchar to numeric.", 8114)
+            End If
+        End If
+        Return Coerce(v, t)
+    End Function
+
     ''' <summary>CONVERT(type, value, style) / CAST.</summary>
     Public Function ConvertTo(target As SqlType, v As Object, style As Integer, srcType As String) As Object
         If IsNull(v) Then Return Nothing
@@ -283,6 +307,7 @@ Public Module Functions
     Public Sub Register(c As SqliteConnection)
         c.CreateCollation("TSQL", Function(a As String, b As String) Values.CollationCompare(a, b))
         c.CreateFunction("tsql_dt", Function(v As Object) Values.ToCanonicalDate(v), True)
+        c.CreateFunction("tsql_store", Function(t As String, v As Object) Values.Store(v, SqlType.Parse(t)), True)
         c.CreateFunction("tsql_getdate", Function() Values.FormatDate(DateTime.Now), False)
         c.CreateFunction("tsql_dateadd", Function(p As String, n As Object, d As Object) DateAdd(p, n, d), True)
         c.CreateFunction("tsql_datediff", Function(p As String, a As Object, b As Object) DateDiff(p, a, b), True)

@@ -150,6 +150,8 @@ Public Class SqlGen
                     End If
                     If targetTypes IsNot Nothing AndAlso parts.Count < targetTypes.Count AndAlso targetTypes(parts.Count) IsNot Nothing AndAlso targetTypes(parts.Count).IsDate Then
                         sql = "tsql_dt(" & sql & ")"
+                    ElseIf targetTypes IsNot Nothing AndAlso parts.Count < targetTypes.Count AndAlso Stored(targetTypes(parts.Count)) Then
+                        sql = "tsql_store(" & Lit(targetTypes(parts.Count).ToString()) & ", " & sql & ")"
                     End If
                     parts.Add(sql & If(name <> "", " AS " & Q(name), ""))
                     If cols IsNot Nothing Then cols.Add(New ResultColumn() With {.Name = name, .Type = t})
@@ -313,7 +315,13 @@ Public Class SqlGen
         If TypeOf e Is DefaultLiteral Then Return "NULL"
         Dim sql = Expr(e)
         If t IsNot Nothing AndAlso t.IsDate AndAlso Not TypeOf e Is NullLiteral Then Return "tsql_dt(" & sql & ")"
+        If Stored(t) AndAlso Not TypeOf e Is NullLiteral Then Return "tsql_store(" & Lit(t.ToString()) & ", " & sql & ")"
         Return sql
+    End Function
+
+    ''' <summary>Columns whose stored values are converted (numbers) or padded (char(n)) by tsql_store.</summary>
+    Public Shared Function Stored(t As SqlType) As Boolean
+        Return t IsNot Nothing AndAlso (t.IsNumeric OrElse ((t.Name = "char" OrElse t.Name = "nchar") AndAlso Not t.IsMax))
     End Function
 
     Private Function Compound(kind As AssignmentKind, target As String, value As String, t As SqlType, vt As SqlType) As String

@@ -127,6 +127,14 @@ Public Class ConfiguracionTests
         n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", Isla & "B"}}, "BtnAceptar")
         Assert.EndsWith("/listar_zonas.aspx", New Uri(n.Url).AbsolutePath)
         Assert.Contains(Isla & "B", n.Html)
+        ' Un número de zona que no es número: SQL Server no lo convierte (error 245), la página de error lo dice y
+        ' no se guarda; la lista sigue abriendo.
+        n.Enviar(New Dictionary(Of String, String), "BtnAlta")
+        n.Enviar(New Dictionary(Of String, String) From {{"CNumZonaGasolinera", "X" & Zona}, {"CDescripcion", Isla & "X"}}, "BtnAceptar")
+        Assert.Contains("/privivan/comunes/error.aspx", n.Url)
+        Assert.Contains("Conversion failed when converting", Net.WebUtility.UrlDecode(n.Url))
+        Assert.DoesNotContain(Isla & "X", n.Abrir("/privivan/gasolinera/configuracion/zonasgasolinera/listar_zonas.aspx"))
+        Assert.Contains(Isla & "B", n.Html)
     End Sub
 
     ' Un kiosco se guarda con impresora (las registra el programa de impresión de la estación: db/213), serie de
