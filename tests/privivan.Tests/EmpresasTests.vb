@@ -62,6 +62,26 @@ Public Class EmpresasTests
         Assert.Contains(">Taller<", n.Html)
     End Sub
 
+    ' Un RFC de 13 caracteres (CRFC de 9 más CRFC2, unidos por un espacio; la columna es char(18) y la modificación
+    ' lo parte en sus primeros 13 y últimos 5): guardar la empresa lo deja igual y con él y su código entra al portal,
+    ' cuyos reportes abren (la empresa nueva tiene fecha de último corte).
+    <Fact>
+    Public Sub RfcSeConservaAlModificarYLaEmpresaEntraAlPortal()
+        Dim n = Navegador.Administrador(), Sig = Siglas(), Rfc = "X" & Sig
+        Dim Codigo = Text.RegularExpressions.Regex.Match(n.Abrir("/privivan/empresas/alta_empresa.aspx"), "value=""(\d+)""[^>]*name=""CCodAccesoRem""").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", "Empresa " & Sig}, {"CSiglas", Sig},
+                 {"CRFC", Rfc}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", "2"}}, "BtnAceptar")
+        Elegir(n, 12, Sig)
+        Dim Depto = Text.RegularExpressions.Regex.Match(n.Html, "value=""(\d+)#General#").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"Deptos", Depto & "#General#0#0#"}}, "BtnAceptar")
+        Assert.Contains("listar_empresas.aspx?opcion=12", n.Url)
+        Dim Portal As New Navegador
+        Portal.Abrir("/privivan/remoto/selvoto_remoto.aspx?nada=0&Bandera=1")
+        Assert.Contains(">Empresa " & Sig & "<", Portal.Enviar(New Dictionary(Of String, String) From {{"CRFC", Rfc & " AB1"}, {"CCodAccesoRem", Codigo}}))
+        Assert.Contains(">Empresa " & Sig & "<", Portal.Abrir("/privivan/remoto/reportesremoto/reportes_remoto.aspx?nada=0"))
+        Assert.DoesNotContain("err=160", Portal.Url)
+    End Sub
+
     <Fact>
     Public Sub SuspenderYActivarEmpresa()
         Dim n = Navegador.Administrador(), Sig = Siglas()

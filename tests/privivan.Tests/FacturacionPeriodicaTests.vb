@@ -78,7 +78,7 @@ Public Class FacturacionPeriodicaTests
         VentaManualDeContado(n, "10#0", "1")
         Const Pagina = "/privivan/facturacion/factura_mensual/factura_mensual_nofacturado.aspx"
         c.Abrir(Pagina)
-        Assert.Contains(">XAXX010101000<", c.Html)
+        Assert.Matches(">XAXX010101000\s*<", c.Html)
         c.Enviar(New Dictionary(Of String, String) From {{"CFechaInicial", "01/01/2001"}, {"CFechaFinal", "02/01/2001"}}, "BtnAceptar")
         Assert.DoesNotContain(">ACEITE<", c.Html)
         c.Enviar(New Dictionary(Of String, String) From {{"CFechaInicial", Hoy}, {"CFechaFinal", Hoy}}, "BtnAceptar")
@@ -160,7 +160,7 @@ Public Class FacturacionPeriodicaTests
         Dim Liga = Regex.Match(c.Html, "id=""LSugerido""><a href='([^']+)'>([\d,.]+)<")
         Dim Monto = CDbl(Liga.Groups(2).Value)
         c.Abrir("/privivan/facturacion/factura_mensual/" & WebUtility.HtmlDecode(Liga.Groups(1).Value))
-        Assert.Contains(">XAXX010101000<", c.Html)
+        Assert.Matches(">XAXX010101000\s*<", c.Html)
         Assert.Matches("id=""DatosFactura_ctl01_LCantidad_0"">" & Regex.Escape(Math.Round(Monto / 20, 2).ToString) & "<(.|\n)*id=""DatosFactura_ctl01_LProducto_0"">PREMIUM<", c.Html)
         Assert.Matches("id=""LTotal"">\$" & Monto.ToString("#,##0.00", Globalization.CultureInfo.InvariantCulture) & "<", c.Html)
         Dim Forma = c.Html, Pagina = c.Url

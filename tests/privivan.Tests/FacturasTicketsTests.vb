@@ -67,6 +67,28 @@ Public Class FacturasTicketsTests
         Assert.Contains("No puedes hacer una Factura de Credito si la Empresa no es de Credito", Caja.Html)
     End Sub
 
+    ' Factura de vales a crédito (TipoFactura 6) de una empresa de crédito, con el combustible sembrado MAGNA y el
+    ' departamento de la empresa: su consulta en el mantenimiento de facturas muestra su tipo.
+    <Fact>
+    Public Sub FacturaDeValesACredito()
+        Dim n = Navegador.Administrador(), A = FacturasTests.Unica()
+        Dim Serie = FacturasTests.AltaSerie(n, A, 60)
+        Dim Caja = FacturasTests.EstacionConSeries(n, Serie, Serie)
+        Dim Inicial = CrearVales(n, 2)
+        FacturarEmpresa(n, Caja, A, "2", "9")
+        AgregarVales(Caja, Inicial, Inicial + 1)
+        ' A crédito (el monto no cubre el total) pide el departamento al que se cargan las ventas.
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CMonto", "0"}, {"CProductoX", Regex.Match(Caja.Html, "value=""([^""]*)"">MAGNA<").Groups(1).Value}}, "BtnRealizarFactura")
+        Assert.Contains("Seleccione un Departamento para Continuar", Caja.Html)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CNumDepto", Regex.Match(Caja.Html, "value=""(\d+)"">General<").Groups(1).Value}}, "BtnRealizarFactura")
+        Assert.True(Caja.Url.Contains("/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF="), Uri.UnescapeDataString(Caja.Url))
+        Caja.Abrir("/privivan/facturacion/mantenimiento_facturas/listar_solo_facturas.aspx")
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CFacturaInicial", "60"}, {"CFacturaFinal", "60"}}, "BtnBuscarFactura")
+        Dim m = Regex.Match(Caja.Html, "combo\(this,(\d+),(\d+),6,\d,&#39;[^&]*&#39;,(\d+),")
+        Assert.True(m.Success, "sin la factura de vales a crédito")
+        Assert.Contains("VALES CREDITO", Caja.Abrir("/privivan/facturacion/mantenimiento_facturas/factura.aspx?NumFactura=" & m.Groups(1).Value & "&NumSerie=" & m.Groups(2).Value & "&NumEmpresa=" & m.Groups(3).Value))
+    End Sub
+
     ' Escoge en la selección de empresas de la opción del menú la empresa de razón social dada y abre su factura.
     Private Shared Sub Escoger(ByVal Caja As Navegador, ByVal RazonSocial As String, ByVal Opcion As String)
         Caja.Abrir("/privivan/facturacion/listar_empresas_factura.aspx?opcion=" & Opcion)

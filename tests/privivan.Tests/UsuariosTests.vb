@@ -110,7 +110,7 @@ Public Class UsuariosTests
     End Sub
 
     ' La consola SQL: la clave del día abre la consola; Verificar deshace lo que corre, Ejecutar muestra el resultado.
-    Private Shared Function Consola(n As Navegador) As String
+    Friend Shared Function Consola(n As Navegador) As String
         n.Abrir("/privivan/comunes/sql.aspx")
         Return n.Enviar(Campos("CContrasena", "PASSWORD_PREFIX" & Now.Day & Now.Month & Now.Year))
     End Function

@@ -5,7 +5,7 @@ Imports System.Text.RegularExpressions
 Imports Xunit
 
 ' Ventas de combustible y productos y sus movimientos, por HTTP contra el programa en marcha.
-' Datos de db/: el despachador DESP1, las posiciones 1 y 2 (la 2 con una venta sin terminar) y el producto
+' Datos de db/: el despachador DESP1, las posiciones 1 y 2 (libres), el combustible MAGNA a $20 y el producto
 ' ACEITE (10, no combustible) con 1000 piezas en el exhibidor 1, que comparten las pruebas.
 Public Class VentasTests
 
@@ -39,6 +39,12 @@ Public Class VentasTests
         VenderAceite(n, "100000")
         Assert.Contains("err=913", n.Url)
         Assert.Contains("Solo hay en existencia", n.Html)
+        ' Un combustible sembrado se vende al precio del producto (MAGNA, $20 el litro).
+        n.Abrir(Contado)
+        n.Enviar(New Dictionary(Of String, String) From {{"CProducto", "1#1"}, {"CVolumen", "2"}}, "BtnAceptar")
+        Dim Folio = UltimoMovimiento(n)
+        n.Abrir("/privivan/gasolinera/consultas/movimientos/selvoto_movimiento.aspx")
+        Assert.Contains("$40.00", n.Enviar(New Dictionary(Of String, String) From {{"CBusquedaMov", Folio}}, "BtnBuscar"))
     End Sub
 
     <Fact>
@@ -66,15 +72,23 @@ Public Class VentasTests
         Assert.Contains("ya esta Cancelado", n.Html)
     End Sub
 
+    ' Una venta que el controlador deja a medias en la posición 2 (lo que escribe el controlador, por la consola SQL),
+    ' con el vehículo VEH-001 y el conductor CGENERAL de FLOVEH: se termina a mano; la posición queda libre, y el
+    ' vehículo y el conductor tienen ya venta, así que FLOVEH deja de estar entre las empresas con chips sin consumo.
     <Fact>
     Public Sub FinalizarManualmenteUnaVenta()
         Dim n = Navegador.Administrador()
+        UsuariosTests.Consola(n)
+        n.Enviar(New Dictionary(Of String, String) From {{"CSQL", "Update TPosCarga Set EstadoActual = 7, EstadoPC = 2, FechaMov = GetDate(), " &
+                 "NumEmpresa = (Select NumEmpresa From TEmpresas Where Siglas = 'FLOVEH'), NumVehiculo = (Select NumVehiculo From TVehiculos Where Placas = 'VEH-001'), " &
+                 "NumConductor = (Select NumConductor From TConductores Where SobreNombre = 'CGENERAL') Where NumEs = 1 and NumPosCarga = 2"}, {"BtnPlay.x", "1"}, {"BtnPlay.y", "1"}})
         n.Abrir("/privivan/gasolinera/operacion/manualmente/manualmente.aspx")
         Assert.Contains("POSICION 2", n.Html)
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosPosCarga$ctl02$ctl00"}, {"DatosPosCarga$ctl02$Cantidad", ""}})
         Assert.Contains("Debe Asignar una Cantidad", n.Html)
-        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosPosCarga$ctl02$ctl00"}, {"DatosPosCarga$ctl02$Cantidad", "200"}})
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosPosCarga$ctl02$ctl00"}, {"DatosPosCarga$ctl02$Cantidad", "20"}})
         Assert.DoesNotContain("POSICION 2", n.Html)
+        Assert.DoesNotContain(">FLOVEH<", n.Abrir("/privivan/gasolinera/configuracion/identificadores/liberar_chipst.aspx"))
     End Sub
 
     ' La empresa 1600 del portal (db/216_remoto.sql) entra con su RFC y su código y, desde kilometraje_remoto
