@@ -21,6 +21,8 @@ Public Class CortesPCTests
     Private Shared Function Cortar(ByVal n As Navegador, ByVal Descripcion As String) As String
         n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_contado.aspx")
         n.Enviar(Campos("CNumDespachador", "1", "CNumPosCarga", "1", "CProducto", "10#0", "CVolumen", "1"), "BtnAceptar")
+        ' El corte llega hasta el segundo en que abre su página: la venta queda en un segundo anterior.
+        Threading.Thread.Sleep(1000)
         n.Abrir(Corte & "corte_turno_pc.aspx")
         n.Enviar(Campos("PosCargas", "1", "CDescripcion", Descripcion), "BtnAplicarCorte")
         Assert.Contains("listar_despachadores_iniciar_corte_masivo_sencillo2.aspx?IrA=1", n.Url)
