@@ -59,8 +59,7 @@ Public Class InicioTests
             "gasolinera/consultas/identificadores/identificadores selvoto.asp selvoto_configuracion")
         Revisar(n, n.Abrir("/privivan/selvoto.asp"), "gasolinera/administracion/productos/listar_productos selvoto_operacion")
         Menu = n.Abrir("/privivan/selvoto_configuracion.aspx")
-        Assert.Contains("url=/privivan/gasolinera/operacion/exportarventaspagoelectronico/exportar_ventas_pago_electronico.aspx;", Menu)
-        Revisar(n, Menu, "comunes/bitacora comunes/sql conexiones comunes/subir_vellaro0 gasolinera/configuracion/estacionservicio/estacionservicio " &
+        Revisar(n, Menu, "gasolinera/operacion/exportarventaspagoelectronico/exportar_ventas_pago_electronico comunes/bitacora comunes/sql conexiones comunes/subir_vellaro0 gasolinera/configuracion/estacionservicio/estacionservicio " &
             "gasolinera/configuracion/estaciontrabajo/listar_estaciones_trabajo gasolinera/configuracion/kioscos/listar_kioscos " &
             "gasolinera/configuracion/zonasgasolinera/listar_zonas gasolinera/configuracion/vf/listar_vf gasolinera/configuracion/procesos/listar_procesos " &
             "gasolinera/configuracion/TipoTransaccionPagoElectronico/tipo_transaccion_pago_electronico gasolinera/configuracion/tipocambio/tipo_cambio " &
