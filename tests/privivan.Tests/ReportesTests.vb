@@ -150,7 +150,7 @@ Public Class ReportesTests
         Assert.Matches("Cargo</td><td>[\d.]+</td><td>150", Html)
         ' La exportación a texto (10) toma el tipo de cada campo de su formato de syscolumns / systypes; el archivo se descarga.
         Dim Archivo = Regex.Match(n.Abrir(Reporte & "10&NumFormato=1&TipoMovTexto=1"), "location='(/privivan/radecexe/wfm\.dll/Archivo\?archivo=[^']+)'").Groups(1).Value
-        Assert.Contains("150", n.Abrir(Archivo))
+        Assert.Contains(Date.Today.ToString("yyyy-MM-dd"), n.Abrir(Archivo))
         ' El formato de columnas sembrado (tabla TMovs) en la ventana que abre el portal de la empresa: sus movimientos.
         Assert.Matches(Sig & "\s*</td><td>" & Hoy & " [\d:]+</td><td>150\.0000<", n.Abrir(Personalizados & "reporte_personalizado.aspx?NumEmpresa=" & Num & "&NumEs=1&TipoReporte=2"))
     End Sub
