@@ -1103,6 +1103,8 @@ Namespace ASP
             conex.Close()
 
             Me.WriteUTF8ResourceString(__w, 2570, 2127, False)
+            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
+            __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
             If bandconsultas Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
             End If
@@ -1243,6 +1245,7 @@ Namespace ASP
             If bandcambprec Then
                 __w.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
             End If
+            __w.Write(vbCrLf & "}</script>")
             Me.WriteUTF8ResourceString(__w, 8567, 1305, False)
             Me.WriteUTF8ResourceString(__w, 9872, 929, True)
             parameterContainer.Controls(0).RenderControl(__w)

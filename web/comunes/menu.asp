@@ -9,6 +9,9 @@ function aI() {
   });
   menuOpciones.push(o);
 }
+// Los bloques with(milonic=new menuname("…")){ margin=…; style=vertStyle; … } de los menús sólo agrupan sus aI(...).
+function menuname() {}
+var vertStyle;
 window.addEventListener("load", function () {
   var d = document.getElementById("menu") || document.body.insertBefore(document.createElement("div"), document.body.firstChild);
   menuOpciones.forEach(function (o) {

@@ -785,6 +785,8 @@ Namespace ASP
             conexion.Close()
 
             Me.WriteUTF8ResourceString(escritor, 1916, 2017, True)
+            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
+            escritor.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
             If permisoConfiguracion Then
                 escritor.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)
             End If
@@ -836,6 +838,7 @@ Namespace ASP
                 ' Option 107 adds two entries at once.
                 escritor.Write(vbCrLf & "aI(""text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;"");" & vbCrLf & "aI(""text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;"");" & vbCrLf)
             End If
+            escritor.Write(vbCrLf & "</script>")
             Me.WriteUTF8ResourceString(escritor, 7403, 1140, False)
             ' This block defines the subm() function named in the form's onsubmit attribute and
             ' opens the body. The form is rendered directly after it.

@@ -665,6 +665,8 @@ Partial Public Class gasolinera_configuracion_vf_listar_vf_aspx
         ' Output order is menu order. Resource chunks and conditional aI(...) lines interleave, so
         ' a new entry must go between the right chunks to land in the right submenu.
         Me.WriteUTF8ResourceString(__w, 10253, 2017, True)
+        ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
+        __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
         If configuracion Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)
         End If
@@ -715,6 +717,7 @@ Partial Public Class gasolinera_configuracion_vf_listar_vf_aspx
             __w.Write(vbCrLf & "aI(""text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;"");" & vbCrLf & _
                 "aI(""text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;"");" & vbCrLf)
         End If
+        __w.Write(vbCrLf & "</script>")
         Me.WriteUTF8ResourceString(__w, 15740, 1140, False)
         Me.WriteUTF8ResourceString(__w, 16880, 336, True)
         ' Controls(0) is Mensaje and Controls(1) is the form, because __BuildControlTree adds

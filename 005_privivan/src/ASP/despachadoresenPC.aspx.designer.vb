@@ -971,6 +971,8 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
             strConnection.Close()
 
             Me.WriteUTF8ResourceString(__w, 3090, 2127, False)
+            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
+            __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
             If consultas Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
             End If
@@ -1104,6 +1106,7 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
             If reportesVales Then
                 __w.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
             End If
+            __w.Write(vbCrLf & "}</script>")
             Me.WriteUTF8ResourceString(__w, 9087, 1305, False)
         End If
         Me.WriteUTF8ResourceString(__w, 10392, 303, True)

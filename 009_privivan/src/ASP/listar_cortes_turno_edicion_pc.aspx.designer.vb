@@ -854,6 +854,8 @@ Public Class gasolinera_administracion_corteturno_listar_cortes_turno_edicion_pc
         conexion.Close()
 
         Me.WriteUTF8ResourceString(__w, 11347, 2127, False)
+        ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
+        __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
         If opcion129 Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
         End If
@@ -987,6 +989,7 @@ Public Class gasolinera_administracion_corteturno_listar_cortes_turno_edicion_pc
         If opcion137 Then
             __w.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
         End If
+        __w.Write(vbCrLf & "}</script>")
         Me.WriteUTF8ResourceString(__w, 17344, 1305, False)
         Me.WriteUTF8ResourceString(__w, 18649, 465, True)
         parameterContainer.Controls(0).RenderControl(__w)

@@ -691,6 +691,8 @@ Public Class vales_caducar_vales_aspx
         conexion.Close()
 
         Me.WriteUTF8ResourceString(writer, 20267, 2127, False)
+        ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
+        writer.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
         If opcion129 Then
             writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
         End If
@@ -824,6 +826,7 @@ Public Class vales_caducar_vales_aspx
         If opcion137 Then
             writer.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
         End If
+        writer.Write(vbCrLf & "}</script>")
         Me.WriteUTF8ResourceString(writer, 26264, 1305, False)
         writer.Write(vbCrLf & vbTab & vbTab & "<script>" & vbCrLf & vbTab & vbTab & "function subm()" & vbCrLf & vbTab & vbTab & "{" & vbCrLf & vbTab & vbTab & vbTab & vbCrLf & vbTab & vbTab & "}" & vbCrLf & vbTab & vbTab & "</script>" & vbCrLf & vbTab & "</head>" & vbCrLf & vbTab)
         parameterContainer.Controls(0).RenderControl(writer)

@@ -650,6 +650,8 @@ Namespace Global.ASP
             conexion.Close()
 
             Me.WriteUTF8ResourceString(__w, 1835, 2017, True)
+            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
+            __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
             If bandera91 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)
             End If
@@ -700,6 +702,7 @@ Namespace Global.ASP
                 __w.Write(vbCrLf & "aI(""text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;"");" & vbCrLf &
                     "aI(""text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;"");" & vbCrLf)
             End If
+            __w.Write(vbCrLf & "</script>")
             Me.WriteUTF8ResourceString(__w, 7322, 1140, False)
             __w.Write(vbCrLf & vbTab & vbTab & "<script>" &
                 vbCrLf & vbTab & vbTab & "function subm()" &

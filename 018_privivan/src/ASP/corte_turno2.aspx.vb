@@ -854,6 +854,8 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
         conexion.Close()
 
         Me.WriteUTF8ResourceString(__w, 18777, 2127, False)
+        ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
+        __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
         If dbMenuMONCONSULTAS Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
         End If
@@ -1009,6 +1011,7 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
         If dbMenuRVales Then
             __w.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
         End If
+        __w.Write(vbCrLf & "}</script>")
         Me.WriteUTF8ResourceString(__w, 24774, 1305, False)
         ' The form's onsubmit attribute calls subm(), so this function has to stay defined here
         ' even though its body is empty.

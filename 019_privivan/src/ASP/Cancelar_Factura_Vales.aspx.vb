@@ -1113,6 +1113,8 @@ Namespace Global.ASP
             ' Everything after this point only writes output, based on the flags and strings
             ' gathered above.
             Me.WriteUTF8ResourceString(__w, 43541, 2127, False)
+            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
+            __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
             If opcion129 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
             End If
@@ -1275,6 +1277,7 @@ Namespace Global.ASP
             If opcion137 Then
                 __w.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
             End If
+            __w.Write(vbCrLf & "}</script>")
             Me.WriteUTF8ResourceString(__w, 49538, 1305, False)
             ' subm() is the handler named in the form's onsubmit attribute. Its body is empty, so
             ' a submit is never held back by it. Renaming it here means also changing the form

@@ -195,6 +195,8 @@ Partial Public Class empresas_alta_empresa_aspx
         lector.Close()
         conexion.Close()
         Me.WriteUTF8ResourceString(__w, 9602, 2482, True)
+        ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
+        __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
         If inventario Then
             __w.Write(vbCrLf & "aI(""showmenu=Inventario;text=Inventario;"");" & vbCrLf)
         End If
@@ -290,6 +292,7 @@ Partial Public Class empresas_alta_empresa_aspx
         If suspUsuarios Then
             __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/usuarios/listar_usuarios.aspx?opcion=43;"");" & vbCrLf)
         End If
+        __w.Write(vbCrLf & "}</script>")
         Me.WriteUTF8ResourceString(__w, 12084, 1622, False)
         Me.WriteUTF8ResourceString(__w, 13706, 798, True)
         __w.Write("<script>" & vbCrLf & "//<div id=""Div1"" style=""LEFT: 5px; POSITION: absolute; TOP: 45px""><img src=""/privivan/design//SelvotoFlotillas.png"" width=""130""></div>" & vbCrLf & "</script>" & vbCrLf & "<font size=""4"">")

@@ -703,6 +703,8 @@ Public Class gasolinera_operacion_ventascombustibles_ventas_manuales_contado_asp
         Lector.Close()
         Conexion.Close()
         Me.WriteUTF8ResourceString(__w, 1434, 2127, False)
+        ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
+        __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
         If Opcion129 Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
         End If
@@ -857,6 +859,7 @@ Public Class gasolinera_operacion_ventascombustibles_ventas_manuales_contado_asp
         If Opcion137 Then
             __w.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
         End If
+        __w.Write(vbCrLf & "}</script>")
         ' This last slice starts at 7431, where the 289-byte slice at 7142 ends, and runs for 1305
         ' bytes.
         Me.WriteUTF8ResourceString(__w, 7431, 1305, False)

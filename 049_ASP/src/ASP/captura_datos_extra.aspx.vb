@@ -453,6 +453,8 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
         ' menuname(...)){" opens. A write moved across one of those boundaries lands in a
         ' different menu.
         Me.WriteUTF8ResourceString(__w, 11007, 2127, False)
+        ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
+        __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
         If P129 Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
         End If
@@ -609,6 +611,7 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
         If P137 Then
             __w.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
         End If
+        __w.Write(vbCrLf & "}</script>")
         Me.WriteUTF8ResourceString(__w, 17004, 939, False)
         ' Controls(1) of the head is the HtmlTitle, because __BuildControl__control2 adds the link
         ' first and the title second. The title is therefore rendered after the menu script.

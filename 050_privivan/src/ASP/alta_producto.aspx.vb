@@ -862,6 +862,8 @@ Namespace Global.ASP
             ' output order is the document order. Each "}" written afterward closes the menu block
             ' that was opened just before it.
             Me.WriteUTF8ResourceString(__w, 13522, 2482, True)
+            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
+            __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
             ' The Inventario entry in the top menu depends only on option 69.
             If op69 Then
                 __w.Write(vbCrLf & "aI(""showmenu=Inventario;text=Inventario;"");" & vbCrLf)
@@ -972,6 +974,7 @@ Namespace Global.ASP
             If op43 Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/usuarios/listar_usuarios.aspx?opcion=43;"");" & vbCrLf)
             End If
+            __w.Write(vbCrLf & "}</script>")
             Me.WriteUTF8ResourceString(__w, 16004, 1622, False)
             ' This defines subm(), which the form's onsubmit attribute calls. Renaming either one
             ' breaks form submission in the browser.

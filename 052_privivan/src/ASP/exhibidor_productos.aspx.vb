@@ -510,6 +510,8 @@ Namespace Global.ASP
             lector.Close()
             conexion.Close()
             Me.WriteUTF8ResourceString(__w, 24618, 2017, True)
+            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
+            __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
             If op91 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)
             End If
@@ -560,6 +562,7 @@ Namespace Global.ASP
             If op107 Then
                 __w.Write(vbCrLf & "aI(""text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;"");" & vbCrLf & "aI(""text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;"");" & vbCrLf)
             End If
+            __w.Write(vbCrLf & "</script>")
             ' False marks this slice as possibly holding non-ASCII text.
             Me.WriteUTF8ResourceString(__w, 30105, 1140, False)
             Me.WriteUTF8ResourceString(__w, 31245, 296, True)

@@ -1067,6 +1067,8 @@ Namespace Global.ASP
             ' This slice continues the menu script that sets up the main menu. The items written
             ' below are added to that open block.
             Me.WriteUTF8ResourceString(writer, 1711, 2127, False)
+            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
+            writer.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
             ' The Consultas entry appears only for code 129.
             If bccliente = True Then
                 writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
@@ -1234,6 +1236,7 @@ Namespace Global.ASP
             If bcancelacionVentas = True Then
                 writer.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
             End If
+            writer.Write(vbCrLf & "}</script>")
             ' This last slice ends the menu script and opens the page head that the next writes
             ' close.
             Me.WriteUTF8ResourceString(writer, 7708, 1305, False)

@@ -1751,6 +1751,8 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
         ' add entries to the menu that this text sets up, so they must stay between this slice and
         ' the next one.
         Me.WriteUTF8ResourceString(writer, 3854, 2017, True)
+        ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
+        writer.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
         ' Option 91 gates two top-level entries: Configuracion here and Facturacion a few lines
         ' down. Granting or revoking it changes both, and it also gates a resource block further
         ' on.
@@ -1816,6 +1818,7 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
         If opcion107 Then
             writer.Write(vbCrLf & "aI(""text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;"");" & vbCrLf & "aI(""text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;"");" & vbCrLf)
         End If
+        writer.Write(vbCrLf & "</script>")
         ' This is the last slice of the resource and is written with the ASCII-only flag False.
         ' Every earlier slice on this page passes True.
         Me.WriteUTF8ResourceString(writer, 9341, 1140, False)

@@ -172,6 +172,8 @@ Namespace Global.ASP
             ' 28804, which the form uses next. Static slices and aI calls are interleaved, so
             ' moving a write changes where it lands in the script.
             Me.WriteUTF8ResourceString(output, 22215, 2017, True)
+            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
+            output.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
             If configuracion Then
                 ' Option 91 gates both this entry and Facturacion below.
                 output.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)
@@ -225,6 +227,7 @@ Namespace Global.ASP
                 ' Option 107 adds two entries at once.
                 output.Write(vbCrLf & "aI(""text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;"");" & vbCrLf & "aI(""text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;"");" & vbCrLf)
             End If
+            output.Write(vbCrLf & "</script>")
             ' False here means this slice may contain non-ASCII characters.
             Me.WriteUTF8ResourceString(output, 27702, 1102, False)
             ' Controls(1) is the title, so it renders after the menu script.

@@ -380,6 +380,8 @@ Public Class gasolinera_configuracion_estaciontrabajo_alta_estacion_trabajo_aspx
 		rs.Close()
 		conn.Close()
 		Me.WriteUTF8ResourceString(writer, 21274, 2017, True)
+		' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
+		writer.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
 		' Est4 gates both the Configuracion and Facturacion top-level entries and the resource
 		' chunk written further down.
 		If Est4 Then
@@ -430,6 +432,7 @@ Public Class gasolinera_configuracion_estaciontrabajo_alta_estacion_trabajo_aspx
 		If Est16 Then
 			writer.Write(vbCrLf & "aI(""text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;"");" & vbCrLf & "aI(""text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;"");" & vbCrLf)
 		End If
+		writer.Write(vbCrLf & "</script>")
 		Me.WriteUTF8ResourceString(writer, 26761, 1140, False)
 		writer.Write(vbCrLf & StrDup(2, vbTab) & "<script>" & vbCrLf & StrDup(2, vbTab) & "function subm()" & vbCrLf & StrDup(2, vbTab) & "{" & vbCrLf & StrDup(3, vbTab) & vbCrLf & StrDup(2, vbTab) & "}" & vbCrLf & StrDup(2, vbTab) & "</script>" & vbCrLf & vbTab & "</head>" & vbCrLf & vbTab & "<body>" & vbCrLf & StrDup(2, vbTab))
 		writer.Write("<script>" & vbCrLf & "//<div id=""Div1"" style=""LEFT: 5px; POSITION: absolute; TOP: 45px""><img src=""/privivan/design//SelvotoFlotillas.png"" width=""130""></div>" & vbCrLf & "</script>" & vbCrLf & "<font size=""4"">")

@@ -641,6 +641,8 @@ Namespace Global.ASP
             ' If block must stay between the same two slices, because the order of the calls sets
             ' the order of the menu items.
             Me.WriteUTF8ResourceString(__w, 16478, 2017, True)
+            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
+            __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
             If permisoConfiguracion Then
                 ' Configuracion and Facturacion at the top level both depend on permission 91.
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)
@@ -693,6 +695,7 @@ Namespace Global.ASP
             If permisoAjusteSaldo Then
                 __w.Write(vbCrLf & "aI(""text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;"");" & vbCrLf & "aI(""text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;"");" & vbCrLf)
             End If
+            __w.Write(vbCrLf & "</script>")
             ' The final argument differs here. This slice is not limited to ASCII, so it is
             ' written as UTF-8 bytes.
             Me.WriteUTF8ResourceString(__w, 21965, 1140, False)

@@ -505,6 +505,8 @@ Public Class gasolinera_configuracion_zonasgasolinera_alta_zona_gasolinera_aspx
         valida.Close()
         Conexion.Close()
         Me.WriteUTF8ResourceString(__w, 24539, 2017, True)
+        ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
+        __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
         If BFacturacionGasolinera Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)
         End If
@@ -551,6 +553,7 @@ Public Class gasolinera_configuracion_zonasgasolinera_alta_zona_gasolinera_aspx
             __w.Write(vbCrLf & "aI(""text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;"");" & vbCrLf & _
                 "aI(""text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;"");" & vbCrLf)
         End If
+        __w.Write(vbCrLf & "</script>")
         Me.WriteUTF8ResourceString(__w, 30026, 1140, False)
         Me.WriteUTF8ResourceString(__w, 31166, 297, True)
         parameterContainer.Controls(0).RenderControl(__w)

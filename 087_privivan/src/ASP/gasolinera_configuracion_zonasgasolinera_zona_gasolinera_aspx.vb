@@ -525,6 +525,8 @@ Namespace Global.ASP
             dr.Close()
             Conn.Close()
             Me.WriteUTF8ResourceString(__w, 4777, 2017, True)
+            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
+            __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
             ' Configuracion gates both the Configuracion entry here and the Facturacion entry
             ' below.
             If Configuracion Then
@@ -581,6 +583,7 @@ Namespace Global.ASP
             If EstacionesP Then
                 __w.Write(vbCrLf & "aI(""text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;"");" & vbCrLf & "aI(""text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;"");" & vbCrLf)
             End If
+            __w.Write(vbCrLf & "</script>")
             ' This is the only slice flagged as not ASCII only.
             Me.WriteUTF8ResourceString(__w, 10264, 1140, False)
             Me.WriteUTF8ResourceString(__w, 11404, 297, True)

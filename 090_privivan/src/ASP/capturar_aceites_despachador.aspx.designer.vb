@@ -1808,6 +1808,8 @@ Namespace Global.ASP
             cn.Close()
 
             Me.WriteUTF8ResourceString(writer, 3299, 2127, False)
+            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
+            writer.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
             If Op129 Then
                 writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
             End If
@@ -1941,6 +1943,7 @@ Namespace Global.ASP
             If Op137 Then
                 writer.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
             End If
+            writer.Write(vbCrLf & "}</script>")
             Me.WriteUTF8ResourceString(writer, 9296, 1305, False)
             Me.WriteUTF8ResourceString(writer, 10601, 5350, True)
             writer.Write("<script>" & vbCrLf & "//<div id=""Div1"" style=""LEFT: 5px; POSITION: absolute; TOP: 45px""><img src=""/privivan/design//SelvotoFlotillas.png"" width=""130""></div>" & vbCrLf & "</script>" & vbCrLf & "<font size=""4"">")

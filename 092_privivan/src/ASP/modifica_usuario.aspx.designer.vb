@@ -822,6 +822,8 @@ Namespace Global.ASP
 
             'fin del script para validar opciones
             Me.WriteUTF8ResourceString(__w, 34965, 2482, True)
+            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
+            __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
             If otr_kardex_resumido Then
                 __w.Write(vbCrLf & "aI(""showmenu=Inventario;text=Inventario;"");" & vbCrLf)
             End If
@@ -917,6 +919,7 @@ Namespace Global.ASP
             If us_usuar_modif Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/usuarios/listar_usuarios.aspx?opcion=43;"");" & vbCrLf)
             End If
+            __w.Write(vbCrLf & "}</script>")
             Me.WriteUTF8ResourceString(__w, 37447, 1622, False)
             Me.WriteUTF8ResourceString(__w, 39069, 538, True)
             __w.Write("<script>" & vbCrLf & "//<div id=""Div1"" style=""LEFT: 5px; POSITION: absolute; TOP: 45px""><img src=""/privivan/design//SelvotoFlotillas.png"" width=""130""></div>" & vbCrLf & "</script>" & vbCrLf & "<font size=""4"">")

@@ -977,6 +977,8 @@ Namespace Global.ASP
             lector.Close()
             conexion.Close()
             Me.WriteUTF8ResourceString(__w, 3687, 2127, False)
+            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
+            __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
             If opcion129 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
             End If
@@ -1110,6 +1112,7 @@ Namespace Global.ASP
             If opcion137 Then
                 __w.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
             End If
+            __w.Write(vbCrLf & "}</script>")
             Me.WriteUTF8ResourceString(__w, 9684, 1305, False)
             Me.WriteUTF8ResourceString(__w, 10989, 285, True)
             __w.Write("<script>" & vbCrLf & "//<div id=""Div1"" style=""LEFT: 5px; POSITION: absolute; TOP: 45px""><img src=""/privivan/design//SelvotoFlotillas.png"" width=""130""></div>" & vbCrLf & "</script>" & vbCrLf & "<font size=""4"">")
