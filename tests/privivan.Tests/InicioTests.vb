@@ -80,6 +80,21 @@ Public Class InicioTests
             "remoto/vehiculosremoto/presupuesto_vehiculo_remoto remoto/kilometrajeremoto/kilometraje_remoto")
     End Sub
 
+    ' Las páginas compiladas escriben las líneas aI(...) de su menú dentro de un guion (comunes/menu.asp), no como texto.
+    <Fact>
+    Public Sub MenusDeLasPaginasCompiladasCorrenComoGuion()
+        Dim n = Navegador.Administrador()
+        For Each Pagina In ("gasolinera/configuracion/zonasgasolinera/listar_zonas gasolinera/configuracion/kioscos/alta_kiosco " &
+                "gasolinera/configuracion/estacionservicio/estacionservicio gasolinera/configuracion/vf/listar_vf " &
+                "gasolinera/consultas/identificadores/identificadores vales/caducar_vales empresas/alta_empresa " &
+                "gasolinera/administracion/productos/entradas_salidas gasolinera/operacion/despachadoresenPC/despachadoresenPC").Split(" "c)
+            Dim Html = n.Abrir("/privivan/" & Pagina & ".aspx")
+            Assert.Contains("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>", Html)
+            Assert.Contains("aI(""", Html)
+            Assert.DoesNotContain("aI(", Regex.Replace(Html, "<script[^>]*>.*?</script>", "", RegexOptions.Singleline Or RegexOptions.IgnoreCase))
+        Next
+    End Sub
+
     ' Cada página (ruta bajo /privivan/, .aspx si no trae otra) está en el menú y responde (no 404).
     Private Shared Sub Revisar(ByVal n As Navegador, ByVal Menu As String, ByVal Paginas As String)
         For Each Pagina In Paginas.Split(" "c)
