@@ -785,7 +785,6 @@ Namespace ASP
             conexion.Close()
 
             Me.WriteUTF8ResourceString(escritor, 1916, 2017, True)
-            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
             escritor.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
             If permisoConfiguracion Then
                 escritor.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)

@@ -665,7 +665,6 @@ Partial Public Class gasolinera_configuracion_vf_listar_vf_aspx
         ' Output order is menu order. Resource chunks and conditional aI(...) lines interleave, so
         ' a new entry must go between the right chunks to land in the right submenu.
         Me.WriteUTF8ResourceString(__w, 10253, 2017, True)
-        ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
         __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
         If configuracion Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)

@@ -971,7 +971,6 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
             strConnection.Close()
 
             Me.WriteUTF8ResourceString(__w, 3090, 2127, False)
-            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
             If consultas Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)

@@ -862,7 +862,6 @@ Namespace Global.ASP
             ' output order is the document order. Each "}" written afterward closes the menu block
             ' that was opened just before it.
             Me.WriteUTF8ResourceString(__w, 13522, 2482, True)
-            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
             ' The Inventario entry in the top menu depends only on option 69.
             If op69 Then

@@ -1042,7 +1042,6 @@ Public Class gasolinera_administracion_productos_consulta_productos_aspx
         lector.Close()
         conexion.Close()
         Me.WriteUTF8ResourceString(__w, 7643, 2482, True)
-        ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
         __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
         If opcion69 Then
             __w.Write(vbCrLf & "aI(""showmenu=Inventario;text=Inventario;"");" & vbCrLf)

@@ -510,7 +510,6 @@ Namespace Global.ASP
             lector.Close()
             conexion.Close()
             Me.WriteUTF8ResourceString(__w, 24618, 2017, True)
-            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
             If op91 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)

@@ -1067,7 +1067,6 @@ Namespace Global.ASP
             ' This slice continues the menu script that sets up the main menu. The items written
             ' below are added to that open block.
             Me.WriteUTF8ResourceString(writer, 1711, 2127, False)
-            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
             writer.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
             ' The Consultas entry appears only for code 129.
             If bccliente = True Then

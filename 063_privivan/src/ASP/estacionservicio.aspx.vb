@@ -1751,7 +1751,6 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
         ' add entries to the menu that this text sets up, so they must stay between this slice and
         ' the next one.
         Me.WriteUTF8ResourceString(writer, 3854, 2017, True)
-        ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
         writer.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
         ' Option 91 gates two top-level entries: Configuracion here and Facturacion a few lines
         ' down. Granting or revoking it changes both, and it also gates a resource block further

@@ -172,7 +172,6 @@ Namespace Global.ASP
             ' 28804, which the form uses next. Static slices and aI calls are interleaved, so
             ' moving a write changes where it lands in the script.
             Me.WriteUTF8ResourceString(output, 22215, 2017, True)
-            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
             output.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
             If configuracion Then
                 ' Option 91 gates both this entry and Facturacion below.

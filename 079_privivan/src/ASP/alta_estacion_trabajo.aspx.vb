@@ -380,7 +380,6 @@ Public Class gasolinera_configuracion_estaciontrabajo_alta_estacion_trabajo_aspx
 		rs.Close()
 		conn.Close()
 		Me.WriteUTF8ResourceString(writer, 21274, 2017, True)
-		' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
 		writer.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
 		' Est4 gates both the Configuracion and Facturacion top-level entries and the resource
 		' chunk written further down.

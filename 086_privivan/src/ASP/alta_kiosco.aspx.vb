@@ -641,7 +641,6 @@ Namespace Global.ASP
             ' If block must stay between the same two slices, because the order of the calls sets
             ' the order of the menu items.
             Me.WriteUTF8ResourceString(__w, 16478, 2017, True)
-            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
             If permisoConfiguracion Then
                 ' Configuracion and Facturacion at the top level both depend on permission 91.

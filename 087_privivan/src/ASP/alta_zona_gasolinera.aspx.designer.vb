@@ -505,7 +505,6 @@ Public Class gasolinera_configuracion_zonasgasolinera_alta_zona_gasolinera_aspx
         valida.Close()
         Conexion.Close()
         Me.WriteUTF8ResourceString(__w, 24539, 2017, True)
-        ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
         __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
         If BFacturacionGasolinera Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)

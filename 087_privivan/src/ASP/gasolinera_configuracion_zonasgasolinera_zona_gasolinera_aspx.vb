@@ -525,7 +525,6 @@ Namespace Global.ASP
             dr.Close()
             Conn.Close()
             Me.WriteUTF8ResourceString(__w, 4777, 2017, True)
-            ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp.
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
             ' Configuracion gates both the Configuracion entry here and the Facturacion entry
             ' below.

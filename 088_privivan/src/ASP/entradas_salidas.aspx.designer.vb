@@ -818,7 +818,6 @@ Public Class gasolinera_administracion_productos_entradas_salidas_aspx
 
         cn.Close()
         Me.WriteUTF8ResourceString(__w, 35461, 2482, True)
-        ' Fault mended: without the missing string resource the menu's aI(...) lines showed as text; they run as script, on comunes/menu.asp, in a block for the page's own } and with(...){ writes.
         __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
         If inventario Then
             __w.Write(vbCrLf & "aI(""showmenu=Inventario;text=Inventario;"");" & vbCrLf)
