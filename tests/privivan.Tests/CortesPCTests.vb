@@ -191,16 +191,16 @@ Public Class CortesPCTests
     <Fact>
     Public Sub TerminarElTurnoDeDespachadores()
         Dim n = Navegador.Administrador()
-        Dim D = EnTurno(n, "4000000000000023", "IVAN RUIZ")(0)
+        EnTurno(n, "4000000000000023", "IVAN RUIZ")
         n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_contado.aspx")
         n.Enviar(Campos("CNumDespachador", "1", "CNumPosCarga", "1", "CProducto", "10#0", "CVolumen", "1"), "BtnAceptar")
         n.Abrir(Corte & "listar_despachadores_terminar_corte_masivo_sencillo.aspx")
-        Assert.Matches("name=""ChkDespachadoresSinVentas\$\d+"" disabled=""disabled"" value=""1""", n.Html)
-        Dim Casilla = Regex.Match(n.Html, "name=""(ChkDespachadoresSinVentas\$\d+)"" value=""" & D & """").Groups(1).Value
-        n.Enviar(Campos(Casilla, D), "BtnSiguiente")
+        Assert.Matches("name=""ChkDespachadoresSinVentas\$\d+"" disabled=""disabled"" /><label for=""[^""]+"">DESP1<", n.Html)
+        Dim Casilla = Regex.Match(n.Html, "name=""(ChkDespachadoresSinVentas\$\d+)"" /><label for=""[^""]+"">IVAN<").Groups(1).Value
+        n.Enviar(Campos(Casilla, "on"), "BtnSiguiente")
         Assert.Contains("selvoto_operacion.aspx", n.Url)
         n.Abrir(Corte & "listar_despachadores_terminar_corte_masivo_sencillo.aspx")
-        Assert.Matches("name=""ChkDespachadoresDescansando\$\d+"" disabled=""disabled"" value=""" & D & """", n.Html)
+        Assert.Matches("name=""ChkDespachadoresDescansando\$\d+"" disabled=""disabled"" /><label for=""[^""]+"">IVAN<", n.Html)
     End Sub
 
     ' Renglones de dinero de los cortes: alta de dos, cambio de nombre de uno y baja del otro.

@@ -79,13 +79,13 @@ Public Class TurnosTests
     <Fact>
     Public Sub InicioMasivoSencilloPoneAlDespachadorATrabajar()
         Dim n = Navegador.Administrador()
-        Dim D = Alta(n, "4000000000000015", "OLGA RIOS")
+        Alta(n, "4000000000000015", "OLGA RIOS")
         n.Abrir(Corte & "listar_despachadores_iniciar_corte_masivo_sencillo2.aspx")
-        Dim Casilla = Regex.Match(n.Html, "name=""(ChkDespachadores\$\d+)"" value=""" & D & """").Groups(1).Value
-        n.Enviar(New Dictionary(Of String, String) From {{Casilla, D}}, "BtnSiguiente")
+        Dim Casilla = Regex.Match(n.Html, "name=""(ChkDespachadores\$\d+)"" /><label for=""[^""]+"">OLGA<").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{Casilla, "on"}}, "BtnSiguiente")
         Assert.Contains("corte_turno_pc2.aspx", n.Url)
         n.Abrir(Corte & "listar_despachadores_iniciar_corte_masivo_sencillo2.aspx")
-        Assert.Matches("ChkDespachadoresTrabajando_\d"" type=""checkbox"" name=""ChkDespachadoresTrabajando\$\d+"" disabled=""disabled"" value=""" & D & """", n.Html)
+        Assert.Matches("name=""ChkDespachadoresTrabajando\$\d+"" disabled=""disabled"" /><label for=""[^""]+"">OLGA<", n.Html)
     End Sub
 
 End Class

@@ -72,7 +72,7 @@ Public Class VehiculosTests
         Assert.Contains("No Existe el Identificador o Esta Asignado", n.Html)
         VehiculosDe(n, 32, "FLODES")
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosVehiculo", ">" & D & "<")}})
-        n.Enviar(New Dictionary(Of String, String) From {{"CIdentificador", "6A00000000000004"}, {"CDescripcion", D & "M"}, {"CCargaMax", "80"}, {"ProductosAut$2", "3"}}, "BtnAceptar")
+        n.Enviar(New Dictionary(Of String, String) From {{"CIdentificador", "6A00000000000004"}, {"CDescripcion", D & "M"}, {"CCargaMax", "80"}, {"ProductosAut$2", "on"}}, "BtnAceptar")
         Assert.Contains("listar_vehiculos.aspx?opcion=32", n.Url)
         VehiculosDe(n, 34, "FLODES")
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", Renglon(n.Html, "DatosVehiculo", ">" & D & "M<")}})
