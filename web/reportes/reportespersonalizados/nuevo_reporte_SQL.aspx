@@ -142,6 +142,7 @@ aI("text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/
 <% End If
     Response.Write(contenidoMenu3)
     Response.Write(contenidoFinal) %><script>
+function subm() { }
 //<div id="Div1" style="LEFT: 5px; POSITION: absolute; TOP: 45px"><img src="/privivan/design//SelvotoFlotillas.png" width="130"></div>
 </script>
 <font size="4"><%

@@ -2,7 +2,8 @@
 <%@ Register TagPrefix="cc1" Namespace="BunnyBear" Assembly="msgBox" %>
 <%@ Register TagPrefix="uc1" Namespace="ASP" Assembly="privivan.Web" %>
 <html>
-<head><title>Selvoto Flotillas - Reportes Personalizados</title></head>
+<head><title>Selvoto Flotillas - Reportes Personalizados</title>
+<script type="text/javascript" src="/privivan/js/Calendar.js"></script></head>
 <body>
 <form id="forma" method="post" runat="server">
 <cc1:msgBox ID="Mensaje" runat="server" />
