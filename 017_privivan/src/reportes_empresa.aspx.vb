@@ -23,6 +23,7 @@ Partial Public Class reportes_empresa
     Protected WithEvents CAgrupado As System.Web.UI.WebControls.DropDownList
     Protected WithEvents ChkDetallado As System.Web.UI.WebControls.CheckBox
     Protected WithEvents ChkEnGrafico As System.Web.UI.WebControls.CheckBox
+    Protected WithEvents DeptosDisp As System.Web.UI.HtmlControls.HtmlSelect
     Protected WithEvents BtnAceptar As System.Web.UI.WebControls.Button
     Protected WithEvents BtnRegresar As System.Web.UI.WebControls.Button
 
@@ -92,6 +93,14 @@ Partial Public Class reportes_empresa
                     ' Las empresas de contado tienen su propio estado de cuenta y movimientos (TipoMov 2).
                     CTipoMov.Text = If(mDr("TipoEmpresa") = 0, "2", "0,1,3,7,8,11,12")
                 End If
+                mDr.Close()
+                mSqlStr = "Select NumDepto, Descripcion From TDeptos Where NumEmpresa = @NumEmpresa Order by Descripcion"
+                mCmd.CommandText = mSqlStr
+                mDr = mCmd.ExecuteReader()
+                DeptosDisp.DataSource = mDr
+                DeptosDisp.DataTextField = "Descripcion"
+                DeptosDisp.DataValueField = "NumDepto"
+                DeptosDisp.DataBind()
             Catch
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=19&ref=" & Session("adaptador") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, mSqlStr))
             Finally
@@ -122,12 +131,19 @@ Partial Public Class reportes_empresa
             Mensaje.alert("Fecha no valida")
             Exit Sub
         End If
+        Dim Deptos As String = Request("DeptosAut")
+        If Deptos = "" Then
+            For Each Depto As ListItem In DeptosDisp.Items
+                If Deptos <> "" Then Deptos &= ","
+                Deptos &= Depto.Value
+            Next
+        End If
         Dim mUrl As String = "/privivan/reportes/repempresas/reporte_empresa.aspx?TipoReporte=" & TipoReporte.SelectedItem.Value & _
             "&FechaInicial=" & HttpUtility.UrlEncode(FechaInicial) & "&FechaFinal=" & HttpUtility.UrlEncode(FechaFinal) & _
             "&FechaHasta=" & HttpUtility.UrlEncode(FechaFinal) & "&TipoMov=" & CTipoMov.Text & _
             "&Detallado=" & If(ChkDetallado.Checked, "1", "0") & "&EnGrafico=" & If(ChkEnGrafico.Checked, "1", "0") & _
             "&Agrupado=" & CAgrupado.SelectedItem.Value & "&Siglas=" & HttpUtility.UrlEncode(LSiglas.Text) & _
-            "&NumEmpresa=" & CNumEmpresa.Text & "&NumEs=" & CNumEs.Text
+            "&NumEmpresa=" & CNumEmpresa.Text & "&NumEs=" & CNumEs.Text & "&DeptosAut=" & HttpUtility.UrlEncode(Deptos)
         Response.Write("<script>window.open('" & HttpUtility.JavaScriptStringEncode(mUrl) & "','ReporteEmpresa','scrollbars=yes,resizable=no,width=1023,height=690,left=0,top=0');</script>")
     End Sub
 

@@ -3,9 +3,15 @@
 <html>
 <head>
     <title>Selvoto Flotillas - Reportes de Empresa</title>
+<script type="text/javascript">
+// Los departamentos pasan de la lista disponible a la del reporte con doble clic; al enviar la forma se seleccionan
+// todos los del reporte, que el servidor lee en Request("DeptosAut").
+function mover(de, a) { var d = document.getElementById(de), b = document.getElementById(a); while (d.selectedIndex >= 0) b.appendChild(d.options[d.selectedIndex]); }
+function subm() { var s = document.getElementById("DeptosAut"); for (var i = 0; i < s.options.length; i++) s.options[i].selected = true; }
+</script>
 </head>
 <body>
-    <form id="forma" method="post" runat="server">
+    <form id="forma" method="post" runat="server" onsubmit="subm();">
         <cc1:msgBox id="Mensaje" runat="server" />
         <input id="idenvalidar" type="hidden" runat="server" />
         <input id="idenvalidar2" type="hidden" runat="server" />
@@ -42,6 +48,8 @@
             <asp:ListItem Value="2">Vehiculo</asp:ListItem>
             <asp:ListItem Value="3">Departamento</asp:ListItem>
         </asp:DropDownList>
+        Departamentos <select id="DeptosDisp" runat="server" multiple="true" size="5" ondblclick="mover('DeptosDisp','DeptosAut');"></select>
+        <select id="DeptosAut" name="DeptosAut" multiple="multiple" size="5" ondblclick="mover('DeptosAut','DeptosDisp');"></select>
         <asp:CheckBox ID="ChkDetallado" runat="server" Text="Detallado" Checked="True"></asp:CheckBox>
         <asp:CheckBox ID="ChkEnGrafico" runat="server" Text="En Grafico"></asp:CheckBox>
         <asp:Button ID="BtnAceptar" runat="server" Text="Aceptar"></asp:Button>
