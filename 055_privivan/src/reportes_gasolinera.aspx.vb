@@ -25,6 +25,7 @@ Partial Public Class reportes_gasolinera
     Protected WithEvents TipoEmpresa As System.Web.UI.WebControls.CheckBoxList
     Protected WithEvents CargosYAbonos As System.Web.UI.WebControls.CheckBoxList
     Protected WithEvents PosCarga As System.Web.UI.WebControls.ListBox
+    Protected WithEvents Exhibidores As System.Web.UI.WebControls.ListBox
     Protected WithEvents CNumDespachador As System.Web.UI.WebControls.DropDownList
     Protected WithEvents CResumen As System.Web.UI.WebControls.DropDownList
     Protected WithEvents ChkDetallado As System.Web.UI.WebControls.CheckBox
@@ -106,6 +107,12 @@ Partial Public Class reportes_gasolinera
                 PosCarga.DataSource = mDr
                 PosCarga.DataBind()
                 mDr.Close()
+                mSqlStr = "Select NumExhibidorProductos, Descripcion From TExhibidoresProductos Where NumEs = @NumEs Order By NumExhibidorProductos"
+                mCmd.CommandText = mSqlStr
+                mDr = mCmd.ExecuteReader()
+                Exhibidores.DataSource = mDr
+                Exhibidores.DataBind()
+                mDr.Close()
                 mSqlStr = "Select NumDesp, SobreNombre From TDespachadores Where NumDesp > 0 and SobreNombre <> 'BORRADO.' Order By SobreNombre"
                 mCmd.CommandText = mSqlStr
                 mDr = mCmd.ExecuteReader()
@@ -159,13 +166,20 @@ Partial Public Class reportes_gasolinera
                 Posiciones &= Posicion.Value
             Next
         End If
+        Dim ExhibidoresAut As String = Elegidos(Exhibidores)
+        If ExhibidoresAut = "" Then
+            For Each Exhibidor As ListItem In Exhibidores.Items
+                If ExhibidoresAut <> "" Then ExhibidoresAut &= ","
+                ExhibidoresAut &= Exhibidor.Value
+            Next
+        End If
         Dim mUrl As String = "/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?TipoReporte=" & TipoReporte.SelectedItem.Value & _
             "&FechaInicial=" & HttpUtility.UrlEncode(FechaInicial) & "&FechaFinal=" & HttpUtility.UrlEncode(FechaFinal) & _
             "&FechaHasta=" & HttpUtility.UrlEncode(CFechaHasta.Value & " 23:59") & _
             "&EmpresaInicial=" & HttpUtility.UrlEncode(CEmpresaInicial.Text) & "&EmpresaFinal=" & HttpUtility.UrlEncode(CEmpresaFinal.Text) & _
             "&TipoEmpresa=" & Elegidos(TipoEmpresa) & "&TipoCargoAbono=1&CargosYAbonos=" & Elegidos(CargosYAbonos) & _
             "&Detallado=" & If(ChkDetallado.Checked, "1", "0") & "&Resumen=" & CResumen.SelectedItem.Value & _
-            "&PosCarga=" & If(PosCarga.SelectedItem Is Nothing, "0", PosCarga.SelectedValue) & "&PosCargaAut=" & Posiciones & _
+            "&PosCarga=" & If(PosCarga.SelectedItem Is Nothing, "0", PosCarga.SelectedValue) & "&PosCargaAut=" & Posiciones & "&ExhibidoresAut=" & ExhibidoresAut & _
             "&NumDespachador=" & CNumDespachador.SelectedItem.Value & "&NumEs=" & CNumEs.Text
         Response.Write("<script>window.open('" & HttpUtility.JavaScriptStringEncode(mUrl) & "','ReporteGasolinera','scrollbars=yes,resizable=no,width=1023,height=690,left=0,top=0');</script>")
     End Sub

@@ -46,6 +46,7 @@
             <asp:ListItem Value="1" Selected="True">Cargos</asp:ListItem>
         </asp:CheckBoxList>
         Posiciones de Carga <asp:ListBox ID="PosCarga" runat="server" SelectionMode="Multiple" DataTextField="Descripcion" DataValueField="NumPosCarga"></asp:ListBox>
+        Exhibidores <asp:ListBox ID="Exhibidores" runat="server" SelectionMode="Multiple" DataTextField="Descripcion" DataValueField="NumExhibidorProductos"></asp:ListBox>
         Despachador <asp:DropDownList ID="CNumDespachador" runat="server" DataTextField="SobreNombre" DataValueField="NumDesp"></asp:DropDownList>
         Resumen <asp:DropDownList ID="CResumen" runat="server">
             <asp:ListItem Value="1">Inicial</asp:ListItem>
