@@ -308,6 +308,10 @@ Public Class ReportesTests
         Dim Html = Ventana(n)
         Assert.Contains("Reporte_Movimientos_Diario.rpt", Html)
         Assert.Contains("EmpresaFinal</th><td>" & Sig, Html)
+        ' Venta de exhibidores: los exhibidores elegidos llegan al visor (ExhibidoresAut).
+        n.Abrir("/privivan/reportes/repgasolinera/reportes_gasolinera.aspx")
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoReporte", "28"}, {"Exhibidores", "1"}}, "BtnAceptar")
+        Assert.Contains("Exhibidores</th><td>1<", Ventana(n))
     End Sub
 
     ' Reportes > Empresa: la búsqueda encuentra la empresa nueva y "Reportes" abre su selección; una búsqueda sin empresas avisa.
@@ -339,6 +343,11 @@ Public Class ReportesTests
         Dim Html = Ventana(n)
         Assert.Contains("repcargo.rpt", Html)
         Assert.Contains("TotalCargos</th><td>$150.00", Html)
+        ' Movimientos por departamento de la empresa sembrada 1 (General y Reparto): el departamento pasado a la lista del
+        ' reporte (DeptosAut) llega al visor.
+        Assert.Matches("name=""DeptosDisp""[^>]*>\s*<option value=""1"">General</option>\s*<option value=""2"">Reparto</option>", n.Abrir("/privivan/reportes/repempresas/reportes_empresa.aspx?NumEmpresa=1"))
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoReporte", "4"}, {"DeptosAut", "2"}}, "BtnAceptar")
+        Assert.Contains("Deptos</th><td>2<", Ventana(n))
     End Sub
 
     ' Paso 1 de un reporte personalizado: sin descripción no se guarda; uno SQL sigue al paso del procedimiento; al
