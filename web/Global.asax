@@ -11,4 +11,17 @@
             Threading.Thread.ResetAbort()
         End Try
     End Sub
+
+    ' Under Mono the form of a page with validators renders only the validators' onsubmit and drops its own (the
+    ' subm() that selects the lists the code reads): as on .NET, the form's onsubmit runs inside WebForm_OnSubmit.
+    Sub Application_PreRequestHandlerExecute(ByVal sender As Object, ByVal e As EventArgs)
+        Dim Pagina As UI.Page = TryCast(Context.Handler, UI.Page)
+        If Pagina Is Nothing Then Return
+        AddHandler Pagina.PreRenderComplete, Sub()
+                                                 Dim Forma As UI.HtmlControls.HtmlForm = Pagina.Form
+                                                 If Forma Is Nothing OrElse Forma.Attributes("onsubmit") Is Nothing Then Return
+                                                 Pagina.ClientScript.RegisterOnSubmitStatement(GetType(UI.HtmlControls.HtmlForm), "OnSubmitScript", Forma.Attributes("onsubmit"))
+                                                 Forma.Attributes.Remove("onsubmit")
+                                             End Sub
+    End Sub
 </script>
