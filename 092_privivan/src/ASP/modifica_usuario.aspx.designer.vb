@@ -612,12 +612,14 @@ Namespace Global.ASP
             Dim ctlOpcionesDisp As HtmlSelect = Me.__BuildControlOpcionesDisp()
             __parser.AddParsedSubObject(ctlOpcionesDisp)
             __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(30550, 354, True))
+            __parser.AddParsedSubObject(New LiteralControl("<input type=""button"" value=""&gt;&gt;"" onclick=""mover('OpcionesDisp','OpcionesAut');"" /><input type=""button"" value=""&lt;&lt;"" onclick=""mover('OpcionesAut','OpcionesDisp');"" />"))
             Dim ctlOpcionesAut As HtmlSelect = Me.__BuildControlOpcionesAut()
             __parser.AddParsedSubObject(ctlOpcionesAut)
             __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(30904, 2733, True))
             Dim ctlProductosDisp As HtmlSelect = Me.__BuildControlProductosDisp()
             __parser.AddParsedSubObject(ctlProductosDisp)
             __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(33637, 354, True))
+            __parser.AddParsedSubObject(New LiteralControl("<input type=""button"" value=""&gt;&gt;"" onclick=""mover('ProductosDisp','ProductosAut');"" /><input type=""button"" value=""&lt;&lt;"" onclick=""mover('ProductosAut','ProductosDisp');"" />"))
             Dim ctlProductosAut As HtmlSelect = Me.__BuildControlProductosAut()
             __parser.AddParsedSubObject(ctlProductosAut)
             __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(33991, 543, True))
@@ -635,6 +637,7 @@ Namespace Global.ASP
 
         Private Sub __Render__control1(ByVal __w As HtmlTextWriter, ByVal parameterContainer As Control)
             Me.WriteUTF8ResourceString(__w, 34534, 431, True)
+            __w.Write("<script type=""text/javascript"">" & vbCrLf & "function mover(de, a) { var d = document.getElementById(de), b = document.getElementById(a); while (d.selectedIndex >= 0) b.appendChild(d.options[d.selectedIndex]); }" & vbCrLf & "function ver(tabla, n) { var l = n == 9 ? [""OpcionesDisp"", ""OpcionesAut""] : [""ProductosDisp"", ""ProductosAut""]; for (var i = 0; i < l.length; i++) { var e = document.getElementById(l[i]); e.style.display = e.style.display == ""none"" ? """" : ""none""; } }" & vbCrLf & "function subm() { var l = [""OpcionesAut"", ""ProductosAut""]; for (var i = 0; i < l.length; i++) { var s = document.getElementById(l[i]); for (var j = 0; j < s.options.length; j++) s.options[j].selected = true; } }" & vbCrLf & "document.addEventListener(""submit"", subm, true);" & vbCrLf & "</script>" & vbCrLf)
             Dim idenvalidar As String = Session("idenvalidar")
             Dim cn4 As SqlConnection
             Dim cm4 As SqlCommand
