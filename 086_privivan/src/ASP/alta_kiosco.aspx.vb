@@ -523,6 +523,7 @@ Namespace Global.ASP
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12704, 2490, True))
             parser.AddParsedSubObject(__BuildControlPosicionesDisp())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(15194, 354, True))
+            parser.AddParsedSubObject(New LiteralControl("<input type=""button"" value=""&gt;&gt;"" onclick=""mover('PosicionesDisp','PosicionesAut');"" /><input type=""button"" value=""&lt;&lt;"" onclick=""mover('PosicionesAut','PosicionesDisp');"" />"))
             parser.AddParsedSubObject(__BuildControlPosicionesAut())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(15548, 499, True))
             Return ctrl
@@ -549,6 +550,7 @@ Namespace Global.ASP
         ''' </summary>
         Private Sub __Render__control1(ByVal __w As HtmlTextWriter, ByVal parameterContainer As Control)
             Me.WriteUTF8ResourceString(__w, 16047, 431, True)
+            __w.Write("<script type=""text/javascript"">" & vbCrLf & "function mover(de, a) { var d = document.getElementById(de), b = document.getElementById(a); while (d.selectedIndex >= 0) b.appendChild(d.options[d.selectedIndex]); }" & vbCrLf & "function ver(tabla, n) { var l = [""PosicionesDisp"", ""PosicionesAut""]; for (var i = 0; i < l.length; i++) { var e = document.getElementById(l[i]); e.style.display = e.style.display == ""none"" ? """" : ""none""; } }" & vbCrLf & "function subm() { var s = document.getElementById(""PosicionesAut""); for (var i = 0; i < s.options.length; i++) s.options[i].selected = true; }" & vbCrLf & "document.addEventListener(""submit"", subm, true);" & vbCrLf & "</script>" & vbCrLf)
             Dim opcion130, otraOpcion, permisoVales As Boolean
             Dim comando As SqlCommand
             Dim conexion As SqlConnection

@@ -2,6 +2,12 @@
 <html>
 	<head>
 		<title>Selvoto Flotillas - Kiosco Selvoto</title>
+		<script type="text/javascript">
+		function mover(de, a) { var d = document.getElementById(de), b = document.getElementById(a); while (d.selectedIndex >= 0) b.appendChild(d.options[d.selectedIndex]); }
+		function ver(tabla, n) { var l = ["PosicionesDisp", "PosicionesAut"]; for (var i = 0; i < l.length; i++) { var e = document.getElementById(l[i]); e.style.display = e.style.display == "none" ? "" : "none"; } }
+		function subm() { var s = document.getElementById("PosicionesAut"); for (var i = 0; i < s.options.length; i++) s.options[i].selected = true; }
+		document.addEventListener("submit", subm, true);
+		</script>
 	</head>
 	<body>
 		<form id="forma" name="forma" method="post" runat="server">
@@ -40,6 +46,7 @@
 			</table>
 			<input type="button" id="BtnPosicionesAgregadas" name="BtnPosicionesAgregadas" runat="server" value="Posiciones Agregadas" onclick="ver('T1',11);">
 			<select id="PosicionesDisp" name="PosicionesDisp" runat="server" multiple size="15"></select>
+			<input type="button" value="&gt;&gt;" onclick="mover('PosicionesDisp','PosicionesAut');"><input type="button" value="&lt;&lt;" onclick="mover('PosicionesAut','PosicionesDisp');">
 			<select id="PosicionesAut" name="PosicionesAut" runat="server" multiple size="15"></select>
 			<asp:Button id="BtnAceptar" runat="server" Text="Aceptar"></asp:Button>
 			<asp:Button id="BtnCancelar" runat="server" Text="Cancelar" CausesValidation="False"></asp:Button>
