@@ -411,6 +411,7 @@ Namespace Global.ASP
             Dim __ctrl23 As System.Web.UI.HtmlControls.HtmlSelect = Me.__BuildControlPosicionesDisp()
             __parser.AddParsedSubObject(__ctrl23)
             __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(3493, 354, True))
+            __parser.AddParsedSubObject(New System.Web.UI.LiteralControl("<input type=""button"" value=""&gt;&gt;"" onclick=""mover('PosicionesDisp','PosicionesAut');"" /><input type=""button"" value=""&lt;&lt;"" onclick=""mover('PosicionesAut','PosicionesDisp');"" />"))
             Dim __ctrl24 As System.Web.UI.HtmlControls.HtmlSelect = Me.__BuildControlPosicionesAut()
             __parser.AddParsedSubObject(__ctrl24)
             __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(3847, 499, True))
@@ -435,6 +436,7 @@ Namespace Global.ASP
             ' 8640+736=9376, 9376+567=9943, 9943+321=10264, 10264+1140=11404, 11404+297=11701. The
             ' last argument marks whether a slice is ASCII only.
             Me.WriteUTF8ResourceString(__w, 4346, 431, True)
+            __w.Write("<script type=""text/javascript"">" & vbCrLf & "function mover(de, a) { var d = document.getElementById(de), b = document.getElementById(a); while (d.selectedIndex >= 0) b.appendChild(d.options[d.selectedIndex]); }" & vbCrLf & "function ver(tabla, n) { var l = [""PosicionesDisp"", ""PosicionesAut""]; for (var i = 0; i < l.length; i++) { var e = document.getElementById(l[i]); e.style.display = e.style.display == ""none"" ? """" : ""none""; } }" & vbCrLf & "function subm() { var s = document.getElementById(""PosicionesAut""); for (var i = 0; i < s.options.length; i++) s.options[i].selected = true; }" & vbCrLf & "document.addEventListener(""submit"", subm, true);" & vbCrLf & "</script>" & vbCrLf)
             ' Identifier the user was stored under at sign-in. It is matched against
             ' Tusuarios.identificador.
             Dim idenvalidar As String = Session("idenvalidar")
