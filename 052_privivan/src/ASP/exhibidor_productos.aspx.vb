@@ -397,6 +397,7 @@ Namespace Global.ASP
             Dim ctlProductosDisp As HtmlSelect = Me.__BuildControlProductosDisp()
             parser.AddParsedSubObject(ctlProductosDisp)
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(23334, 354, True))
+            parser.AddParsedSubObject(New LiteralControl("<input type=""button"" value=""&gt;&gt;"" onclick=""mover('ProductosDisp','ProductosAut');"" /><input type=""button"" value=""&lt;&lt;"" onclick=""mover('ProductosAut','ProductosDisp');"" />"))
             Dim ctlProductosAut As HtmlSelect = Me.__BuildControlProductosAut()
             parser.AddParsedSubObject(ctlProductosAut)
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(23688, 499, True))
@@ -422,6 +423,7 @@ Namespace Global.ASP
             ' written between two slices lands in the menu section around it, so moving an If
             ' block moves its item to another section.
             Me.WriteUTF8ResourceString(__w, 24187, 431, True)
+            __w.Write("<script type=""text/javascript"">" & vbCrLf & "function mover(de, a) { var d = document.getElementById(de), b = document.getElementById(a); while (d.selectedIndex >= 0) b.appendChild(d.options[d.selectedIndex]); }" & vbCrLf & "function ver(tabla, n) { var l = [""ProductosDisp"", ""ProductosAut""]; for (var i = 0; i < l.length; i++) { var e = document.getElementById(l[i]); e.style.display = e.style.display == ""none"" ? """" : ""none""; } }" & vbCrLf & "function subm() { var s = document.getElementById(""ProductosAut""); for (var i = 0; i < s.options.length; i++) s.options[i].selected = true; }" & vbCrLf & "document.addEventListener(""submit"", subm, true);" & vbCrLf & "</script>" & vbCrLf)
             ' Every flag starts False and only a matching row turns it on. A user with no matching
             ' rows therefore sees only the items written without a condition.
             Dim op130, sinUso, op137 As Boolean
