@@ -53,7 +53,7 @@
                 Llenar(CUnidadDeSaldo, "Select UnidadDeSaldo, Descripcion From TTUnidadDeSaldo", "UnidadDeSaldo")
                 Llenar(CTipoSaldo, "Select TipoSaldo, Descripcion From TTipoSaldo", "TipoSaldo")
                 Llenar(CSecDespacho, "Select SecDespacho, Descripcion From TTSecDespacho", "SecDespacho")
-                Llenar(ProductosAut, "Select Producto, Descripcion From TProductos Where Producto > 0", "Producto")
+                Llenar(ProductosDisp, "Select Producto, Descripcion From TProductos Where Producto > 0", "Producto")
             Catch
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=160&ref=" + Request("NumEmpresa") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
@@ -136,9 +136,9 @@
             Sql = "Insert Into TProductosAut (TipoRegistro, NumRegistro, Producto) Values ('c', @NumProp, @Producto)"
             cmd.CommandText = Sql
             cmd.Parameters.Add("@Producto", SqlDbType.SmallInt)
-            For Each Producto As ListItem In ProductosAut.Items
-                If Producto.Selected Then
-                    cmd.Parameters("@Producto").Value = Producto.Value
+            For Each Producto As String In Split(Request("ProductosAut"), ",")
+                If Producto <> "" Then
+                    cmd.Parameters("@Producto").Value = Producto
                     cmd.ExecuteNonQuery()
                 End If
             Next
@@ -161,7 +161,13 @@
         Response.Redirect("/privivan/selvoto.asp?mensaje=1")
     End Sub
 </script>
-<html><head><title>Conductores</title></head>
+<html><head><title>Conductores</title>
+<script type="text/javascript">
+function mover(de, a) { var d = document.getElementById(de), b = document.getElementById(a); while (d.selectedIndex >= 0) b.appendChild(d.options[d.selectedIndex]); }
+function subm() { var s = document.getElementById("ProductosAut"); for (var i = 0; i < s.options.length; i++) s.options[i].selected = true; }
+document.addEventListener("submit", subm, true);
+</script>
+</head>
 <body><form id="forma" name="forma" runat="server">
 <input type="hidden" id="idenvalidar" runat="server" />
 <input type="hidden" id="idenvalidar2" runat="server" />
@@ -194,7 +200,9 @@
 <tr><td>Sec. Despacho</td><td><asp:DropDownList ID="CSecDespacho" runat="server" /></td><td></td></tr>
 <tr><td>Fecha de Caducidad</td><td><asp:TextBox ID="CFechaCaducidad" runat="server" /></td>
 <td><asp:CompareValidator ID="REFechaCaducidad" runat="server" ControlToValidate="CFechaCaducidad" Operator="DataTypeCheck" Type="Date" ErrorMessage="*" /></td></tr>
-<tr><td>Productos Autorizados</td><td><asp:ListBox ID="ProductosAut" runat="server" SelectionMode="Multiple" Rows="5" /></td><td></td></tr>
+<tr><td>Productos Autorizados</td><td><asp:ListBox ID="ProductosDisp" runat="server" SelectionMode="Multiple" Rows="5" />
+<input type="button" value="&gt;&gt;" onclick="mover('ProductosDisp','ProductosAut');" /><input type="button" value="&lt;&lt;" onclick="mover('ProductosAut','ProductosDisp');" />
+<asp:ListBox ID="ProductosAut" runat="server" SelectionMode="Multiple" Rows="5" /></td><td></td></tr>
 <tr><td colspan="3"><asp:Button ID="BtnAceptar" runat="server" Text="Aceptar" OnClick="BtnAceptar_Click" />
 <input type="button" id="BtnCancelar" value="Cancelar" runat="server" /></td></tr>
 </table>

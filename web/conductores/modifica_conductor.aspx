@@ -64,7 +64,8 @@
                 Llenar(CUnidadDeSaldo, "Select UnidadDeSaldo, Descripcion From TTUnidadDeSaldo", "UnidadDeSaldo")
                 Llenar(CTipoSaldo, "Select TipoSaldo, Descripcion From TTipoSaldo", "TipoSaldo")
                 Llenar(CSecDespacho, "Select SecDespacho, Descripcion From TTSecDespacho", "SecDespacho")
-                Llenar(ProductosAut, "Select Producto, Descripcion, Aut=(Select Count(*) From TProductosAut Where TipoRegistro = 'c' and NumRegistro = @NumConductor and Producto = TProductos.Producto) From TProductos Where Producto > 0", "Producto")
+                Llenar(ProductosDisp, "Select Producto, Descripcion From TProductos Where Producto > 0 and Producto not in (Select Producto From TProductosAut Where TipoRegistro = 'c' and NumRegistro = @NumConductor)", "Producto")
+                Llenar(ProductosAut, "Select Producto, Descripcion From TProductos Where Producto > 0 and Producto in (Select Producto From TProductosAut Where TipoRegistro = 'c' and NumRegistro = @NumConductor)", "Producto")
                 Using cn As New SqlConnection(CStr(Application("Conexion")))
                     Dim cmd As New SqlCommand(Sql, cn)
                     cmd.Parameters.AddWithValue("@NumConductor", Val(Request("NumConductor")))
@@ -99,7 +100,7 @@
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=162&ref=" + Request("NumConductor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
             ' Consulta: nada se cambia; presupuesto: solo el disponible y su unidad.
-            For Each Control As WebControl In New WebControl() {CIdentificador, BtnLeer, CNombre, CSobreNombre, CNumDepto, CEstadoOper, CCreditoMax, CUnidadDeSaldo, CTipoSaldo, CCargaMax, CCargaMaxPeriodo, CTipoPeriodo, CSecDespacho, CFechaCaducidad, ProductosAut}
+            For Each Control As WebControl In New WebControl() {CIdentificador, BtnLeer, CNombre, CSobreNombre, CNumDepto, CEstadoOper, CCreditoMax, CUnidadDeSaldo, CTipoSaldo, CCargaMax, CCargaMaxPeriodo, CTipoPeriodo, CSecDespacho, CFechaCaducidad, ProductosDisp, ProductosAut}
                 Control.Enabled = (Opcion = 32) Or (Opcion = 93 And (Control Is CCreditoMax Or Control Is CUnidadDeSaldo))
             Next
             BtnAceptar.Visible = (Opcion <> 34)
@@ -128,11 +129,6 @@
         Lista.DataValueField = Valor
         Lista.DataSource = Datos
         Lista.DataBind()
-        If Datos.Columns.Contains("Aut") Then
-            For i As Integer = 0 To Datos.Rows.Count - 1
-                Lista.Items(i).Selected = CInt(Datos.Rows(i)("Aut")) > 0
-            Next
-        End If
     End Sub
 
     Sub Elegir(ByVal Lista As ListControl, ByVal Valor As Object)
@@ -207,9 +203,9 @@
                 Sql = "Insert Into TProductosAut (TipoRegistro, NumRegistro, Producto) Values ('c', @NumConductor, @Producto)"
                 cmd.CommandText = Sql
                 cmd.Parameters.Add("@Producto", SqlDbType.SmallInt)
-                For Each Producto As ListItem In ProductosAut.Items
-                    If Producto.Selected Then
-                        cmd.Parameters("@Producto").Value = Producto.Value
+                For Each Producto As String In Split(Request("ProductosAut"), ",")
+                    If Producto <> "" Then
+                        cmd.Parameters("@Producto").Value = Producto
                         cmd.ExecuteNonQuery()
                     End If
                 Next
@@ -224,7 +220,13 @@
         Response.Redirect(Regresar())
     End Sub
 </script>
-<html><head><title>Conductores</title></head>
+<html><head><title>Conductores</title>
+<script type="text/javascript">
+function mover(de, a) { var d = document.getElementById(de), b = document.getElementById(a); while (d.selectedIndex >= 0) b.appendChild(d.options[d.selectedIndex]); }
+function subm() { var s = document.getElementById("ProductosAut"); for (var i = 0; i < s.options.length; i++) s.options[i].selected = true; }
+document.addEventListener("submit", subm, true);
+</script>
+</head>
 <body><form id="forma" name="forma" runat="server">
 <input type="hidden" id="idenvalidar" runat="server" />
 <input type="hidden" id="idenvalidar2" runat="server" />
@@ -259,7 +261,9 @@
 <tr><td>Sec. Despacho</td><td><asp:DropDownList ID="CSecDespacho" runat="server" /></td><td></td></tr>
 <tr><td>Fecha de Caducidad</td><td><asp:TextBox ID="CFechaCaducidad" runat="server" /></td>
 <td><asp:CompareValidator ID="REFechaCaducidad" runat="server" ControlToValidate="CFechaCaducidad" Operator="DataTypeCheck" Type="Date" ErrorMessage="*" /></td></tr>
-<tr><td>Productos Autorizados</td><td><asp:ListBox ID="ProductosAut" runat="server" SelectionMode="Multiple" Rows="5" /></td><td></td></tr>
+<tr><td>Productos Autorizados</td><td><asp:ListBox ID="ProductosDisp" runat="server" SelectionMode="Multiple" Rows="5" />
+<input type="button" value="&gt;&gt;" onclick="mover('ProductosDisp','ProductosAut');" /><input type="button" value="&lt;&lt;" onclick="mover('ProductosAut','ProductosDisp');" />
+<asp:ListBox ID="ProductosAut" runat="server" SelectionMode="Multiple" Rows="5" /></td><td></td></tr>
 <tr><td colspan="3"><asp:Button ID="BtnAceptar" runat="server" Text="Aceptar" OnClick="BtnAceptar_Click" />
 <input type="button" id="BtnCancelar" value="Regresar" runat="server" /></td></tr>
 </table>
