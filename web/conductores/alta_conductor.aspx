@@ -63,7 +63,7 @@
         End If
     End Sub
 
-    Sub Llenar(ByVal Lista As ListControl, ByVal Sql As String, ByVal Valor As String)
+    Sub Llenar(ByVal Lista As Object, ByVal Sql As String, ByVal Valor As String)
         Dim Datos As New DataTable
         Using Ad As New SqlDataAdapter(Sql, CStr(Application("Conexion")))
             Ad.SelectCommand.Parameters.AddWithValue("@NumEmpresa", Val(Request("NumEmpresa")))
@@ -200,9 +200,9 @@ document.addEventListener("submit", subm, true);
 <tr><td>Sec. Despacho</td><td><asp:DropDownList ID="CSecDespacho" runat="server" /></td><td></td></tr>
 <tr><td>Fecha de Caducidad</td><td><asp:TextBox ID="CFechaCaducidad" runat="server" /></td>
 <td><asp:CompareValidator ID="REFechaCaducidad" runat="server" ControlToValidate="CFechaCaducidad" Operator="DataTypeCheck" Type="Date" ErrorMessage="*" /></td></tr>
-<tr><td>Productos Autorizados</td><td><asp:ListBox ID="ProductosDisp" runat="server" SelectionMode="Multiple" Rows="5" />
+<tr><td>Productos Autorizados</td><td><select id="ProductosDisp" runat="server" multiple="true" size="5"></select>
 <input type="button" value="&gt;&gt;" onclick="mover('ProductosDisp','ProductosAut');" /><input type="button" value="&lt;&lt;" onclick="mover('ProductosAut','ProductosDisp');" />
-<asp:ListBox ID="ProductosAut" runat="server" SelectionMode="Multiple" Rows="5" /></td><td></td></tr>
+<select id="ProductosAut" runat="server" multiple="true" size="5"></select></td><td></td></tr>
 <tr><td colspan="3"><asp:Button ID="BtnAceptar" runat="server" Text="Aceptar" OnClick="BtnAceptar_Click" />
 <input type="button" id="BtnCancelar" value="Cancelar" runat="server" /></td></tr>
 </table>

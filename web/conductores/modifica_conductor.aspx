@@ -100,9 +100,11 @@
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=162&ref=" + Request("NumConductor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
             ' Consulta: nada se cambia; presupuesto: solo el disponible y su unidad.
-            For Each Control As WebControl In New WebControl() {CIdentificador, BtnLeer, CNombre, CSobreNombre, CNumDepto, CEstadoOper, CCreditoMax, CUnidadDeSaldo, CTipoSaldo, CCargaMax, CCargaMaxPeriodo, CTipoPeriodo, CSecDespacho, CFechaCaducidad, ProductosDisp, ProductosAut}
+            For Each Control As WebControl In New WebControl() {CIdentificador, BtnLeer, CNombre, CSobreNombre, CNumDepto, CEstadoOper, CCreditoMax, CUnidadDeSaldo, CTipoSaldo, CCargaMax, CCargaMaxPeriodo, CTipoPeriodo, CSecDespacho, CFechaCaducidad}
                 Control.Enabled = (Opcion = 32) Or (Opcion = 93 And (Control Is CCreditoMax Or Control Is CUnidadDeSaldo))
             Next
+            ProductosDisp.Disabled = (Opcion <> 32)
+            ProductosAut.Disabled = (Opcion <> 32)
             BtnAceptar.Visible = (Opcion <> 34)
             BtnCancelar.Attributes("onclick") = "location='" & Regresar() & "';"
         End If
@@ -119,7 +121,7 @@
         End Select
     End Function
 
-    Sub Llenar(ByVal Lista As ListControl, ByVal Sql As String, ByVal Valor As String)
+    Sub Llenar(ByVal Lista As Object, ByVal Sql As String, ByVal Valor As String)
         Dim Datos As New DataTable
         Using Ad As New SqlDataAdapter(Sql, CStr(Application("Conexion")))
             Ad.SelectCommand.Parameters.AddWithValue("@NumConductor", Val(Request("NumConductor")))
@@ -261,9 +263,9 @@ document.addEventListener("submit", subm, true);
 <tr><td>Sec. Despacho</td><td><asp:DropDownList ID="CSecDespacho" runat="server" /></td><td></td></tr>
 <tr><td>Fecha de Caducidad</td><td><asp:TextBox ID="CFechaCaducidad" runat="server" /></td>
 <td><asp:CompareValidator ID="REFechaCaducidad" runat="server" ControlToValidate="CFechaCaducidad" Operator="DataTypeCheck" Type="Date" ErrorMessage="*" /></td></tr>
-<tr><td>Productos Autorizados</td><td><asp:ListBox ID="ProductosDisp" runat="server" SelectionMode="Multiple" Rows="5" />
+<tr><td>Productos Autorizados</td><td><select id="ProductosDisp" runat="server" multiple="true" size="5"></select>
 <input type="button" value="&gt;&gt;" onclick="mover('ProductosDisp','ProductosAut');" /><input type="button" value="&lt;&lt;" onclick="mover('ProductosAut','ProductosDisp');" />
-<asp:ListBox ID="ProductosAut" runat="server" SelectionMode="Multiple" Rows="5" /></td><td></td></tr>
+<select id="ProductosAut" runat="server" multiple="true" size="5"></select></td><td></td></tr>
 <tr><td colspan="3"><asp:Button ID="BtnAceptar" runat="server" Text="Aceptar" OnClick="BtnAceptar_Click" />
 <input type="button" id="BtnCancelar" value="Regresar" runat="server" /></td></tr>
 </table>
