@@ -44,6 +44,13 @@ Public Class UsuariosTests
         Assert.DoesNotContain("listar_usuarios.aspx?opcion=41", b)
     End Sub
 
+    ' Un navegador manda sólo las opciones elegidas: el subm() de la forma, que elige todas las autorizadas, corre dentro
+    ' de WebForm_OnSubmit junto con los validadores (web/Global.asax).
+    <Fact>
+    Public Sub LaFormaDeAltaEligeSusListasAlEnviar()
+        Assert.Matches("WebForm_OnSubmit = function \(\) \{[^}]*subm\(\);", Navegador.Administrador().Abrir("/privivan/usuarios/alta_usuario.aspx"))
+    End Sub
+
     <Fact>
     Public Sub SuspenderActivarYBorrarUsuario()
         Dim n = Navegador.Administrador()
