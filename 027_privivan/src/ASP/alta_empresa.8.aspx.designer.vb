@@ -20,6 +20,8 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.ID = "forma"
         ctrl.Name = "forma"
         ctrl.Method = "post"
+        CType(ctrl, Global.System.Web.UI.IAttributeAccessor).SetAttribute("onsubmit", "subm();")
+        Me.ClientScript.RegisterOnSubmitStatement(GetType(Global.System.Web.UI.HtmlControls.HtmlForm), "OnSubmitScript", "subm();")
         Dim parser As Global.System.Web.UI.IParserAccessor = CType(ctrl, Global.System.Web.UI.IParserAccessor)
         Dim controles As Global.System.Web.UI.Control() = New Global.System.Web.UI.Control() {
             Me.__BuildControlidenvalidar(),
@@ -130,7 +132,9 @@ Partial Public Class empresas_alta_empresa_aspx
             Me.__BuildControlM130(),
             Me.__BuildControlM131(),
             Me.__BuildControlDeptos(),
+            New Global.System.Web.UI.LiteralControl("<input type=""text"" id=""CDescDepto"" maxlength=""100"" /><input type=""button"" value=""Agregar"" onclick=""agregar_depto();"" /><input type=""button"" value=""Quitar"" onclick=""quitar('Deptos');"" />"),
             Me.__BuildControlIDBandasMagneticas(),
+            New Global.System.Web.UI.LiteralControl("<input type=""text"" id=""CIDBanda"" maxlength=""40"" /><input type=""button"" value=""Agregar"" onclick=""agregar_banda();"" /><input type=""button"" value=""Quitar"" onclick=""quitar('IDBandasMagneticas');"" />"),
             Me.__BuildControlCDefinible1(),
             Me.__BuildControlCTipoPago(),
             Me.__BuildControlCDefinible2(),
@@ -187,6 +191,7 @@ Partial Public Class empresas_alta_empresa_aspx
             Me.__BuildControlBtnDiasAutorizados(),
             Me.__BuildControlBtnProductosAutorizados(),
             Me.__BuildControlBtnHorasAutorizadas(),
+            New Global.System.Web.UI.LiteralControl("<div id=""DiasAutorizadosSemana"" style=""display:none"">"),
             Me.__BuildControlTodosS2(),
             Me.__BuildControlLSemana2(),
             Me.__BuildControlNingunoS2(),
@@ -197,6 +202,7 @@ Partial Public Class empresas_alta_empresa_aspx
             Me.__BuildControlS25(),
             Me.__BuildControlS26(),
             Me.__BuildControlS27(),
+            New Global.System.Web.UI.LiteralControl("</div><div id=""DiasAutorizadosMes"" style=""display:none"">"),
             Me.__BuildControlTodosM2(),
             Me.__BuildControlLMes2(),
             Me.__BuildControlNingunoM2(),
@@ -231,8 +237,11 @@ Partial Public Class empresas_alta_empresa_aspx
             Me.__BuildControlM229(),
             Me.__BuildControlM230(),
             Me.__BuildControlM231(),
+            New Global.System.Web.UI.LiteralControl("</div><div id=""Productos"" style=""display:none"">"),
             Me.__BuildControlProductosDisp(),
+            New Global.System.Web.UI.LiteralControl("<input type=""button"" value=""&gt;"" onclick=""mover('ProductosDisp', 'ProductosAut');"" /><input type=""button"" value=""&lt;"" onclick=""mover('ProductosAut', 'ProductosDisp');"" />"),
             Me.__BuildControlProductosAut(),
+            New Global.System.Web.UI.LiteralControl("</div><div id=""Horas"" style=""display:none"">"),
             Me.__BuildControlTodosH1(),
             Me.__BuildControlLHoras1(),
             Me.__BuildControlNingunoH1(),
@@ -260,6 +269,7 @@ Partial Public Class empresas_alta_empresa_aspx
             Me.__BuildControlH122(),
             Me.__BuildControlH123(),
             Me.__BuildControlH124(),
+            New Global.System.Web.UI.LiteralControl("</div>"),
             Me.__BuildControlBtnAceptar()}
         For Each control As Global.System.Web.UI.Control In controles
             parser.AddParsedSubObject(New Global.System.Web.UI.LiteralControl(vbCrLf))
