@@ -1,10 +1,28 @@
 <%@ Page Language="vb" AutoEventWireup="false" Inherits="privivan.modifica_empresa" %>
 <%@ Register TagPrefix="uc1" Namespace="BunnyBear" Assembly="msgBox" %>
 <html>
-<head><title>Modificar Empresa</title></head>
+<head><title>Modificar Empresa</title>
+<script type="text/javascript" src="/privivan/js/Calendar.js"></script>
+<script type="text/javascript">
+var grupos = {1: ['S1', 7, 'VarDiasFacturacionSemanal'], 2: ['S2', 7, 'VarDiasAutorizadosSemanal'], 3: ['M1', 31, 'VarDiasFacturacionMensual'], 4: ['M2', 31, 'VarDiasAutorizadosMensual'], 5: ['H1', 24, 'VarHorasAutorizadas']};
+function casilla(n, i) { return document.getElementById(grupos[n][0] + i); }
+function Verificar(n) { var v = ''; for (var i = 1; i <= grupos[n][1]; i++) v += casilla(n, i).checked ? '1' : '0'; document.getElementById(grupos[n][2]).value = v; document.getElementById('Todos' + grupos[n][0]).checked = v.indexOf('0') < 0; document.getElementById('Ninguno' + grupos[n][0]).checked = v.indexOf('1') < 0; }
+function marcar(n, v) { for (var i = 1; i <= grupos[n][1]; i++) casilla(n, i).checked = v.charAt(i - 1) == '1'; Verificar(n); }
+function SeleccionarTodos(n) { marcar(n, Array(grupos[n][1] + 1).join('1')); }
+function QuitarTodos(n) { marcar(n, ''); }
+function ver(t, n) { var e = document.getElementById({7: 'DiasAutorizadosSemana', 8: 'DiasAutorizadosMes', 9: 'Productos', 10: 'Horas'}[n]); e.style.display = e.style.display == 'none' ? '' : 'none'; }
+function cambiar_dias_autorizados(n) { ver('T2', document.getElementById('RadioDiasAutorizados1').checked ? n : n - 1); }
+function mover(de, a) { var d = document.getElementById(de), b = document.getElementById(a); while (d.selectedIndex >= 0) b.appendChild(d.options[d.selectedIndex]); }
+function quitar(l) { var s = document.getElementById(l); while (s.selectedIndex >= 0) s.remove(s.selectedIndex); }
+function agregar_depto() { var d = document.getElementById('CDescDepto').value; if (d != '') document.getElementById('Deptos').options.add(new Option(d, '-1#' + d + '#0#0#' + document.getElementById('CCodDepto').value)); }
+function agregar_banda() { var b = document.getElementById('CIDBanda').value; if (b != '') document.getElementById('IDBandasMagneticas').options.add(new Option(b, '-1#' + b + '#0#0#0')); }
+function subm() { var l = ['Deptos', 'IDBandasMagneticas', 'ProductosAut']; for (var j = 0; j < l.length; j++) { var s = document.getElementById(l[j]); for (var i = 0; i < s.options.length; i++) s.options[i].selected = true; } }
+window.onload = function () { for (var n = 1; n <= 5; n++) { var h = document.getElementById(grupos[n][2]), v = h.value; marcar(n, v); h.value = v; } };
+</script>
+</head>
 <body>
 <uc1:msgBox id="Mensaje" runat="server"></uc1:msgBox>
-<form id="forma" name="forma" runat="server">
+<form id="forma" name="forma" runat="server" onsubmit="subm();">
 <input id="idenvalidar" name="idenvalidar" type="hidden" runat="server" />
 <input id="idenvalidar2" name="idenvalidar2" type="hidden" runat="server" />
 <input id="adaptador" name="adaptador" type="hidden" runat="server" />
@@ -120,7 +138,9 @@
 <input id="M130" value="3" name="M130" onclick="Verificar(3)" type="checkbox" runat="server" />
 <input id="M131" value="3" name="M131" onclick="Verificar(3)" type="checkbox" runat="server" />
 <select id="Deptos" multiple="true" size="6" runat="server"></select>
+<input type="text" id="CDescDepto" maxlength="100" /><input type="text" id="CCodDepto" maxlength="20" /><input type="button" value="Agregar" onclick="agregar_depto();" /><input type="button" value="Quitar" onclick="quitar('Deptos');" />
 <select id="IDBandasMagneticas" multiple="true" size="6" runat="server"></select>
+<input type="text" id="CIDBanda" maxlength="40" /><input type="button" value="Agregar" onclick="agregar_banda();" /><input type="button" value="Quitar" onclick="quitar('IDBandasMagneticas');" />
 <asp:TextBox ID="CDefinible1" runat="server" Columns="20" MaxLength="50" style="Z-INDEX: 0"></asp:TextBox>
 <asp:DropDownList ID="CTipoPago" runat="server" DataTextField="Descripcion" DataValueField="TipoPago"></asp:DropDownList>
 <asp:TextBox ID="CDefinible2" runat="server" Columns="20" MaxLength="50" style="Z-INDEX: 0"></asp:TextBox>
@@ -178,6 +198,7 @@
 <input id="BtnProductosAutorizados" value="Productos Autorizados" type="button" CssClass="BtnTransparente" runat="server" />
 <input id="BtnHorasAutorizadas" value="Horas Autorizadas" type="button" CssClass="BtnTransparente" runat="server" />
 <asp:TextBox ID="DiasAutorizados" runat="server" Visible="False"></asp:TextBox>
+<div id="DiasAutorizadosSemana" style="display:none">
 <input id="TodosS2" name="TodosS2" checked="true" type="checkbox" onclick="NingunoS2.checked=false;SeleccionarTodos(2)" runat="server" />
 <asp:Label ID="LSemana2" runat="server" ></asp:Label>
 <input id="NingunoS2" name="NingunoS2" type="checkbox" onclick="TodosS2.checked=false;QuitarTodos(2)" runat="server" />
@@ -188,6 +209,8 @@
 <input id="S25" value="2" name="S25" checked="true" type="checkbox" onclick="Verificar(2)" runat="server" />
 <input id="S26" value="2" name="S26" checked="true" type="checkbox" onclick="Verificar(2)" runat="server" />
 <input id="S27" value="2" name="S27" checked="true" type="checkbox" onclick="Verificar(2)" runat="server" />
+</div>
+<div id="DiasAutorizadosMes" style="display:none">
 <input id="TodosM2" name="TodosM2" onclick="NingunoM2.checked=false;SeleccionarTodos(4)" type="checkbox" runat="server" />
 <asp:Label ID="LMes2" runat="server" ></asp:Label>
 <input id="NingunoM2" name="NingunoM2" onclick="TodosM2.checked=false;QuitarTodos(4)" type="checkbox" runat="server" />
@@ -222,8 +245,13 @@
 <input id="M229" value="4" name="M229" onclick="Verificar(4)" type="checkbox" runat="server" />
 <input id="M230" value="4" name="M230" onclick="Verificar(4)" type="checkbox" runat="server" />
 <input id="M231" value="4" name="M231" onclick="Verificar(4)" type="checkbox" runat="server" />
+</div>
+<div id="Productos" style="display:none">
 <select id="ProductosDisp" multiple="true" size="6" runat="server"></select>
+<input type="button" value="&gt;" onclick="mover('ProductosDisp', 'ProductosAut');" /><input type="button" value="&lt;" onclick="mover('ProductosAut', 'ProductosDisp');" />
 <select id="ProductosAut" multiple="true" size="6" runat="server"></select>
+</div>
+<div id="Horas" style="display:none">
 <input id="TodosH1" name="TodosH1" checked="true" onclick="NingunoH1.checked=false;SeleccionarTodos(5)" type="checkbox" runat="server" />
 <asp:Label ID="LHoras1" runat="server" ></asp:Label>
 <input id="NingunoH1" name="NingunoH1" onclick="TodosH1.checked=false;QuitarTodos(5)" type="checkbox" runat="server" />
@@ -251,6 +279,7 @@
 <input id="H122" value="5" name="H122" checked="true" type="checkbox" onclick="Verificar(5)" runat="server" />
 <input id="H123" value="5" name="H123" checked="true" type="checkbox" onclick="Verificar(5)" runat="server" />
 <input id="H124" value="5" name="H124" checked="true" type="checkbox" onclick="Verificar(5)" runat="server" />
+</div>
 <asp:Button ID="BtnAceptar" runat="server" Text="Aceptar"></asp:Button>
 </form>
 </body>
