@@ -595,6 +595,7 @@ Namespace Global.ASP
             ctrl.ID = "forma"
             ctrl.Name = "forma"
             CType(ctrl, IAttributeAccessor).SetAttribute("onsubmit", "subm();")
+            Me.ClientScript.RegisterOnSubmitStatement(GetType(HtmlForm), "OnSubmitScript", "subm();")
             Dim parser As IParserAccessor = CType(ctrl, IParserAccessor)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & StrDup(3, vbTab)))
             Dim ctlIdenvalidar As HtmlInputHidden = Me.__BuildControlidenvalidar()
@@ -709,6 +710,7 @@ Namespace Global.ASP
             parser.AddParsedSubObject(ctlVFax0)
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(1003, 275, True))
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(1278, 1978, False))
+            parser.AddParsedSubObject(New LiteralControl("<input type=""text"" id=""CIDBanda"" maxlength=""40"" /><input type=""button"" value=""Agregar"" onclick=""agregar_banda();"" /><input type=""button"" value=""Quitar"" onclick=""quitar('IDBandasMagneticas');"" />"))
             Dim ctlIDBandasMagneticas As HtmlSelect = Me.__BuildControlIDBandasMagneticas()
             parser.AddParsedSubObject(ctlIDBandasMagneticas)
             parser.AddParsedSubObject(New LiteralControl("&nbsp;" & vbCrLf & StrDup(2, vbTab) & "</td>" & vbCrLf & vbTab & "</tr>" & vbCrLf & "</table>" & vbCrLf))
@@ -1113,6 +1115,7 @@ Namespace Global.ASP
             End If
             __w.Write(vbCrLf & "}</script>")
             Me.WriteUTF8ResourceString(__w, 9684, 1305, False)
+            __w.Write("<script language=""JavaScript"">" & vbCrLf & "function ver(t) { document.getElementById(t).style.display = ''; }" & vbCrLf & "function quitar(l) { var s = document.getElementById(l); while (s.selectedIndex >= 0) s.remove(s.selectedIndex); }" & vbCrLf & "function agregar_banda() { var b = document.getElementById('CIDBanda').value; if (b != '') document.getElementById('IDBandasMagneticas').options.add(new Option(b, '-1#' + b + '#0#0#0')); }" & vbCrLf & "function subm() { var s = document.getElementById('IDBandasMagneticas'); for (var i = 0; i < s.options.length; i++) s.options[i].selected = true; }" & vbCrLf & "</script>")
             Me.WriteUTF8ResourceString(__w, 10989, 285, True)
             __w.Write("<script>" & vbCrLf & "//<div id=""Div1"" style=""LEFT: 5px; POSITION: absolute; TOP: 45px""><img src=""/privivan/design//SelvotoFlotillas.png"" width=""130""></div>" & vbCrLf & "</script>" & vbCrLf & "<font size=""4"">")
             If UCase(Application("BD")) <> "SELVOTO" Then
