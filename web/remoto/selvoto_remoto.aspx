@@ -16,6 +16,13 @@
 		{
 			<% If Session("Empresa_Remoto") <= 0 Then %>document.forma.action = "<%= Session("Action") %>&Bandera=1";<% End If %>
 		}
+		function ver(t, n) { var r = document.getElementById(t).rows[n]; r.style.display = r.style.display == 'none' ? '' : 'none'; }
+		var grupos = {1: ['S1', 7, 'VarDiasFacturacionSemanal'], 2: ['S2', 7, 'VarDiasAutorizadosSemanal'], 3: ['M1', 31, 'VarDiasFacturacionMensual'], 4: ['M2', 31, 'VarDiasAutorizadosMensual'], 5: ['H1', 24, 'VarHorasAutorizadas']};
+		function casilla(n, i) { return document.getElementById(grupos[n][0] + i); }
+		function Verificar(n) { var v = ''; for (var i = 1; i <= grupos[n][1]; i++) v += casilla(n, i).checked ? '1' : '0'; document.getElementById(grupos[n][2]).value = v; document.getElementById('Todos' + grupos[n][0]).checked = v.indexOf('0') < 0; document.getElementById('Ninguno' + grupos[n][0]).checked = v.indexOf('1') < 0; }
+		function marcar(n, v) { for (var i = 1; i <= grupos[n][1]; i++) casilla(n, i).checked = v.charAt(i - 1) == '1'; Verificar(n); }
+		function SeleccionarTodos(n) { marcar(n, Array(grupos[n][1] + 1).join('1')); }
+		function QuitarTodos(n) { marcar(n, ''); }
 		</script>
 	</head>
 	<body>

@@ -2589,6 +2589,13 @@ Namespace Global.ASP
             Me.WriteUTF8ResourceString(__w, 1792, 1408, True)
             __w.Write(Session("Kilometraje"))
             Me.WriteUTF8ResourceString(__w, 3200, 2337, True)
+            __w.Write("<script language=""JavaScript"">" & vbCrLf & "function subm() {")
+            If Session("Empresa_Remoto") <= 0 Then
+                __w.Write(" document.forma.action = """)
+                __w.Write(Session("Action"))
+                __w.Write("&Bandera=1""; ")
+            End If
+            __w.Write("}" & vbCrLf & "function ver(t, n) { var r = document.getElementById(t).rows[n]; r.style.display = r.style.display == 'none' ? '' : 'none'; }" & vbCrLf & "var grupos = {1: ['S1', 7, 'VarDiasFacturacionSemanal'], 2: ['S2', 7, 'VarDiasAutorizadosSemanal'], 3: ['M1', 31, 'VarDiasFacturacionMensual'], 4: ['M2', 31, 'VarDiasAutorizadosMensual'], 5: ['H1', 24, 'VarHorasAutorizadas']};" & vbCrLf & "function casilla(n, i) { return document.getElementById(grupos[n][0] + i); }" & vbCrLf & "function Verificar(n) { var v = ''; for (var i = 1; i <= grupos[n][1]; i++) v += casilla(n, i).checked ? '1' : '0'; document.getElementById(grupos[n][2]).value = v; document.getElementById('Todos' + grupos[n][0]).checked = v.indexOf('0') < 0; document.getElementById('Ninguno' + grupos[n][0]).checked = v.indexOf('1') < 0; }" & vbCrLf & "function marcar(n, v) { for (var i = 1; i <= grupos[n][1]; i++) casilla(n, i).checked = v.charAt(i - 1) == '1'; Verificar(n); }" & vbCrLf & "function SeleccionarTodos(n) { marcar(n, Array(grupos[n][1] + 1).join('1')); }" & vbCrLf & "function QuitarTodos(n) { marcar(n, ''); }" & vbCrLf & "</script>")
             Me.WriteUTF8ResourceString(__w, 5537, 312, True)
             __w.Write("<div id=""Div1"" style=""LEFT: 130px; POSITION: absolute; TOP: 1px""><img src=""/privivan/design/selvoto2.gif""></div>")
             parameterContainer.Controls(0).RenderControl(__w)
