@@ -1,7 +1,13 @@
 <%@ Page Language="vb" AutoEventWireup="false" Inherits="privivan.listar_empresas_factura" %>
 <%@ Register TagPrefix="cc1" Namespace="BunnyBear" Assembly="msgBox" %>
 <html>
-<head><title>Selvoto Flotillas - Seleccion de Empresas para Facturacion</title></head>
+<head><title>Selvoto Flotillas - Seleccion de Empresas para Facturacion</title>
+<script type="text/javascript">
+function submitbuscar(boton) {
+    if (window.event && window.event.keyCode == 13) { window.event.returnValue = false; document.getElementById(boton).click(); }
+}
+</script>
+</head>
 <body>
 <form id="forma" method="post" runat="server">
 <cc1:msgBox ID="Mensaje" runat="server" />
