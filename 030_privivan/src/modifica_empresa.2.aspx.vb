@@ -17,7 +17,6 @@ Partial Public Class modifica_empresa
     ''' </summary>
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        ClientScript.RegisterOnSubmitStatement(GetType(System.Web.UI.HtmlControls.HtmlForm), "OnSubmitScript", "subm();")
         Try
             ' The identifier is refreshed before the privilege check because Permiso reads
             ' Session("idenvalidar"), which is set on the next line.

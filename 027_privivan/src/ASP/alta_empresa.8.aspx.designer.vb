@@ -21,7 +21,6 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Name = "forma"
         ctrl.Method = "post"
         CType(ctrl, Global.System.Web.UI.IAttributeAccessor).SetAttribute("onsubmit", "subm();")
-        Me.ClientScript.RegisterOnSubmitStatement(GetType(Global.System.Web.UI.HtmlControls.HtmlForm), "OnSubmitScript", "subm();")
         Dim parser As Global.System.Web.UI.IParserAccessor = CType(ctrl, Global.System.Web.UI.IParserAccessor)
         Dim controles As Global.System.Web.UI.Control() = New Global.System.Web.UI.Control() {
             Me.__BuildControlidenvalidar(),

@@ -595,7 +595,6 @@ Namespace Global.ASP
             ctrl.ID = "forma"
             ctrl.Name = "forma"
             CType(ctrl, IAttributeAccessor).SetAttribute("onsubmit", "subm();")
-            Me.ClientScript.RegisterOnSubmitStatement(GetType(HtmlForm), "OnSubmitScript", "subm();")
             Dim parser As IParserAccessor = CType(ctrl, IParserAccessor)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & StrDup(3, vbTab)))
             Dim ctlIdenvalidar As HtmlInputHidden = Me.__BuildControlidenvalidar()
