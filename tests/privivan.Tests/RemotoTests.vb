@@ -22,6 +22,8 @@ Public Class RemotoTests
 
     <Fact>
     Public Sub EmpresaEntraConSuCodigoYVeSusDatos()
+        ' El subm() de la página lleva document.forma a Action con Bandera=1: la forma lleva su nombre.
+        Assert.Contains("<form name=""forma""", New Navegador().Abrir("/privivan/remoto/selvoto_remoto.aspx"))
         Dim n = Entrar("MALA")
         Assert.DoesNotContain("TRANSPORTES REMOTO SA", n.Html)
         Assert.Contains("name=""CCodAccesoRem"" value=""""", n.Html)
