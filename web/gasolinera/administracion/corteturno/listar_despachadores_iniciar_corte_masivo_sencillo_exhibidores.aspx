@@ -379,6 +379,7 @@ If com Then%>
 aI("text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;");
 <%End If
 response.write ("}")
+response.write ("}Cargar_Menu();")
 response.write("</script>")
 
 response.write("<html>")
