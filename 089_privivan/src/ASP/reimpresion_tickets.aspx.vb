@@ -1018,6 +1018,7 @@ Public Class gasolinera_operacion_reimpresion_tickets_reimpresion_tickets_aspx
         __w.Write(vbCrLf & StrDup(13, vbTab))
         parameterContainer.Controls(16).RenderControl(__w)
         Me.WriteUTF8ResourceString(__w, 735, 548, True)
+        __w.Write("</td>" & vbCrLf & StrDup(11, vbTab) & "</tr>" & vbCrLf & StrDup(11, vbTab) & "<tr>" & vbCrLf & StrDup(12, vbTab) & "<td>" & vbCrLf & StrDup(13, vbTab) & "<table id=""T1"">" & vbCrLf & StrDup(14, vbTab) & "<tr>" & vbCrLf & StrDup(15, vbTab) & "<td>" & vbCrLf & StrDup(16, vbTab))
         parameterContainer.Controls(17).RenderControl(__w)
         __w.Write("La " & vbCrLf & StrDup(16, vbTab) & "misma de la Venta <input value=""1"" type=""hidden"" name=""PrimeraVez""></td>" & vbCrLf & StrDup(14, vbTab) & "</tr>" & vbCrLf & StrDup(14, vbTab) & "<tr class=""Oculto"" style=""display:")
         ' Browsers leave an unchecked checkbox out of the posted form, and the PrimeraVez hidden
