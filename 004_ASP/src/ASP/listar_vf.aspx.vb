@@ -718,6 +718,7 @@ Partial Public Class gasolinera_configuracion_vf_listar_vf_aspx
         End If
         __w.Write(vbCrLf & "</script>")
         Me.WriteUTF8ResourceString(__w, 15740, 1140, False)
+        __w.Write(vbCrLf & vbTab & vbTab & "<script>" & vbCrLf & vbTab & vbTab & "function subm()" & vbCrLf & vbTab & vbTab & "{" & vbCrLf & vbCrLf & vbTab & vbTab & "}" & vbCrLf & vbTab & vbTab & "function confirmar()" & vbCrLf & vbTab & vbTab & "{" & vbCrLf & vbTab & vbTab & vbTab & "return confirm(""Eliminar la terminal?"");" & vbCrLf & vbTab & vbTab & "}" & vbCrLf & vbTab & vbTab & "</script>" & vbCrLf)
         Me.WriteUTF8ResourceString(__w, 16880, 336, True)
         ' Controls(0) is Mensaje and Controls(1) is the form, because __BuildControlTree adds
         ' exactly those two children in that order with no literal between them. Adding or
