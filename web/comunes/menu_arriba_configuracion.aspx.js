@@ -1,27 +1,4 @@
 // La biblioteca del menú, la de comunes/menu.asp (aI, menuname y vertStyle). hidemenu(), que las opciones nombran
 // en sus extraParams, no tiene qué esconder: el menú son ligas.
-// Menú de las páginas: aI("text=…;url=…;showmenu=…") agrega una opción; al cargar la página las opciones se
-// listan como ligas en el elemento "menu" (o al principio de la página).
-var menuOpciones = [];
-function aI() {
-  var o = {};
-  Array.prototype.join.call(arguments, ";").split(";").forEach(function (p) {
-    var i = p.indexOf("=");
-    if (i > 0) o[p.substring(0, i)] = p.substring(i + 1);
-  });
-  menuOpciones.push(o);
-}
-// Los bloques with(milonic=new menuname("…")){ margin=…; style=vertStyle; … } de los menús sólo agrupan sus aI(...).
-function menuname() {}
-var vertStyle;
-window.addEventListener("load", function () {
-  var d = document.getElementById("menu") || document.body.insertBefore(document.createElement("div"), document.body.firstChild);
-  menuOpciones.forEach(function (o) {
-    var e = document.createElement(o.url ? "a" : "b");
-    if (o.url) e.href = o.url;
-    e.textContent = o.text || o.showmenu || "";
-    d.appendChild(e);
-    d.appendChild(document.createElement("br"));
-  });
-});
+document.write('<script src="/privivan/comunes/menu.asp"><\/script>');
 function hidemenu() {}
