@@ -991,6 +991,7 @@ Public Class gasolinera_administracion_corteturno_listar_cortes_turno_edicion_pc
         __w.Write(vbCrLf & "}</script>")
         Me.WriteUTF8ResourceString(__w, 17344, 1305, False)
         Me.WriteUTF8ResourceString(__w, 18649, 465, True)
+        __w.Write(vbCrLf & vbTab & vbTab & "<SCRIPT language=""JavaScript"" src=""/privivan/js/Calendar.js""></SCRIPT>" & vbCrLf & vbTab & vbTab & "<script>" & vbCrLf & vbTab & vbTab & "function subm()" & vbCrLf & vbTab & vbTab & "{" & vbCrLf & vbCrLf & vbTab & vbTab & "}" & vbCrLf & vbTab & vbTab & "function SeguroDeCerrar()" & vbCrLf & vbTab & vbTab & "{" & vbCrLf & vbTab & vbTab & vbTab & "if (!confirm(""Cerrar el corte de turno?"")) window.event.returnValue = false;" & vbCrLf & vbTab & vbTab & "}" & vbCrLf & vbTab & vbTab & "</script>" & vbCrLf)
         parameterContainer.Controls(0).RenderControl(__w)
         __w.Write(vbCrLf & vbTab & "</body>" & vbCrLf & "</html>" & vbCrLf)
     End Sub
