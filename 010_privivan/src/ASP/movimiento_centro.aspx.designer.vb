@@ -34,7 +34,7 @@ Namespace Global.ASP
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControl__control2() As System.Web.UI.LiteralControl
-            Dim literal As New System.Web.UI.LiteralControl(vbCrLf & "<html>" & vbCrLf & vbTab & "<head>" & vbCrLf & StrDup(2, vbTab) & "<LINK href=""/privivan/css/Estilo3.css"" rel=""stylesheet""></LINK>" & vbCrLf & vbTab & "</head>" & vbCrLf & vbTab & "<body>" & vbCrLf & StrDup(2, vbTab))
+            Dim literal As New System.Web.UI.LiteralControl(vbCrLf & "<html>" & vbCrLf & vbTab & "<head>" & vbCrLf & StrDup(2, vbTab) & "<LINK href=""/privivan/css/Estilo3.css"" rel=""stylesheet""></LINK>" & vbCrLf & StrDup(2, vbTab) & "<script>" & vbCrLf & StrDup(2, vbTab) & "function subm()" & vbCrLf & StrDup(2, vbTab) & "{" & vbCrLf & vbCrLf & StrDup(2, vbTab) & "}" & vbCrLf & StrDup(2, vbTab) & "</script>" & vbCrLf & vbTab & "</head>" & vbCrLf & vbTab & "<body>" & vbCrLf & StrDup(2, vbTab))
             Me.__PageInspector_SetTraceData(New Object() {literal, Nothing, 168, 107, True})
             Return literal
         End Function
