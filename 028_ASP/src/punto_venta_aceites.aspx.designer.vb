@@ -1247,6 +1247,7 @@ Namespace ASP
             __w.Write(vbCrLf & "}</script>")
             Me.WriteUTF8ResourceString(__w, 8567, 1305, False)
             Me.WriteUTF8ResourceString(__w, 9872, 929, True)
+            __w.Write(vbCrLf & vbTab & vbTab & "<script>" & vbCrLf & vbTab & vbTab & "function subm()" & vbCrLf & vbTab & vbTab & "{" & vbCrLf & vbCrLf & vbTab & vbTab & "}" & vbCrLf & vbTab & vbTab & "</script>" & vbCrLf)
             parameterContainer.Controls(0).RenderControl(__w)
             __w.Write("<br />" & vbCrLf & vbTab & vbTab & "<br />" & vbCrLf & vbTab & vbTab)
             parameterContainer.Controls(1).RenderControl(__w)
