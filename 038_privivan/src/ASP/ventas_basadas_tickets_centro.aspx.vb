@@ -1195,6 +1195,7 @@ Public Class gasolinera_operacion_ventascombustibles_ventas_basadas_tickets_cent
         Dim __ctrl1 As HtmlGenericControl
         Dim __parser As IParserAccessor = __ctrl
         __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(10652, 462, True))
+        __parser.AddParsedSubObject(New LiteralControl(vbCrLf & StrDup(2, vbTab) & "<SCRIPT language=""JavaScript"" src=""/privivan/js/Calendar.js""></SCRIPT>" & vbCrLf & StrDup(2, vbTab) & "<script>" & vbCrLf & StrDup(2, vbTab) & "function subm()" & vbCrLf & StrDup(2, vbTab) & "{" & vbCrLf & vbCrLf & StrDup(2, vbTab) & "}" & vbCrLf & StrDup(2, vbTab) & "function submitbuscar(boton)" & vbCrLf & StrDup(2, vbTab) & "{" & vbCrLf & StrDup(3, vbTab) & "if (window.event && window.event.keyCode == 13) { window.event.returnValue = false; document.getElementById(boton).click(); }" & vbCrLf & StrDup(2, vbTab) & "}" & vbCrLf & StrDup(2, vbTab) & "function abrir(pagina)" & vbCrLf & StrDup(2, vbTab) & "{" & vbCrLf & StrDup(3, vbTab) & "location = pagina;" & vbCrLf & StrDup(2, vbTab) & "}" & vbCrLf & StrDup(2, vbTab) & "</script>" & vbCrLf))
         __ctrl1 = Me.__BuildControlCuerpo()
         __parser.AddParsedSubObject(__ctrl1)
         __parser.AddParsedSubObject(New LiteralControl(vbCrLf & "</html>" & vbCrLf))
