@@ -862,6 +862,7 @@ Public Class gasolinera_operacion_ventascombustibles_ventas_manuales_contado_asp
         ' This last slice starts at 7431, where the 289-byte slice at 7142 ends, and runs for 1305
         ' bytes.
         Me.WriteUTF8ResourceString(__w, 7431, 1305, False)
+        __w.Write(vbCrLf & vbTab & vbTab & "<script>" & vbCrLf & vbTab & vbTab & "function espere(texto)" & vbCrLf & vbTab & vbTab & "{" & vbCrLf & vbTab & vbTab & vbTab & "var aviso = document.createElement(""div"");" & vbCrLf & vbTab & vbTab & vbTab & "aviso.innerHTML = texto + ""..."";" & vbCrLf & vbTab & vbTab & vbTab & "document.body.insertBefore(aviso, document.body.firstChild);" & vbCrLf & vbTab & vbTab & vbTab & "document.body.style.cursor = ""wait"";" & vbCrLf & vbTab & vbTab & "}" & vbCrLf & vbTab & vbTab & "</script>")
         ' This is the function the form's onsubmit attribute calls. It is written after the last
         ' menu slice and closes the head.
         __w.Write(vbCrLf & vbTab & vbTab & "<script>" & vbCrLf & vbTab & vbTab & "function subm()" & vbCrLf & vbTab & vbTab & "{" & vbCrLf & vbTab & vbTab & vbTab & "espere(""Procesando"");" & vbCrLf & vbTab & vbTab & "}" & vbCrLf & vbTab & vbTab & "</script>" & vbCrLf & vbTab & "</head>" & vbCrLf & vbTab)
