@@ -151,6 +151,17 @@ Partial Public Class reportes_gasolinera
         Return Valores
     End Function
 
+    ' Los valores elegidos de la lista, o todos cuando no se eligió ninguno.
+    Private Function ElegidosOTodos(ByVal Lista As ListControl) As String
+        Dim Valores As String = Elegidos(Lista)
+        If Valores <> "" Then Return Valores
+        For Each Elemento As ListItem In Lista.Items
+            If Valores <> "" Then Valores &= ","
+            Valores &= Elemento.Value
+        Next
+        Return Valores
+    End Function
+
     Private Sub BtnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAceptar.Click
         ' El visor convierte las fechas sin revisarlas: aquí se revisan antes de abrirlo.
         Dim FechaInicial As String = CFechaInicial.Value & " " & Fechas.Hora5(CHoraInicial.Text)
@@ -159,20 +170,8 @@ Partial Public Class reportes_gasolinera
             Mensaje.alert("Fecha no valida")
             Exit Sub
         End If
-        Dim Posiciones As String = Elegidos(PosCarga)
-        If Posiciones = "" Then
-            For Each Posicion As ListItem In PosCarga.Items
-                If Posiciones <> "" Then Posiciones &= ","
-                Posiciones &= Posicion.Value
-            Next
-        End If
-        Dim ExhibidoresAut As String = Elegidos(Exhibidores)
-        If ExhibidoresAut = "" Then
-            For Each Exhibidor As ListItem In Exhibidores.Items
-                If ExhibidoresAut <> "" Then ExhibidoresAut &= ","
-                ExhibidoresAut &= Exhibidor.Value
-            Next
-        End If
+        Dim Posiciones As String = ElegidosOTodos(PosCarga)
+        Dim ExhibidoresAut As String = ElegidosOTodos(Exhibidores)
         Dim mUrl As String = "/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?TipoReporte=" & TipoReporte.SelectedItem.Value & _
             "&FechaInicial=" & HttpUtility.UrlEncode(FechaInicial) & "&FechaFinal=" & HttpUtility.UrlEncode(FechaFinal) & _
             "&FechaHasta=" & HttpUtility.UrlEncode(CFechaHasta.Value & " 23:59") & _
