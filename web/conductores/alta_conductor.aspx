@@ -165,10 +165,9 @@
 <script type="text/javascript">
 function mover(de, a) { var d = document.getElementById(de), b = document.getElementById(a); while (d.selectedIndex >= 0) b.appendChild(d.options[d.selectedIndex]); }
 function subm() { var s = document.getElementById("ProductosAut"); for (var i = 0; i < s.options.length; i++) s.options[i].selected = true; }
-document.addEventListener("submit", subm, true);
 </script>
 </head>
-<body><form id="forma" name="forma" runat="server">
+<body><form id="forma" name="forma" runat="server" onsubmit="subm();">
 <input type="hidden" id="idenvalidar" runat="server" />
 <input type="hidden" id="idenvalidar2" runat="server" />
 <input type="hidden" id="VarDiasAutorizadosMensual" value="0000000000000000000000000000000" runat="server" />

@@ -6,11 +6,10 @@
 		function mover(de, a) { var d = document.getElementById(de), b = document.getElementById(a); while (d.selectedIndex >= 0) b.appendChild(d.options[d.selectedIndex]); }
 		function ver(tabla, n) { var l = ["PosicionesDisp", "PosicionesAut"]; for (var i = 0; i < l.length; i++) { var e = document.getElementById(l[i]); e.style.display = e.style.display == "none" ? "" : "none"; } }
 		function subm() { var s = document.getElementById("PosicionesAut"); for (var i = 0; i < s.options.length; i++) s.options[i].selected = true; }
-		document.addEventListener("submit", subm, true);
 		</script>
 	</head>
 	<body>
-		<form id="forma" name="forma" method="post" runat="server">
+		<form id="forma" name="forma" method="post" runat="server" onsubmit="subm();">
 			<input type="hidden" id="idenvalidar" runat="server">
 			<input type="hidden" id="idenvalidar2" runat="server">
 			<input type="hidden" id="adaptador" runat="server">
