@@ -110,6 +110,6 @@ DECLARE @Emp int
 INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Estado, Saldo, FechaCaducidad) VALUES ('FLOTILLA FACTURA ABIERTA', 'FLOFAC', 'FFA010101AA1', 2, 1, 1, -700, '2030-12-31')
 SET @Emp = @@IDENTITY
 INSERT INTO TDeptos (NumEmpresa, Descripcion) VALUES (@Emp, 'General')
-INSERT INTO TFacturas (NumEmpresa, NumFactura, NumSerie, NumUsuario, Concepto, Fecha_Emision, Monto, MontoPagado, TipoFactura)
-VALUES (@Emp, 9001, 0, 1, 'FACTURA ABIERTA PRUEBA', '2025-06-01', 500, 0, 1)
+INSERT INTO TFacturas (NumEmpresa, NumFactura, NumSerie, NumUsuario, Concepto, Fecha_Emision, Monto, MontoPagado, TipoFactura, TipoPago)
+VALUES (@Emp, 9001, 0, 1, 'FACTURA ABIERTA PRUEBA', '2025-06-01', 500, 0, 2, 1)
 GO

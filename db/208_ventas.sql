@@ -60,8 +60,8 @@ IF NOT EXISTS (SELECT * FROM TPosCarga WHERE NumEs = 1 AND NumPosCarga = 2)
 UPDATE TPosCarga SET Producto1 = Producto, NumDispensario = 1, NumLadoDisp = NumPosCarga WHERE NumEs = 1 AND Producto1 = 0
 GO
 IF NOT EXISTS (SELECT * FROM TDespachadores WHERE NumDesp > 0)
-  INSERT INTO TDespachadores (Nombre, SobreNombre, EstadoOper, Identificador, NumExhibidorProductos, Saldo)
-  VALUES ('DESPACHADOR UNO', 'DESP1', 1, '4080000000000001', 1, 0)
+  INSERT INTO TDespachadores (Nombre, SobreNombre, EstadoOper, Identificador, NumExhibidorProductos, Saldo, TipoVenta, FechaCaducidad, DiasAutSem, DiasAut, HorasAut)
+  VALUES ('DESPACHADOR UNO', 'DESP1', 1, '4080000000000001', 1, 0, 1, '2030-12-31', '1111111', '0000000000000000000000000000000', '111111111111111111111111')
 GO
 IF NOT EXISTS (SELECT * FROM TIdentificadores WHERE Identificador = '4080000000000001')
   INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma)

@@ -1,9 +1,9 @@
--- TEST DATA ONLY (issue 10, invoice maintenance). Invoices are made by the invoicing pages of issue 9; until
--- they work, the maintenance tests (tests/privivan.Tests/MantenimientoFacturasTests.vb) need invoices to
--- pay, cancel, reprint and re-folio. These are the rows a real invoice leaves: its TFacturas row, its lines
--- (TArticulosFactura) and the sales it took (TMovs type 3, marked with its folio), in a series of their own
--- ('PMF', not electronic) for two companies of their own. Remove this file once invoices can be made
--- through the pages.
+-- Invoices to maintain: a series of their own ('PMF', not electronic) and three companies of their own, with the
+-- rows that an invoice leaves: its TFacturas row, its lines (TArticulosFactura) and the sales it took (TMovs type
+-- 3, marked with its folio). The invoice maintenance pages (listar_solo_facturas, listar_facturas, factura,
+-- pago_facturas, Cancelar_Factura, Cancelar_Factura_Vales, reimpresion_factura, cambio de folio) and the
+-- payments spread over several invoices (pagos_facturas) use them, through
+-- tests/privivan.Tests/MantenimientoFacturasTests.vb.
 INSERT INTO TSeriesFact (NumEs, NumFacturaSerie, NumFormatoFactura, Descripcion, MetodoFacturacionE, SerieBF, SerieElectronica) VALUES (1, 31, 0, 'PMF', '', 'PMF', 0)
 GO
 INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Direccion, Colonia, Ciudad, Estado, DiasCreditoFact, CreditoMaximo, Saldo)
@@ -12,7 +12,7 @@ INSERT INTO TEmpresas (RazonSocial, Siglas, RFC, TipoEmpresa, EstadoOper, Direcc
 VALUES ('PRUEBA MF CONTADO', 'PMFCON', 'PMF010101AA2', 0, 1, 'CALLE 2 ', 'CENTRO', 'LEON', 11, 0, 0, 0)
 GO
 -- Folios 1 to 20 of company PRUEBA MF CREDITO (credit, type 2) and 21 to 30 of PRUEBA MF CONTADO (cash,
--- type 0), $1,000.00 each (45.4959 l of product 1 at $21.98, VAT 16 % included).
+-- type 1, paid on issue), $1,000.00 each (45.4959 l of product 1 at $21.98, VAT 16 % included).
 DECLARE @NumSerie int, @Credito int, @Contado int, @Folio int, @Empresa int, @Tipo int, @Fecha datetime
 SELECT @NumSerie = NumSerie FROM TSeriesFact WHERE Descripcion = 'PMF'
 SELECT @Credito = NumEmpresa FROM TEmpresas WHERE Siglas = 'PMFCRE'
@@ -20,11 +20,12 @@ SELECT @Contado = NumEmpresa FROM TEmpresas WHERE Siglas = 'PMFCON'
 SET @Folio = 1
 WHILE @Folio <= 30
 BEGIN
-  IF @Folio <= 20 SELECT @Empresa = @Credito, @Tipo = 2 ELSE SELECT @Empresa = @Contado, @Tipo = 0
+  IF @Folio <= 20 SELECT @Empresa = @Credito, @Tipo = 2 ELSE SELECT @Empresa = @Contado, @Tipo = 1
   SET @Fecha = DATEADD(minute, @Folio, getdate())
-  INSERT INTO TFacturas (NumFactura, NumSerie, NumEmpresa, NumUsuario, Fecha_Emision, Fecha_Real, Concepto, InfoAdicional, Monto, MontoPagado,
+  INSERT INTO TFacturas (NumFactura, NumSerie, NumEmpresa, NumUsuario, Fecha_Emision, Fecha_Real, Fecha_Pago, Concepto, InfoAdicional, Monto, MontoPagado,
                          TipoPago, NumCtaPago, TipoFactura, IVA, SerieElectronica, SerieE, NumFacturaE, Cancelada, FolioInicial, FolioFinal)
-  VALUES (@Folio, @NumSerie, @Empresa, 1, @Fecha, @Fecha, 'CONSUMO DE COMBUSTIBLE', '', 1000, 0, 1, '', @Tipo, 16, 0, '', 0, 0, 0, 0)
+  VALUES (@Folio, @NumSerie, @Empresa, 1, @Fecha, @Fecha, CASE @Tipo WHEN 1 THEN @Fecha END, 'CONSUMO DE COMBUSTIBLE', '', 1000,
+          CASE @Tipo WHEN 1 THEN 1000 ELSE 0 END, 1, '', @Tipo, 16, 0, '', 0, 0, 0, 0)
   INSERT INTO TArticulosFactura (NumFactura, NumSerie, Descripcion, Volumen, Precio, Monto, IEPS, TotalIEPS, TotalIVA)
   VALUES (@Folio, @NumSerie, 'MAGNA', 45.4959, 21.98, 1000, 0, 0, 137.93)
   INSERT INTO TMovs (NumEs, NumEmpresa, NumUsuario, NumFactura, NumSerie, TipoMov, Producto, Precio, Volumen, Monto, Descripcion, Fecha, FechaIni, FechaFact)
@@ -34,7 +35,7 @@ END
 GO
 -- A voucher invoice (type 5) of PRUEBA MF CREDITO, folio 501, $600.00 for six vouchers of $100 (product 11,
 -- numbers 90001 to 90006): three sold (state 4), two received (5) and one cancelled (6), for
--- Cancelar_Factura_Vales. Voucher invoices are made by factura_vales, which has no markup yet.
+-- Cancelar_Factura_Vales (the voucher invoices that factura_vales makes have their vouchers printed and sold).
 DECLARE @NumSerie int, @Credito int, @Vale int, @Fecha datetime
 SELECT @NumSerie = NumSerie FROM TSeriesFact WHERE Descripcion = 'PMF'
 SELECT @Credito = NumEmpresa FROM TEmpresas WHERE Siglas = 'PMFCRE'

@@ -60,6 +60,6 @@ BEGIN
 END
 GO
 -- Un despachador de la estación 1 para el punto de venta de aceites (su exhibidor se asigna al iniciar el turno).
-INSERT INTO TDespachadores (Nombre, SobreNombre, Identificador, EstadoOper)
-SELECT 'DESPACHADOR 1', 'DESP1', '2000000000000001', 1 WHERE NOT EXISTS (SELECT * FROM TDespachadores WHERE NumDesp > 0)
+INSERT INTO TDespachadores (Nombre, SobreNombre, Identificador, EstadoOper, TipoVenta, FechaCaducidad, DiasAutSem, DiasAut, HorasAut)
+SELECT 'DESPACHADOR 1', 'DESP1', '2000000000000001', 1, 1, '2030-12-31', '1111111', '0000000000000000000000000000000', '111111111111111111111111' WHERE NOT EXISTS (SELECT * FROM TDespachadores WHERE NumDesp > 0)
 GO
