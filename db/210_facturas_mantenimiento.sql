@@ -35,7 +35,7 @@ END
 GO
 -- A voucher invoice (type 5) of PRUEBA MF CREDITO, folio 501, $600.00 for six vouchers of $100 (product 11,
 -- numbers 90001 to 90006): three sold (state 4), two received (5) and one cancelled (6), for
--- Cancelar_Factura_Vales (the voucher invoices that factura_vales makes have their vouchers printed and sold).
+-- Cancelar_Factura_Vales.
 DECLARE @NumSerie int, @Credito int, @Vale int, @Fecha datetime
 SELECT @NumSerie = NumSerie FROM TSeriesFact WHERE Descripcion = 'PMF'
 SELECT @Credito = NumEmpresa FROM TEmpresas WHERE Siglas = 'PMFCRE'
