@@ -466,6 +466,18 @@ namespace privivan {
                 scope.Rollback();
                 Response.Redirect(Application["PaginaError"] + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(ex.Message, sql));
             }
+            // Lee el folio vigente de la serie y lo bloquea hasta el fin de la transaccion
+            try {
+                sql = "Select NumFacturaSerie From TSeriesFact With (UpdLock, RowLock) Where NumSerie = @NumSerieBloqueo";
+                Comando.Parameters.AddWithValue("@NumSerieBloqueo", CNumSerie.Text);
+                Comando.CommandTimeout = Variables.TimeOutCommand;
+                Comando.CommandText = sql;
+                CNumFactura.Text = Comando.ExecuteScalar().ToString();
+            }
+            catch (Exception ex) {
+                scope.Rollback();
+                Response.Redirect(Application["PaginaError"] + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(ex.Message, sql));
+            }
             CIVA.Text = Facturas.DameIVA(System.Convert.ToString(Application["Conexion"]), System.Convert.ToDateTime(CFechaEmision.Value)).ToString();
             if (Conversions.ToInteger(CIVA.Text) < 0) {
                 Response.Redirect(Application["PaginaError"] + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea("No se pudo obtener el valor del IVA", ""));
