@@ -905,7 +905,7 @@ CREATE TABLE dbo.TZonasGasolinera (
   Descripcion varchar(100) DEFAULT ''
 )
 GO
--- Facturación periódica (issue 9): tablas de trabajo de la hoja de factura mensual (factura_mensual.aspx), que
+-- Facturación periódica: tablas de trabajo de la hoja de factura mensual (factura_mensual.aspx), que
 -- llenan dbo.DameFacturaMensual, DameFacturaMensual2 y DameFacturaMensual3 y la página lee en seguida.
 CREATE TABLE dbo.TFacturaMensualVentas (
   [Ventas Contado] money DEFAULT 0,
@@ -928,7 +928,7 @@ CREATE TABLE dbo.TFacturaMensualNoFact (
   Monto money DEFAULT 0
 )
 GO
--- Portal remoto (issue 16): tabla de trabajo de reportesempresas/bitacora.rpt, que llena dbo.BitacoraCombinada
+-- Portal remoto: tabla de trabajo de reportesempresas/bitacora.rpt, que llena dbo.BitacoraCombinada
 -- con la bitácora de una empresa (y sus movimientos, si es combinada) entre dos fechas.
 CREATE TABLE dbo.TVirtualBitacora (
   NumEmpresa int DEFAULT 0,

@@ -1,4 +1,4 @@
--- privivan: stored procedures of the fleet-credit companies (issue 6): credits and charges to a company's
+-- privivan: stored procedures of the fleet-credit companies: credits and charges to a company's
 -- balance. Saldo is the money in the company's favour: a credit (abono, TipoMov 0) raises it, a charge
 -- (cargo, TipoMov 1) lowers it. Each writes one TMovs row last, so the caller's Select @@IDENTITY is its NumMov.
 CREATE PROCEDURE dbo.AbonoEmpresaMasivo @NumEs int, @NumEmpresa int, @NumUsuario int, @Fecha datetime, @Monto money, @Descripcion varchar(100)

@@ -1,4 +1,4 @@
--- privivan: dispatchers, fuel positions and shift cuts (issue 7): stored procedures the pages call.
+-- privivan: dispatchers, fuel positions and shift cuts: stored procedures the pages call.
 
 -- Abono (TTipoMov 12) a la cuenta de un despachador: deja el movimiento en TMovs (su NumMov es el
 -- @@IDENTITY que lee abono_cargo_despachador) y sube el saldo del despachador.

@@ -1,4 +1,4 @@
--- privivan: fuel sales and movements (issue 8): stored procedures of the manual sales, finishing a stuck
+-- privivan: fuel sales and movements: stored procedures of the manual sales, finishing a stuck
 -- sale, notes cancellation and odometer capture; and the station's own equipment that no page creates.
 SET DATEFORMAT YMD
 GO

@@ -1,4 +1,4 @@
--- privivan: stored procedures of invoicing (issue 9)
+-- privivan: stored procedures of invoicing
 -- sp_BuscarEmpresas: companies for the invoicing picker (ClassEmpresas.BuscarEmpresas). Each of @Efectivo,
 -- @Debito, @Credito and @Esporadica is the TipoEmpresa to include, or -1. The text is searched in the name
 -- (and, with @BusquedaDetallada = 1, in the RFC, Siglas and number as well). Facturable = 'SI' when the

@@ -1,4 +1,4 @@
--- privivan: the print format of conventional (non-electronic) invoices (issue 9).
+-- privivan: the print format of conventional (non-electronic) invoices.
 -- A format (TTFormatoFactura) places elements (TElementosFact) at a row, column, size and alignment
 -- (TPosFactura, 1 = right, 2 = left); Facturas.ImprimirFactura renders an invoice of a non-electronic series with
 -- the format of its series (TSeriesFact.NumFormatoFactura) into the text sent to the printer. Element kinds (Tipo):

@@ -1,4 +1,4 @@
--- privivan: stored procedures of invoice maintenance (issue 10): payments to invoices and to the account,
+-- privivan: stored procedures of invoice maintenance: payments to invoices and to the account,
 -- their cancellation, and the cancellation of invoices by type. Saldo of TEmpresas is the money in the
 -- company's favour (206_empresas.sql): a sale lowers it, a payment raises it. Movement types, as the code
 -- reads them (abonos 0, 7, 11; cargos 1, 8, 12): 7 payment to an invoice, 8 cancelled payment to an invoice,

@@ -1,4 +1,4 @@
--- privivan: productos, exhibidores y aceites (issue 12): procedimientos de inventario y el formato de vale
+-- privivan: productos, exhibidores y aceites: procedimientos de inventario y el formato de vale
 -- con que alta_producto y consulta_productos llenan su lista.
 INSERT INTO TTFormatoVale (Descripcion, Inicio, TamanoFact, TamanoVale)
 SELECT 'GENERAL', 0, 0, 0 WHERE NOT EXISTS (SELECT * FROM TTFormatoVale)

@@ -1,4 +1,4 @@
--- privivan: stored procedures of the station configuration pages (issue 13)
+-- privivan: stored procedures of the station configuration pages
 
 -- The station's budget-refresh hour (estacionservicio.aspx reads it as a time); the seeded station has none.
 UPDATE TEstaciones SET HoraActPresupuestos = '19000101 06:00' WHERE NumEs = 1 AND HoraActPresupuestos IS NULL

@@ -1,4 +1,4 @@
--- Usuarios, estaciones de trabajo y administración (issue 14).
+-- Usuarios, estaciones de trabajo y administración.
 -- Tarjetas libres en existencia (TLocalizacionId 1) para dar de alta usuarios.
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('3000000000000001', 0, 1, 0, 0)
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('3000000000000002', 0, 1, 0, 0)

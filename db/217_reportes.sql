@@ -1,4 +1,4 @@
--- Reportes (issue 17): reportes de gasolinera (reporte_gasolinera.aspx) y reportes personalizados.
+-- Reportes: reportes de gasolinera (reporte_gasolinera.aspx) y reportes personalizados.
 -- Un formato personalizado de tipo SQL con su procedimiento (lo que dejan los pasos 1 y 2 del asistente), para que
 -- la seleccion de reportes personalizados tenga un reporte que correr.
 CREATE PROCEDURE dbo.RPCargosEmpresa (@FechaInicial datetime, @FechaFinal datetime)AS

@@ -1,4 +1,4 @@
--- privivan: web services (issue 18): the payment terminals' procedures (TPE_*, WS_PagoElectronico) and the
+-- privivan: web services: the payment terminals' procedures (TPE_*, WS_PagoElectronico) and the
 -- external systems' ones (ws_ConsultarVenta, ws_ConsultarEmpresa, DepositoJapay; WS_SistemasExternos).
 SET DATEFORMAT YMD
 GO

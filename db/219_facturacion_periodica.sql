@@ -1,4 +1,4 @@
--- Facturación periódica (issue 9): hoja de factura mensual, factura al público en general de las ventas de
+-- Facturación periódica: hoja de factura mensual, factura al público en general de las ventas de
 -- contado sin facturar.
 
 -- AltaRFCPublicoGeneral: la empresa de contado del público en general (RFC genérico XAXX010101000), a la que se

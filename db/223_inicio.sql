@@ -1,4 +1,4 @@
--- Inicio y trabajos sueltos (issue 23).
+-- Inicio y trabajos sueltos.
 -- Una tarjeta libre en existencia (TLocalizacionId 1) para el usuario de las pruebas de inicio (InicioTests).
 INSERT INTO TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) VALUES ('3230000000000001', 0, 1, 0, 0)
 -- Dependencias SIGGO del pago electrónico tipo 1 (exportar_ventas_pago_electronico, tipo_transaccion_pago_electronico_m

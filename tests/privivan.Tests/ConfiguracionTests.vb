@@ -1,6 +1,6 @@
 Imports Xunit
 
-' Configuración de la estación (issue 13), por HTTP contra el programa en marcha: datos de la estación, modo de
+' Configuración de la estación, por HTTP contra el programa en marcha: datos de la estación, modo de
 ' despacho, tipos de cambio, tipos de venta, tipos de transacción de pago electrónico, favoritos, terminales VF,
 ' zonas, kioscos y procesos programados. Cada prueba crea sus propios datos con nombres únicos.
 Public Class ConfiguracionTests

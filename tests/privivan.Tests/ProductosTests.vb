@@ -3,7 +3,7 @@ Imports System.Text
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' Productos, exhibidores y el punto de venta de aceites (issue 12), por HTTP contra el programa en marcha.
+' Productos, exhibidores y el punto de venta de aceites, por HTTP contra el programa en marcha.
 Public Class ProductosTests
     Private Const Productos As String = "/privivan/gasolinera/administracion/productos/"
     Private Const Exhibidores As String = "/privivan/gasolinera/configuracion/exhibidoresproductos/"

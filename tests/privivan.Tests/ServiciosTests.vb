@@ -5,7 +5,7 @@ Imports System.Text
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' Servicios web (issue 18): autocompletado, terminales de pago electrónico y su página de estatus, sistemas
+' Servicios web: autocompletado, terminales de pago electrónico y su página de estatus, sistemas
 ' externos, reportes personalizados y la entrega a COVES; llamados por HTTP como los llaman sus clientes.
 Public Class ServiciosTests
     Private Const Estatus As String = "/privivan/gasolinera/operacion/transaccionespagoelectronico/estatus_transacciones_pagoelectronico.aspx"
