@@ -840,78 +840,78 @@ Namespace ASP
             Dim query As String
             Dim cortecademo As String
             Dim menu_centros As String
-            Dim bandfacturacion, bandempresas, bandmodificafact, bandconsumos, bandbuscar As Boolean
-            Dim bandhojaretiro, bandcancelahojaretiro, bandimpresora, bandcancelayretira, bandcartas As Boolean
-            Dim bandgillete, bandrevision, bandpuntoventa, bandpagocuenta, bandcancpagocuenta As Boolean
-            Dim bandmodificacartas, bandclientes, bandparrilleros, bandarmado, bandrepgasolinera As Boolean
-            Dim bandconsultacobranza, bandcorte, bandasignar, bandautorizacobr, bandranetmex As Boolean
-            Dim bandmodifconsumos, bandcancelacion, bandfactempresa, bandrepfactempresa, bandcortespv As Boolean
-            Dim bandauditorias, bandrecuperacosto, bandrepmovcliente, bandconsultarifas, bandelaboraciondeproductos As Boolean
-            Dim bandfacturacion_snmx, bandfacturacion_enlance, bandrecepbonos, bandrecepcionbonos, bandfacturacion_universal As Boolean
-            Dim bandreimppv, bandimportar, bandcambprec, bandbonos, bandfacturassinimpuesto As Boolean
-            Dim bandrentafacturacion, bandcancfactl, bandfacturacionl, bandrepfacturasl, bandautoservicio As Boolean
-            Dim bandadmonestaciones, bandconsultas, bandconsultafacturas, bandfacturacion_pvmex As Boolean
-            Dim really_centrosradec, centros, puedeimprimir As Boolean
+            Dim opcion11, opcion12, opcion13, opcion14, opcion15 As Boolean
+            Dim opcion31, opcion32, opcion93, opcion33, opcion34 As Boolean
+            Dim opcion21, opcion22, opcion23, opcion24, opcion25 As Boolean
+            Dim opcion41, opcion42, opcion43, opcion44, opcion69 As Boolean
+            Dim opcion95, opcion53, opcion91, opcion101, opcion139 As Boolean
+            Dim opcion65, opcion67, opcion111, opcion112, opcion113 As Boolean
+            Dim opcion114, opcion57, opcion59, opcion61, opcion63 As Boolean
+            Dim opcion73, opcion75, opcion77, opcion79, opcion133 As Boolean
+            Dim opcion131, opcion135, opcion137, opcion99, opcion81 As Boolean
+            Dim opcion83, opcion85, opcion87, opcion89, opcion130 As Boolean
+            Dim opcion127, opcion129, opcion150, opcion107 As Boolean
+            Dim ModoDeDespacho, centros, permitido As Boolean
 
             query = ""
             cortecademo = ""
-            bandfacturacion = False
-            bandempresas = False
-            bandmodificafact = False
-            bandconsumos = False
-            bandbuscar = False
-            bandhojaretiro = False
-            bandcancelahojaretiro = False
-            bandimpresora = False
-            bandcancelayretira = False
-            bandcartas = False
-            bandgillete = False
-            bandrevision = False
-            bandpuntoventa = False
-            bandpagocuenta = False
-            bandcancpagocuenta = False
-            bandmodificacartas = False
-            bandclientes = False
-            bandparrilleros = False
-            bandarmado = False
-            bandconsultacobranza = False
-            bandcorte = False
-            really_centrosradec = False
-            puedeimprimir = False
-            bandfactempresa = False
-            bandrepfactempresa = False
-            bandcortespv = False
-            bandauditorias = False
-            bandasignar = False
-            bandautorizacobr = False
-            bandranetmex = False
-            bandmodifconsumos = False
-            bandcancelacion = False
-            bandfacturacion_pvmex = False
-            bandrecuperacosto = False
-            bandrepmovcliente = False
-            bandconsultarifas = False
-            bandelaboraciondeproductos = False
-            bandfacturacion_snmx = False
-            bandfacturacion_enlance = False
-            bandrecepbonos = False
-            bandrecepcionbonos = False
-            bandbonos = False
-            bandfacturacion_universal = False
-            bandfacturassinimpuesto = False
-            bandrentafacturacion = False
-            bandcancfactl = False
-            bandfacturacionl = False
-            bandrepfacturasl = False
-            bandautoservicio = False
-            bandreimppv = False
-            bandimportar = False
-            bandcambprec = False
-            bandrepgasolinera = False
+            opcion11 = False
+            opcion12 = False
+            opcion13 = False
+            opcion14 = False
+            opcion15 = False
+            opcion31 = False
+            opcion32 = False
+            opcion93 = False
+            opcion33 = False
+            opcion34 = False
+            opcion21 = False
+            opcion22 = False
+            opcion23 = False
+            opcion24 = False
+            opcion25 = False
+            opcion41 = False
+            opcion42 = False
+            opcion43 = False
+            opcion44 = False
+            opcion95 = False
+            opcion53 = False
+            ModoDeDespacho = False
+            permitido = False
+            opcion111 = False
+            opcion112 = False
+            opcion113 = False
+            opcion114 = False
+            opcion91 = False
+            opcion101 = False
+            opcion139 = False
+            opcion65 = False
+            opcion67 = False
+            opcion107 = False
+            opcion57 = False
+            opcion59 = False
+            opcion61 = False
+            opcion63 = False
+            opcion73 = False
+            opcion75 = False
+            opcion77 = False
+            opcion79 = False
+            opcion99 = False
+            opcion133 = False
+            opcion81 = False
+            opcion83 = False
+            opcion85 = False
+            opcion87 = False
+            opcion89 = False
+            opcion130 = False
+            opcion131 = False
+            opcion135 = False
+            opcion137 = False
+            opcion69 = False
             centros = False
-            bandadmonestaciones = False
-            bandconsultas = False
-            bandconsultafacturas = False
+            opcion127 = False
+            opcion129 = False
+            opcion150 = False
 
             conex = New SqlConnection(tempor)
             conex.Open()
@@ -924,113 +924,113 @@ Namespace ASP
             While rs.Read()
                 Select Case rs("opcion")
                     Case "11"
-                        bandfacturacion = True
+                        opcion11 = True
                     Case "12"
-                        bandempresas = True
+                        opcion12 = True
                     Case "13"
-                        bandmodificafact = True
+                        opcion13 = True
                     Case "14"
-                        bandconsumos = True
+                        opcion14 = True
                     Case "15"
-                        bandbuscar = True
+                        opcion15 = True
                     Case "31"
-                        bandhojaretiro = True
+                        opcion31 = True
                     Case "32"
-                        bandcancelahojaretiro = True
+                        opcion32 = True
                     Case "93"
-                        bandimpresora = True
+                        opcion93 = True
                     Case "33"
-                        bandcancelayretira = True
+                        opcion33 = True
                     Case "34"
-                        bandcartas = True
+                        opcion34 = True
                     Case "21"
-                        bandgillete = True
+                        opcion21 = True
                     Case "22"
-                        bandrevision = True
+                        opcion22 = True
                     Case "23"
-                        bandpuntoventa = True
+                        opcion23 = True
                     Case "24"
-                        bandpagocuenta = True
+                        opcion24 = True
                     Case "25"
-                        bandcancpagocuenta = True
+                        opcion25 = True
                     Case "41"
-                        bandmodificacartas = True
+                        opcion41 = True
                     Case "42"
-                        bandclientes = True
+                        opcion42 = True
                     Case "43"
-                        bandparrilleros = True
+                        opcion43 = True
                     Case "44"
-                        bandarmado = True
+                        opcion44 = True
                     Case "69"
-                        bandrepgasolinera = True
+                        opcion69 = True
                     Case "95"
-                        bandconsultacobranza = True
+                        opcion95 = True
                     Case "53"
-                        bandcorte = True
+                        opcion53 = True
                     Case "91"
-                        bandasignar = True
+                        opcion91 = True
                     Case "101"
-                        bandautorizacobr = True
+                        opcion101 = True
                     Case "139"
-                        bandranetmex = True
+                        opcion139 = True
                     Case "65"
-                        bandmodifconsumos = True
+                        opcion65 = True
                     Case "67"
-                        bandcancelacion = True
+                        opcion67 = True
                     Case "111"
-                        bandfactempresa = True
+                        opcion111 = True
                     Case "112"
-                        bandrepfactempresa = True
+                        opcion112 = True
                     Case "113"
-                        bandcortespv = True
+                        opcion113 = True
                     Case "114"
-                        bandauditorias = True
+                        opcion114 = True
                     Case "57"
-                        bandrecuperacosto = True
+                        opcion57 = True
                     Case "59"
-                        bandrepmovcliente = True
+                        opcion59 = True
                     Case "61"
-                        bandconsultarifas = True
+                        opcion61 = True
                     Case "63"
-                        bandelaboraciondeproductos = True
+                        opcion63 = True
                     Case "73"
-                        bandfacturacion_snmx = True
+                        opcion73 = True
                     Case "75"
-                        bandfacturacion_enlance = True
+                        opcion75 = True
                     Case "77"
-                        bandrecepbonos = True
+                        opcion77 = True
                     Case "79"
-                        bandrecepcionbonos = True
+                        opcion79 = True
                     Case "133"
-                        bandfacturacion_universal = True
+                        opcion133 = True
                     Case "131"
-                        bandreimppv = True
+                        opcion131 = True
                     Case "135"
-                        bandimportar = True
+                        opcion135 = True
                     Case "137"
-                        bandcambprec = True
+                        opcion137 = True
                     Case "99"
-                        bandbonos = True
+                        opcion99 = True
                     Case "81"
-                        bandfacturassinimpuesto = True
+                        opcion81 = True
                     Case "83"
-                        bandrentafacturacion = True
+                        opcion83 = True
                     Case "85"
-                        bandcancfactl = True
+                        opcion85 = True
                     Case "87"
-                        bandfacturacionl = True
+                        opcion87 = True
                     Case "89"
-                        bandrepfacturasl = True
+                        opcion89 = True
                     Case "130"
-                        bandautoservicio = True
+                        opcion130 = True
                     Case "127"
-                        bandadmonestaciones = True
+                        opcion127 = True
                     Case "129"
-                        bandconsultas = True
+                        opcion129 = True
                     Case "150"
-                        bandconsultafacturas = True
+                        opcion150 = True
                     Case "107"
-                        bandfacturacion_pvmex = True
+                        opcion107 = True
                 End Select
             End While
             rs.Close()
@@ -1077,9 +1077,9 @@ Namespace ASP
             rs = cmd.ExecuteReader()
             While rs.Read()
                 If rs("ModoDeDespacho") = "0" Then
-                    really_centrosradec = False
+                    ModoDeDespacho = False
                 Else
-                    really_centrosradec = True
+                    ModoDeDespacho = True
                 End If
             End While
             rs.Close()
@@ -1094,9 +1094,9 @@ Namespace ASP
                 centros = True
             End While
 
-            puedeimprimir = True
-            If Not bandrepgasolinera And Not bandconsultacobranza And bandempresas And Not bandcorte And bandauditorias Then
-                puedeimprimir = False
+            permitido = True
+            If Not opcion69 And Not opcion95 And opcion12 And Not opcion53 And opcion114 Then
+                permitido = False
             End If
 
             rs.Close()
@@ -1104,18 +1104,18 @@ Namespace ASP
 
             Me.WriteUTF8ResourceString(__w, 2570, 2127, False)
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
-            If bandconsultas Then
+            If opcion129 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/reportes.gif;showmenu=Reportes;text=Reportes;"");" & vbCrLf)
-            If bandconsultafacturas Or bandfacturacion_snmx Or bandrecepcionbonos Or bandbonos Or bandfacturacion_universal Or bandfacturassinimpuesto Or bandrentafacturacion Or bandcancfactl Or bandfacturacionl Or bandrepfacturasl Then
+            If opcion150 Or opcion73 Or opcion79 Or opcion99 Or opcion133 Or opcion81 Or opcion83 Or opcion85 Or opcion87 Or opcion89 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/facturacion.gif;showmenu=Facturacion;text=Facturación;"");" & vbCrLf)
             End If
-            If bandfacturacion_snmx Or bandfacturacion_enlance Or bandrecepbonos Or bandrecepcionbonos Or bandfacturassinimpuesto Or bandrentafacturacion Or bandcancfactl Or bandfacturacionl Or bandrepfacturasl Then
+            If opcion73 Or opcion75 Or opcion77 Or opcion79 Or opcion81 Or opcion83 Or opcion85 Or opcion87 Or opcion89 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/facturacionempresas.gif;showmenu=Facturacion Empresas;text=Facturación Empresas;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "aI(""showmenu=Vales;text=Vales;"");" & vbCrLf & "aI(""showmenu=Modulos;text=Modulos;"");" & vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Operacion"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If bandmodificafact Then
+            If opcion13 Then
                 __w.Write(vbCrLf & "aI(""text=Ventas Basadas en Ticket;url=/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets.aspx;"");" & vbCrLf)
                 If centros Then
                     __w.Write(vbCrLf & "aI(""text=Ventas Basadas en Ticket a Centros;url=/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1;"");" & vbCrLf)
@@ -1126,122 +1126,122 @@ Namespace ASP
                 End If
                 __w.Write(vbCrLf & "aI(""text=Abonos Masivos;url=/privivan/gasolinera/operacion/ventascombustibles/abonos_masivos.aspx;"");" & vbCrLf)
             End If
-            If bandfacturacionl Then
+            If opcion87 Then
                 __w.Write(vbCrLf & "aI(""text=Pagos a la Cuenta;url=/privivan/gasolinera/operacion/pagocuenta/pagos_cuenta.aspx;"");" & vbCrLf)
             End If
-            If bandcancfactl Then
+            If opcion85 Then
                 __w.Write(vbCrLf & "aI(""text=Canc. de Pagos a la Cuenta;url=/privivan/gasolinera/operacion/pagocuenta/canc_pagos_cuenta.aspx;"");" & vbCrLf)
             End If
-            If bandfacturacion_pvmex Then
+            If opcion107 Then
                 Me.WriteUTF8ResourceString(__w, 4697, 384, True)
             End If
-            If bandpuntoventa Then
+            If opcion23 Then
                 Me.WriteUTF8ResourceString(__w, 5081, 350, True)
             End If
-            If bandcorte And cortecademo = "0" Then
+            If opcion53 And cortecademo = "0" Then
                 Me.WriteUTF8ResourceString(__w, 5431, 340, True)
             End If
-            If bandcorte And cortecademo = "1" Then
+            If opcion53 And cortecademo = "1" Then
                 Me.WriteUTF8ResourceString(__w, 5771, 680, True)
             End If
-            If bandautorizacobr Then
+            If opcion101 Then
                 __w.Write(vbCrLf & "aI(""text=ReImpresion Tickets;url=/privivan/gasolinera/operacion/reimpresion_tickets/reimpresion_tickets.aspx;"");" & vbCrLf)
             End If
-            If bandranetmex Then
+            If opcion139 Then
                 __w.Write(vbCrLf & "aI(""text=Transaccion de Pago Electronico;url=/privivan/gasolinera/operacion/transaccionespagoelectronico/estatus_transacciones_pagoelectronico.aspx;"");" & vbCrLf)
             End If
-            If bandadmonestaciones Then
+            If opcion127 Then
                 Me.WriteUTF8ResourceString(__w, 6451, 333, True)
             End If
-            If bandmodifconsumos Then
+            If opcion65 Then
                 __w.Write(vbCrLf & "aI(""text=Finalizar Manualmente una Venta;url=/privivan/gasolinera/operacion/manualmente/manualmente.aspx;"");" & vbCrLf)
             End If
-            If bandcorte And really_centrosradec Then
+            If opcion53 And ModoDeDespacho Then
                 __w.Write(vbCrLf & "aI(""text=Despachadores en Posiciones de Carga;url=/privivan/gasolinera/operacion/despachadoresenPC/despachadoresenPC.aspx;"");" & vbCrLf)
             End If
-            If bandcancelacion And Not bandcancelacion Then
+            If opcion67 And Not opcion67 Then
                 __w.Write(vbCrLf & "aI(""text=Autoservicio;url=/privivan/gasolinera/operacion/autoservicio/autoservicio.aspx?idenvalidar=")
                 __w.Write(Session("idenvalidar"))
                 __w.Write(";"");" & vbCrLf)
             End If
             Me.WriteUTF8ResourceString(__w, 6784, 1038, True)
-            If bandrecuperacosto Then
+            If opcion57 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/empresas2.gif;text=Empresa;url=/privivan/reportes/repempresas/listar_empresas.aspx;"");" & vbCrLf)
             End If
-            If bandrepmovcliente Then
+            If opcion59 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/estacion2.gif;text=Gasolinera;url=/privivan/reportes/repgasolinera/reportes_gasolinera.aspx;"");" & vbCrLf & "aI(""text=Credito y Debito;url=/privivan/reportes/repgasolinera/reportes_general_empresas.aspx;"");" & vbCrLf)
                 __w.Write(menu_centros)
                 __w.Write(vbCrLf & "aI(""text=Personalizados;url=/privivan/reportes/reportespersonalizados/reportes_personalizados.aspx;"");" & vbCrLf & "aI(""text=Especiales;url=/privivan/reportes/reportesespeciales/reportes_especiales.aspx;"");" & vbCrLf)
             End If
-            If bandconsultarifas Then
+            If opcion61 Then
                 __w.Write(vbCrLf & "aI(""text=Listados;url=/privivan/reportes/listados/listados.aspx;"");" & vbCrLf)
             End If
-            If bandcambprec Then
+            If opcion137 Then
                 __w.Write(vbCrLf & "aI(""text=Vales;url=/privivan/reportes/repvales/reportes_vales.aspx;"");" & vbCrLf)
             End If
-            If bandelaboraciondeproductos Then
+            If opcion63 Then
             End If
-            If bandrepfacturasl Then
+            If opcion89 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/facturas.gif;text=Facturas;url=/privivan/reportes/facturas/reportes_facturas.aspx;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Facturacion"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If bandrecepcionbonos Then
+            If opcion79 Then
                 __w.Write(vbCrLf & "aI(""text=Factura Rapida;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=4;"");" & vbCrLf)
             End If
-            If bandbonos Then
+            If opcion99 Then
                 __w.Write(vbCrLf & "aI(""text=Factura Tickets;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=5;"");" & vbCrLf)
             End If
-            If bandconsultafacturas Then
+            If opcion150 Then
                 __w.Write(vbCrLf & "aI(""text=Factura PV;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=8;"");" & vbCrLf)
             End If
-            If bandrepmovcliente Then
+            If opcion59 Then
                 __w.Write(vbCrLf & "aI(""text=Reporte para Factura Mensual;url=/privivan/facturacion/factura_mensual/factura_mensual.aspx;"");" & vbCrLf)
             End If
-            If bandrentafacturacion Then
+            If opcion83 Then
                 __w.Write(vbCrLf & "aI(""text=ReImpresion Facturas;url=/privivan/facturacion/reimpresion/reimpresion.aspx;"");" & vbCrLf)
             End If
-            If bandfacturacionl Then
+            If opcion87 Then
                 __w.Write(vbCrLf & vbTab & "aI(""text=Pagos a Facturas;url=/privivan/facturacion/pagosfacturas/pagos_facturas.aspx;"");" & vbCrLf)
             End If
-            If bandfacturacion_snmx Or bandfacturacion_enlance Or bandrecepbonos Or bandrecepcionbonos Or bandbonos Or bandfacturassinimpuesto Or bandrentafacturacion Or bandcancfactl Or bandfacturacionl Or bandrepfacturasl Then
+            If opcion73 Or opcion75 Or opcion77 Or opcion79 Or opcion99 Or opcion81 Or opcion83 Or opcion85 Or opcion87 Or opcion89 Then
                 Me.WriteUTF8ResourceString(__w, 7822, 456, True)
             End If
-            If bandfacturassinimpuesto Then
+            If opcion81 Then
                 __w.Write(vbCrLf & "aI(""text=Modificar Facturas;url=/privivan/facturacion/modifica_facturas/modifica_facturas.aspx;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Facturacion Empresas"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If bandrecepbonos Then
+            If opcion77 Then
                 Me.WriteUTF8ResourceString(__w, 8278, 289, True)
             End If
-            If bandfacturacion_enlance Then
+            If opcion75 Then
                 __w.Write(vbCrLf & "aI(""text=Factura Deposito;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=2;"");" & vbCrLf & "aI(""text=Factura Debito PrePagada;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=7;"");" & vbCrLf)
             End If
-            If bandfacturacion_snmx Then
+            If opcion73 Then
                 __w.Write(vbCrLf & "aI(""text=Factura Contado;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=1;"");" & vbCrLf)
             End If
-            If bandfacturacion_snmx Or bandrecepbonos Then
+            If opcion73 Or opcion77 Then
                 __w.Write(vbCrLf & "aI(""text=Facturación Automatica;url=/privivan/facturacion/factura_automatica/factura_automatica.aspx;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Vales"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If bandreimppv Or bandfacturacion_universal Or bandimportar Or bandcambprec Then
+            If opcion131 Or opcion133 Or opcion135 Or opcion137 Then
                 __w.Write(vbCrLf & "aI(""text=Consultar Vales;url=/privivan/vales/consultar_vales.aspx;"");" & vbCrLf)
             End If
-            If bandreimppv Then
+            If opcion131 Then
                 __w.Write(vbCrLf & "aI(""text=Crear Vales;url=/privivan/vales/crear_vales.aspx;"");" & vbCrLf)
             End If
-            If bandreimppv Then
+            If opcion131 Then
                 __w.Write(vbCrLf & "aI(""text=Imprimir Vales;url=/privivan/vales/imprimir_vales.aspx;"");" & vbCrLf)
             End If
-            If bandfacturacion_universal Then
+            If opcion133 Then
                 __w.Write(vbCrLf & "aI(""text=Factura Vales;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=9;"");" & vbCrLf)
             End If
-            If bandimportar Then
+            If opcion135 Then
                 __w.Write(vbCrLf & "aI(""text=Cambiar Estado de Vales;url=/privivan/vales/estado_vales.aspx;"");" & vbCrLf)
             End If
-            If bandcambprec Then
+            If opcion137 Then
                 __w.Write(vbCrLf & "aI(""text=Caducar Vales;url=/privivan/vales/caducar_vales.aspx;"");" & vbCrLf)
             End If
-            If bandcambprec Then
+            If opcion137 Then
                 __w.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}</script>")

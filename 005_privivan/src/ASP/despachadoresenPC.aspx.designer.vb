@@ -700,16 +700,16 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
         Dim strCommand As SqlCommand
         Dim strConnection As SqlConnection
         Dim permiso91, permiso114, permiso15, permiso34, permiso25, reporteFacturas, permiso44, consultas, consultarCorte As Boolean
-        Dim cpc As String
+        Dim CortesPC As String
         Dim crearVales, permiso113, cancelacionVentas, permiso32, permiso22, permiso42, permiso111, permiso31, permiso21, permiso11, permiso41, facturaContado, facturaEspecial, facturaDeposito, facturaRapida, facturaTickets, facturaVales, finalizarManual As Boolean
         Dim identificador As String
         Dim listados, permiso69, preventa As Boolean
-        Dim salir As String
+        Dim menuCentros As String
         Dim modo, eliminarVentas, permiso93, estadoVales As Boolean
         Dim strdatareader As SqlDataReader
         Dim reimpresionTickets, reimpresionFacturas, reportesEmpresa, reportesGasolinera, permiso63 As Boolean
         Dim strConsulta, cnn As String
-        Dim permiso33, permiso24, permiso14, permiso43, scent, pagoElectronico, permiso112, permiso95 As Boolean
+        Dim permiso33, permiso24, permiso14, permiso43, hayCentros, pagoElectronico, permiso112, permiso95 As Boolean
         If Session("Usuario_COVES") > 0 Then
         Else
             identificador = Session("idenvalidar")
@@ -718,7 +718,7 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
             strdatareader = Nothing
             cnn = Application("Conexion")
             strConsulta = ""
-            cpc = ""
+            CortesPC = ""
 
             permiso11 = False
             cancelacionVentas = False
@@ -773,7 +773,7 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
             estadoVales = False
             reportesVales = False
             permiso69 = False
-            scent = False
+            hayCentros = False
             eliminarVentas = False
             consultas = False
             facturaPV = False
@@ -908,10 +908,10 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
             strdatareader = strCommand.ExecuteReader
             Do While strdatareader.Read()
                 If strdatareader("Opcion") = "1" Then
-                    cpc = "1"
+                    CortesPC = "1"
                     Session("cortesPC") = "1"
                 Else
-                    cpc = "0"
+                    CortesPC = "0"
                     Session("cortesPC") = "0"
                 End If
             Loop
@@ -951,15 +951,15 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
             Loop
             strdatareader.Close()
 
-            salir = ""
+            menuCentros = ""
 
             strConsulta = "Select Descripcion, IPClientes, NumCentro from TCentrosSelvoto Where NumCentro > 0 and Descripcion <> 'BORRADO.'"
             strCommand.CommandText = strConsulta
 
             strdatareader = strCommand.ExecuteReader
             Do While strdatareader.Read()
-                salir = salir & "aI(""text=" & Trim(strdatareader("Descripcion")) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(strdatareader("NumCentro")) & ";"");"
-                scent = True
+                menuCentros = menuCentros & "aI(""text=" & Trim(strdatareader("Descripcion")) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(strdatareader("NumCentro")) & ";"");"
+                hayCentros = True
             Loop
             sRep = True
 
@@ -985,11 +985,11 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
             __w.Write(vbCrLf & "aI(""showmenu=Vales;text=Vales;"");" & vbCrLf & "aI(""showmenu=Modulos;text=Modulos;"");" & vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Operacion"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
             If ventasTicket Then
                 __w.Write(vbCrLf & "aI(""text=Ventas Basadas en Ticket;url=/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets.aspx;"");" & vbCrLf)
-                If scent Then
+                If hayCentros Then
                     __w.Write(vbCrLf & "aI(""text=Ventas Basadas en Ticket a Centros;url=/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1;"");" & vbCrLf)
                 End If
                 __w.Write(vbCrLf & "aI(""text=Ventas Manuales;url=/privivan/gasolinera/operacion/ventascombustibles/ventas_combustibles.aspx;"");" & vbCrLf)
-                If scent Then
+                If hayCentros Then
                     __w.Write(vbCrLf & "aI(""text=Ventas Manuales a Centros;url=/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1&M=1;"");" & vbCrLf)
                 End If
                 __w.Write(vbCrLf & "aI(""text=Abonos Masivos;url=/privivan/gasolinera/operacion/ventascombustibles/abonos_masivos.aspx;"");" & vbCrLf)
@@ -1006,10 +1006,10 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
             If ventasDiferidas Then
                 Me.WriteUTF8ResourceString(__w, 5601, 350, True)
             End If
-            If consultarCorte And cpc = "0" Then
+            If consultarCorte And CortesPC = "0" Then
                 Me.WriteUTF8ResourceString(__w, 5951, 340, True)
             End If
-            If consultarCorte And cpc = "1" Then
+            If consultarCorte And CortesPC = "1" Then
                 Me.WriteUTF8ResourceString(__w, 6291, 680, True)
             End If
             If reimpresionTickets Then
@@ -1033,7 +1033,7 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
             End If
             If reportesGasolinera Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/estacion2.gif;text=Gasolinera;url=/privivan/reportes/repgasolinera/reportes_gasolinera.aspx;"");" & vbCrLf & "aI(""text=Credito y Debito;url=/privivan/reportes/repgasolinera/reportes_general_empresas.aspx;"");" & vbCrLf)
-                __w.Write(salir)
+                __w.Write(menuCentros)
                 __w.Write(vbCrLf & "aI(""text=Personalizados;url=/privivan/reportes/reportespersonalizados/reportes_personalizados.aspx;"");" & vbCrLf & "aI(""text=Especiales;url=/privivan/reportes/reportesespeciales/reportes_especiales.aspx;"");" & vbCrLf)
             End If
             If listados Then

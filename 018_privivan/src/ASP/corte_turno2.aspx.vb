@@ -578,65 +578,65 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
         Dim conn As String = CStr(Application("Conexion"))
         Dim consulta As String = ""
         Dim cortesPC As String = ""
-        Dim linkVenta As String
+        Dim menuCentros As String
 
-        Dim dbMenu1 As Boolean = False
-        Dim dbMenu2 As Boolean = False
-        Dim dbMenuConsultas As Boolean = False
-        Dim dbMenu4 As Boolean = False
-        Dim dbMenu5 As Boolean = False
-        Dim dbMenu6 As Boolean = False
-        Dim DbMenuVales As Boolean = False
-        Dim dbRegalosEspeciales As Boolean = False
-        Dim dbMenu7 As Boolean = False
-        Dim dbMenuCtasPagar As Boolean = False
-        Dim dbMenuControles As Boolean = False
-        Dim dbMenuAdmon As Boolean = False
-        Dim dbMenuJefes As Boolean = False
-        Dim dbMenuControlPub As Boolean = False
-        Dim dbMenuPuntos As Boolean = False
-        Dim dbMenuItem1 As Boolean = False
-        Dim dbMenuItem2 As Boolean = False
-        Dim dbMenuItem3 As Boolean = False
-        Dim dbAjustesPuntosME As Boolean = False
-        Dim dbMenuGestionFlotillas1 As Boolean = False
-        Dim dbMenuGestionFlotillas As Boolean = False
+        Dim opcion11 As Boolean = False
+        Dim opcion12 As Boolean = False
+        Dim opcion13 As Boolean = False
+        Dim opcion14 As Boolean = False
+        Dim opcion15 As Boolean = False
+        Dim opcion31 As Boolean = False
+        Dim opcion32 As Boolean = False
+        Dim opcion93 As Boolean = False
+        Dim opcion33 As Boolean = False
+        Dim opcion34 As Boolean = False
+        Dim opcion21 As Boolean = False
+        Dim opcion22 As Boolean = False
+        Dim opcion23 As Boolean = False
+        Dim opcion24 As Boolean = False
+        Dim opcion25 As Boolean = False
+        Dim opcion41 As Boolean = False
+        Dim opcion42 As Boolean = False
+        Dim opcion43 As Boolean = False
+        Dim opcion44 As Boolean = False
+        Dim opcion95 As Boolean = False
+        Dim opcion53 As Boolean = False
         Dim ModoDeDespacho As Boolean = False
-        Dim SwGasolineras As Boolean = False
-        Dim dbFacturasEmpresariales As Boolean = False
-        Dim dbFacturasEmpItem1 As Boolean = False
-        Dim dbFacturasEmpItem2 As Boolean = False
-        Dim dbFacturasEmpItem3 As Boolean = False
-        Dim dbFacturacionAutomatica As Boolean = False
-        Dim dbMenu7b As Boolean = False
-        Dim dbMenuReportes2 As Boolean = False
-        Dim dbMenuPromo As Boolean = False
-        Dim dbMenuReportesEspeciales As Boolean = False
-        Dim dbMenuGeneraConsultaPuntos As Boolean = False
-        Dim dbMenuRempresas As Boolean = False
-        Dim dbMenuRgasolineras As Boolean = False
-        Dim dbMenuListados As Boolean = False
-        Dim dbMenuRFicticias As Boolean = False
-        Dim dbMenuFTotales As Boolean = False
-        Dim dbMenuFGDebito As Boolean = False
-        Dim dbMenuFGCarSystem As Boolean = False
-        Dim dbMenuFGConduce As Boolean = False
-        Dim dbMenuFGPromotora As Boolean = False
-        Dim dbMenuVentasAPromo As Boolean = False
-        Dim dbMenuFGContado As Boolean = False
-        Dim dbMenuFacturasPfios As Boolean = False
-        Dim dbMenuCdePagos As Boolean = False
-        Dim dbMenuPagosFacturas As Boolean = False
-        Dim dbMenuFacturasCredito As Boolean = False
-        Dim dbMenuMONTICKET As Boolean = False
-        Dim dbMenuFGCondumex As Boolean = False
-        Dim dbMenuCancelacionFacturas As Boolean = False
-        Dim dbMenuRVales As Boolean = False
-        Dim dbGestionRFC As Boolean = False
-        Dim Gasolineras As Boolean = False
-        Dim dbMenuMONREPORTES As Boolean = False
-        Dim dbMenuMONCONSULTAS As Boolean = False
-        Dim dbMenuFidelizacion As Boolean = False
+        Dim permitido As Boolean = False
+        Dim opcion111 As Boolean = False
+        Dim opcion112 As Boolean = False
+        Dim opcion113 As Boolean = False
+        Dim opcion114 As Boolean = False
+        Dim opcion91 As Boolean = False
+        Dim opcion101 As Boolean = False
+        Dim opcion139 As Boolean = False
+        Dim opcion65 As Boolean = False
+        Dim opcion67 As Boolean = False
+        Dim opcion107 As Boolean = False
+        Dim opcion57 As Boolean = False
+        Dim opcion59 As Boolean = False
+        Dim opcion61 As Boolean = False
+        Dim opcion63 As Boolean = False
+        Dim opcion73 As Boolean = False
+        Dim opcion75 As Boolean = False
+        Dim opcion77 As Boolean = False
+        Dim opcion79 As Boolean = False
+        Dim opcion99 As Boolean = False
+        Dim opcion133 As Boolean = False
+        Dim opcion81 As Boolean = False
+        Dim opcion83 As Boolean = False
+        Dim opcion85 As Boolean = False
+        Dim opcion87 As Boolean = False
+        Dim opcion89 As Boolean = False
+        Dim opcion130 As Boolean = False
+        Dim opcion131 As Boolean = False
+        Dim opcion135 As Boolean = False
+        Dim opcion137 As Boolean = False
+        Dim opcion69 As Boolean = False
+        Dim hayCentros As Boolean = False
+        Dim opcion127 As Boolean = False
+        Dim opcion129 As Boolean = False
+        Dim opcion150 As Boolean = False
 
         ' One connection and one command serve every query below. Each reader must be closed
         ' before the command executes again, because a connection allows only one open reader
@@ -657,113 +657,113 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
         While registro.Read()
             Select Case registro("opcion")
                 Case "11"
-                    dbMenu1 = True
+                    opcion11 = True
                 Case "12"
-                    dbMenu2 = True
+                    opcion12 = True
                 Case "13"
-                    dbMenuConsultas = True
+                    opcion13 = True
                 Case "14"
-                    dbMenu4 = True
+                    opcion14 = True
                 Case "15"
-                    dbMenu5 = True
+                    opcion15 = True
                 Case "31"
-                    dbMenu6 = True
+                    opcion31 = True
                 Case "32"
-                    DbMenuVales = True
+                    opcion32 = True
                 Case "93"
-                    dbRegalosEspeciales = True
+                    opcion93 = True
                 Case "33"
-                    dbMenu7 = True
+                    opcion33 = True
                 Case "34"
-                    dbMenuCtasPagar = True
+                    opcion34 = True
                 Case "21"
-                    dbMenuControles = True
+                    opcion21 = True
                 Case "22"
-                    dbMenuAdmon = True
+                    opcion22 = True
                 Case "23"
-                    dbMenuJefes = True
+                    opcion23 = True
                 Case "24"
-                    dbMenuControlPub = True
+                    opcion24 = True
                 Case "25"
-                    dbMenuPuntos = True
+                    opcion25 = True
                 Case "41"
-                    dbMenuItem1 = True
+                    opcion41 = True
                 Case "42"
-                    dbMenuItem2 = True
+                    opcion42 = True
                 Case "43"
-                    dbMenuItem3 = True
+                    opcion43 = True
                 Case "44"
-                    dbAjustesPuntosME = True
+                    opcion44 = True
                 Case "69"
-                    dbGestionRFC = True
+                    opcion69 = True
                 Case "95"
-                    dbMenuGestionFlotillas1 = True
+                    opcion95 = True
                 Case "53"
-                    dbMenuGestionFlotillas = True
+                    opcion53 = True
                 Case "91"
-                    dbFacturacionAutomatica = True
+                    opcion91 = True
                 Case "101"
-                    dbMenu7b = True
+                    opcion101 = True
                 Case "139"
-                    dbMenuReportes2 = True
+                    opcion139 = True
                 Case "65"
-                    dbMenuPromo = True
+                    opcion65 = True
                 Case "67"
-                    dbMenuReportesEspeciales = True
+                    opcion67 = True
                 Case "111"
-                    dbFacturasEmpresariales = True
+                    opcion111 = True
                 Case "112"
-                    dbFacturasEmpItem1 = True
+                    opcion112 = True
                 Case "113"
-                    dbFacturasEmpItem2 = True
+                    opcion113 = True
                 Case "114"
-                    dbFacturasEmpItem3 = True
+                    opcion114 = True
                 Case "57"
-                    dbMenuRempresas = True
+                    opcion57 = True
                 Case "59"
-                    dbMenuRgasolineras = True
+                    opcion59 = True
                 Case "61"
-                    dbMenuListados = True
+                    opcion61 = True
                 Case "63"
-                    dbMenuRFicticias = True
+                    opcion63 = True
                 Case "73"
-                    dbMenuFTotales = True
+                    opcion73 = True
                 Case "75"
-                    dbMenuFGDebito = True
+                    opcion75 = True
                 Case "77"
-                    dbMenuFGCarSystem = True
+                    opcion77 = True
                 Case "79"
-                    dbMenuFGConduce = True
+                    opcion79 = True
                 Case "133"
-                    dbMenuVentasAPromo = True
+                    opcion133 = True
                 Case "131"
-                    dbMenuFGCondumex = True
+                    opcion131 = True
                 Case "135"
-                    dbMenuCancelacionFacturas = True
+                    opcion135 = True
                 Case "137"
-                    dbMenuRVales = True
+                    opcion137 = True
                 Case "99"
-                    dbMenuFGPromotora = True
+                    opcion99 = True
                 Case "81"
-                    dbMenuFGContado = True
+                    opcion81 = True
                 Case "83"
-                    dbMenuFacturasPfios = True
+                    opcion83 = True
                 Case "85"
-                    dbMenuCdePagos = True
+                    opcion85 = True
                 Case "87"
-                    dbMenuPagosFacturas = True
+                    opcion87 = True
                 Case "89"
-                    dbMenuFacturasCredito = True
+                    opcion89 = True
                 Case "130" ' Modulo Monedero Electronico: Comprar
-                    dbMenuMONTICKET = True
+                    opcion130 = True
                 Case "127" ' Modulo Monedero Electronico: Reportes
-                    dbMenuMONREPORTES = True
+                    opcion127 = True
                 Case "129" ' Modulo Monedero Electronico: Consultas
-                    dbMenuMONCONSULTAS = True
+                    opcion129 = True
                 Case "150" ' Modulo Fidelizacion
-                    dbMenuFidelizacion = True
+                    opcion150 = True
                 Case "107"
-                    dbMenuGeneraConsultaPuntos = True
+                    opcion107 = True
             End Select
         End While
         registro.Close()
@@ -830,24 +830,24 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
         End While
         registro.Close()
 
-        linkVenta = ""
+        menuCentros = ""
 
         consulta = "Select Descripcion, IPClientes, NumCentro from TCentrosSelvoto Where NumCentro > 0 and Descripcion <> 'BORRADO.'"
         comando.CommandText = consulta
         registro = comando.ExecuteReader()
         ' Builds one menu item per centro, written later only inside the Reportes block and only
-        ' when dbMenuRgasolineras is set. Gasolineras turns True as soon as one centro is read,
+        ' when opcion59 is set. hayCentros turns True as soon as one centro is read,
         ' and it gates the "a Centros" entries under Operacion.
         While registro.Read()
-            linkVenta = linkVenta & "aI(""text=" &
+            menuCentros = menuCentros & "aI(""text=" &
                         Trim(CStr(registro("Descripcion"))) &
                         ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" &
                         Trim(CStr(registro("NumCentro"))) & ";"");"
-            Gasolineras = True
+            hayCentros = True
         End While
-        SwGasolineras = True
-        If Not dbGestionRFC And Not dbMenuGestionFlotillas1 And dbMenu2 And Not dbMenuGestionFlotillas And dbFacturasEmpItem3 Then
-            SwGasolineras = False
+        permitido = True
+        If Not opcion69 And Not opcion95 And opcion12 And Not opcion53 And opcion114 Then
+            permitido = False
         End If
 
         registro.Close()
@@ -855,7 +855,7 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
 
         Me.WriteUTF8ResourceString(__w, 18777, 2127, False)
         __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
-        If dbMenuMONCONSULTAS Then
+        If opcion129 Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
         End If
         ' The Reportes entry is written for every user; only the items inside it depend on
@@ -864,150 +864,150 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
         ' This condition only decides whether the top-level entry appears. The Facturacion submenu
         ' below is written whatever the flags are, so its items can exist with no entry leading to
         ' them.
-        If dbMenuFidelizacion Or dbMenuFTotales Or dbMenuFGConduce Or dbMenuFGPromotora Or dbMenuVentasAPromo Or dbMenuFGContado Or dbMenuFacturasPfios Or dbMenuCdePagos Or dbMenuPagosFacturas Or dbMenuFacturasCredito Then
+        If opcion150 Or opcion73 Or opcion79 Or opcion99 Or opcion133 Or opcion81 Or opcion83 Or opcion85 Or opcion87 Or opcion89 Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/facturacion.gif;showmenu=Facturacion;text=Facturación;"");" & vbCrLf)
         End If
-        If dbMenuFTotales Or dbMenuFGDebito Or dbMenuFGCarSystem Or dbMenuFGConduce Or dbMenuFGContado Or dbMenuFacturasPfios Or dbMenuCdePagos Or dbMenuPagosFacturas Or dbMenuFacturasCredito Then
+        If opcion73 Or opcion75 Or opcion77 Or opcion79 Or opcion81 Or opcion83 Or opcion85 Or opcion87 Or opcion89 Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/facturacionempresas.gif;showmenu=Facturacion Empresas;text=Facturación Empresas;"");" & vbCrLf)
         End If
         ' Each menu block opens with "with(milonic=new menuname(...)){" and is closed by the "}"
         ' that starts the next write. The showmenu names written above must match these menuname
         ' strings exactly, including the space in "Facturacion Empresas".
         __w.Write(vbCrLf & "aI(""showmenu=Vales;text=Vales;"");" & vbCrLf & "aI(""showmenu=Modulos;text=Modulos;"");" & vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Operacion"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-        If dbMenuConsultas Then
+        If opcion13 Then
             __w.Write(vbCrLf & "aI(""text=Ventas Basadas en Ticket;url=/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets.aspx;"");" & vbCrLf)
-            If Gasolineras Then
+            If hayCentros Then
                 __w.Write(vbCrLf & "aI(""text=Ventas Basadas en Ticket a Centros;url=/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "aI(""text=Ventas Manuales;url=/privivan/gasolinera/operacion/ventascombustibles/ventas_combustibles.aspx;"");" & vbCrLf)
-            If Gasolineras Then
+            If hayCentros Then
                 __w.Write(vbCrLf & "aI(""text=Ventas Manuales a Centros;url=/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1&M=1;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "aI(""text=Abonos Masivos;url=/privivan/gasolinera/operacion/ventascombustibles/abonos_masivos.aspx;"");" & vbCrLf)
         End If
-        If dbMenuPagosFacturas Then
+        If opcion87 Then
             __w.Write(vbCrLf & "aI(""text=Pagos a la Cuenta;url=/privivan/gasolinera/operacion/pagocuenta/pagos_cuenta.aspx;"");" & vbCrLf)
         End If
-        If dbMenuCdePagos Then
+        If opcion85 Then
             __w.Write(vbCrLf & "aI(""text=Canc. de Pagos a la Cuenta;url=/privivan/gasolinera/operacion/pagocuenta/canc_pagos_cuenta.aspx;"");" & vbCrLf)
         End If
-        If dbMenuGeneraConsultaPuntos Then
+        If opcion107 Then
             Me.WriteUTF8ResourceString(__w, 20904, 384, True)
         End If
-        If dbMenuJefes Then
+        If opcion23 Then
             Me.WriteUTF8ResourceString(__w, 21288, 350, True)
         End If
         ' cortesPC is "0" or "1" only when a station row was read. An empty value matches neither
         ' this branch nor the next, so neither entry is written.
-        If dbMenuGestionFlotillas And cortesPC = "0" Then
+        If opcion53 And cortesPC = "0" Then
             Me.WriteUTF8ResourceString(__w, 21638, 340, True)
         End If
-        If dbMenuGestionFlotillas And cortesPC = "1" Then
+        If opcion53 And cortesPC = "1" Then
             Me.WriteUTF8ResourceString(__w, 21978, 680, True)
         End If
-        If dbMenu7b Then
+        If opcion101 Then
             __w.Write(vbCrLf & "aI(""text=ReImpresion Tickets;url=/privivan/gasolinera/operacion/reimpresion_tickets/reimpresion_tickets.aspx;"");" & vbCrLf)
         End If
-        If dbMenuReportes2 Then
+        If opcion139 Then
             __w.Write(vbCrLf & "aI(""text=Transaccion de Pago Electronico;url=/privivan/gasolinera/operacion/transaccionespagoelectronico/estatus_transacciones_pagoelectronico.aspx;"");" & vbCrLf)
         End If
-        If dbMenuMONREPORTES Then
+        If opcion127 Then
             Me.WriteUTF8ResourceString(__w, 22658, 333, True)
         End If
-        If dbMenuPromo Then
+        If opcion65 Then
             __w.Write(vbCrLf & "aI(""text=Finalizar Manualmente una Venta;url=/privivan/gasolinera/operacion/manualmente/manualmente.aspx;"");" & vbCrLf)
         End If
         ' The dispatcher-positions entry needs both the permission and ModoDeDespacho from
         ' TConfiguracion.
-        If dbMenuGestionFlotillas And ModoDeDespacho Then
+        If opcion53 And ModoDeDespacho Then
             __w.Write(vbCrLf & "aI(""text=Despachadores en Posiciones de Carga;url=/privivan/gasolinera/operacion/despachadoresenPC/despachadoresenPC.aspx;"");" & vbCrLf)
         End If
-        If dbMenuReportesEspeciales And Not dbMenuReportesEspeciales Then
+        If opcion67 And Not opcion67 Then
             __w.Write(vbCrLf & "aI(""text=Autoservicio;url=/privivan/gasolinera/operacion/autoservicio/autoservicio.aspx?idenvalidar=")
             __w.Write(Session("idenvalidar"))
             __w.Write(";"");" & vbCrLf)
         End If
         Me.WriteUTF8ResourceString(__w, 22991, 1038, True)
-        If dbMenuRempresas Then
+        If opcion57 Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/empresas2.gif;text=Empresa;url=/privivan/reportes/repempresas/listar_empresas.aspx;"");" & vbCrLf)
         End If
-        If dbMenuRgasolineras Then
+        If opcion59 Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/estacion2.gif;text=Gasolinera;url=/privivan/reportes/repgasolinera/reportes_gasolinera.aspx;"");" & vbCrLf & "aI(""text=Credito y Debito;url=/privivan/reportes/repgasolinera/reportes_general_empresas.aspx;"");" & vbCrLf)
-            __w.Write(linkVenta)
+            __w.Write(menuCentros)
             __w.Write(vbCrLf & "aI(""text=Personalizados;url=/privivan/reportes/reportespersonalizados/reportes_personalizados.aspx;"");" & vbCrLf & "aI(""text=Especiales;url=/privivan/reportes/reportesespeciales/reportes_especiales.aspx;"");" & vbCrLf)
         End If
-        If dbMenuListados Then
+        If opcion61 Then
             __w.Write(vbCrLf & "aI(""text=Listados;url=/privivan/reportes/listados/listados.aspx;"");" & vbCrLf)
         End If
-        If dbMenuRVales Then
+        If opcion137 Then
             __w.Write(vbCrLf & "aI(""text=Vales;url=/privivan/reportes/repvales/reportes_vales.aspx;"");" & vbCrLf)
         End If
-        If dbMenuRFicticias Then
+        If opcion63 Then
         End If
-        If dbMenuFacturasCredito Then
+        If opcion89 Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/facturas.gif;text=Facturas;url=/privivan/reportes/facturas/reportes_facturas.aspx;"");" & vbCrLf)
         End If
         __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Facturacion"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-        If dbMenuFGConduce Then
+        If opcion79 Then
             __w.Write(vbCrLf & "aI(""text=Factura Rapida;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=4;"");" & vbCrLf)
         End If
-        If dbMenuFGPromotora Then
+        If opcion99 Then
             __w.Write(vbCrLf & "aI(""text=Factura Tickets;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=5;"");" & vbCrLf)
         End If
-        If dbMenuFidelizacion Then
+        If opcion150 Then
             __w.Write(vbCrLf & "aI(""text=Factura PV;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=8;"");" & vbCrLf)
         End If
-        If dbMenuRgasolineras Then
+        If opcion59 Then
             __w.Write(vbCrLf & "aI(""text=Reporte para Factura Mensual;url=/privivan/facturacion/factura_mensual/factura_mensual.aspx;"");" & vbCrLf)
         End If
-        If dbMenuFacturasPfios Then
+        If opcion83 Then
             __w.Write(vbCrLf & "aI(""text=ReImpresion Facturas;url=/privivan/facturacion/reimpresion/reimpresion.aspx;"");" & vbCrLf)
         End If
-        If dbMenuPagosFacturas Then
+        If opcion87 Then
             __w.Write(vbCrLf & vbTab & "aI(""text=Pagos a Facturas;url=/privivan/facturacion/pagosfacturas/pagos_facturas.aspx;"");" & vbCrLf)
         End If
-        If dbMenuFTotales Or dbMenuFGDebito Or dbMenuFGCarSystem Or dbMenuFGConduce Or dbMenuFGPromotora Or dbMenuFGContado Or dbMenuFacturasPfios Or dbMenuCdePagos Or dbMenuPagosFacturas Or dbMenuFacturasCredito Then
+        If opcion73 Or opcion75 Or opcion77 Or opcion79 Or opcion99 Or opcion81 Or opcion83 Or opcion85 Or opcion87 Or opcion89 Then
             Me.WriteUTF8ResourceString(__w, 24029, 456, True)
         End If
-        If dbMenuFGContado Then
+        If opcion81 Then
             __w.Write(vbCrLf & "aI(""text=Modificar Facturas;url=/privivan/facturacion/modifica_facturas/modifica_facturas.aspx;"");" & vbCrLf)
         End If
         __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Facturacion Empresas"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-        If dbMenuFGCarSystem Then
+        If opcion77 Then
             Me.WriteUTF8ResourceString(__w, 24485, 289, True)
         End If
-        If dbMenuFGDebito Then
+        If opcion75 Then
             __w.Write(vbCrLf & "aI(""text=Factura Deposito;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=2;"");" & vbCrLf & "aI(""text=Factura Debito PrePagada;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=7;"");" & vbCrLf)
         End If
-        If dbMenuFTotales Then
+        If opcion73 Then
             __w.Write(vbCrLf & "aI(""text=Factura Contado;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=1;"");" & vbCrLf)
         End If
         ' Automatic invoicing is offered when either of the two flags is set.
-        If dbMenuFTotales Or dbMenuFGCarSystem Then
+        If opcion73 Or opcion77 Then
             __w.Write(vbCrLf & "aI(""text=Facturación Automatica;url=/privivan/facturacion/factura_automatica/factura_automatica.aspx;"");" & vbCrLf)
         End If
         __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Vales"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
         ' Consultar Vales appears for any of the four vale flags. Each action entry below needs
         ' its own flag.
-        If dbMenuFGCondumex Or dbMenuVentasAPromo Or dbMenuCancelacionFacturas Or dbMenuRVales Then
+        If opcion131 Or opcion133 Or opcion135 Or opcion137 Then
             __w.Write(vbCrLf & "aI(""text=Consultar Vales;url=/privivan/vales/consultar_vales.aspx;"");" & vbCrLf)
         End If
-        If dbMenuFGCondumex Then
+        If opcion131 Then
             __w.Write(vbCrLf & "aI(""text=Crear Vales;url=/privivan/vales/crear_vales.aspx;"");" & vbCrLf)
         End If
-        If dbMenuFGCondumex Then
+        If opcion131 Then
             __w.Write(vbCrLf & "aI(""text=Imprimir Vales;url=/privivan/vales/imprimir_vales.aspx;"");" & vbCrLf)
         End If
-        If dbMenuVentasAPromo Then
+        If opcion133 Then
             __w.Write(vbCrLf & "aI(""text=Factura Vales;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=9;"");" & vbCrLf)
         End If
-        If dbMenuCancelacionFacturas Then
+        If opcion135 Then
             __w.Write(vbCrLf & "aI(""text=Cambiar Estado de Vales;url=/privivan/vales/estado_vales.aspx;"");" & vbCrLf)
         End If
-        If dbMenuRVales Then
+        If opcion137 Then
             __w.Write(vbCrLf & "aI(""text=Caducar Vales;url=/privivan/vales/caducar_vales.aspx;"");" & vbCrLf)
         End If
-        If dbMenuRVales Then
+        If opcion137 Then
             __w.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
         End If
         __w.Write(vbCrLf & "}</script>")

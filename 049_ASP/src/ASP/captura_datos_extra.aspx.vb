@@ -169,7 +169,7 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
         Dim P89 As Boolean = False
 
         Dim C130 As Boolean = False
-        Dim cortes As Boolean = False
+        Dim ModoDeDespacho As Boolean = False
         Dim P127 As Boolean = False
         Dim P129 As Boolean = False
         Dim P150 As Boolean = False
@@ -408,14 +408,14 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
         cadenasql = "Select ModoDeDespacho = LTrim(RTrim(Valor)) From TConfiguracion Where LTrim(RTrim(Variable)) = 'ModoDeDespacho'"
         ' --------------------------------------------
         command.CommandText = cadenasql
-        ' With no row, cortes stays False. Any value other than "0", including an empty one, sets
+        ' With no row, ModoDeDespacho stays False. Any value other than "0", including an empty one, sets
         ' it True. With several rows the last one read wins.
         reader = command.ExecuteReader()
         While reader.Read()
             If reader("ModoDeDespacho") = "0" Then
-                cortes = False
+                ModoDeDespacho = False
             Else
-                cortes = True
+                ModoDeDespacho = True
             End If
         End While
         reader.Close()
@@ -423,7 +423,7 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
 
 
         '++++++++++++++++++++ SELECIONAR LOS CENTROS A LOS CUALES SE PUEDEN TRASPASAR TICKETS ++++++++++++++++++++++++
-        Dim TraspasoATickets As String = ""
+        Dim menuCentros As String = ""
 
         ' Rows whose Descripcion is exactly 'BORRADO.' and rows with NumCentro <= 0 are left out
         ' of the centre list.
@@ -434,7 +434,7 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
         While reader.Read()
             ' Each centre adds one complete aI("text=...;url=...;"); item. The string is written
             ' only inside the Reportes menu when P59 is set; it is not used elsewhere.
-            TraspasoATickets = TraspasoATickets & "aI(""text=" & Trim(reader("Descripcion")) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(reader("NumCentro")) & ";"");"
+            menuCentros = menuCentros & "aI(""text=" & Trim(reader("Descripcion")) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(reader("NumCentro")) & ";"");"
             ' At least one centre row turns on the two "a Centros" entries under P13.
             blnCentros = True
         End While
@@ -516,7 +516,7 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
             __w.Write(vbCrLf & "aI(""text=Finalizar Manualmente una Venta;url=/privivan/gasolinera/operacion/manualmente/manualmente.aspx;"");" & vbCrLf)
         End If
         ' This entry needs both P53 and a dispatch mode other than "0".
-        If P53 And cortes Then
+        If P53 And ModoDeDespacho Then
             __w.Write(vbCrLf & "aI(""text=Despachadores en Posiciones de Carga;url=/privivan/gasolinera/operacion/despachadoresenPC/despachadoresenPC.aspx;"");" & vbCrLf)
         End If
         If P67 And Not P67 Then
@@ -532,7 +532,7 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
         End If
         If P59 Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/estacion2.gif;text=Gasolinera;url=/privivan/reportes/repgasolinera/reportes_gasolinera.aspx;"");" & vbCrLf & "aI(""text=Credito y Debito;url=/privivan/reportes/repgasolinera/reportes_general_empresas.aspx;"");" & vbCrLf)
-            __w.Write(TraspasoATickets)
+            __w.Write(menuCentros)
             __w.Write(vbCrLf & "aI(""text=Personalizados;url=/privivan/reportes/reportespersonalizados/reportes_personalizados.aspx;"");" & vbCrLf & "aI(""text=Especiales;url=/privivan/reportes/reportesespeciales/reportes_especiales.aspx;"");" & vbCrLf)
         End If
         If P61 Then

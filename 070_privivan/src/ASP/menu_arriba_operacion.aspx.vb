@@ -77,18 +77,18 @@ Namespace Global.ASP
         ''' </summary>
         Private Sub __Render__control1(ByVal __w As HtmlTextWriter, ByVal parameterContainer As System.Web.UI.Control)
 
-            Dim permitir_asginar_id As Boolean
-            Dim consolidase As Boolean
-            Dim cobranzas_telefonicas As Boolean
+            Dim permitido As Boolean
+            Dim opcion93 As Boolean
+            Dim hayCentros As Boolean
 
-            Dim conspagos, trasepagos, venta_comb, xacorte, facgas, concencorte As Boolean
-            Dim chembargos, conregsemi, catalogos, facpetr, ctasxpagar, bancos, selecacuerdos As Boolean
-            Dim operauto As Boolean
-            Dim Fgas, fvig, canpag, vatpetr, vatgas, vartpet, petrcerra, petrdia, petrcbas, petrcbasrep As Boolean
-            Dim vigadic, esbal, hpo, facempre, cancemp, manual, constands, ventasmanuales, cambiosdeprecio As Boolean
-            Dim modelayout, facpostr, vales, gasoest, condespac, control, gtfextra, FacPVenta, VentasPV, unidades, confunid As Boolean
-            Dim comfact, reimp, auditoria, seoperacion, sereportes, paobfac, cancfac As Boolean
-            Dim tasvig, vigmcp As Boolean
+            Dim opcion11, opcion12, venta_comb, opcion14, opcion15, opcion31 As Boolean
+            Dim opcion32, opcion33, opcion34, opcion21, opcion22, opcion23, opcion24 As Boolean
+            Dim opcion25 As Boolean
+            Dim opcion41, opcion42, opcion43, opcion44, opcion53, opcion91, opcion101, opcion65, opcion67, opcion139 As Boolean
+            Dim opcion111, opcion112, opcion113, opcion114, opcion57, opcion59, opcion61, opcion63, opcion73 As Boolean
+            Dim opcion75, opcion77, opcion79, opcion131, opcion135, opcion133, opcion137, opcion83, opcion85, opcion87, opcion89 As Boolean
+            Dim opcion99, opcion81, opcion130, opcion127, opcion129, opcion150, opcion107 As Boolean
+            Dim opcion69, opcion95 As Boolean
 
             ' The connection string comes from application state under "Conexion".
             Dim ConnStr As String = CType(Application.Item("Conexion"), String)
@@ -101,14 +101,14 @@ Namespace Global.ASP
 
             strsql = ""
             CortesPC = ""
-            conspagos = False : trasepagos = False : venta_comb = False : xacorte = False : facgas = False : concencorte = False
-            chembargos = False : conregsemi = False : catalogos = False : facpetr = False : ctasxpagar = False : bancos = False : selecacuerdos = False
-            operauto = False : Fgas = False : fvig = False : canpag = False : vatpetr = False : vatgas = False : vartpet = False : petrcerra = False : petrdia = False : petrcbas = False
-            modelayout = False : facpostr = False : vales = False : petrcbasrep = False
-            vigadic = False : esbal = False : hpo = False : facempre = False : cancemp = False : manual = False : constands = False : ventasmanuales = False : cambiosdeprecio = False
-            gasoest = False : condespac = False : control = False : gtfextra = False : FacPVenta = False : VentasPV = False : unidades = False : confunid = False
-            comfact = False : reimp = False : auditoria = False : seoperacion = False : sereportes = False : paobfac = False : cancfac = False
-            tasvig = False : vigmcp = False
+            opcion11 = False : opcion12 = False : venta_comb = False : opcion14 = False : opcion15 = False : opcion31 = False
+            opcion32 = False : opcion33 = False : opcion34 = False : opcion21 = False : opcion22 = False : opcion23 = False : opcion24 = False
+            opcion25 = False : opcion41 = False : opcion42 = False : opcion43 = False : opcion44 = False : opcion53 = False : opcion91 = False : opcion101 = False : opcion65 = False : opcion67 = False
+            opcion75 = False : opcion77 = False : opcion79 = False : opcion139 = False
+            opcion111 = False : opcion112 = False : opcion113 = False : opcion114 = False : opcion57 = False : opcion59 = False : opcion61 = False : opcion63 = False : opcion73 = False
+            opcion131 = False : opcion135 = False : opcion133 = False : opcion137 = False : opcion83 = False : opcion85 = False : opcion87 = False : opcion89 = False
+            opcion99 = False : opcion81 = False : opcion130 = False : opcion127 = False : opcion129 = False : opcion150 = False : opcion107 = False
+            opcion69 = False : opcion95 = False
 
             'abrir conexion
             Dim sqlConn = New SqlConnection(ConnStr)
@@ -119,9 +119,9 @@ Namespace Global.ASP
             ' The user is identified by the session value idenvalidar, not by any request data.
             identificador = CType(Session("idenvalidar"), String)
 
-            permitir_asginar_id = False
-            consolidase = False
-            cobranzas_telefonicas = False
+            permitido = False
+            opcion93 = False
+            hayCentros = False
 
             'validar las opciones de usuario
             strsql = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusuario=TopcionesAut.numusuario where identificador=@identificador"
@@ -137,113 +137,113 @@ Namespace Global.ASP
 
                 Select Case rs.Item("opcion")
                     Case "11"
-                        conspagos = True
+                        opcion11 = True
                     Case "12"
-                        trasepagos = True
+                        opcion12 = True
                     Case "13"
                         venta_comb = True
                     Case "14"
-                        xacorte = True
+                        opcion14 = True
                     Case "15"
-                        facgas = True
+                        opcion15 = True
                     Case "31"
-                        concencorte = True
+                        opcion31 = True
                     Case "32"
-                        chembargos = True
+                        opcion32 = True
                     Case "93"
-                        consolidase = True
+                        opcion93 = True
                     Case "33"
-                        conregsemi = True
+                        opcion33 = True
                     Case "34"
-                        catalogos = True
+                        opcion34 = True
                     Case "21"
-                        facpetr = True
+                        opcion21 = True
                     Case "22"
-                        ctasxpagar = True
+                        opcion22 = True
                     Case "23"
-                        bancos = True
+                        opcion23 = True
                     Case "24"
-                        selecacuerdos = True
+                        opcion24 = True
                     Case "25"
-                        operauto = True
+                        opcion25 = True
                     Case "41"
-                        Fgas = True
+                        opcion41 = True
                     Case "42"
-                        fvig = True
+                        opcion42 = True
                     Case "43"
-                        canpag = True
+                        opcion43 = True
                     Case "44"
-                        vatpetr = True
+                        opcion44 = True
                     Case "69"
-                        tasvig = True
+                        opcion69 = True
                     Case "95"
-                        vigmcp = True
+                        opcion95 = True
                     Case "53"
-                        vatgas = True
+                        opcion53 = True
                     Case "91"
-                        vartpet = True
+                        opcion91 = True
                     Case "101"
-                        petrcerra = True
+                        opcion101 = True
                     Case "139"
-                        petrcbasrep = True
+                        opcion139 = True
                     Case "65"
-                        petrdia = True
+                        opcion65 = True
                     Case "67"
-                        petrcbas = True
+                        opcion67 = True
                     Case "111"
-                        vigadic = True
+                        opcion111 = True
                     Case "112"
-                        esbal = True
+                        opcion112 = True
                     Case "113"
-                        hpo = True
+                        opcion113 = True
                     Case "114"
-                        facempre = True
+                        opcion114 = True
                     Case "57"
-                        cancemp = True
+                        opcion57 = True
                     Case "59"
-                        manual = True
+                        opcion59 = True
                     Case "61"
-                        constands = True
+                        opcion61 = True
                     Case "63"
-                        ventasmanuales = True
+                        opcion63 = True
                     Case "73"
-                        cambiosdeprecio = True
+                        opcion73 = True
                     Case "75"
-                        modelayout = True
+                        opcion75 = True
                     Case "77"
-                        facpostr = True
+                        opcion77 = True
                     Case "79"
-                        vales = True
+                        opcion79 = True
                     Case "133"
-                        control = True
+                        opcion133 = True
                     Case "131"
-                        gasoest = True
+                        opcion131 = True
                     Case "135"
-                        condespac = True
+                        opcion135 = True
                     Case "137"
-                        gtfextra = True
+                        opcion137 = True
                     Case "99"
-                        comfact = True
+                        opcion99 = True
                     Case "81"
-                        reimp = True
+                        opcion81 = True
                     Case "83"
-                        FacPVenta = True
+                        opcion83 = True
                     Case "85"
-                        VentasPV = True
+                        opcion85 = True
                     Case "87"
-                        unidades = True
+                        opcion87 = True
                     Case "89"
-                        confunid = True
+                        opcion89 = True
                     Case "130"
-                        auditoria = True
+                        opcion130 = True
                     Case "127"
-                        seoperacion = True
+                        opcion127 = True
                     Case "129"
-                        sereportes = True
+                        opcion129 = True
                     Case "150"
-                        paobfac = True
+                        opcion150 = True
                     Case "107"
-                        cancfac = True
+                        opcion107 = True
                 End Select
             End While
             ' The reader must be closed before the next ExecuteReader. Without MARS, a connection
@@ -312,23 +312,23 @@ Namespace Global.ASP
             End While
             rs.Close()
 
-            Dim strCTR As String = ""
+            Dim menuCentros As String = ""
 
             ' This builds one menu entry per active center. Centers with NumCentro <= 0 or marked
-            ' 'BORRADO.' are left out. With two centers, strCTR holds two aI(...) calls, and the
+            ' 'BORRADO.' are left out. With two centers, menuCentros holds two aI(...) calls, and the
             ' center-related entries are enabled.
             strsql = "Select Descripcion, IPClientes, NumCentro from TCentrosSelvoto Where NumCentro > 0 and Descripcion <> 'BORRADO.'"
             cmd.CommandText = strsql
             rs = cmd.ExecuteReader
             While rs.Read
-                strCTR = strCTR & "aI(""text=" & Trim(rs.Item("Descripcion")) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(rs.Item("NumCentro")) & ";"");"
+                menuCentros = menuCentros & "aI(""text=" & Trim(rs.Item("Descripcion")) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(rs.Item("NumCentro")) & ";"");"
                 ' This becomes True as soon as one center row is read. It gates the "a Centros"
                 ' sales entries under Operacion.
-                cobranzas_telefonicas = True
+                hayCentros = True
             End While
-            permitir_asginar_id = True
-            If Not tasvig And Not vigmcp And trasepagos And Not vatgas And facempre Then
-                permitir_asginar_id = False
+            permitido = True
+            If Not opcion69 And Not opcion95 And opcion12 And Not opcion53 And opcion114 Then
+                permitido = False
             End If
 
             rs.Close()
@@ -341,7 +341,7 @@ Namespace Global.ASP
             ' Those spans sit between the dynamic entries, so the order of the writes must be
             ' kept.
             __w.Write(vbCrLf & "aI(""showmenu=Operacion;text=Operacion;"");" & vbCrLf)
-            If sereportes Then
+            If opcion129 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
             End If
             ' The Reportes, Vales and Modulos headers are always written, whatever the user's
@@ -349,10 +349,10 @@ Namespace Global.ASP
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/reportes.gif;showmenu=Reportes;text=Reportes;"");" & vbCrLf)
             ' The Facturacion header depends on this flag set. The Facturacion submenu body
             ' further down is written regardless, and only its entries are gated.
-            If paobfac Or cambiosdeprecio Or vales Or comfact Or control Or reimp Or FacPVenta Or VentasPV Or unidades Or confunid Then
+            If opcion150 Or opcion73 Or opcion79 Or opcion99 Or opcion133 Or opcion81 Or opcion83 Or opcion85 Or opcion87 Or opcion89 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/facturacion.gif;showmenu=Facturacion;text=Facturación;"");" & vbCrLf)
             End If
-            If cambiosdeprecio Or modelayout Or facpostr Or vales Or reimp Or FacPVenta Or VentasPV Or unidades Or confunid Then
+            If opcion73 Or opcion75 Or opcion77 Or opcion79 Or opcion81 Or opcion83 Or opcion85 Or opcion87 Or opcion89 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/facturacionempresas.gif;showmenu=Facturacion Empresas;text=Facturación Empresas;"");" & vbCrLf)
             End If
             ' Each submenu is a with(milonic=new menuname("...")){ block. The leading "}" closes
@@ -361,135 +361,135 @@ Namespace Global.ASP
             If venta_comb Then
                 __w.Write(vbCrLf & "aI(""text=Ventas Basadas en Ticket;url=/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets.aspx;"");" & vbCrLf)
                 ' Center-specific sales entries appear only when at least one center exists.
-                If cobranzas_telefonicas Then
+                If hayCentros Then
                     __w.Write(vbCrLf & "aI(""text=Ventas Basadas en Ticket a Centros;url=/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1;"");" & vbCrLf)
                 End If
                 __w.Write(vbCrLf & "aI(""text=Ventas Manuales;url=/privivan/gasolinera/operacion/ventascombustibles/ventas_combustibles.aspx;"");" & vbCrLf)
-                If cobranzas_telefonicas Then
+                If hayCentros Then
                     __w.Write(vbCrLf & "aI(""text=Ventas Manuales a Centros;url=/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1&M=1;"");" & vbCrLf)
                 End If
                 __w.Write(vbCrLf & "aI(""text=Abonos Masivos;url=/privivan/gasolinera/operacion/ventascombustibles/abonos_masivos.aspx;"");" & vbCrLf)
             End If
-            If unidades Then
+            If opcion87 Then
                 __w.Write(vbCrLf & "aI(""text=Pagos a la Cuenta;url=/privivan/facturacion/pagosfacturas/pagos_facturas.aspx;"");" & vbCrLf)
             End If
-            If VentasPV Then
+            If opcion85 Then
                 __w.Write(vbCrLf & "aI(""text=Canc. de Pagos a la Cuenta;url=/privivan/gasolinera/operacion/cancelarnotas/cancelar_movimientos.aspx;"");" & vbCrLf)
             End If
-            If cancfac Then
+            If opcion107 Then
                 __w.Write(vbCrLf & "aI(""text=Cancelar Movimientos;url=/privivan/gasolinera/operacion/cancelarnotas/cancelar_movimientos.aspx;"");" & vbCrLf & "aI(""text=Cancelar Movimientos Masivo;url=/privivan/gasolinera/operacion/cancelarnotas/cancelar_movimientos_masivo.aspx;"");" & vbCrLf)
             End If
-            If bancos Then
+            If opcion23 Then
                 __w.Write(vbCrLf & "aI(""text=Ventas Manuales Contado;url=/privivan/gasolinera/operacion/ventascombustibles/ventas_manuales_contado.aspx;"");" & vbCrLf & "aI(""text=Punto de Venta Aceites;url=/privivan/gasolinera/operacion/puntoventa/punto_venta_aceites.aspx;"");" & vbCrLf)
             End If
             ' This test and the next are exclusive on CortesPC. When CortesPC is "" because there
-            ' was no station row, neither entry is written, even if vatgas is set.
-            If vatgas And CortesPC = "0" Then
+            ' was no station row, neither entry is written, even if opcion53 is set.
+            If opcion53 And CortesPC = "0" Then
                 __w.Write(vbCrLf & "aI(""text=Iniciar Turno;url=/privivan/gasolinera/administracion/corteturno/listar_despachadores_iniciar_corte.aspx;"");" & vbCrLf & "aI(""text=Corte de Turno;url=/privivan/gasolinera/administracion/corteturno/listar_cortes_turno.aspx;"");" & vbCrLf & "aI(""text=Corte por Despachador;url=/privivan/gasolinera/administracion/corteturno/corte_turno1.aspx;"");" & vbCrLf & "aI(""text=Corte de Turno por Zonas;url=/privivan/gasolinera/administracion/corteturno/listar_cortes_turno_zonas.aspx;"");" & vbCrLf & "aI(""text=Edicion de Cortes de Turno;url=/privivan/gasolinera/administracion/corteturno/listar_cortes_turno_edicion.aspx;"");" & vbCrLf & "aI(""text=Modo de Despacho;url=/privivan/gasolinera/operacion/mododedespacho/mododedespacho.aspx;"");" & vbCrLf)
             End If
-            If vatgas And CortesPC = "1" Then
+            If opcion53 And CortesPC = "1" Then
                 __w.Write(vbCrLf & "aI(""text=Iniciar Turno;url=/privivan/gasolinera/administracion/corteturno/listar_despachadores_iniciar_corte_masivo_sencillo2.aspx;"");" & vbCrLf & "aI(""text=Exhibidores por Despachador;url=/privivan/gasolinera/administracion/corteturno/listar_despachadores_iniciar_corte_masivo_sencillo_exhibidores.aspx;"");" & vbCrLf & "aI(""text=Terminar Turno;url=/privivan/gasolinera/administracion/corteturno/listar_despachadores_terminar_corte_masivo_sencillo.aspx;"");" & vbCrLf & "aI(""text=Corte de Turno;url=/privivan/gasolinera/administracion/corteturno/corte_turno_pc.aspx;"");" & vbCrLf & "aI(""text=Edicion de Cortes de Turno;url=/privivan/gasolinera/administracion/corteturno/listar_cortes_turno_edicion_pc.aspx;"");" & vbCrLf & "aI(""text=Modo de Despacho;url=/privivan/gasolinera/operacion/mododedespacho/mododedespacho.aspx;"");" & vbCrLf)
             End If
-            If petrcerra Then
+            If opcion101 Then
                 __w.Write(vbCrLf & "aI(""text=ReImpresion Tickets;url=/privivan/gasolinera/operacion/reimpresion_tickets/reimpresion_tickets.aspx;"");" & vbCrLf)
             End If
-            If petrcbasrep Then
+            If opcion139 Then
                 __w.Write(vbCrLf & "aI(""text=Transaccion de Pago Electronico;url=/privivan/gasolinera/operacion/transaccionespagoelectronico/estatus_transacciones_pagoelectronico.aspx;"");" & vbCrLf)
             End If
-            If seoperacion Then
+            If opcion127 Then
                 __w.Write(vbCrLf & "aI(""text=Captura de Datos Extra;url=/privivan/gasolinera/operacion/capturadatosextra/captura_datos_extra.aspx;"");" & vbCrLf)
             End If
-            If petrdia Then
+            If opcion65 Then
                 __w.Write(vbCrLf & "aI(""text=Finalizar Manualmente una Venta;url=/privivan/gasolinera/operacion/manualmente/manualmente.aspx;"");" & vbCrLf)
             End If
             ' The dispatchers entry needs both the permission and dispatch mode to be on.
-            If vatgas And ModoDeDespacho Then
+            If opcion53 And ModoDeDespacho Then
                 __w.Write(vbCrLf & "aI(""text=Despachadores en Posiciones de Carga;url=/privivan/gasolinera/operacion/despachadoresenPC/despachadoresenPC.aspx;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Reportes"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If cancemp Then
+            If opcion57 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/empresas2.gif;text=Empresa;url=/privivan/reportes/repempresas/listar_empresas.aspx;"");" & vbCrLf)
             End If
-            If manual Then
+            If opcion59 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/estacion2.gif;text=Gasolinera;url=/privivan/reportes/repgasolinera/reportes_gasolinera.aspx;"");" & vbCrLf & "aI(""text=Credito y Debito;url=/privivan/reportes/repgasolinera/reportes_general_empresas.aspx;"");" & vbCrLf)
                 ' The center list built above is inserted into the Reportes menu, between the
                 ' fixed general reports and the custom reports.
-                __w.Write(strCTR)
+                __w.Write(menuCentros)
                 __w.Write(vbCrLf & "aI(""text=Personalizados;url=/privivan/reportes/reportespersonalizados/reportes_personalizados.aspx;"");" & vbCrLf & "aI(""text=Especiales;url=/privivan/reportes/reportesespeciales/reportes_especiales.aspx;"");" & vbCrLf)
             End If
-            If constands Then
+            If opcion61 Then
                 __w.Write(vbCrLf & "aI(""text=Listados;url=/privivan/reportes/listados/listados.aspx;"");" & vbCrLf)
             End If
-            If gtfextra Then
+            If opcion137 Then
                 __w.Write(vbCrLf & "aI(""text=Vales;url=/privivan/reportes/repvales/reportes_vales.aspx;"");" & vbCrLf)
             End If
-            If confunid Then
+            If opcion89 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/facturas.gif;text=Facturas;url=/privivan/reportes/facturas/reportes_facturas.aspx;"");" & vbCrLf)
             End If
             ' This closes the Operacion/Reportes output and opens the Facturacion submenu. The
             ' entries after it use the same flags as the header condition above, but each one is
             ' tested on its own.
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Facturacion"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If vales Then
+            If opcion79 Then
                 __w.Write(vbCrLf & "aI(""text=Factura Rapida;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=4;"");" & vbCrLf)
             End If
-            If comfact Then
+            If opcion99 Then
                 __w.Write(vbCrLf & "aI(""text=Factura Tickets;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=5;"");" & vbCrLf)
             End If
-            If paobfac Then
+            If opcion150 Then
                 __w.Write(vbCrLf & "aI(""text=Factura PV;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=8;"");" & vbCrLf)
             End If
-            If manual Then
+            If opcion59 Then
                 __w.Write(vbCrLf & "aI(""text=Reporte para Factura Mensual;url=/privivan/facturacion/factura_mensual/factura_mensual.aspx;"");" & vbCrLf)
             End If
-            If FacPVenta Then
+            If opcion83 Then
                 __w.Write(vbCrLf & "aI(""text=ReImpresion Facturas;url=/privivan/facturacion/reimpresion/reimpresion.aspx;"");" & vbCrLf)
             End If
-            If unidades Then
+            If opcion87 Then
                 ' The tab only affects the layout of the emitted script.
                 __w.Write(vbCrLf & vbTab & "aI(""text=Pagos a Facturas;url=/privivan/facturacion/pagosfacturas/pagos_facturas.aspx;"");" & vbCrLf)
             End If
-            If cambiosdeprecio Or modelayout Or facpostr Or vales Or comfact Or reimp Or FacPVenta Or VentasPV Or unidades Or confunid Then
+            If opcion73 Or opcion75 Or opcion77 Or opcion79 Or opcion99 Or opcion81 Or opcion83 Or opcion85 Or opcion87 Or opcion89 Then
                 __w.Write(vbCrLf & "aI(""text=Mantenimiento de Facturas;url=/privivan/facturacion/mantenimiento_facturas/listar_solo_facturas.aspx;"");" & vbCrLf & "aI(""text=Estatus Factura Electronica;url=/privivan/facturacion/mantenimiento_facturas/estatus_factura_electronica.aspx;"");" & vbCrLf & "aI(""text=Series de Facturas;url=/privivan/facturacion/series/series_facturas.aspx;"");" & vbCrLf & "aI(""text=Factura Mensual No Facturado;url=/privivan/facturacion/factura_mensual/factura_mensual_nofacturado.aspx;"");" & vbCrLf & "aI(""text=Cancelar Notas;url=/privivan/gasolinera/operacion/cancelarnotas/cancelar_notas.aspx;"");" & vbCrLf)
             End If
-            If reimp Then
+            If opcion81 Then
                 __w.Write(vbCrLf & "aI(""text=Modificar Facturas;url=/privivan/facturacion/modifica_facturas/modifica_facturas.aspx;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Facturacion Empresas"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If facpostr Then
+            If opcion77 Then
                 __w.Write(vbCrLf & "aI(""text=Factura Credito Tickets;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=6;"");" & vbCrLf & "aI(""text=Cobrar 1 por ciento;url=/privivan/facturacion/cobrar1porciento/cobrar1porciento.aspx;"");" & vbCrLf)
             End If
-            If modelayout Then
+            If opcion75 Then
                 __w.Write(vbCrLf & "aI(""text=Factura Deposito;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=2;"");" & vbCrLf & "aI(""text=Factura Debito PrePagada;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=7;"");" & vbCrLf)
             End If
-            If cambiosdeprecio Then
+            If opcion73 Then
                 __w.Write(vbCrLf & "aI(""text=Factura Contado;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=1;"");" & vbCrLf)
             End If
-            If cambiosdeprecio Or facpostr Then
+            If opcion73 Or opcion77 Then
                 __w.Write(vbCrLf & "aI(""text=Facturación Automatica;url=/privivan/facturacion/factura_automatica/factura_automatica.aspx;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Vales"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
             ' Consultar Vales shows when the user holds any one of the four voucher options that
             ' have their own entries below.
-            If gasoest Or control Or condespac Or gtfextra Then
+            If opcion131 Or opcion133 Or opcion135 Or opcion137 Then
                 __w.Write(vbCrLf & "aI(""text=Consultar Vales;url=/privivan/vales/consultar_vales.aspx;"");" & vbCrLf)
             End If
-            If gasoest Then
+            If opcion131 Then
                 __w.Write(vbCrLf & "aI(""text=Crear Vales;url=/privivan/vales/crear_vales.aspx;"");" & vbCrLf)
             End If
-            If gasoest Then
+            If opcion131 Then
                 __w.Write(vbCrLf & "aI(""text=Imprimir Vales;url=/privivan/vales/imprimir_vales.aspx;"");" & vbCrLf)
             End If
-            If control Then
+            If opcion133 Then
                 __w.Write(vbCrLf & "aI(""text=Factura Vales;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=9;"");" & vbCrLf)
             End If
-            If condespac Then
+            If opcion135 Then
                 __w.Write(vbCrLf & "aI(""text=Cambiar Estado de Vales;url=/privivan/vales/estado_vales.aspx;"");" & vbCrLf)
             End If
-            If gtfextra Then
+            If opcion137 Then
                 __w.Write(vbCrLf & "aI(""text=Caducar Vales;url=/privivan/vales/caducar_vales.aspx;"");" & vbCrLf)
             End If
-            If gtfextra Then
+            If opcion137 Then
                 __w.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
             End If
             ' This closing resource span must stay last, after the Vales block.

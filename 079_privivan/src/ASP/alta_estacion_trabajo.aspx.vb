@@ -299,9 +299,9 @@ Public Class gasolinera_configuracion_estaciontrabajo_alta_estacion_trabajo_aspx
 		' repeats markup.
 		Me.WriteUTF8ResourceString(writer, 20843, 431, True)
 		'========================================================================================================================================
-		Dim Est1, Est2, Est3, Est4, Est5, Est6 As Boolean
-		Dim Est7, Est8, Est9, Est10, Est11, Est12 As Boolean
-		Dim Est13, Est14, Est15, Est16 As Boolean
+		Dim opcion69, opcion12, opcion95, opcion91, opcion111, opcion112 As Boolean
+		Dim opcion113, opcion114, opcion57, opcion59, opcion61, opcion63 As Boolean
+		Dim opcion137, opcion130, opcion131, opcion107 As Boolean
 		Dim iden, iden_user As String
 		Dim comm As New SqlCommand
 		Dim conn As SqlConnection = Nothing
@@ -314,22 +314,22 @@ Public Class gasolinera_configuracion_estaciontrabajo_alta_estacion_trabajo_aspx
 		consulta = ""
 		iden = ""
 		iden_user = Session("idenvalidar")
-		Est2 = False
-		Est1 = False
-		Est3 = False
-		Est4 = False
-		Est5 = False
-		Est6 = False
-		Est7 = False
-		Est8 = False
-		Est9 = False
-		Est10 = False
-		Est11 = False
-		Est12 = False
-		Est13 = False
-		Est14 = False
-		Est15 = False
-		Est16 = False
+		opcion12 = False
+		opcion69 = False
+		opcion95 = False
+		opcion91 = False
+		opcion111 = False
+		opcion112 = False
+		opcion113 = False
+		opcion114 = False
+		opcion57 = False
+		opcion59 = False
+		opcion61 = False
+		opcion63 = False
+		opcion137 = False
+		opcion130 = False
+		opcion131 = False
+		opcion107 = False
 		conn = New SqlConnection(ConBd)
 		conn.Open()
 		comm.Connection = conn
@@ -344,91 +344,91 @@ Public Class gasolinera_configuracion_estaciontrabajo_alta_estacion_trabajo_aspx
 		While rs.Read
 			Select Case rs("opcion")
 				Case "12"
-					Est2 = True
+					opcion12 = True
 				Case "69"
-					Est1 = True
+					opcion69 = True
 				Case "95"
-					Est3 = True
+					opcion95 = True
 				Case "91"
-					Est4 = True
+					opcion91 = True
 				Case "111"
-					Est5 = True
+					opcion111 = True
 				Case "112"
-					Est6 = True
+					opcion112 = True
 				Case "113"
-					Est7 = True
+					opcion113 = True
 				Case "114"
-					Est8 = True
+					opcion114 = True
 				Case "57"
-					Est9 = True
+					opcion57 = True
 				Case "59"
-					Est10 = True
+					opcion59 = True
 				Case "61"
-					Est11 = True
+					opcion61 = True
 				Case "63"
-					Est12 = True
+					opcion63 = True
 				Case "137"
-					Est13 = True
+					opcion137 = True
 				Case "130"
-					Est14 = True
+					opcion130 = True
 				Case "131"
-					Est15 = True
+					opcion131 = True
 				Case "107"
-					Est16 = True
+					opcion107 = True
 			End Select
 		End While
 		rs.Close()
 		conn.Close()
 		Me.WriteUTF8ResourceString(writer, 21274, 2017, True)
 		writer.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
-		' Est4 gates both the Configuracion and Facturacion top-level entries and the resource
+		' opcion91 gates both the Configuracion and Facturacion top-level entries and the resource
 		' chunk written further down.
-		If Est4 Then
+		If opcion91 Then
 			writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)
 		End If
-		If Est12 Then
+		If opcion63 Then
 			writer.Write(vbCrLf & "aI(""showmenu=Reportes;text=Reportes;"");" & vbCrLf)
 		End If
 		' This entry is written for every user, with no permission check.
 		writer.Write(vbCrLf & "aI(""showmenu=Centros Selvoto;text=Centros Selvoto;"");" & vbCrLf)
-		If Est4 Then
+		If opcion91 Then
 			writer.Write(vbCrLf & "aI(""showmenu=Facturacion;text=Facturacion;"");" & vbCrLf)
 		End If
-		If Est13 Then
+		If opcion137 Then
 			writer.Write(vbCrLf & "aI(""showmenu=Vales;text=Vales;"");" & vbCrLf)
 		End If
 		Me.WriteUTF8ResourceString(writer, 23291, 1846, True)
-		If Est7 Then
+		If opcion113 Then
 			writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx;"");" & vbCrLf)
 		End If
-		If Est5 Then
+		If opcion111 Then
 			writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=111;"");" & vbCrLf)
 		End If
-		If Est8 Then
+		If opcion114 Then
 			writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=114;"");" & vbCrLf)
 		End If
-		' Est7 gates both Alta and Modificacion.
-		If Est7 Then
+		' opcion113 gates both Alta and Modificacion.
+		If opcion113 Then
 			writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=113;"");" & vbCrLf)
 		End If
 		' The entry appears if any one of the three centre flags is set.
-		If Est7 Or Est5 Or Est8 Then
+		If opcion113 Or opcion111 Or opcion114 Then
 			writer.Write(vbCrLf & "aI(""text=Usuarios Remotos;url=/privivan/usuarios/usuarioscentro/alta_usuario_centro.aspx;"");" & vbCrLf)
 		End If
 		Me.WriteUTF8ResourceString(writer, 25137, 736, True)
-		If Est3 Then
+		If opcion95 Then
 			writer.Write(vbCrLf & "aI(""text=Transferir Departamento a otra Empresa;url=/privivan/gasolinera/administracion/transfieredepto/transfiere_depto.aspx;"");" & vbCrLf)
 		End If
-		If Est2 Then
+		If opcion12 Then
 			writer.Write(vbCrLf & "aI(""text=Importar Empresas;url=/privivan/gasolinera/administracion/importarempresas/importar_empresas.aspx;"");" & vbCrLf)
 		End If
-		If Est6 Then
+		If opcion112 Then
 			Me.WriteUTF8ResourceString(writer, 25873, 567, True)
 		End If
-		If Est4 Then
+		If opcion91 Then
 			Me.WriteUTF8ResourceString(writer, 26440, 321, True)
 		End If
-		If Est16 Then
+		If opcion107 Then
 			writer.Write(vbCrLf & "aI(""text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;"");" & vbCrLf & "aI(""text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;"");" & vbCrLf)
 		End If
 		writer.Write(vbCrLf & "</script>")

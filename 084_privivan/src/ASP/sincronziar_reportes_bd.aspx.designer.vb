@@ -504,23 +504,23 @@ Namespace Global.ASP
             Dim Conexion As String = CStr(Application("Conexion"))
             Consulta = ""
             Preadsql = ""
-            Dim AccConfigParam As Boolean = False
-            Dim AccOpcEs As Boolean = False
+            Dim opcion12 As Boolean = False
+            Dim opcion95 As Boolean = False
             Dim AccUsers As Boolean = False
-            Dim AccGasRediLote As Boolean = False
-            Dim AccGasRedimacuta As Boolean = False
-            Dim AccGasRediConsulta As Boolean = False
-            Dim AccGasRediConsulta2 As Boolean = False
-            Dim AccOpcConfig As Boolean = False
-            Dim AccOpcFact As Boolean = False
-            Dim AccGasTarjetasCancelacion As Boolean = False
-            Dim AccGasTarjetasAltaRes As Boolean = False
-            Dim AccGasTarjetasAsignResponsable As Boolean = False
-            Dim AccGasTarjetasActivacion As Boolean = False
-            Dim AccGasComentarios As Boolean = False
-            Dim AccAltaTarjetaSegundaMano As Boolean = False
-            Dim AccReimprimirTarjetaSegundaMano As Boolean = False
-            Dim AccSegCentrosSelvoto As Boolean = False
+            Dim opcion111 As Boolean = False
+            Dim opcion112 As Boolean = False
+            Dim opcion113 As Boolean = False
+            Dim opcion114 As Boolean = False
+            Dim opcion91 As Boolean = False
+            Dim opcion107 As Boolean = False
+            Dim opcion57 As Boolean = False
+            Dim opcion59 As Boolean = False
+            Dim opcion61 As Boolean = False
+            Dim opcion63 As Boolean = False
+            Dim opcion137 As Boolean = False
+            Dim opcion130 As Boolean = False
+            Dim opcion131 As Boolean = False
+            Dim opcion69 As Boolean = False
 
             cn = New SqlConnection(Conexion)
             cn.Open()
@@ -532,37 +532,37 @@ Namespace Global.ASP
             While RegUsuario.Read()
                 Select Case RegUsuario("opcion")
                     Case "12"
-                        AccConfigParam = True
+                        opcion12 = True
                     Case "69"
-                        AccSegCentrosSelvoto = True
+                        opcion69 = True
                     Case "95"
-                        AccOpcEs = True
+                        opcion95 = True
                     Case "91"
-                        AccOpcConfig = True
+                        opcion91 = True
                     Case "111" '  Baja Centros
-                        AccGasRediLote = True
+                        opcion111 = True
                     Case "112" '  Macuta Centros
-                        AccGasRedimacuta = True
+                        opcion112 = True
                     Case "113" '  Modificaciones Centros
-                        AccGasRediConsulta = True
+                        opcion113 = True
                     Case "114" '  Consultas Centro
-                        AccGasRediConsulta2 = True
+                        opcion114 = True
                     Case "57"
-                        AccGasTarjetasCancelacion = True
+                        opcion57 = True
                     Case "59"
-                        AccGasTarjetasAltaRes = True
+                        opcion59 = True
                     Case "61"
-                        AccGasTarjetasAsignResponsable = True
+                        opcion61 = True
                     Case "63"
-                        AccGasTarjetasActivacion = True
+                        opcion63 = True
                     Case "137"
-                        AccGasComentarios = True
+                        opcion137 = True
                     Case "130"
-                        AccAltaTarjetaSegundaMano = True
+                        opcion130 = True
                     Case "131"
-                        AccReimprimirTarjetaSegundaMano = True
+                        opcion131 = True
                     Case "107"
-                        AccOpcFact = True
+                        opcion107 = True
                 End Select
             End While
             RegUsuario.Close()
@@ -570,49 +570,49 @@ Namespace Global.ASP
 
             Me.WriteUTF8ResourceString(__w, 22127, 2017, True)
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
-            If AccOpcConfig Then
+            If opcion91 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)
             End If
-            If AccGasTarjetasActivacion Then
+            If opcion63 Then
                 __w.Write(vbCrLf & "aI(""showmenu=Reportes;text=Reportes;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "aI(""showmenu=Centros Selvoto;text=Centros Selvoto;"");" & vbCrLf)
-            If AccOpcConfig Then
+            If opcion91 Then
                 __w.Write(vbCrLf & "aI(""showmenu=Facturacion;text=Facturacion;"");" & vbCrLf)
             End If
-            If AccGasComentarios Then
+            If opcion137 Then
                 __w.Write(vbCrLf & "aI(""showmenu=Vales;text=Vales;"");" & vbCrLf)
             End If
             Me.WriteUTF8ResourceString(__w, 24144, 1846, True)
-            If AccGasRediConsulta Then
+            If opcion113 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx;"");" & vbCrLf)
             End If
-            If AccGasRediLote Then
+            If opcion111 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=111;"");" & vbCrLf)
             End If
-            If AccGasRediConsulta2 Then
+            If opcion114 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=114;"");" & vbCrLf)
             End If
-            If AccGasRediConsulta Then
+            If opcion113 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=113;"");" & vbCrLf)
             End If
-            If AccGasRediConsulta Or AccGasRediLote Or AccGasRediConsulta2 Then
+            If opcion113 Or opcion111 Or opcion114 Then
                 __w.Write(vbCrLf & "aI(""text=Usuarios Remotos;url=/privivan/usuarios/usuarioscentro/alta_usuario_centro.aspx;"");" & vbCrLf)
             End If
             Me.WriteUTF8ResourceString(__w, 25990, 736, True)
-            If AccOpcEs Then
+            If opcion95 Then
                 __w.Write(vbCrLf & "aI(""text=Transferir Departamento a otra Empresa;url=/privivan/gasolinera/administracion/transfieredepto/transfiere_depto.aspx;"");" & vbCrLf)
             End If
-            If AccConfigParam Then
+            If opcion12 Then
                 __w.Write(vbCrLf & "aI(""text=Importar Empresas;url=/privivan/gasolinera/administracion/importarempresas/importar_empresas.aspx;"");" & vbCrLf)
             End If
-            If AccGasRedimacuta Then
+            If opcion112 Then
                 Me.WriteUTF8ResourceString(__w, 26726, 567, True)
             End If
-            If AccOpcConfig Then
+            If opcion91 Then
                 Me.WriteUTF8ResourceString(__w, 27293, 321, True)
             End If
-            If AccOpcFact Then
+            If opcion107 Then
                 __w.Write(vbCrLf & "aI(""text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;"");" & vbCrLf & "aI(""text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "</script>")

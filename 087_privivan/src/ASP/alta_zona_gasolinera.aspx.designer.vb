@@ -429,38 +429,38 @@ Public Class gasolinera_configuracion_zonasgasolinera_alta_zona_gasolinera_aspx
         Dim cadena As String
         consulta = ""
         cadena = ""
-        Dim Bimportemp As Boolean
-        Bimportemp = False
-        Dim BVERSIONLITE As Boolean = False
+        Dim opcion12 As Boolean
+        opcion12 = False
+        Dim opcion95 As Boolean = False
         Dim ALTADUSU As Boolean
-        Dim BCORTECREDITO As Boolean
-        Dim BULTIMASOPERACIONES As Boolean
-        Dim BTRANSDEPTO As Boolean
-        Dim BVALESENTREGAPRODUCTO As Boolean
-        Dim BFacturacionGasolinera As Boolean
-        Dim BAjusteSaldoPorFacturar As Boolean
-        Dim BREPORTNOT As Boolean
-        Dim bdcorte As Boolean
-        Dim drep As Boolean
-        Dim BREPafiliadosfac As Boolean
-        Dim BReacnd85 As Boolean
-        Dim BCORTGASO As Boolean
-        Dim BOPCIONAL As Boolean
+        Dim opcion111 As Boolean
+        Dim opcion112 As Boolean
+        Dim opcion113 As Boolean
+        Dim opcion114 As Boolean
+        Dim opcion91 As Boolean
+        Dim opcion107 As Boolean
+        Dim opcion57 As Boolean
+        Dim opcion59 As Boolean
+        Dim opcion61 As Boolean
+        Dim opcion63 As Boolean
+        Dim opcion137 As Boolean
+        Dim opcion130 As Boolean
+        Dim opcion69 As Boolean
         ALTADUSU = False
-        BCORTECREDITO = False
-        BULTIMASOPERACIONES = False
-        BTRANSDEPTO = False
-        BVALESENTREGAPRODUCTO = False
-        BFacturacionGasolinera = False
-        BAjusteSaldoPorFacturar = False
-        BREPORTNOT = False
-        bdcorte = False
-        drep = False
-        BREPafiliadosfac = False
-        BReacnd85 = False
-        BCORTGASO = False
-        Dim Cap As Boolean = False
-        BOPCIONAL = False
+        opcion111 = False
+        opcion112 = False
+        opcion113 = False
+        opcion114 = False
+        opcion91 = False
+        opcion107 = False
+        opcion57 = False
+        opcion59 = False
+        opcion61 = False
+        opcion63 = False
+        opcion137 = False
+        opcion130 = False
+        Dim opcion131 As Boolean = False
+        opcion69 = False
         Conexion = New SqlConnection(Conectar)
         Conexion.Open()
         Comando.Connection = Conexion
@@ -471,86 +471,86 @@ Public Class gasolinera_configuracion_zonasgasolinera_alta_zona_gasolinera_aspx
         While valida.Read()
             Select Case valida("opcion")
                 Case "12"
-                    Bimportemp = True
+                    opcion12 = True
                 Case "69"
-                    BOPCIONAL = True
+                    opcion69 = True
                 Case "95"
-                    BVERSIONLITE = True
+                    opcion95 = True
                 Case "91"
-                    BFacturacionGasolinera = True
+                    opcion91 = True
                 Case "111"
-                    BCORTECREDITO = True
+                    opcion111 = True
                 Case "112"
-                    BULTIMASOPERACIONES = True
+                    opcion112 = True
                 Case "113"
-                    BTRANSDEPTO = True
+                    opcion113 = True
                 Case "114"
-                    BVALESENTREGAPRODUCTO = True
+                    opcion114 = True
                 Case "57"
-                    BREPORTNOT = True
+                    opcion57 = True
                 Case "59"
-                    bdcorte = True
+                    opcion59 = True
                 Case "61"
-                    drep = True
+                    opcion61 = True
                 Case "63"
-                    BREPafiliadosfac = True
+                    opcion63 = True
                 Case "137"
-                    BReacnd85 = True
+                    opcion137 = True
                 Case "130"
-                    BCORTGASO = True
+                    opcion130 = True
                 Case "131"
-                    Cap = True
+                    opcion131 = True
                 Case "107"
-                    BAjusteSaldoPorFacturar = True
+                    opcion107 = True
             End Select
         End While
         valida.Close()
         Conexion.Close()
         Me.WriteUTF8ResourceString(__w, 24539, 2017, True)
         __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
-        If BFacturacionGasolinera Then
+        If opcion91 Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)
         End If
-        If BREPafiliadosfac Then
+        If opcion63 Then
             __w.Write(vbCrLf & "aI(""showmenu=Reportes;text=Reportes;"");" & vbCrLf)
         End If
         __w.Write(vbCrLf & "aI(""showmenu=Centros Selvoto;text=Centros Selvoto;"");" & vbCrLf)
-        If BFacturacionGasolinera Then
+        If opcion91 Then
             __w.Write(vbCrLf & "aI(""showmenu=Facturacion;text=Facturacion;"");" & vbCrLf)
         End If
-        If BReacnd85 Then
+        If opcion137 Then
             __w.Write(vbCrLf & "aI(""showmenu=Vales;text=Vales;"");" & vbCrLf)
         End If
         Me.WriteUTF8ResourceString(__w, 26556, 1846, True)
-        If BTRANSDEPTO Then
+        If opcion113 Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx;"");" & vbCrLf)
         End If
-        If BCORTECREDITO Then
+        If opcion111 Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=111;"");" & vbCrLf)
         End If
-        If BVALESENTREGAPRODUCTO Then
+        If opcion114 Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=114;"");" & vbCrLf)
         End If
-        If BTRANSDEPTO Then
+        If opcion113 Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=113;"");" & vbCrLf)
         End If
-        If BTRANSDEPTO Or BCORTECREDITO Or BVALESENTREGAPRODUCTO Then
+        If opcion113 Or opcion111 Or opcion114 Then
             __w.Write(vbCrLf & "aI(""text=Usuarios Remotos;url=/privivan/usuarios/usuarioscentro/alta_usuario_centro.aspx;"");" & vbCrLf)
         End If
         Me.WriteUTF8ResourceString(__w, 28402, 736, True)
-        If BVERSIONLITE Then
+        If opcion95 Then
             __w.Write(vbCrLf & "aI(""text=Transferir Departamento a otra Empresa;url=/privivan/gasolinera/administracion/transfieredepto/transfiere_depto.aspx;"");" & vbCrLf)
         End If
-        If Bimportemp Then
+        If opcion12 Then
             __w.Write(vbCrLf & "aI(""text=Importar Empresas;url=/privivan/gasolinera/administracion/importarempresas/importar_empresas.aspx;"");" & vbCrLf)
         End If
-        If BULTIMASOPERACIONES Then
+        If opcion112 Then
             Me.WriteUTF8ResourceString(__w, 29138, 567, True)
         End If
-        If BFacturacionGasolinera Then
+        If opcion91 Then
             Me.WriteUTF8ResourceString(__w, 29705, 321, True)
         End If
-        If BAjusteSaldoPorFacturar Then
+        If opcion107 Then
             __w.Write(vbCrLf & "aI(""text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;"");" & vbCrLf & _
                 "aI(""text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;"");" & vbCrLf)
         End If

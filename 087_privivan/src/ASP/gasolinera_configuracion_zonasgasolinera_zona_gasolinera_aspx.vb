@@ -447,25 +447,25 @@ Namespace Global.ASP
             Dim Conexion As String = Application("Conexion")
             Dim sql As String = ""
             Dim permiso As String = ""
-            Dim Configuracion As Boolean = False
-            Dim Gasolinera As Boolean = False
-            Dim Facturacion As Boolean = False
-            Dim Reportes As Boolean = False
-            Dim Departamentos As Boolean = False
-            Dim CentrosSelvoto As Boolean = False
-            Dim Vales As Boolean = False
-            Dim Bajas As Boolean = False
-            Dim Consultas As Boolean = False
-            Dim Modificaciones As Boolean = False
+            Dim opcion91 As Boolean = False
+            Dim opcion57 As Boolean = False
+            Dim opcion59 As Boolean = False
+            Dim opcion61 As Boolean = False
+            Dim opcion95 As Boolean = False
+            Dim opcion63 As Boolean = False
+            Dim opcion137 As Boolean = False
+            Dim opcion111 As Boolean = False
+            Dim opcion112 As Boolean = False
+            Dim opcion113 As Boolean = False
 
-            Dim AltaUsuariosP As Boolean = False
-            Dim BajaUsuariosP As Boolean = False
+            Dim opcion130 As Boolean = False
+            Dim opcion131 As Boolean = False
             Dim ConsultaUsuariosP As Boolean = False
-            Dim EstacionesP As Boolean = False
+            Dim opcion107 As Boolean = False
 
-            Dim AltaUsuariosR As Boolean = False
-            Dim BajaUsuariosR As Boolean = False
-            Dim ImportarEmpresas As Boolean = False
+            Dim opcion114 As Boolean = False
+            Dim opcion69 As Boolean = False
+            Dim opcion12 As Boolean = False
 
 
 
@@ -489,37 +489,37 @@ Namespace Global.ASP
                 ' repeated rows only set the same flag again.
                 Select Case dr("opcion")
                     Case "12"
-                        ImportarEmpresas = True
+                        opcion12 = True
                     Case "69"
-                        BajaUsuariosR = True
+                        opcion69 = True
                     Case "95"
-                        Departamentos = True
+                        opcion95 = True
                     Case "91"
-                        Configuracion = True
+                        opcion91 = True
                     Case "111"
-                        Bajas = True
+                        opcion111 = True
                     Case "112"
-                        Consultas = True
+                        opcion112 = True
                     Case "113"
-                        Modificaciones = True
+                        opcion113 = True
                     Case "114"
-                        AltaUsuariosR = True
+                        opcion114 = True
                     Case "57"
-                        Gasolinera = True
+                        opcion57 = True
                     Case "59"
-                        Facturacion = True
+                        opcion59 = True
                     Case "61"
-                        Reportes = True
+                        opcion61 = True
                     Case "63"
-                        CentrosSelvoto = True
+                        opcion63 = True
                     Case "137"
-                        Vales = True
+                        opcion137 = True
                     Case "130"
-                        AltaUsuariosP = True
+                        opcion130 = True
                     Case "131"
-                        BajaUsuariosP = True
+                        opcion131 = True
                     Case "107"
-                        EstacionesP = True
+                        opcion107 = True
                 End Select
             End While
             ' The reader and connection are closed before any menu text is written, so the
@@ -528,60 +528,60 @@ Namespace Global.ASP
             Conn.Close()
             Me.WriteUTF8ResourceString(__w, 4777, 2017, True)
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
-            ' Configuracion gates both the Configuracion entry here and the Facturacion entry
+            ' opcion91 gates both the Configuracion entry here and the Facturacion entry
             ' below.
-            If Configuracion Then
+            If opcion91 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)
             End If
-            ' The Reportes entry depends on the CentrosSelvoto flag.
-            If CentrosSelvoto Then
+            ' The Reportes entry depends on the opcion63 flag.
+            If opcion63 Then
                 __w.Write(vbCrLf & "aI(""showmenu=Reportes;text=Reportes;"");" & vbCrLf)
             End If
             ' Written for every user, whatever their options.
             __w.Write(vbCrLf & "aI(""showmenu=Centros Selvoto;text=Centros Selvoto;"");" & vbCrLf)
-            If Configuracion Then
+            If opcion91 Then
                 __w.Write(vbCrLf & "aI(""showmenu=Facturacion;text=Facturacion;"");" & vbCrLf)
             End If
-            If Vales Then
+            If opcion137 Then
                 __w.Write(vbCrLf & "aI(""showmenu=Vales;text=Vales;"");" & vbCrLf)
             End If
             Me.WriteUTF8ResourceString(__w, 6794, 1846, True)
-            ' Modificaciones gates both Alta and Modificacion. The opcion value in each list URL
+            ' opcion113 gates both Alta and Modificacion. The opcion value in each list URL
             ' tells listar_centros.aspx which action to offer.
-            If Modificaciones Then
+            If opcion113 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx;"");" & vbCrLf)
             End If
-            If Bajas Then
+            If opcion111 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=111;"");" & vbCrLf)
             End If
-            ' The Consulta entry depends on AltaUsuariosR.
-            If AltaUsuariosR Then
+            ' The Consulta entry depends on opcion114.
+            If opcion114 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=114;"");" & vbCrLf)
             End If
-            If Modificaciones Then
+            If opcion113 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=113;"");" & vbCrLf)
             End If
             ' Shown when the user holds at least one of the three centre options.
-            If Modificaciones Or Bajas Or AltaUsuariosR Then
+            If opcion113 Or opcion111 Or opcion114 Then
                 __w.Write(vbCrLf & "aI(""text=Usuarios Remotos;url=/privivan/usuarios/usuarioscentro/alta_usuario_centro.aspx;"");" & vbCrLf)
             End If
             Me.WriteUTF8ResourceString(__w, 8640, 736, True)
-            If Departamentos Then
+            If opcion95 Then
                 __w.Write(vbCrLf & "aI(""text=Transferir Departamento a otra Empresa;url=/privivan/gasolinera/administracion/transfieredepto/transfiere_depto.aspx;"");" & vbCrLf)
             End If
-            If ImportarEmpresas Then
+            If opcion12 Then
                 __w.Write(vbCrLf & "aI(""text=Importar Empresas;url=/privivan/gasolinera/administracion/importarempresas/importar_empresas.aspx;"");" & vbCrLf)
             End If
             ' These two menu blocks are taken whole from the resource instead of being written
             ' inline.
-            If Consultas Then
+            If opcion112 Then
                 Me.WriteUTF8ResourceString(__w, 9376, 567, True)
             End If
-            If Configuracion Then
+            If opcion91 Then
                 Me.WriteUTF8ResourceString(__w, 9943, 321, True)
             End If
-            ' Both billing entries depend on EstacionesP alone.
-            If EstacionesP Then
+            ' Both billing entries depend on opcion107 alone.
+            If opcion107 Then
                 __w.Write(vbCrLf & "aI(""text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;"");" & vbCrLf & "aI(""text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "</script>")

@@ -406,22 +406,22 @@ Namespace Global.ASP
             Dim cadena As String
             sql = ""
             cadena = ""
-            Dim opalta As Boolean = False
-            Dim opbaja As Boolean = False
-            Dim opconsultas As Boolean = False
-            Dim ddescentralizadas As Boolean = False
-            Dim opmodifica As Boolean = False
-            Dim opcorte As Boolean = False
-            Dim opmodifmontoregrafact As Boolean = False
-            Dim opdeskilometraje As Boolean = False
-            Dim opvales As Boolean = False
-            Dim opdescvales As Boolean = False
-            Dim opdescreportesvales As Boolean = False
-            Dim opdeshorarios As Boolean = False
-            Dim opdesmcarybenef As Boolean = False
-            Dim opconsrecaudacionporbenef As Boolean = False
-            Dim opconsrecaudaciondeltadeudor As Boolean = False
-            Dim opotorgacredito As Boolean = False
+            Dim opcion112 As Boolean = False
+            Dim opcion111 As Boolean = False
+            Dim opcion114 As Boolean = False
+            Dim opcion57 As Boolean = False
+            Dim opcion113 As Boolean = False
+            Dim opcion12 As Boolean = False
+            Dim opcion95 As Boolean = False
+            Dim opcion91 As Boolean = False
+            Dim opcion137 As Boolean = False
+            Dim opcion59 As Boolean = False
+            Dim opcion130 As Boolean = False
+            Dim opcion61 As Boolean = False
+            Dim opcion63 As Boolean = False
+            Dim opcion69 As Boolean = False
+            Dim opcion131 As Boolean = False
+            Dim opcion107 As Boolean = False
             Dim oplimconsumo As Boolean = False
 
 
@@ -436,40 +436,40 @@ Namespace Global.ASP
 
                 Select Case reader.Item("opcion")
                     Case "12"
-                        opcorte = True
+                        opcion12 = True
                     Case "69"
-                        opconsrecaudacionporbenef = True
+                        opcion69 = True
                     Case "95"
-                        opmodifmontoregrafact = True
+                        opcion95 = True
                     Case "91"
-                        opdeskilometraje = True
+                        opcion91 = True
                     Case "111"
-                        opbaja = True
+                        opcion111 = True
                     Case "112"
-                        opalta = True
+                        opcion112 = True
                     Case "113"
-                        opmodifica = True
+                        opcion113 = True
                     Case "114"
-                        opconsultas = True
+                        opcion114 = True
                     Case "57"
-                        ddescentralizadas = True
+                        opcion57 = True
                     Case "59"
-                        opdescvales = True
+                        opcion59 = True
 
                     Case "61"
-                        opdeshorarios = True
+                        opcion61 = True
                     Case "63"
-                        opdesmcarybenef = True
+                        opcion63 = True
 
                     Case "137"
-                        opvales = True
+                        opcion137 = True
 
                     Case "130"
-                        opdescreportesvales = True
+                        opcion130 = True
                     Case "131"
-                        opconsrecaudaciondeltadeudor = True
+                        opcion131 = True
                     Case "107"
-                        opotorgacredito = True
+                        opcion107 = True
 
                 End Select
             End While
@@ -478,49 +478,49 @@ Namespace Global.ASP
 
             Me.WriteUTF8ResourceString(__w, 13135, 2017, True)
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
-            If opdeskilometraje Then
+            If opcion91 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)
             End If
-            If opdesmcarybenef Then
+            If opcion63 Then
                 __w.Write(vbCrLf & "aI(""showmenu=Reportes;text=Reportes;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "aI(""showmenu=Centros Selvoto;text=Centros Selvoto;"");" & vbCrLf)
-            If opdeskilometraje Then
+            If opcion91 Then
                 __w.Write(vbCrLf & "aI(""showmenu=Facturacion;text=Facturacion;"");" & vbCrLf)
             End If
-            If opvales Then
+            If opcion137 Then
                 __w.Write(vbCrLf & "aI(""showmenu=Vales;text=Vales;"");" & vbCrLf)
             End If
             Me.WriteUTF8ResourceString(__w, 15152, 1846, True)
-            If opmodifica Then
+            If opcion113 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx;"");" & vbCrLf)
             End If
-            If opbaja Then
+            If opcion111 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=111;"");" & vbCrLf)
             End If
-            If opconsultas Then
+            If opcion114 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=114;"");" & vbCrLf)
             End If
-            If opmodifica Then
+            If opcion113 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=113;"");" & vbCrLf)
             End If
-            If opmodifica Or opbaja Or opconsultas Then
+            If opcion113 Or opcion111 Or opcion114 Then
                 __w.Write(vbCrLf & "aI(""text=Usuarios Remotos;url=/privivan/usuarios/usuarioscentro/alta_usuario_centro.aspx;"");" & vbCrLf)
             End If
             Me.WriteUTF8ResourceString(__w, 16998, 736, True)
-            If opmodifmontoregrafact Then
+            If opcion95 Then
                 __w.Write(vbCrLf & "aI(""text=Transferir Departamento a otra Empresa;url=/privivan/gasolinera/administracion/transfieredepto/transfiere_depto.aspx;"");" & vbCrLf)
             End If
-            If opcorte Then
+            If opcion12 Then
                 __w.Write(vbCrLf & "aI(""text=Importar Empresas;url=/privivan/gasolinera/administracion/importarempresas/importar_empresas.aspx;"");" & vbCrLf)
             End If
-            If opalta Then
+            If opcion112 Then
                 Me.WriteUTF8ResourceString(__w, 17734, 567, True)
             End If
-            If opdeskilometraje Then
+            If opcion91 Then
                 Me.WriteUTF8ResourceString(__w, 18301, 321, True)
             End If
-            If opotorgacredito Then
+            If opcion107 Then
                 __w.Write(vbCrLf & "aI(""text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;"");" & vbCrLf & "aI(""text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "</script>")

@@ -647,53 +647,53 @@ Namespace Global.ASP
             Dim cr4 As SqlDataReader = Nothing
             Dim conn1 As String = Application("Conexion")
             Dim sql4 As String = ""
-            Dim us_empr_alta As Boolean = False
-            Dim us_empr_baja As Boolean = False
-            Dim us_empr_modif As Boolean = False
-            Dim us_empr_cons As Boolean = False
-            Dim us_empr_sus As Boolean = False
-            Dim us_cond_alta As Boolean = False
-            Dim us_cond_baja As Boolean = False
-            Dim us_cond_modif As Boolean = False
-            Dim us_cond_cons As Boolean = False
-            Dim us_cond_sus As Boolean = False
-            Dim us_veh_alta As Boolean = False
-            Dim us_veh_baja As Boolean = False
-            Dim us_veh_modif As Boolean = False
-            Dim us_veh_cons As Boolean = False
-            Dim us_veh_sus As Boolean = False
-            Dim us_usuar_alta As Boolean = False
-            Dim us_usuar_baja As Boolean = False
-            Dim us_usuar_modif As Boolean = False
-            Dim us_usuar_cons As Boolean = False
-            Dim otr_kardex_detallado As Boolean = False
-            Dim otr_trans_data As Boolean = False
+            Dim opcion11 As Boolean = False
+            Dim opcion12 As Boolean = False
+            Dim opcion13 As Boolean = False
+            Dim opcion14 As Boolean = False
+            Dim opcion15 As Boolean = False
+            Dim opcion31 As Boolean = False
+            Dim opcion32 As Boolean = False
+            Dim opcion93 As Boolean = False
+            Dim opcion33 As Boolean = False
+            Dim opcion34 As Boolean = False
+            Dim opcion21 As Boolean = False
+            Dim opcion22 As Boolean = False
+            Dim opcion23 As Boolean = False
+            Dim opcion24 As Boolean = False
+            Dim opcion25 As Boolean = False
+            Dim opcion41 As Boolean = False
+            Dim opcion42 As Boolean = False
+            Dim opcion43 As Boolean = False
+            Dim opcion44 As Boolean = False
+            Dim opcion95 As Boolean = False
+            Dim opcion53 As Boolean = False
             Dim T1Completa As Boolean = False
-            Dim otr_data_vencim As Boolean = False
-            Dim otr_data_sitprest As Boolean = False
-            Dim otr_data_prestdolar As Boolean = False
-            Dim otr_data_contventa As Boolean = False
-            Dim otr_trans_papel As Boolean = False
-            Dim otr_trans_tcp As Boolean = False
-            Dim otr_data_resumida As Boolean = False
-            Dim otr_data_detallada As Boolean = False
-            Dim mant_data_tanques_combus As Boolean = False
-            Dim mant_data_prestamos As Boolean = False
-            Dim mant_data_tarjetas As Boolean = False
-            Dim mant_data_dispensadores As Boolean = False
-            Dim mant_data_tickets As Boolean = False
-            Dim mant_data_emisor As Boolean = False
-            Dim mant_data_vta_remota As Boolean = False
-            Dim mant_data_inv_remoto As Boolean = False
-            Dim us_usuar_acredit As Boolean = False
-            Dim otr_fac_ventas As Boolean = False
-            Dim mant_data_sitcarb As Boolean = False
-            Dim mant_data_ctes_comba As Boolean = False
-            Dim mant_data_vtadolar As Boolean = False
-            Dim inventario As Boolean = False
-            Dim inv_plantillas As Boolean = False
-            Dim configu As Boolean = False
-            Dim otr_kardex_resumido As Boolean = False
+            Dim opcion111 As Boolean = False
+            Dim opcion112 As Boolean = False
+            Dim opcion113 As Boolean = False
+            Dim opcion114 As Boolean = False
+            Dim opcion91 As Boolean = False
+            Dim opcion101 As Boolean = False
+            Dim opcion65 As Boolean = False
+            Dim opcion67 As Boolean = False
+            Dim opcion107 As Boolean = False
+            Dim opcion57 As Boolean = False
+            Dim opcion59 As Boolean = False
+            Dim opcion61 As Boolean = False
+            Dim opcion63 As Boolean = False
+            Dim opcion73 As Boolean = False
+            Dim opcion75 As Boolean = False
+            Dim opcion77 As Boolean = False
+            Dim opcion79 As Boolean = False
+            Dim opcion81 As Boolean = False
+            Dim opcion83 As Boolean = False
+            Dim opcion85 As Boolean = False
+            Dim opcion87 As Boolean = False
+            Dim opcion89 As Boolean = False
+            Dim opcion130 As Boolean = False
+            Dim opcion131 As Boolean = False
+            Dim opcion69 As Boolean = False
 
             cn4 = New SqlConnection(conn1)
             cn4.Open()
@@ -708,97 +708,97 @@ Namespace Global.ASP
             While cr4.Read
                 Select Case cr4.Item("opcion")
                     Case "11"
-                        us_empr_alta = True
+                        opcion11 = True
                     Case "12"
-                        us_empr_baja = True
+                        opcion12 = True
                     Case "13"
-                        us_empr_modif = True
+                        opcion13 = True
                     Case "14"
-                        us_empr_cons = True
+                        opcion14 = True
                     Case "15"
-                        us_empr_sus = True
+                        opcion15 = True
                     Case "31"
-                        us_cond_alta = True
+                        opcion31 = True
                     Case "32"
-                        us_cond_baja = True
+                        opcion32 = True
                     Case "93"
-                        us_cond_modif = True
+                        opcion93 = True
                     Case "33"
-                        us_cond_cons = True
+                        opcion33 = True
                     Case "34"
-                        us_cond_sus = True
+                        opcion34 = True
                     Case "21"
-                        us_veh_alta = True
+                        opcion21 = True
                     Case "22"
-                        us_veh_baja = True
+                        opcion22 = True
                     Case "23"
-                        us_veh_modif = True
+                        opcion23 = True
                     Case "24"
-                        us_veh_cons = True
+                        opcion24 = True
                     Case "25"
-                        us_veh_sus = True
+                        opcion25 = True
                     Case "41"
-                        us_usuar_alta = True
+                        opcion41 = True
                     Case "42"
-                        us_usuar_baja = True
+                        opcion42 = True
                     Case "43"
-                        us_usuar_modif = True
+                        opcion43 = True
                     Case "44"
-                        us_usuar_cons = True
+                        opcion44 = True
                     Case "69"
-                        otr_kardex_resumido = True
+                        opcion69 = True
                     Case "95"
-                        otr_kardex_detallado = True
+                        opcion95 = True
                     Case "53"
-                        otr_trans_data = True
+                        opcion53 = True
                     Case "91"
-                        otr_trans_papel = True
+                        opcion91 = True
                     Case "101"
-                        otr_trans_tcp = True
+                        opcion101 = True
                     Case "65"
-                        otr_data_resumida = True
+                        opcion65 = True
                     Case "67"
-                        otr_data_detallada = True
+                        opcion67 = True
                     Case "111"
-                        otr_data_vencim = True
+                        opcion111 = True
                     Case "112"
-                        otr_data_sitprest = True
+                        opcion112 = True
                     Case "113"
-                        otr_data_prestdolar = True
+                        opcion113 = True
                     Case "114"
-                        otr_data_contventa = True
+                        opcion114 = True
                     Case "57"
-                        mant_data_prestamos = True
+                        opcion57 = True
                     Case "59"
-                        mant_data_tarjetas = True
+                        opcion59 = True
                     Case "61"
-                        mant_data_dispensadores = True
+                        opcion61 = True
                     Case "63"
-                        mant_data_tickets = True
+                        opcion63 = True
                     Case "73"
-                        mant_data_emisor = True
+                        opcion73 = True
                     Case "75"
-                        mant_data_vta_remota = True
+                        opcion75 = True
                     Case "77"
-                        mant_data_inv_remoto = True
+                        opcion77 = True
                     Case "79"
-                        us_usuar_acredit = True
+                        opcion79 = True
                     Case "81"
-                        otr_fac_ventas = True
+                        opcion81 = True
                     Case "83"
-                        mant_data_sitcarb = True
+                        opcion83 = True
                     Case "85"
-                        mant_data_ctes_comba = True
+                        opcion85 = True
                     Case "87"
-                        mant_data_vtadolar = True
+                        opcion87 = True
                     Case "89"
-                        inventario = True
+                        opcion89 = True
                     Case "130"
-                        inv_plantillas = True
+                        opcion130 = True
                     Case "131"
-                        configu = True
+                        opcion131 = True
                     Case "107"
-                        mant_data_tanques_combus = True
+                        opcion107 = True
                 End Select
             End While
 
@@ -817,7 +817,7 @@ Namespace Global.ASP
 
             T1Completa = True
 
-            If Not otr_kardex_resumido And Not otr_kardex_detallado And us_empr_baja And Not otr_trans_data And otr_data_contventa Then
+            If Not opcion69 And Not opcion95 And opcion12 And Not opcion53 And opcion114 Then
                 T1Completa = False
             End If
             cr4.Close()
@@ -826,99 +826,99 @@ Namespace Global.ASP
             'fin del script para validar opciones
             Me.WriteUTF8ResourceString(__w, 34965, 2482, True)
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
-            If otr_kardex_resumido Then
+            If opcion69 Then
                 __w.Write(vbCrLf & "aI(""showmenu=Inventario;text=Inventario;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "aI(""showmenu=Modulos;text=Modulos;"");" & vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Empresas"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If us_empr_baja Then
+            If opcion12 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/empresas/alta_empresa.aspx;"");" & vbCrLf)
             End If
-            If us_empr_alta Then
+            If opcion11 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/empresas/listar_empresas.aspx?opcion=11;"");" & vbCrLf)
             End If
-            If us_empr_sus Then
+            If opcion15 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/empresas/listar_empresas.aspx?opcion=15;"");" & vbCrLf)
             End If
-            If us_empr_baja Then
+            If opcion12 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/empresas/listar_empresas.aspx?opcion=12;"");" & vbCrLf)
             End If
-            If us_empr_cons Then
+            If opcion14 Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/empresas/listar_empresas.aspx?opcion=14;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Conductores"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If us_cond_baja Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/conductores/listar_alta_conductor.aspx;"");" & vbCrLf)
             End If
-            If us_cond_alta Then
+            If opcion31 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=31;"");" & vbCrLf)
             End If
-            If us_cond_sus Then
+            If opcion34 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=34;"");" & vbCrLf)
             End If
-            If us_cond_baja Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=32;"");" & vbCrLf)
             End If
-            If us_cond_modif Then
+            If opcion93 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Presupuesto.gif;text=Presupuesto;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=93;"");" & vbCrLf)
             End If
-            If us_cond_cons Then
+            If opcion33 Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=33;"");" & vbCrLf)
             End If
-            If us_cond_baja Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""text=Modificacion Masiva;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=32&M=1;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Vehiculos"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If us_cond_baja Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/vehiculos/listar_alta_vehiculo.aspx;"");" & vbCrLf)
             End If
-            If us_cond_alta Then
+            If opcion31 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=31;"");" & vbCrLf)
             End If
-            If us_cond_sus Then
+            If opcion34 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=34;"");" & vbCrLf)
             End If
-            If us_cond_baja Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=32;"");" & vbCrLf)
             End If
-            If us_cond_modif Then
+            If opcion93 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Presupuesto.gif;text=Presupuesto;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=93;"");" & vbCrLf)
             End If
-            If us_cond_cons Then
+            If opcion33 Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=33;"");" & vbCrLf)
             End If
-            If us_cond_baja Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""text=Modificacion Masiva;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=32&M=1;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Despachadores"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If us_veh_baja Then
+            If opcion22 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/despachadores/alta_despachador.aspx;"");" & vbCrLf)
             End If
-            If us_veh_alta Then
+            If opcion21 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/despachadores/listar_despachadores.aspx?opcion=21;"");" & vbCrLf)
             End If
-            If us_veh_sus Then
+            If opcion25 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/despachadores/listar_despachadores.aspx?opcion=25;"");" & vbCrLf)
             End If
-            If us_veh_baja Then
+            If opcion22 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/despachadores/listar_despachadores.aspx?opcion=22;"");" & vbCrLf)
             End If
-            If us_veh_cons Then
+            If opcion24 Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/despachadores/listar_despachadores.aspx?opcion=24;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Usuarios"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If us_usuar_baja Then
+            If opcion42 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/usuarios/alta_usuario.aspx;"");" & vbCrLf)
             End If
-            If us_usuar_alta Then
+            If opcion41 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/usuarios/listar_usuarios.aspx?opcion=41;"");" & vbCrLf)
             End If
-            If us_usuar_cons Then
+            If opcion44 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/usuarios/listar_usuarios.aspx?opcion=44;"");" & vbCrLf)
             End If
-            If us_usuar_baja Then
+            If opcion42 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/usuarios/listar_usuarios.aspx?opcion=42;"");" & vbCrLf)
             End If
-            If us_usuar_modif Then
+            If opcion43 Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/usuarios/listar_usuarios.aspx?opcion=43;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}</script>")
