@@ -30,7 +30,7 @@ Public Module Facturas
             ' Set DateFormat DMY makes the server read the literal as day/month/year.
             ' ToShortDateString follows the thread culture, so both must agree or the date is
             ' misread or rejected.
-            Q = "Set DateFormat DMY Select IVA = dbo.DameIVA('" + Fecha.ToShortDateString().ToString + "')"
+            Q = "Set DateFormat DMY Select IVA = dbo.DameIVA('" + Fecha.ToShortDateString() + "')"
             cm.CommandTimeout = TimeOutCommand
             cm.CommandText = Q
             dr = cm.ExecuteReader()
@@ -119,7 +119,7 @@ Public Module Facturas
         Dim Cadena As String = ""
         Dim Renglon, Valor, I As Integer
         Dim TextChar As String
-        Dim LongCadena, ImporteTexto As Integer
+        Dim LongCadena, AnchoCampo As Integer
 
         Try
             cn = New SqlConnection(SQLserver)
@@ -186,20 +186,20 @@ Public Module Facturas
                     Cadena = Cadena & Space(Pos("Columna") - Valor)
                     Valor = Pos("Columna") + Pos("Tamano")
                     LongCadena = Len(TextChar)
-                    ImporteTexto = Pos("Tamano")
+                    AnchoCampo = Pos("Tamano")
 
                     Select Case CInt(Pos("Alineacion"))
                         Case 1      'Align Rigth
-                            If LongCadena < ImporteTexto Then
-                                Cadena = Cadena & Space(ImporteTexto - LongCadena) & TextChar
+                            If LongCadena < AnchoCampo Then
+                                Cadena = Cadena & Space(AnchoCampo - LongCadena) & TextChar
                             Else
-                                Cadena = Cadena & Right(TextChar, ImporteTexto)
+                                Cadena = Cadena & Right(TextChar, AnchoCampo)
                             End If
                         Case 2      'Align Left
-                            If LongCadena < ImporteTexto Then
-                                Cadena = Cadena & TextChar & Space(ImporteTexto - LongCadena)
+                            If LongCadena < AnchoCampo Then
+                                Cadena = Cadena & TextChar & Space(AnchoCampo - LongCadena)
                             Else
-                                Cadena = Cadena & Left(TextChar, ImporteTexto)
+                                Cadena = Cadena & Left(TextChar, AnchoCampo)
                             End If
                         Case Else
                             'Not applied
@@ -215,7 +215,7 @@ Public Module Facturas
     ' Valor de un campo de la factura o de un renglón: importes con 2 decimales, fechas dd/MM/yyyy y el importe con letra.
     Private Function CampoFactura(ByVal Fila As DataRow, ByVal Igual As String) As String
         If IsDBNull(Fila(Igual)) Then Return ""
-        If Igual = "ImporteLetra" Then Return Trim(decimales(Format(Fila(Igual), "0.00")))
+        If Igual = "ImporteLetra" Then Return Trim(ImporteConLetra(Format(Fila(Igual), "0.00")))
         If TypeOf Fila(Igual) Is Date Then Return Format(Fila(Igual), "dd/MM/yyyy")
         If TypeOf Fila(Igual) Is Decimal Or TypeOf Fila(Igual) Is Double Then Return FormatNumber(Fila(Igual), 2)
         Return Trim(Fila(Igual).ToString)
@@ -546,7 +546,7 @@ Public Module Facturas
         Dim Descripcion As String
         Dim TextArray As Array
         Dim LongCadena As Integer
-        Dim ImporteTexto As Integer
+        Dim AnchoCampo As Integer
 
         Try
             cn = New SqlConnection(SQLserver)
@@ -646,7 +646,7 @@ Public Module Facturas
                         End If
 
                         LongCadena = Len(TextChar)
-                        ImporteTexto = dr("Tamano")
+                        AnchoCampo = dr("Tamano")
 
                         ' Alignment 1 pads on the left and, when too long, keeps the rightmost
                         ' characters. For example, Tamano 8 turns "12.50" into "   12.50" and
@@ -656,16 +656,16 @@ Public Module Facturas
                         ' Tamano characters further left.
                         Select Case CInt(dr("Alineacion"))
                             Case 1      'Align Rigth
-                                If LongCadena < ImporteTexto Then
-                                    Cadena = Cadena & Space(ImporteTexto - LongCadena) & TextChar
+                                If LongCadena < AnchoCampo Then
+                                    Cadena = Cadena & Space(AnchoCampo - LongCadena) & TextChar
                                 Else
-                                    Cadena = Cadena & Right(TextChar, ImporteTexto)
+                                    Cadena = Cadena & Right(TextChar, AnchoCampo)
                                 End If
                             Case 2      'Align Left
-                                If LongCadena < ImporteTexto Then
-                                    Cadena = Cadena & TextChar & Space(ImporteTexto - LongCadena)
+                                If LongCadena < AnchoCampo Then
+                                    Cadena = Cadena & TextChar & Space(AnchoCampo - LongCadena)
                                 Else
-                                    Cadena = Cadena & Left(TextChar, ImporteTexto)
+                                    Cadena = Cadena & Left(TextChar, AnchoCampo)
                                 End If
                             Case Else
                                 'Not applied
@@ -687,20 +687,20 @@ Public Module Facturas
                                     & Chr(v1) & Chr(v2) & Chr(c) & TipoVale.ToString.PadLeft(2, "0") & NumVale.ToString.PadLeft(7, "0")
 
                                 LongCadena = Len(Q)
-                                ImporteTexto = dr("Tamano")
+                                AnchoCampo = dr("Tamano")
 
                                 Select Case CInt(dr("Alineacion"))
                                     Case 1      'Align Rigth
-                                        If LongCadena < ImporteTexto Then
-                                            Cadena = Cadena & Space(ImporteTexto - LongCadena) & Q
+                                        If LongCadena < AnchoCampo Then
+                                            Cadena = Cadena & Space(AnchoCampo - LongCadena) & Q
                                         Else
-                                            Cadena = Cadena & Right(Q, ImporteTexto)
+                                            Cadena = Cadena & Right(Q, AnchoCampo)
                                         End If
                                     Case 2      'Align Left
-                                        If LongCadena < ImporteTexto Then
-                                            Cadena = Cadena & Q & Space(ImporteTexto - LongCadena)
+                                        If LongCadena < AnchoCampo Then
+                                            Cadena = Cadena & Q & Space(AnchoCampo - LongCadena)
                                         Else
-                                            Cadena = Cadena & Left(Q, ImporteTexto)
+                                            Cadena = Cadena & Left(Q, AnchoCampo)
                                         End If
                                     Case Else
                                         'Not applied
@@ -712,20 +712,20 @@ Public Module Facturas
                         Valor = dr("Columna") + dr("Tamano")
                         Q = Trim(dr("Descripcion"))
                         LongCadena = Len(Q)
-                        ImporteTexto = dr("Tamano")
+                        AnchoCampo = dr("Tamano")
 
                         Select Case CInt(dr("Alineacion"))
                             Case 1      'Align Rigth
-                                If LongCadena < ImporteTexto Then
-                                    Cadena = Cadena & Space(ImporteTexto - LongCadena) & Q
+                                If LongCadena < AnchoCampo Then
+                                    Cadena = Cadena & Space(AnchoCampo - LongCadena) & Q
                                 Else
-                                    Cadena = Cadena & Right(Q, ImporteTexto)
+                                    Cadena = Cadena & Right(Q, AnchoCampo)
                                 End If
                             Case 2      'Align Left
-                                If LongCadena < ImporteTexto Then
-                                    Cadena = Cadena & Q & Space(ImporteTexto - LongCadena)
+                                If LongCadena < AnchoCampo Then
+                                    Cadena = Cadena & Q & Space(AnchoCampo - LongCadena)
                                 Else
-                                    Cadena = Cadena & Left(Q, ImporteTexto)
+                                    Cadena = Cadena & Left(Q, AnchoCampo)
                                 End If
                             Case Else
                                 'Not applied
@@ -765,7 +765,7 @@ Public Module Facturas
     ''' This turns a whole number from 0 to 999 into upper-case Spanish words and leaves extra
     ''' spaces. For 345: cen 3, ultimos 45, dec 4, uni 5 gives " TRESCIENTOS  CUARENTA Y CINCO".
     ''' </summary>
-    Private Function xxintoletras(ByVal valor As Double) As String
+    Private Function CentenasALetras(ByVal valor As Double) As String
 
         Dim numero(15) As String
         Dim decena(9) As String
@@ -845,7 +845,7 @@ Public Module Facturas
             End If
         End If
 
-        xxintoletras = cadena
+        CentenasALetras = cadena
 
     End Function
 
@@ -856,7 +856,7 @@ Public Module Facturas
     ''' followed by " PESOS ". Values below 0, and those between 0 and 1 other than 0 and 1
     ''' themselves, return only " PESOS ".
     ''' </summary>
-    Private Function xintoletras(ByVal numero As Double) As String
+    Private Function NumeroALetras(ByVal numero As Double) As String
         Dim millones, miles, centenas As Double
         Dim cadena As String = ""
         If numero = 0 Then
@@ -873,25 +873,24 @@ Public Module Facturas
             If millones = 1 Then
                 cadena = cadena & " UN MILLON "
             ElseIf millones > 1 Then
-                cadena = cadena & xxintoletras(millones) & " MILLONES "
+                cadena = cadena & CentenasALetras(millones) & " MILLONES "
             End If
             If miles = 1 Then
                 cadena = cadena & " MIL "
             ElseIf miles > 1 Then
-                cadena = cadena & xxintoletras(miles) & " MIL "
+                cadena = cadena & CentenasALetras(miles) & " MIL "
             End If
             If centenas > 0 Then
-                cadena = cadena & xxintoletras(centenas)
+                cadena = cadena & CentenasALetras(centenas)
             End If
         End If
-        xintoletras = cadena & " PESOS "
+        NumeroALetras = cadena & " PESOS "
     End Function
 
-    Private Function decimales(ByVal valor As String) As String
+    Private Function ImporteConLetra(ByVal valor As String) As String
         Dim resto As Integer
-        Dim variable As String
         Dim cade As String
-        Dim decimal1 As Integer = Len(valor)
+        Dim Largo As Integer = Len(valor)
         Dim posicion As Integer
         Dim deci As String
         ' This expects "." as the decimal separator. cade keeps the dot, so "123.45" becomes
@@ -900,7 +899,7 @@ Public Module Facturas
         posicion = InStr(1, valor, ".")
         If posicion > 0 Then
             cade = Left(valor, posicion)
-            resto = Right(valor, (decimal1 - posicion) + 1) * 100
+            resto = Right(valor, (Largo - posicion) + 1) * 100
             If resto < 10 Then
                 deci = "0" & resto.ToString
             Else
@@ -913,8 +912,7 @@ Public Module Facturas
 
 
 
-        variable = xintoletras(cade) & " " & deci & "/100 M.N."
-        decimales = variable
+        ImporteConLetra = NumeroALetras(cade) & " " & deci & "/100 M.N."
 
     End Function
 

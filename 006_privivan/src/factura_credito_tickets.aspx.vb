@@ -374,12 +374,12 @@ Partial Class factura_credito_tickets
         End Try
         Try
             Dim A As Array
-            Dim Cuantos1 As Integer = 0,
-                Cuantos2 As Integer = 0,
-                Cuantos3 As Integer = 0,
-                Cuantos4 As Integer = 0,
-                Cuantos5 As Integer = 0,
-                Cuantos6 As Integer = 0
+            Dim CuantosEmpresa As Integer = 0,
+                CuantosEmpresaContado As Integer = 0,
+                CuantosFacturados As Integer = 0,
+                CuantosEmpresaOtros As Integer = 0,
+                CuantosContado As Integer = 0,
+                CuantosOtraEmpresa As Integer = 0
 
             Selecciona = "Select Count(*) as Cuantos, NumEmpresa, TipoMov, NumFactura From TMovs " & _
                          "Where 	(NumMov in (" & Tickets & ") and NumEmpresa > 0) or (NumMovFact in (" & Tickets & ") and NumEmpresa > 0)" & _
@@ -388,39 +388,39 @@ Partial Class factura_credito_tickets
             Cmd.CommandText = Selecciona
             DR = Cmd.ExecuteReader
             Dim NumEmp As String,
-                BorrarTipoMov As String,
-                BorrarNumFactura As String
+                TipoMov As String,
+                NumFactura As String
             While DR.Read
                 NumEmp = Trim(DR("NumEmpresa"))
                 If NumEmp = Trim(CNumEmpresa.Text) Then
-                    BorrarTipoMov = Trim(DR("TipoMov"))
-                    If BorrarTipoMov = "0" OrElse BorrarTipoMov = "1" OrElse BorrarTipoMov = "3" Then
-                        BorrarNumFactura = Trim(DR("NumFactura"))
-                        If BorrarNumFactura = "0" Then
-                            Cuantos1 += DR("Cuantos")
+                    TipoMov = Trim(DR("TipoMov"))
+                    If TipoMov = "0" OrElse TipoMov = "1" OrElse TipoMov = "3" Then
+                        NumFactura = Trim(DR("NumFactura"))
+                        If NumFactura = "0" Then
+                            CuantosEmpresa += DR("Cuantos")
                         Else
-                            Cuantos3 += DR("Cuantos")
+                            CuantosFacturados += DR("Cuantos")
                         End If
-                    ElseIf BorrarTipoMov = "2" Then
-                        Cuantos2 += DR("Cuantos")
+                    ElseIf TipoMov = "2" Then
+                        CuantosEmpresaContado += DR("Cuantos")
                     Else
-                        Cuantos4 += DR("Cuantos")
+                        CuantosEmpresaOtros += DR("Cuantos")
                     End If
 
                 ElseIf NumEmp = "0" Then
-                    Cuantos5 += DR("Cuantos")
+                    CuantosContado += DR("Cuantos")
                 Else
-                    Cuantos6 += DR("Cuantos")
+                    CuantosOtraEmpresa += DR("Cuantos")
                 End If
             End While
             A = Split(Tickets, ",")
-            LCuantosEmpresa.Text = Cuantos1.ToString
-            LCuantosFacturados.Text = Cuantos3.ToString
-            LCuantosEmpresaContado.Text = Cuantos2.ToString
-            LCuantosContado.Text = Cuantos5.ToString
-            LCuantosOtraEmpresa.Text = Cuantos6.ToString
-            LCuantosEmpresaOtros.Text = Cuantos4.ToString
-            LNoEncontrados.Text = (A.Length - Cuantos1 - Cuantos3 - Cuantos2 - Cuantos4 - Cuantos5 - Cuantos6).ToString
+            LCuantosEmpresa.Text = CuantosEmpresa.ToString
+            LCuantosFacturados.Text = CuantosFacturados.ToString
+            LCuantosEmpresaContado.Text = CuantosEmpresaContado.ToString
+            LCuantosContado.Text = CuantosContado.ToString
+            LCuantosOtraEmpresa.Text = CuantosOtraEmpresa.ToString
+            LCuantosEmpresaOtros.Text = CuantosEmpresaOtros.ToString
+            LNoEncontrados.Text = (A.Length - CuantosEmpresa - CuantosFacturados - CuantosEmpresaContado - CuantosEmpresaOtros - CuantosContado - CuantosOtraEmpresa).ToString
             PanelResumen.Visible = True
         Catch
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Selecciona))
@@ -558,7 +558,7 @@ Partial Class factura_credito_tickets
             Precio As String,
             Monto As String,
             con As Integer,
-            IEPS As String, Tivaieps As String, Tiva As String
+            IEPS As String, TotalIEPS As String, Tiva As String
         Dim ImporteTotal As Double
 
         Try
@@ -584,13 +584,13 @@ Partial Class factura_credito_tickets
             Precio = DatosFacturaAux.Items(con).Cells(2).Text 'Precio
             IEPS = DatosFacturaAux.Items(con).Cells(3).Text 'IEPS
             Monto = DatosFacturaAux.Items(con).Cells(4).Text 'Monto
-            Tivaieps = DatosFacturaAux.Items(con).Cells(7).Text 'Total IEPS
+            TotalIEPS = DatosFacturaAux.Items(con).Cells(7).Text 'Total IEPS
             Tiva = DatosFacturaAux.Items(con).Cells(8).Text 'Total IVA
             ImporteTotal = ImporteTotal + DatosFacturaAux.Items(con).Cells(4).Text
 
             If Not ChkComentarios.Checked Then
                 Selecciona = "Insert Into TArticulosFactura (NumFactura, NumSerie, Volumen, Descripcion, Precio, Monto, IEPS, TotalIEPS, TotalIVA) " & _
-                             "Values (@NumFactura, @NumSerie," & Volumen.ToString & ",@Descripcion," & Precio.ToString & "," & Monto.ToString & ", " & IEPS & ", " & Tivaieps & ", " & Tiva & ")"
+                             "Values (@NumFactura, @NumSerie," & Volumen.ToString & ",@Descripcion," & Precio.ToString & "," & Monto.ToString & ", " & IEPS & ", " & TotalIEPS & ", " & Tiva & ")"
                 Comentarios = Comentarios & FormatNumber(Volumen).ToString & " Litros de " & Trim(Descrip) & " (" & FormatCurrency(Precio) & ") "
                 Try
                     Cmd.Parameters.Clear()

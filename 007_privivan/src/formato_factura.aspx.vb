@@ -198,8 +198,8 @@ Partial Class formato_factura
         Dim sentenciaSQL As String = ""
         Dim cadcon As String = Application.Item("Conexion")
         Dim I As Integer
-        Dim I1 As Integer
-        Dim I2 As Integer
+        Dim AjustarVolumen As Integer
+        Dim IVADesglosado As Integer
         Dim ClavePemex As Integer
         Dim Renglon As Integer
         Dim Columna As Integer
@@ -228,24 +228,24 @@ Partial Class formato_factura
         Else
             ClavePemex = 0
         End If
-        ' I2 carries the breakdown checkbox into IVADesglosado, and I1 carries the volume checkbox
-        ' into AjustarVolumen. Both are stored as 1 or 0.
+        ' IVADesglosado carries the breakdown checkbox, and AjustarVolumen the volume checkbox.
+        ' Both are stored as 1 or 0.
         If Me.ChkIVADesglosado.Checked = True Then
-            I2 = 1
+            IVADesglosado = 1
         Else
-            I2 = 0
+            IVADesglosado = 0
         End If
         If Me.ChkAjustarVolumen.Checked = True Then
-            I1 = 1
+            AjustarVolumen = 1
         Else
-            I1 = 0
+            AjustarVolumen = 0
         End If
         ' An empty start value is saved as 27.
         If Me.CInicio.Text = "" Then Me.CInicio.Text = "27"
         Try
             ' The update also filters by the workstation's NumEs. A format belonging to another
             ' station matches no row and is left unchanged without an error.
-            sentenciaSQL = "Update TTFormatoFactura Set   Descripcion = @Descripcion, NumArtFact = @NumArtFact, TamanoFact = @TamanoFact, Inicio = @Inicio , ClavePemex = '" & ClavePemex.ToString & "' , IVADesglosado = " & I2.ToString & ", AjustarVolumen = " & I1.ToString & ", RenglonesTickets = @RenglonesTickets Where NumFormatoFactura = @NumFormatoFactura and NumEs = @NumEs"
+            sentenciaSQL = "Update TTFormatoFactura Set   Descripcion = @Descripcion, NumArtFact = @NumArtFact, TamanoFact = @TamanoFact, Inicio = @Inicio , ClavePemex = '" & ClavePemex.ToString & "' , IVADesglosado = " & IVADesglosado.ToString & ", AjustarVolumen = " & AjustarVolumen.ToString & ", RenglonesTickets = @RenglonesTickets Where NumFormatoFactura = @NumFormatoFactura and NumEs = @NumEs"
             cmdSQL.Parameters.Clear()
             cmdSQL.Parameters.AddWithValue("@Descripcion", Me.CFormatoFactura.Text)
             cmdSQL.Parameters.AddWithValue("@NumArtFact", Me.CNumArtFact.Text)
@@ -410,7 +410,7 @@ Partial Class formato_factura
     End Sub
     Private Sub DatosElementosFact_EditCommand(ByVal source As System.Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles DatosElementosFact.EditCommand
         ' Rebinding is needed for the chosen row to render in edit mode.
-        Me.DatosElementosFact.EditItemIndex = CInt(e.Item.ItemIndex)
+        Me.DatosElementosFact.EditItemIndex = e.Item.ItemIndex
         DoDataBind()
     End Sub
 

@@ -207,7 +207,7 @@ Partial Public Class factura_vales
                 DropNumSerie.DataSource = RsLocal
                 DropNumSerie.DataBind()
                 If IsNumeric(Session("NumSerie1")) Then
-                    DropNumSerie.SelectedIndex = CInt(DropNumSerie.Items.IndexOf(DropNumSerie.Items.FindByValue(CStr(Session("NumSerie1")))))
+                    DropNumSerie.SelectedIndex = DropNumSerie.Items.IndexOf(DropNumSerie.Items.FindByValue(CStr(Session("NumSerie1"))))
                 Else
                     Session("NumSerie1") = DropNumSerie.SelectedItem.Value
                     If DropNumSerie.Items.Count = 2 Then
@@ -377,7 +377,7 @@ Partial Public Class factura_vales
         End If
     End Sub
     Private Sub RealizarFactura()
-        Dim NumFactura, MsgFactura, DDescripcion As String
+        Dim ArchivoFac, MsgFactura, DDescripcion As String
         Dim ConexLocal As SqlClient.SqlConnection = Nothing
         Dim CMDLocal As New SqlClient.SqlCommand
         Dim MiSQL, ConexionL As String
@@ -690,18 +690,18 @@ Partial Public Class factura_vales
             Tran.Rollback()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=502&error=" & Codificar.QuitarCambioDeLinea(Err.Description, MiSQL))
         End Try
-        NumFactura = ""
-        Dim carpetaFE_PDF As String = ""
-        Dim strFechaFact As String = String.Format("{0}{1}", CDate(CFechaEmision.Value).Year.ToString, CDate(CFechaEmision.Value).Month.ToString.PadLeft(2, "0"c))
-        Dim intPermiteEnviar As Integer = controlFacturacionElectronica.DameValor
-        Dim TimbrarXML As Boolean
-        If intPermiteEnviar = 2 Then
-            TimbrarXML = True
+        ArchivoFac = ""
+        Dim NombreArchivoFacturaElectronica As String = ""
+        Dim CarpetaEnFE_PDF As String = String.Format("{0}{1}", CDate(CFechaEmision.Value).Year.ToString, CDate(CFechaEmision.Value).Month.ToString.PadLeft(2, "0"c))
+        Dim tipoImpresoraDestinoFacturas As Integer = controlFacturacionElectronica.DameValor
+        Dim EnviarCorreo As Boolean
+        If tipoImpresoraDestinoFacturas = 2 Then
+            EnviarCorreo = True
         Else
-            TimbrarXML = False
+            EnviarCorreo = False
         End If
         Dim msgFacElec As String = Facturas.ImprimirFactura(ConexionL, CInt(CNumFactura.Text), CInt(CNumSerie.Text), _
-                    CDbl(CIVA.Text), CDate(CFechaEmision.Value), True, CStr(Application("BD_FEC")), TimbrarXML, False)
+                    CDbl(CIVA.Text), CDate(CFechaEmision.Value), True, CStr(Application("BD_FEC")), EnviarCorreo, False)
         Try
             Select Case msgFacElec
                 Case "0"
@@ -709,27 +709,27 @@ Partial Public Class factura_vales
                 Case "1"
                     Response.Redirect(Application("PaginaError") & "?back=-1&err=911&ref=en el select case&error=" & Codificar.QuitarCambioDeLinea(Err.Description, MiSQL))
                 Case Else
-                    NumFactura = Server.MapPath(Application("FolderFacturas") & "F" & Trim(CDescripcionSerie.Text) & ".txt")
+                    ArchivoFac = Server.MapPath(Application("FolderFacturas") & "F" & Trim(CDescripcionSerie.Text) & ".txt")
                     If Left(msgFacElec, 2) = "00" Then
-                        carpetaFE_PDF = Right(msgFacElec, msgFacElec.Length - 2)
+                        NombreArchivoFacturaElectronica = Right(msgFacElec, msgFacElec.Length - 2)
                     End If
                     If Left(msgFacElec, 2) = "01" Then
-                        carpetaFE_PDF = "MENSAJE " & Right(msgFacElec, msgFacElec.Length - 2)
+                        NombreArchivoFacturaElectronica = "MENSAJE " & Right(msgFacElec, msgFacElec.Length - 2)
                     End If
-                    If Left(msgFacElec, 7) = "MENSAJE" Then carpetaFE_PDF = msgFacElec
-                    Facturas.GenerarArchivoFactura(NumFactura, Trim(CDescripcionSerie.Text), msgFacElec, Request.ServerVariables("REMOTE_ADDR"))
+                    If Left(msgFacElec, 7) = "MENSAJE" Then NombreArchivoFacturaElectronica = msgFacElec
+                    Facturas.GenerarArchivoFactura(ArchivoFac, Trim(CDescripcionSerie.Text), msgFacElec, Request.ServerVariables("REMOTE_ADDR"))
             End Select
         Catch
             Response.Redirect(Application("PaginaError") & "?back=-1&err=911&error=" & Codificar.QuitarCambioDeLinea(Err.Description, MiSQL))
         End Try
-        If intPermiteEnviar = 3 Then
-            carpetaFE_PDF = ""
+        If tipoImpresoraDestinoFacturas = 3 Then
+            NombreArchivoFacturaElectronica = ""
         End If
 
         ConexLocal.Close()
         ConexLocal = Nothing
 
-        Response.Redirect("/privivan/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=" & strFechaFact & "&NombreArchivoFacturaElectronica=" & carpetaFE_PDF & _
+        Response.Redirect("/privivan/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=" & CarpetaEnFE_PDF & "&NombreArchivoFacturaElectronica=" & NombreArchivoFacturaElectronica & _
                           "&opcion=9" & "&idenvalidar=" & idenvalidar.Value & "&adaptador=" & adaptador.Value)
     End Sub
 
@@ -761,7 +761,7 @@ Partial Public Class factura_vales
         Dim Fila As DataRow
 
         Dim Producto, ProductoSeleccionado, Tipo, FolioActual As Integer
-        Dim Cantidad, PrecioFact, ImporteTotal, TotalIEPS, IEPS, PrecioReal, TotalFacturar As Double
+        Dim Cantidad, PrecioFact, ImporteTotal, IEPS, TotalIEPS, PrecioReal, TotalIVA As Double
         Dim ProductoAgregar As String
         Dim ValeInicial, ValeFinal As Double
 
@@ -814,7 +814,7 @@ Partial Public Class factura_vales
                     PrecioFact = CDbl(Me.CPrecioFact.Items(Counter2).Cells(3).Text)
                     Producto = CInt(Me.CPrecioFact.Items(Counter2).Cells(0).Text)
                     FolioActual = CInt(Me.CPrecioFact.Items(Counter2).Cells(4).Text)
-                    TotalIEPS = CDbl(Me.CPrecioFact.Items(Counter2).Cells(5).Text)
+                    IEPS = CDbl(Me.CPrecioFact.Items(Counter2).Cells(5).Text)
                 End If
             Next
             If Tipo = 1 Then
@@ -854,21 +854,21 @@ Partial Public Class factura_vales
             CMonto.Text = CTotal.Text
             If NotIn.Text <> "" Then NotIn.Text = NotIn.Text & ","
             NotIn.Text = NotIn.Text & "'" & CType(Me.DatosFactura.Items(Me.DatosFactura.Items.Count - 1).FindControl("CProducto"), DropDownList).SelectedItem.Text & "'"
-            If TotalIEPS > 0 Then
-                IEPS = Cantidad * TotalIEPS
+            If IEPS > 0 Then
+                TotalIEPS = Cantidad * IEPS
             End If
-            PrecioReal = (PrecioReal - TotalIEPS) / (1 + (CDbl(CIVA.Text) / 100)) + TotalIEPS
-            TotalFacturar = ((ImporteTotal - IEPS) / (1 + (CDbl(CIVA.Text) / 100))) * (CDbl(CIVA.Text) / 100)
+            PrecioReal = (PrecioReal - IEPS) / (1 + (CDbl(CIVA.Text) / 100)) + IEPS
+            TotalIVA = ((ImporteTotal - TotalIEPS) / (1 + (CDbl(CIVA.Text) / 100))) * (CDbl(CIVA.Text) / 100)
             Fila(0) = Cantidad
             Fila(1) = ProductoAgregar
             Fila(2) = FormatCurrency(PrecioReal, 4)
-            Fila(3) = FormatCurrency(((ImporteTotal - IEPS) / (1 + (CDbl(CIVA.Text) / 100))) + IEPS)
+            Fila(3) = FormatCurrency(((ImporteTotal - TotalIEPS) / (1 + (CDbl(CIVA.Text) / 100))) + TotalIEPS)
             Fila(4) = Producto
             Fila(5) = Tipo
             Fila(6) = ImporteTotal
-            Fila(7) = TotalIEPS
-            Fila(8) = IEPS
-            Fila(9) = TotalFacturar
+            Fila(7) = IEPS
+            Fila(8) = TotalIEPS
+            Fila(9) = TotalIVA
             Fila(10) = PrecioFact
             Fila(11) = ValeInicial
             Fila(12) = ValeFinal
@@ -997,9 +997,9 @@ FilaVacia:
                 TotalIVA = TotalIVA + CDbl(Me.DatosFactura.Items(Counter).Cells(13).Text)
             Catch
             Finally
-                LSubtotal.Text = FormatCurrency(CDbl(TotalSub - TotalIVA))
-                LTotal.Text = FormatCurrency(CDbl(TotalSub))
-                LIVA.Text = FormatCurrency(CDbl(TotalIVA))
+                LSubtotal.Text = FormatCurrency(TotalSub - TotalIVA)
+                LTotal.Text = FormatCurrency(TotalSub)
+                LIVA.Text = FormatCurrency(TotalIVA)
             End Try
         Next
         Try
@@ -1087,9 +1087,9 @@ FilaVacia:
                 TotalIVA = TotalIVA + CDbl(Me.DatosFactura.Items(Counter).Cells(13).Text)
             Catch
             Finally
-                LSubtotal.Text = FormatCurrency(CDbl(TotalSub - TotalIVA))
-                LTotal.Text = FormatCurrency(CDbl(TotalSub))
-                LIVA.Text = FormatCurrency(CDbl(TotalIVA))
+                LSubtotal.Text = FormatCurrency(TotalSub - TotalIVA)
+                LTotal.Text = FormatCurrency(TotalSub)
+                LIVA.Text = FormatCurrency(TotalIVA)
             End Try
         Next
 
@@ -1145,9 +1145,9 @@ FilaVacia:
                 TotalIVA = TotalIVA + CDbl(Me.DatosFactura.Items(Counter).Cells(13).Text)
             Catch
             Finally
-                LSubtotal.Text = FormatCurrency(CDbl(TotalSub - TotalIVA))
-                LTotal.Text = FormatCurrency(CDbl(TotalSub))
-                LIVA.Text = FormatCurrency(CDbl(TotalIVA))
+                LSubtotal.Text = FormatCurrency(TotalSub - TotalIVA)
+                LTotal.Text = FormatCurrency(TotalSub)
+                LIVA.Text = FormatCurrency(TotalIVA)
             End Try
         Next
 

@@ -29,7 +29,7 @@ Partial Public Class movimiento_centro
 
         BuscaMov(Request.Item("NumFolioCentro"))
     End Sub
-    Protected Sub BuscaMov(ByVal NumMov As Integer)
+    Protected Sub BuscaMov(ByVal FolioCR As Integer)
 
         Dim Conn As SqlConnection = Nothing
         Dim Comm As New SqlCommand
@@ -82,7 +82,7 @@ Partial Public Class movimiento_centro
                         "TipoMov=(Select Descripcion From TTipoMov Where TipoMov = TMovs.TipoMov), " & _
                         "Producto=(Select Descripcion From TProductos Where Producto = TMovs.Producto) " & _
                     "From TMovs " & _
-                    "Where FolioCR = " & NumMov.ToString() & " and NumCentro = @NumCentro"
+                    "Where FolioCR = " & FolioCR.ToString() & " and NumCentro = @NumCentro"
 
             Comm.Parameters.AddWithValue("@NumCentro", Request.Item("NumCentro").ToString())
             Comm.CommandTimeout = TimeOutCommand

@@ -65,8 +65,8 @@ Partial Public Class movimientos_visual
             DoDataBind(Sql)
             fc_1211920461.Value = Fechas.FormatoFecha(Now(), "ymd")
             fc_1211920532.Value = Fechas.FormatoFecha(Now(), "ymd")
-            CHoraInicial.Text = CType(Fechas.Horas(Now()).ToString & Fechas.Minutos(Now()).ToString, String)
-            CHoraFinal.Text = CType(Fechas.Horas(Now()).ToString & Fechas.Minutos(Now()).ToString, String)
+            CHoraInicial.Text = Fechas.Horas(Now()).ToString & Fechas.Minutos(Now()).ToString
+            CHoraFinal.Text = Fechas.Horas(Now()).ToString & Fechas.Minutos(Now()).ToString
 
             'Registro de variables de Conexion----------------------------------------------------------------
             Dim ConnJMovs As SqlClient.SqlConnection = Nothing
@@ -177,10 +177,10 @@ Partial Public Class movimientos_visual
             Dim NumPosCarga As Integer = CType(Me.DatosTickets.Items(i).Cells(1).Text, Integer)
 
 
-            Dim NumEmpresa As Integer = CType(Me.DatosTickets.Items(i).Cells(2).Text, Integer)
+            Dim NumMov As Integer = CType(Me.DatosTickets.Items(i).Cells(2).Text, Integer)
             Dim Monto As Double = CType(Me.DatosTickets.Items(i).Cells(3).Text, Double)
             Dim Volumen As Double = CType(Me.DatosTickets.Items(i).Cells(4).Text, Double)
-            Dim TipoMov As String = CType(Me.DatosTickets.Items(i).Cells(7).Text, String)
+            Dim TipoMov As String = Me.DatosTickets.Items(i).Cells(7).Text
             Dim NumVehiculo As Integer = CType(Me.DatosTickets.Items(i).Cells(8).Text, Integer)
             Dim NumConductor As Integer = CType(Me.DatosTickets.Items(i).Cells(9).Text, Integer)
             Dim NumDespachador As Integer = CType(Me.DatosTickets.Items(i).Cells(10).Text, Integer)
@@ -200,7 +200,7 @@ Partial Public Class movimientos_visual
 
             Dim Img As String = ""
 
-            Select Case CType(Me.DatosTickets.Items(i).Cells(7).Text, String)
+            Select Case Me.DatosTickets.Items(i).Cells(7).Text
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''TipoMov
                 ''''''''''Cargos Abonos'''''''''''''''''''''''''
                 Case Is = "0" ''Abono A Empresa

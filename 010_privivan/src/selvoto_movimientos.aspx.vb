@@ -168,7 +168,7 @@ Dim Monto, Precio, Volumen, NumMovFact As Double
 Dim Producto, FechaIni, Fecha, DescTipoMov, Despachador As String
 Dim TipoMov, Empresa, Vehiculo, Conductor As String
 Dim RazonSocial, EmpresaFactura, EmpresaReasignado As String
-Dim EstaAsignado As Boolean
+Dim EstaFacturado As Boolean
 Dim EstaReasignado As Boolean
 
 lblTablas.Text = ""
@@ -195,7 +195,7 @@ For I = 0 To DatosTickets.Items.Count - 1
     Fecha = DatosTickets.Items(I).Cells(19).Text
     EmpresaReasignado = DatosTickets.Items(I).Cells(20).Text
 
-    EstaAsignado = False
+    EstaFacturado = False
     EstaReasignado = False
     RazonSocial = ""
     ' NumMovFact comes from isnull(..., 0), so 0 means no movement points back to this one.
@@ -208,7 +208,7 @@ For I = 0 To DatosTickets.Items.Count - 1
     ' invoice. Anything else, e.g. series "A" plus " 15" giving "A 15", is invoiced. In this
     ' single-line If, both statements after the inner Then run only when invoiced, so
     ' EmpresaFactura replaces any reassigned company set just above.
-    If InStr(Factura, "-") <> 0 Then EstaAsignado = False Else If Trim(Factura) <> "0" Then EstaAsignado = True : RazonSocial = EmpresaFactura
+    If InStr(Factura, "-") <> 0 Then EstaFacturado = False Else If Trim(Factura) <> "0" Then EstaFacturado = True : RazonSocial = EmpresaFactura
 
     ' Only type "2" builds a detail table and sets Img. Img is not reset per row, so a row of any
     ' other type shows the icon of the last type-2 row before it, or an empty name if none came
@@ -218,7 +218,7 @@ For I = 0 To DatosTickets.Items.Count - 1
         Case "1"
         Case "2"
             lblTablas.Text = lblTablas.Text & DameTablaVentaContado(Producto, DescTipoMov, Volumen, Precio, Monto, _
-                                                  FechaIni, Fecha, Despachador, NumPosCarga, I, EstaAsignado, EstaReasignado, _
+                                                  FechaIni, Fecha, Despachador, NumPosCarga, I, EstaFacturado, EstaReasignado, _
                                                   RazonSocial, Factura, NumMovFact)
             Img = "VentaContado.bmp"
         Case "3"

@@ -206,25 +206,25 @@ Partial Class crear_vales
                     Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=ERROR AL MOMENTO DE IMPRIMIR LOS VALES&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
                 End Try
 
-                Dim ArchivoSalida As String = "" : Dim SalidaFactura As String = ""
-                For Producto As Integer = CValeInicial.Text To CValeFinal.Text
-                    SalidaFactura = Facturas.ImprimirVale(Cn, Producto, CInt(CProducto.SelectedItem.Value))
+                Dim TextoVales As String = "" : Dim SalidaVale As String = ""
+                For NumVale As Integer = CValeInicial.Text To CValeFinal.Text
+                    SalidaVale = Facturas.ImprimirVale(Cn, NumVale, CInt(CProducto.SelectedItem.Value))
 
-                    Select Case SalidaFactura
+                    Select Case SalidaVale
                         Case "0"
                             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
                         Case "1"
                             Response.Redirect(Application("PaginaError") + "?back=-1&err=911&ref=en el select case&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
                         Case Else
-                            If ArchivoSalida <> "" Then ArchivoSalida = ArchivoSalida & vbNewLine
-                            ArchivoSalida = ArchivoSalida & SalidaFactura
+                            If TextoVales <> "" Then TextoVales = TextoVales & vbNewLine
+                            TextoVales = TextoVales & SalidaVale
                     End Select
 
                 Next
 
                 Try
                     Dim ArchivoTXT As String = Server.MapPath(Application("FolderFacturas") + "F" + Trim(CProducto.SelectedItem.Text.Replace(" ", "")) & ".txt")
-                    Facturas.GenerarArchivoFactura(ArchivoTXT, Trim(CProducto.SelectedItem.Text), ArchivoSalida, Request.ServerVariables("REMOTE_ADDR"))
+                    Facturas.GenerarArchivoFactura(ArchivoTXT, Trim(CProducto.SelectedItem.Text), TextoVales, Request.ServerVariables("REMOTE_ADDR"))
                 Catch
                     Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=No se pudo generar el archivo de los Vales&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
                 End Try

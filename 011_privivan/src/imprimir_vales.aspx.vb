@@ -140,7 +140,7 @@ Partial Public Class imprimir_vales
         Dim Cmd As SqlCommand
         Dim Cn As SqlConnection = Nothing
         Dim Dr As SqlDataReader = Nothing
-        Dim Reng As Integer
+        Dim NumVale As Integer
         Cmd = New SqlCommand
         Dim TextoSQL As String = ""
         Dim ConexionSQL As String = Application("Conexion")
@@ -205,8 +205,8 @@ Partial Public Class imprimir_vales
         Dim DatosVale As String = ""
         ' Both ends are inclusive, with one call per number. For example, 100 to 104 gives five
         ' calls and five entries.
-        For Reng = CInt(CValeInicial.Text) To CInt(CValeFinal.Text)
-            RespuestaVale = Facturas.ImprimirVale(ConexionSQL, Reng, CInt(CProducto.SelectedItem.Value))
+        For NumVale = CInt(CValeInicial.Text) To CInt(CValeFinal.Text)
+            RespuestaVale = Facturas.ImprimirVale(ConexionSQL, NumVale, CInt(CProducto.SelectedItem.Value))
             ' Response.Redirect ends the request, so a "0" or "1" reply stops the loop. No file is
             ' written and the range is left at 2.
             Select Case RespuestaVale

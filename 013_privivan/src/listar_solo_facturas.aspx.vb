@@ -247,7 +247,7 @@ Partial Class listar_solo_facturas1
         Dim rta As String
         Dim RespuestaTransaccion As factFacturas.RespuestaTransaccion
 
-        Dim _TotalDeRenglones As String
+        Dim CarpetaEnFE_PDF As String
 
 
         If Request.Item("ReactivarTransaccion") = "1" Then
@@ -271,11 +271,11 @@ Partial Class listar_solo_facturas1
                 If Left(rta, 2) = "OK" Then
                     RespuestaTransaccion = objFactFacturas.EsperarRespuesta(NumTransaccion, Now, ConnString)
                     If Not RespuestaTransaccion.HuboError Then
-                        _TotalDeRenglones = RespuestaTransaccion.FechaFactura.Year.ToString & RespuestaTransaccion.FechaFactura.Month.ToString.PadLeft(2, "0")
+                        CarpetaEnFE_PDF = RespuestaTransaccion.FechaFactura.Year.ToString & RespuestaTransaccion.FechaFactura.Month.ToString.PadLeft(2, "0")
                         If Left(RespuestaTransaccion.Respuesta, 7) = "MENSAJE" Then
                             lblEjecutar.Text = "<script>window.open('/privivan/comunes/mensajes.asp?mensaje1=Mensaje Facturacion Electronica&Mensaje2=" & System.Web.HttpUtility.JavaScriptStringEncode(RespuestaTransaccion.Respuesta) & "','Mensaje','scrollbars=yes,resizable=no,width=350,height=290,left=150,top=150;');</script>"
                         Else
-                            lblEjecutar.Text = "<script>window.open('/FE-PDF/" + _TotalDeRenglones + "/" + System.Web.HttpUtility.JavaScriptStringEncode(RespuestaTransaccion.NombreArchivo.Trim) + ".pdf','FacturaElectronica','" + Session("VentanaFE") + "');</script>"
+                            lblEjecutar.Text = "<script>window.open('/FE-PDF/" + CarpetaEnFE_PDF + "/" + System.Web.HttpUtility.JavaScriptStringEncode(RespuestaTransaccion.NombreArchivo.Trim) + ".pdf','FacturaElectronica','" + Session("VentanaFE") + "');</script>"
                         End If
                         DoDataBind(Session("Sql"), True)
                     Else

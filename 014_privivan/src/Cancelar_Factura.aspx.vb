@@ -33,7 +33,7 @@ Partial Public Class Cancelar_Factura
         Dim rsc As SqlClient.SqlDataReader = Nothing
         Dim mycmd As New SqlClient.SqlCommand
         Dim sconsulta As String = ""
-        Dim sqlCapa As String = CType(Application("Conexion"), String)
+        Dim CadenaConexion As String = CType(Application("Conexion"), String)
         Dim Fecha As String
         Dim FacturaFiscal As Boolean = False
         Dim transaction As SqlClient.SqlTransaction = Nothing
@@ -50,7 +50,7 @@ Partial Public Class Cancelar_Factura
 
         Fecha = FormatDateTime(Now, DateFormat.ShortDate) + " " + FormatDateTime(Now, DateFormat.ShortTime)
         Try
-            mycnn = New SqlClient.SqlConnection(sqlCapa)
+            mycnn = New SqlClient.SqlConnection(CadenaConexion)
             mycnn.Open()
             transaction = mycnn.BeginTransaction()
             mycmd.Connection = mycnn
@@ -164,7 +164,7 @@ Partial Public Class Cancelar_Factura
         End Try
 
         If FacturaFiscal Then
-            Facturas.CancelarFacturaElectronica(sqlCapa, NumFactura, NumSerie)
+            Facturas.CancelarFacturaElectronica(CadenaConexion, NumFactura, NumSerie)
         End If
 
 

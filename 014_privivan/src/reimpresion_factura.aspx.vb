@@ -84,14 +84,14 @@ Public Class reimpresion_factura
         Dim ConexionString As String = CStr(Application("Conexion"))
         Dim FechaElectronica As String = ""
         Dim b_NuevoFolio As Boolean = False
-        Dim NumHistoria As Integer = CInt(Request("NumFactura"))
+        Dim NumFacturaImprimir As Integer = CInt(Request("NumFactura"))
         Dim NumSerie As Integer = CInt(Request("NumSerie"))
         Dim Descripcion As String = Request("Serie_Factura")
 
         ' With no series chosen yet, every query value is kept in Session("Regresar") so the
         ' series selection page can send the user back here with the same request.
         If Session("NumSerie1") = "" Then
-            Session("Regresar") = "/privivan/facturacion/mantenimiento_facturas/reimpresion_factura.aspx?NumEmpresa=" & Request("NumEmpresa") & "&NumFactura=" & NumHistoria.ToString & "&NumSerie=" & NumSerie.ToString & "&NuevoFolio=" & Request("NuevoFolio") & "&TipoBusqueda=" & Request("TipoBusqueda")
+            Session("Regresar") = "/privivan/facturacion/mantenimiento_facturas/reimpresion_factura.aspx?NumEmpresa=" & Request("NumEmpresa") & "&NumFactura=" & NumFacturaImprimir.ToString & "&NumSerie=" & NumSerie.ToString & "&NuevoFolio=" & Request("NuevoFolio") & "&TipoBusqueda=" & Request("TipoBusqueda")
             Response.Redirect("/privivan/facturacion/selecciona_serie.aspx")
         End If
 
@@ -153,7 +153,7 @@ Public Class reimpresion_factura
         End Try
 
         ' From here on, Request("NumFactura") and Request("NumSerie") always name the original
-        ' invoice, while NumHistoria and NumSerie name the new folio.
+        ' invoice, while NumFacturaImprimir and NumSerie name the new folio.
         If Request("NuevoFolio") = "1" Then
             b_NuevoFolio = True
             Try
@@ -167,13 +167,13 @@ Public Class reimpresion_factura
                 DtrDatos.Read()
                 ' The series counter holds the next folio to use. It is advanced further down, in
                 ' the same transaction.
-                NumHistoria = DtrDatos("NumFacturaSerie")
+                NumFacturaImprimir = DtrDatos("NumFacturaSerie")
                 NumSerie = DtrDatos("NumSerie")
                 CDescripcionSerie.Text = DtrDatos("Descripcion")
                 DtrDatos.Close()
             Catch
                 ' Sends the user to printer selection when the chosen series cannot be read.
-                Session("Regresar") = "/privivan/facturacion/mantenimiento_facturas/reimpresion_factura.aspx?NumEmpresa=" & Request("NumEmpresa") & "&NumFactura=" & NumHistoria.ToString & "&NumSerie=" & NumSerie.ToString & "&NuevoFolio=" & Request("NuevoFolio") & "&TipoBusqueda=" & Request("TipoBusqueda")
+                Session("Regresar") = "/privivan/facturacion/mantenimiento_facturas/reimpresion_factura.aspx?NumEmpresa=" & Request("NumEmpresa") & "&NumFactura=" & NumFacturaImprimir.ToString & "&NumSerie=" & NumSerie.ToString & "&NuevoFolio=" & Request("NuevoFolio") & "&TipoBusqueda=" & Request("TipoBusqueda")
                 Response.Redirect("/privivan/facturacion/selecciona_impresora.aspx")
             End Try
             'obtengo datos de la factura cancelada
@@ -230,14 +230,14 @@ Public Class reimpresion_factura
                     SQL = "Set DateFormat dmy Insert Into TFacturas (NumFactura, NumEmpresa, Fecha_Emision, Concepto, " & _
                         "NumUsuario, Monto, MontoPagado, TipoPago, NumCtaPago, InfoAdicional, " & _
                         "NumSerie, TipoFactura, NumFacturaSustituta, Fecha_Pago, FolioInicial, FolioFinal, IVA) " & _
-                         "Values(" & NumHistoria.ToString & ", " & NumEmpresa.ToString & ",'" & Fecha & "',@Concepto," & _
+                         "Values(" & NumFacturaImprimir.ToString & ", " & NumEmpresa.ToString & ",'" & Fecha & "',@Concepto," & _
                                     NumUsuarioFactura.ToString & "," & Monto.ToString & "," & MontoPagado.ToString & "," & _
                                     TipoPago & ", @NumCtaPago, @InfoAdicional," & _
                                     NumSerie.ToString & ", " & TipoFactura & ", @NumFacturaSustituta,'" & FechaPago & "', " & FolioInicial & ", " & FolioFinal & ", " & IvaFactura.ToString & ")"
 
                 Catch
                     SQL = "Set DateFormat dmy Insert Into TFacturas (NumFactura, NumEmpresa, Fecha_Emision, Concepto, NumUsuario, Monto, MontoPagado, TipoPago, NumCtaPago, InfoAdicional, NumSerie, TipoFactura, NumFacturaSustituta, FolioInicial, FolioFinal, IVA) " + _
-                        "Values(" + NumHistoria.ToString + ", " + NumEmpresa.ToString + ",'" + Fecha + "',@Concepto," + NumUsuarioFactura.ToString + "," + Monto.ToString + "," + MontoPagado.ToString + "," + TipoPago + ", @NumCtaPago, @InfoAdicional," + NumSerie.ToString + ", " + TipoFactura + ", @NumFacturaSustituta, " + FolioInicial + ", " + FolioFinal + ", " + IvaFactura.ToString + ")"
+                        "Values(" + NumFacturaImprimir.ToString + ", " + NumEmpresa.ToString + ",'" + Fecha + "',@Concepto," + NumUsuarioFactura.ToString + "," + Monto.ToString + "," + MontoPagado.ToString + "," + TipoPago + ", @NumCtaPago, @InfoAdicional," + NumSerie.ToString + ", " + TipoFactura + ", @NumFacturaSustituta, " + FolioInicial + ", " + FolioFinal + ", " + IvaFactura.ToString + ")"
 
                 End Try
 
@@ -261,7 +261,7 @@ Public Class reimpresion_factura
             ' within the original series) to the new folio. With no such invoice, nothing is
             ' updated.
             Try
-                SQL = "Update TFacturas Set NumFacturaIVA = " & NumHistoria.ToString & _
+                SQL = "Update TFacturas Set NumFacturaIVA = " & NumFacturaImprimir.ToString & _
                         ", NumSerieIVA = " & NumSerie.ToString & _
                         " Where 	NumFactura = (Select Top 1 NumFactura From TFacturas Where NumFacturaIVA = @NumFactura" & _
                         " and NumSerie = @NumSerie" & _
@@ -311,7 +311,7 @@ Public Class reimpresion_factura
             Try
                 ' Movements are moved to the new folio, not copied, so the cancelled original no
                 ' longer owns them.
-                SQL = "Update TMovs set NumFactura = " & NumHistoria.ToString + ", NumSerie = " + NumSerie.ToString + " Where NumFactura = @NumFactura and NumSerie = @NumSerie"
+                SQL = "Update TMovs set NumFactura = " & NumFacturaImprimir.ToString + ", NumSerie = " + NumSerie.ToString + " Where NumFactura = @NumFactura and NumSerie = @NumSerie"
                 ComandoSQL.CommandTimeout = TimeOutCommand
                 ComandoSQL.CommandText = SQL
                 ComandoSQL.ExecuteNonQuery()
@@ -324,7 +324,7 @@ Public Class reimpresion_factura
                 ' Items are copied, so the cancelled original keeps its own rows and the new folio
                 ' gets identical ones.
                 SQL = "Insert Into TArticulosFactura (NumFactura, NumSerie, Volumen, Descripcion, Precio, Monto, IEPS, TotalIEPS, TotalIVA) " & _
-                "Select NumFactura = " + NumHistoria.ToString + ", NumSerie = " + NumSerie.ToString + ", Volumen, Descripcion, Precio, Monto, IEPS, TotalIEPS, TotalIVA From TArticulosFactura " & _
+                "Select NumFactura = " + NumFacturaImprimir.ToString + ", NumSerie = " + NumSerie.ToString + ", Volumen, Descripcion, Precio, Monto, IEPS, TotalIEPS, TotalIVA From TArticulosFactura " & _
                 "Where NumFactura = @NumFactura And NumSerie =  @NumSerie"
 
                 ComandoSQL.CommandTimeout = TimeOutCommand
@@ -337,7 +337,7 @@ Public Class reimpresion_factura
 
             Try
                 ' Vouchers are moved to the new folio in the same way as the movements.
-                SQL = "Update TVales set NumFactura = " & NumHistoria.ToString + ", NumSerie = " + NumSerie.ToString + " Where NumFactura = @NumFactura and NumSerie = @NumSerie"
+                SQL = "Update TVales set NumFactura = " & NumFacturaImprimir.ToString + ", NumSerie = " + NumSerie.ToString + " Where NumFactura = @NumFactura and NumSerie = @NumSerie"
                 ComandoSQL.CommandTimeout = TimeOutCommand
                 ComandoSQL.CommandText = SQL
                 ComandoSQL.ExecuteNonQuery()
@@ -383,10 +383,10 @@ Public Class reimpresion_factura
 
         'agregar factura a tabla de bitacora
         Try
-            ' NumHistoria is the new folio when reissuing. The 24-character prefix plus at most 37
+            ' NumFacturaImprimir is the new folio when reissuing. The 24-character prefix plus at most 37
             ' characters of the description gives a text of at most 61 characters.
             SQL = "Insert Into TBitacora (NumUsuario, NumFactura, Descripcion) " & _
-            "Values (" & NumUsuario.ToString & "," & NumHistoria.ToString & ",'ReImpresion de Factura: ' + @Descripcion)"
+            "Values (" & NumUsuario.ToString & "," & NumFacturaImprimir.ToString & ",'ReImpresion de Factura: ' + @Descripcion)"
             ComandoSQL.Parameters.Clear()
             ComandoSQL.Parameters.AddWithValue("@Descripcion", Left(Descripcion, 37))
             ComandoSQL.CommandTimeout = TimeOutCommand
@@ -431,7 +431,7 @@ Public Class reimpresion_factura
         Dim Resp_Emite_Factura As String
         ' Prints the new folio when reissuing, otherwise the original. b_NuevoFolio tells
         ' ImprimirFactura which case applies.
-        Resp_Emite_Factura = ImprimirFactura(ConexionString, NumHistoria.ToString, NumSerie.ToString, Iva.ToString, FechaElectronica, b_NuevoFolio, Application("BD_FEC"), False, B_TasaCero)
+        Resp_Emite_Factura = ImprimirFactura(ConexionString, NumFacturaImprimir.ToString, NumSerie.ToString, Iva.ToString, FechaElectronica, b_NuevoFolio, Application("BD_FEC"), False, B_TasaCero)
 
         'imprime factura
         Try

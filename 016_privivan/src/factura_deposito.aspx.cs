@@ -429,14 +429,14 @@ namespace privivan {
         }
 
         private void RealizarFactura() {
-            string Ventajas;
+            string ArchivoFac;
             string NombreArchivoFacturaElectronica;
 
             SqlCommand Comando;
             SqlConnection Conexion = null;
             Comando = new SqlCommand();
-            int SerieElectronica;
-            bool SerieElectronicaBool;
+            int tipoImpresoraDestinoFacturas;
+            bool EnviarCorreo;
             string CarpetaEnFE_PDF, NombreArchivoPDF;
 
             string sql, Base_Datos;
@@ -486,10 +486,10 @@ namespace privivan {
                 var Ventas = Strings.Split(CProducto.SelectedItem.Value.ToString(), "#", -1, Microsoft.VisualBasic.CompareMethod.Binary);
                 double Precio = System.Convert.ToDouble(Ventas[2]);
                 double IEPS = System.Convert.ToDouble(Ventas[3]);
-                double Volumen = System.Convert.ToDouble(Conversions.ToDouble(CMonto.Text) / Precio);
+                double Volumen = Conversions.ToDouble(CMonto.Text) / Precio;
                 string Producto = CProducto.SelectedItem.Text;
                 double CalculoIEPS = Volumen * IEPS;
-                double IVA = System.Convert.ToDouble((Conversions.ToDouble(CMonto.Text) - CalculoIEPS) / (1 + Conversions.ToDouble(CIVA.Text) / 100) * (System.Convert.ToDouble(CIVA.Text) / 100));
+                double IVA = (Conversions.ToDouble(CMonto.Text) - CalculoIEPS) / (1 + Conversions.ToDouble(CIVA.Text) / 100) * (System.Convert.ToDouble(CIVA.Text) / 100);
 
                 CConcepto.Text = Strings.FormatNumber(Volumen, 2) + " " + Producto.Trim() + "(" + Strings.FormatCurrency(Precio, 2) + ") " + Strings.FormatCurrency(CMonto.Text, 2);
                 // Actualiza la compania poniendo su nuevo saldo
@@ -557,17 +557,17 @@ namespace privivan {
                 Conexion.Close();
                 Conexion = null;
             }
-            Ventajas = "";
+            ArchivoFac = "";
             NombreArchivoFacturaElectronica = "";
             CarpetaEnFE_PDF = string.Format("{0}{1}", Convert.ToDateTime(CFechaEmision.Value).Year.ToString(), Convert.ToDateTime(CFechaEmision.Value).Month.ToString().PadLeft(2, '0'));
-            SerieElectronica = controlFacturacionElectronica.DameValor();
-            if (SerieElectronica == 2) {
-                SerieElectronicaBool = true;
+            tipoImpresoraDestinoFacturas = controlFacturacionElectronica.DameValor();
+            if (tipoImpresoraDestinoFacturas == 2) {
+                EnviarCorreo = true;
             }
             else {
-                SerieElectronicaBool = false;
+                EnviarCorreo = false;
             }
-            string Factura = Facturas.ImprimirFactura(Base_Datos, Conversions.ToInteger(CNumFactura.Text), Conversions.ToInteger(CNumSerie.Text), Convert.ToDouble(CIVA.Text), Convert.ToDateTime(CFechaEmision.Value), true, System.Convert.ToString(Application["BD_FEC"]), SerieElectronicaBool, false);
+            string Factura = Facturas.ImprimirFactura(Base_Datos, Conversions.ToInteger(CNumFactura.Text), Conversions.ToInteger(CNumSerie.Text), Convert.ToDouble(CIVA.Text), Convert.ToDateTime(CFechaEmision.Value), true, System.Convert.ToString(Application["BD_FEC"]), EnviarCorreo, false);
 
             try {
                 switch (Factura) {
@@ -578,7 +578,7 @@ namespace privivan {
                         Response.Redirect(Application["PaginaError"] + "?back=-1&err=911&ref=en el select case&error=" + Codificar.QuitarCambioDeLinea(Information.Err().Description, sql));
                         break;
                     default:
-                        Ventajas = Server.MapPath(Application["FolderFacturas"] + "F" + Strings.Trim(CDescripcionSerie.Text) + ".txt");
+                        ArchivoFac = Server.MapPath(Application["FolderFacturas"] + "F" + Strings.Trim(CDescripcionSerie.Text) + ".txt");
                         if (Strings.Left(Factura, 2) == "00") {
                             NombreArchivoFacturaElectronica = Strings.Right(Factura, Factura.Length - 2);
                         }
@@ -586,7 +586,7 @@ namespace privivan {
                             NombreArchivoFacturaElectronica = "MENSAJE " + Strings.Right(Factura, Factura.Length - 2);
                         }
 
-                        Facturas.GenerarArchivoFactura(Ventajas, Strings.Trim(CDescripcionSerie.Text), Factura, Request.ServerVariables["REMOTE_ADDR"]);
+                        Facturas.GenerarArchivoFactura(ArchivoFac, Strings.Trim(CDescripcionSerie.Text), Factura, Request.ServerVariables["REMOTE_ADDR"]);
 
                         break;
                 }
@@ -594,7 +594,7 @@ namespace privivan {
             catch (Exception ex) {
                 Response.Redirect(Application["PaginaError"] + "?back=-1&err=911&error=" + Codificar.QuitarCambioDeLinea(ex.Message, sql));
             }
-            if (SerieElectronica == 3) {
+            if (tipoImpresoraDestinoFacturas == 3) {
                 NombreArchivoFacturaElectronica = "";
             }
             Response.Redirect("/privivan/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=" + CarpetaEnFE_PDF + "&NombreArchivoFacturaElectronica=" + NombreArchivoFacturaElectronica + "&opcion=2&idenvalidar=" + idenvalidar.Value);
@@ -610,13 +610,12 @@ namespace privivan {
         }
 
         private void ChkUsarProducto_CheckedChanged(object sender, EventArgs e) {
-            bool seleccionado = true;
             bool usarProducto = ChkUsarProducto.Checked;
             if (!usarProducto) {
                 CProducto.Visible = false;
                 CConcepto.Visible = true;
             }
-            else if (usarProducto == seleccionado) {
+            else if (usarProducto) {
                 CProducto.Visible = true;
                 CConcepto.Visible = false;
             }

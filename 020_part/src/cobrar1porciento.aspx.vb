@@ -214,11 +214,10 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
         Dim sql As String
         Dim conexion As String = Application("Conexion")
         Dim transaction As SqlTransaction = Nothing
-        Dim resultado As String
         sql = ""
         Dim Descripcion As String = ""
         Dim descripcioniva As String = ""
-        Dim cambio As Double
+        Dim TasaIVA As Double
 
         Try
             conn = New SqlConnection(conexion)
@@ -251,7 +250,7 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
             cmd.CommandText = sql
             dr = cmd.ExecuteReader
             dr.Read()
-            cambio = dr("Precio")
+            TasaIVA = dr("Precio")
             descripcioniva = dr("Descripcion")
             dr.Close()
         Catch
@@ -307,7 +306,7 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
                " Insert Into TFacturas (NumFactura, NumEmpresa, fecha_emision, concepto, NumUsuario," & _
                " monto, montopagado, tipopago, NumSerie, TipoFactura, IVA, infoadicional)" & _
                " Values(" & CNumFactura.Text & ", @NumEmpresa, @FechaEmision, @Concepto, " & _
-               "@NumUsuario, " & Monto.ToString & ", 0, @TipoPago, " & CNumSerie.Text & ", 8, " & cambio.ToString & ", '-')" & _
+               "@NumUsuario, " & Monto.ToString & ", 0, @TipoPago, " & CNumSerie.Text & ", 8, " & TasaIVA.ToString & ", '-')" & _
                " Update TSeriesFact Set NumFacturaSerie = " & CNumFactura.Text & " + 1 Where NumSerie = " & CNumSerie.Text & _
                " Update TFacturas Set NumFacturaIVA = " & CNumFactura.Text & ", NumSerieIVA = " & CNumSerie.Text & " Where NumFactura = @NumFacturaANT and NumSerie = @NumSerieANT"
             cmd.Parameters.AddWithValue("@FechaEmision", CFechaEmision.Value)
@@ -346,8 +345,7 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
             conn.Close()
             conn = Nothing
         End Try
-        resultado = ImprimirFactura(Application("Conexion"), CNumFactura.Text, CNumSerie.Text, 5, CFechaEmision.Value, True, Application("BD_FEC"), True, False)
-        Return resultado
+        Return ImprimirFactura(Application("Conexion"), CNumFactura.Text, CNumSerie.Text, 5, CFechaEmision.Value, True, Application("BD_FEC"), True, False)
     End Function
 
     Private Sub BtnBuscarFactura_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBuscarFactura.Click

@@ -34,20 +34,20 @@ Partial Class factura_mensual
             Response.Redirect(Application("PaginaError") + "?back=-1&err=1100&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
         
-        Dim cmiConexion As SqlCommand
+        Dim Comando As SqlCommand
         Dim conexion As SqlConnection = Nothing
-        cmiConexion = New SqlCommand
+        Comando = New SqlCommand
         
         Dim rstInfo As SqlDataReader = Nothing
         ' Pasos
-        Dim paso As String = ""
+        Dim Sql As String = ""
         
         Dim strConexion As String = Application("Conexion")
         
         Try
             conexion = New SqlConnection(strConexion)
             conexion.Open()
-            cmiConexion.Connection = conexion
+            Comando.Connection = conexion
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
@@ -58,10 +58,10 @@ Partial Class factura_mensual
         ' of month M-2.
         If (Not Page.IsPostBack) Then
             Try
-                paso = "Select Producto, Descripcion From TProductos Where Producto > 0 and Tipo = 1 "
-                cmiConexion.CommandTimeout = Variables.TimeOutCommand
-                cmiConexion.CommandText = paso
-                rstInfo = cmiConexion.ExecuteReader()
+                Sql = "Select Producto, Descripcion From TProductos Where Producto > 0 and Tipo = 1 "
+                Comando.CommandTimeout = Variables.TimeOutCommand
+                Comando.CommandText = Sql
+                rstInfo = Comando.ExecuteReader()
                 
                 CProducto.DataSource = rstInfo
                 CProducto.DataBind()
@@ -81,12 +81,12 @@ Partial Class factura_mensual
         Try
             ' The command is reused from the product query, so this parameter is the only one
             ' added to it.
-            paso = "Select SobreNombre From TUsuarios Where Identificador=@Identificador"
-            cmiConexion.Parameters.AddWithValue("@Identificador", Session.Item("idenvalidar"))
+            Sql = "Select SobreNombre From TUsuarios Where Identificador=@Identificador"
+            Comando.Parameters.AddWithValue("@Identificador", Session.Item("idenvalidar"))
                             
-            cmiConexion.CommandTimeout = Variables.TimeOutCommand
-            cmiConexion.CommandText = paso
-            rstInfo = cmiConexion.ExecuteReader
+            Comando.CommandTimeout = Variables.TimeOutCommand
+            Comando.CommandText = Sql
+            rstInfo = Comando.ExecuteReader
             ' If no user matches, reading SobreNombre fails and the Catch redirects with the
             ' message held in Session.
             rstInfo.Read()
@@ -146,12 +146,12 @@ Partial Class factura_mensual
     ''' Fills the sales labels for the chosen product and date-time range.
     ''' </summary>
     Protected Sub BuscarMovimientos()
-        Dim cmiConexion As SqlCommand
+        Dim Comando As SqlCommand
         Dim conexion As SqlConnection = Nothing
-        cmiConexion = New SqlCommand
+        Comando = New SqlCommand
         Dim FechaFin, FechaIni As String
         Dim rstInfo As SqlDataReader = Nothing
-        Dim paso As String = ""
+        Dim Sql As String = ""
         Dim strConexion As String = Application("Conexion")
                 
         If (Len(CHoraInicial.Text) = 4) Then
@@ -169,7 +169,7 @@ Partial Class factura_mensual
         Try
             conexion = New SqlConnection(strConexion)
             conexion.Open()
-            cmiConexion.Connection = conexion
+            Comando.Connection = conexion
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
@@ -178,13 +178,13 @@ Partial Class factura_mensual
             ' DateFormat dmy makes SQL Server read the date strings as day/month/year. The
             ' procedure fills the table, and the Select that follows in the same batch returns the
             ' result.
-            paso = "Set DateFormat dmy Exec dbo.DameFacturaMensual @FechaIni, @FechaFin, @Producto Select * From dbo.TFacturaMensualVentas "
-            cmiConexion.Parameters.AddWithValue("@FechaIni", FechaIni)
-            cmiConexion.Parameters.AddWithValue("@FechaFin", FechaFin)
-            cmiConexion.Parameters.AddWithValue("@Producto", CProducto.SelectedItem.Value.ToString)
-            cmiConexion.CommandTimeout = Variables.TimeOutCommand
-            cmiConexion.CommandText = paso
-            rstInfo = cmiConexion.ExecuteReader
+            Sql = "Set DateFormat dmy Exec dbo.DameFacturaMensual @FechaIni, @FechaFin, @Producto Select * From dbo.TFacturaMensualVentas "
+            Comando.Parameters.AddWithValue("@FechaIni", FechaIni)
+            Comando.Parameters.AddWithValue("@FechaFin", FechaFin)
+            Comando.Parameters.AddWithValue("@Producto", CProducto.SelectedItem.Value.ToString)
+            Comando.CommandTimeout = Variables.TimeOutCommand
+            Comando.CommandText = Sql
+            rstInfo = Comando.ExecuteReader
             ' Only the first row is read. The labels below expect exactly that one row of totals.
             rstInfo.Read()
             ' This total (cash plus cash corporate) is the base of the suggested amount. Corporate
@@ -210,12 +210,12 @@ Partial Class factura_mensual
     ''' Fills the invoice labels. Facturas Contado feeds the suggested amount.
     ''' </summary>
     Protected Sub BuscarFacturas()
-        Dim cmiConexion As SqlCommand
+        Dim Comando As SqlCommand
         Dim conexion As SqlConnection = Nothing
-        cmiConexion = New SqlCommand
+        Comando = New SqlCommand
         Dim FechaFin, FechaIni As String
         Dim rstInfo As SqlDataReader = Nothing
-        Dim paso As String = ""
+        Dim Sql As String = ""
         Dim strConexion As String = Application("Conexion")
         
         ' Invoices are always searched from 00:00 of the initial date, whatever the initial hour
@@ -234,19 +234,19 @@ Partial Class factura_mensual
         Try
             conexion = New SqlConnection(strConexion)
             conexion.Open()
-            cmiConexion.Connection = conexion
+            Comando.Connection = conexion
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
         
         Try
-            paso = "Set DateFormat dmy Exec dbo.DameFacturaMensual2 @FechaIni, @FechaFin, @Producto Select * From dbo.TFacturaMensualFacturas "
-            cmiConexion.Parameters.AddWithValue("@FechaIni", FechaIni)
-            cmiConexion.Parameters.AddWithValue("@FechaFin", FechaFin)
-            cmiConexion.Parameters.AddWithValue("@Producto", CProducto.SelectedItem.Value.ToString)
-            cmiConexion.CommandTimeout = Variables.TimeOutCommand
-            cmiConexion.CommandText = paso
-            rstInfo = cmiConexion.ExecuteReader
+            Sql = "Set DateFormat dmy Exec dbo.DameFacturaMensual2 @FechaIni, @FechaFin, @Producto Select * From dbo.TFacturaMensualFacturas "
+            Comando.Parameters.AddWithValue("@FechaIni", FechaIni)
+            Comando.Parameters.AddWithValue("@FechaFin", FechaFin)
+            Comando.Parameters.AddWithValue("@Producto", CProducto.SelectedItem.Value.ToString)
+            Comando.CommandTimeout = Variables.TimeOutCommand
+            Comando.CommandText = Sql
+            rstInfo = Comando.ExecuteReader
             rstInfo.Read()
             LFacturadoCredito.Text = FormatNumber(rstInfo.Item("Facturas Credito"), 2)
             LFacturadoDebito.Text = FormatNumber(rstInfo.Item("Facturas Debito"), 2)
@@ -262,12 +262,12 @@ Partial Class factura_mensual
     ''' Adds up the sale types that are not invoiced.
     ''' </summary>
     Protected Sub BuscarTiposVenta()
-        Dim cmiConexion As SqlCommand
+        Dim Comando As SqlCommand
         Dim conexion As SqlConnection = Nothing
-        cmiConexion = New SqlCommand
+        Comando = New SqlCommand
         Dim FechaFin, FechaIni As String
         Dim rstInfo As SqlDataReader = Nothing
-        Dim paso As String = ""
+        Dim Sql As String = ""
         Dim strConexion As String = Application("Conexion")
         Dim Total As Double
                 
@@ -284,19 +284,19 @@ Partial Class factura_mensual
         Try
             conexion = New SqlConnection(strConexion)
             conexion.Open()
-            cmiConexion.Connection = conexion
+            Comando.Connection = conexion
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
         
         Try
-            paso = "Set DateFormat dmy Exec dbo.DameFacturaMensual3 @FechaIni, @FechaFin, @Producto Select * From dbo.TFacturaMensualNoFact "
-            cmiConexion.Parameters.AddWithValue("@FechaIni", FechaIni)
-            cmiConexion.Parameters.AddWithValue("@FechaFin", FechaFin)
-            cmiConexion.Parameters.AddWithValue("@Producto", CProducto.SelectedItem.Value.ToString)
-            cmiConexion.CommandTimeout = Variables.TimeOutCommand
-            cmiConexion.CommandText = paso
-            rstInfo = cmiConexion.ExecuteReader()
+            Sql = "Set DateFormat dmy Exec dbo.DameFacturaMensual3 @FechaIni, @FechaFin, @Producto Select * From dbo.TFacturaMensualNoFact "
+            Comando.Parameters.AddWithValue("@FechaIni", FechaIni)
+            Comando.Parameters.AddWithValue("@FechaFin", FechaFin)
+            Comando.Parameters.AddWithValue("@Producto", CProducto.SelectedItem.Value.ToString)
+            Comando.CommandTimeout = Variables.TimeOutCommand
+            Comando.CommandText = Sql
+            rstInfo = Comando.ExecuteReader()
             ' These defaults stay when the procedure returns no row for a type. A later row of the
             ' same type replaces the label, while Total adds every row.
             LVentasJarreo.Text = "$0.00"

@@ -384,24 +384,24 @@ Partial Class facturacion_factura_mensual_factura_mensual_nofacturado
 			Conexion2 = Nothing
 		End Try
 
-		Dim IDArchivoFactura As String = ""
+		Dim ArchivoFac As String = ""
 		NombreArchivoFacturaElectronica = ""
 
 		CarpetaEnFE_PDF = String.Format("{0}{1}", CDate(CFechaEmision.Value).Year.ToString(), CDate(CFechaEmision.Value).Month.ToString().PadLeft(2, "0"c))
 
 		Dim TipoFacturaElectronica As Integer = controlFacturacionElectronica.DameValor()
-		Dim GenerarFE_Si_No As Boolean
+		Dim EnviarCorreo As Boolean
 
 		If TipoFacturaElectronica = 2 Then
-			GenerarFE_Si_No = True
+			EnviarCorreo = True
 		Else
-			GenerarFE_Si_No = False
+			EnviarCorreo = False
 		End If
 
 		Resultado = privivan.Facturas.ImprimirFactura(StrConn,
 														CInt(CNumFactura.Text),
 														CInt(CNumSerie.Text),
-														CDbl(CIVA.Text), CFechaEmision.Value, True, Application("BD_FEC"), GenerarFE_Si_No, False)
+														CDbl(CIVA.Text), CFechaEmision.Value, True, Application("BD_FEC"), EnviarCorreo, False)
 
 		Try
 			Select Case Resultado
@@ -413,7 +413,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_nofacturado
 					Response.Redirect(Application("PaginaError") & "?back=-1&err=911&ref=en el select case&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, SQL))
 
 				Case Else
-					IDArchivoFactura = Server.MapPath(Application("FolderFacturas") + "F" + Trim(CDescripcionSerie.Text) & ".txt")
+					ArchivoFac = Server.MapPath(Application("FolderFacturas") + "F" + Trim(CDescripcionSerie.Text) & ".txt")
 
 					If Left(Resultado, 2) = "00" Then
 						NombreArchivoFacturaElectronica = Right(Resultado, Resultado.Length - 2)
@@ -422,7 +422,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_nofacturado
 					If Left(Resultado, 2) = "01" Or Left(Resultado, 7) = "MENSAJE" Then
 						NombreArchivoFacturaElectronica = "MENSAJE " & Right(Resultado, Resultado.Length - 2)
 					End If
-					privivan.Facturas.GenerarArchivoFactura(IDArchivoFactura, Trim(CDescripcionSerie.Text), Resultado, Request.ServerVariables("REMOTE_ADDR"))
+					privivan.Facturas.GenerarArchivoFactura(ArchivoFac, Trim(CDescripcionSerie.Text), Resultado, Request.ServerVariables("REMOTE_ADDR"))
 			End Select
 		Catch
 			Response.Redirect(Application("PaginaError") & "?back=-1&err=911&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, SQL))

@@ -48,9 +48,9 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
         Dim da As SqlClient.SqlDataAdapter
         Dim dr As SqlClient.SqlDataReader = Nothing
         Dim StrSQL As String = ""
-        Dim MsoConexion As String = Application.Item("Conexion")
+        Dim CadenaConexion As String = Application.Item("Conexion")
         Try
-            MiConexion = New SqlClient.SqlConnection(MsoConexion)
+            MiConexion = New SqlClient.SqlConnection(CadenaConexion)
             MiConexion.Open()
             MiComando.Connection = MiConexion
         Catch
@@ -282,12 +282,12 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
         Dim DataReader As SqlClient.SqlDataReader = Nothing
         Dim MiComando As New SqlClient.SqlCommand
         Dim StrSQL As String = ""
-        Dim ConexionBroadAnalysis As String = Application.Item("Conexion")
+        Dim CadenaConexion As String = Application.Item("Conexion")
 
-        Dim FechaFactura As String
-        Dim CalendarColdFusion As String
+        Dim DescripcionFactura As String
+        Dim CarpetaEnFE_PDF As String
 
-        FechaFactura = "Periodo " + lblFechaInicial.Text + " - " + lblFechaFinal.Text + ". "
+        DescripcionFactura = "Periodo " + lblFechaInicial.Text + " - " + lblFechaFinal.Text + ". "
 
         Try
             'Si el renglon de productos ya cuenta con una cantidad mayor a cero el producto se agrega automaticamente al precionar realizar factura
@@ -298,7 +298,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
         End Try
 
         Try
-            MiConexion = New SqlClient.SqlConnection(ConexionBroadAnalysis)
+            MiConexion = New SqlClient.SqlConnection(CadenaConexion)
             MiConexion.Open()
             MiTransaccion = MiConexion.BeginTransaction
             MiComando.Connection = MiConexion
@@ -348,9 +348,9 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
 
             If ChkComentarios.Checked = False Then
                 If DatosFactura.Items(X).Cells(6).Text = "1" Then
-                    FechaFactura = FechaFactura + FormatNumber(Cantidad).ToString & " Litros de " & Trim(DescripcionProducto) & " (" & FormatNumber(PrecioArticulo, 2) & ") "
+                    DescripcionFactura = DescripcionFactura + FormatNumber(Cantidad).ToString & " Litros de " & Trim(DescripcionProducto) & " (" & FormatNumber(PrecioArticulo, 2) & ") "
                 Else
-                    FechaFactura = FechaFactura + FormatNumber(Cantidad).ToString & " " & Trim(DescripcionProducto) & " (" & FormatNumber(PrecioArticulo, 2) & ") "
+                    DescripcionFactura = DescripcionFactura + FormatNumber(Cantidad).ToString & " " & Trim(DescripcionProducto) & " (" & FormatNumber(PrecioArticulo, 2) & ") "
                 End If
                 Try
                     '*********************** inserta Articulos factura ********************
@@ -412,7 +412,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
         Next
 
         If ChkComentarios.Checked = True Then
-            FechaFactura = CInfoAdicional.Text
+            DescripcionFactura = CInfoAdicional.Text
             CInfoAdicional.Text = ""
             Try
                 StrSQL = "Insert Into TArticulosFactura (NumFactura, NumSerie, Descripcion, Monto, TotalIVA) Values (" & _
@@ -420,7 +420,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
                 MiComando.Parameters.Clear()
                 MiComando.Parameters.AddWithValue("@NumFactura", CNumFactura.Text)
                 MiComando.Parameters.AddWithValue("@NumSerie", CNumSerie.Text)
-                MiComando.Parameters.AddWithValue("@Descripcion", FechaFactura)
+                MiComando.Parameters.AddWithValue("@Descripcion", DescripcionFactura)
                 MiComando.Parameters.AddWithValue("@Monto", CTotal.Text)
                 MiComando.Parameters.AddWithValue("@TotalIVA", (CDbl(CTotal.Text) / (1 + (CDbl(CIVA.Text) / 100))) * (CDbl(CIVA.Text) / 100))
                 MiComando.CommandTimeout = Variables.TimeOutCommand
@@ -444,7 +444,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
             MiComando.Parameters.AddWithValue("@NumSerie", CNumSerie.Text)
             MiComando.Parameters.AddWithValue("@NumFactura", CNumFactura.Text)
             MiComando.Parameters.AddWithValue("@Total", CTotal.Text)
-            MiComando.Parameters.AddWithValue("@Descripcion", Left(FechaFactura, 255))
+            MiComando.Parameters.AddWithValue("@Descripcion", Left(DescripcionFactura, 255))
             MiComando.Parameters.AddWithValue("@TipoPago", CTipoPago.SelectedItem.Value)
             MiComando.Parameters.AddWithValue("@InfoAdicional", Left(CInfoAdicional.Text, 255))
             MiComando.CommandTimeout = Variables.TimeOutCommand
@@ -478,8 +478,8 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
             MiTransaccion.Rollback()
             Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=502&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, StrSQL))
         End Try
-        Dim MsjErrorSTR As String = ""
-        CalendarColdFusion = String.Format("{0}{1}", CDate(CFechaEmision.Value).Year.ToString, CDate(CFechaEmision.Value).Month.ToString.PadLeft(2, "0"c))
+        Dim NombreArchivoFacturaElectronica As String = ""
+        CarpetaEnFE_PDF = String.Format("{0}{1}", CDate(CFechaEmision.Value).Year.ToString, CDate(CFechaEmision.Value).Month.ToString.PadLeft(2, "0"c))
 
 
         'IMPRIME FACTURA
@@ -487,7 +487,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
         Dim RutaArchivoFacturaMasiva As String
         Dim ValorRetorno As String
         RutaArchivoFacturaMasiva = ""
-        ValorRetorno = privivan.Facturas.ImprimirFactura(ConexionBroadAnalysis,
+        ValorRetorno = privivan.Facturas.ImprimirFactura(CadenaConexion,
                                                          CNumFactura.Text, CNumSerie.Text, CType(CIVA.Text, Double), CFechaEmision.Value, True, Application.Item("BD_FEC"), False, False)
 
         '************* Revisamos si el Timbrado fue exitoso Factura Electronica ******************
@@ -501,10 +501,10 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
                     'Preguntamos si fue exitoso o no el timbrado
                     RutaArchivoFacturaMasiva = Server.MapPath(Application.Item("FolderFacturas") + "F" + Trim(CDescripcionSerie.Text) & ".txt")
                     If Left(ValorRetorno, 2) = "00" Then 'Si el timbrado fue Correcto
-                        MsjErrorSTR = Right(ValorRetorno, ValorRetorno.Length - 2) 'Guardamos el Log Timbrado Exitoso
+                        NombreArchivoFacturaElectronica = Right(ValorRetorno, ValorRetorno.Length - 2) 'Guardamos el Log Timbrado Exitoso
                     End If
                     If Left(ValorRetorno, 2) = "01" Or Left(ValorRetorno, 7) = "MENSAJE" Then 'Sirve Para Mostrar mensajes de alerta
-                        MsjErrorSTR = "MENSAJE " & Right(ValorRetorno, ValorRetorno.Length - 2) 'Guardamos el mensaje de Alerta
+                        NombreArchivoFacturaElectronica = "MENSAJE " & Right(ValorRetorno, ValorRetorno.Length - 2) 'Guardamos el mensaje de Alerta
                     End If
                     privivan.Facturas.GenerarArchivoFactura(RutaArchivoFacturaMasiva, Trim(CDescripcionSerie.Text), ValorRetorno, Request.ServerVariables("REMOTE_ADDR"))
             End Select
@@ -513,8 +513,8 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
         End Try
         MiConexion.Close()
         MiConexion = Nothing
-        Response.Redirect("/privivan/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=" & CalendarColdFusion & _
-                          "&NombreArchivoFacturaElectronica=" & privivan.Codificar.QuitarCambioDeLinea(MsjErrorSTR, "") & _
+        Response.Redirect("/privivan/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=" & CarpetaEnFE_PDF & _
+                          "&NombreArchivoFacturaElectronica=" & privivan.Codificar.QuitarCambioDeLinea(NombreArchivoFacturaElectronica, "") & _
                           "&opcion=4" & _
                           "&idenvalidar=" & idenvalidar.Value & _
                           "&adaptador=" & adaptador.Value)
@@ -679,7 +679,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
     Protected Sub AgregarProducto()
         Dim MiComando As New SqlClient.SqlCommand
         Dim MiConexion As SqlClient.SqlConnection = Nothing
-        Dim MsoConexion As String = Application.Item("Conexion")
+        Dim CadenaConexion As String = Application.Item("Conexion")
 
         Dim Precios As Array
         Dim Precio As Integer
@@ -691,7 +691,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
         Precio = Precios(0)
 
         Try
-            MiConexion = New SqlClient.SqlConnection(MsoConexion)
+            MiConexion = New SqlClient.SqlConnection(CadenaConexion)
             MiConexion.Open()
             MiComando.Connection = MiConexion
         Catch

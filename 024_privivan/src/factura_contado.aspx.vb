@@ -401,7 +401,7 @@ L0:     ConexionTran.Close()
         Dim MontoFactura As Double 'Monto a facturar
         Dim ArticulosFactura As String = "" 'Concatenación de articulos que intervienen en la factura
         'Inicialización de Variables
-        Dim RealizarFacturaElectronica As Boolean = False
+        Dim EnviarCorreo As Boolean = False
         DataReader = Nothing
         ComandoInsert = New SqlCommand
         ComandoUpdate = New SqlCommand
@@ -570,24 +570,24 @@ L0:     ConexionTran.Close()
         End Try
 
         'Realización de la Facturación Electrónica
-        Dim RutaCarpetaArchivo As String = ""
+        Dim ArchivoFac As String = ""
         Dim NombreArchivoFacturaElectronica As String = ""
         Dim CarpetaDeFacturacionElectronica As String
         Dim Resultado As String
 
         'Prepara la carpeta de la Facturación Electrónica
         CarpetaDeFacturacionElectronica = String.Format("{0}{1}", CDate(Me.CFechaEmision.Value).Year.ToString, CDate(Me.CFechaEmision.Value).Month.ToString.PadLeft(2, "0"))
-        Dim RealizarFacturaPAC As Integer = Me.controlFacturacionElectronica.DameValor
+        Dim tipoImpresoraDestinoFacturas As Integer = Me.controlFacturacionElectronica.DameValor
 
         'Dependiendo del valor de facturación electrónica se realiza la facturación.
-        If RealizarFacturaPAC = 2 Then
-            RealizarFacturaElectronica = True
+        If tipoImpresoraDestinoFacturas = 2 Then
+            EnviarCorreo = True
         Else
-            RealizarFacturaElectronica = False
+            EnviarCorreo = False
         End If
 
         'Realiza la Facturación'
-        Resultado = Facturas.ImprimirFactura(strConn, Me.CNumFactura.Text, Me.CNumSerie.Text, Me.CIVA.Text, Me.CFechaEmision.Value, True, Application("BD_FEC"), RealizarFacturaElectronica, False)
+        Resultado = Facturas.ImprimirFactura(strConn, Me.CNumFactura.Text, Me.CNumSerie.Text, Me.CIVA.Text, Me.CFechaEmision.Value, True, Application("BD_FEC"), EnviarCorreo, False)
         Try
             Select Case Resultado
                 Case "0"
@@ -596,7 +596,7 @@ L0:     ConexionTran.Close()
                     Response.Redirect(Application("PaginaError") + "?back=-1&err=911&ref=en el select case&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Comando))
                 Case Else
                     'DATOS PARA EL TICKET DE FACTURA PARA LA FACTURA ELECTRÓNICA
-                    RutaCarpetaArchivo = Server.MapPath(Application("FolderFacturas") + "F" + Trim(Me.CDescripcionSerie.Text) & ".txt")
+                    ArchivoFac = Server.MapPath(Application("FolderFacturas") + "F" + Trim(Me.CDescripcionSerie.Text) & ".txt")
 
                     'Para arreglar la carpeta de la facturación electrónica si contiene los datos de facturación electrónica
                     If Left(Resultado, (2)) = "00" Then
@@ -609,7 +609,7 @@ L0:     ConexionTran.Close()
 
                     ' Writes the result to F followed by the series description and ".txt", inside
                     ' FolderFacturas.
-                    Facturas.GenerarArchivoFactura(RutaCarpetaArchivo, Trim(Me.CDescripcionSerie.Text), Resultado, Request.ServerVariables("REMOTE_ADDR"))
+                    Facturas.GenerarArchivoFactura(ArchivoFac, Trim(Me.CDescripcionSerie.Text), Resultado, Request.ServerVariables("REMOTE_ADDR"))
 
             End Select
         Catch
@@ -617,7 +617,7 @@ L0:     ConexionTran.Close()
         End Try
         ' A DameValor of 3 sends no file name to the list page. A value of 2 requests the
         ' electronic invoice in ImprimirFactura.
-        If RealizarFacturaPAC = 3 Then
+        If tipoImpresoraDestinoFacturas = 3 Then
             NombreArchivoFacturaElectronica = ""
         End If
         ' The list page receives the folder and file name so it can locate the printed files.

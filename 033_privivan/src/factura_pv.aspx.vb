@@ -990,9 +990,9 @@ Public Class factura_pv
             Dim Sql As String = ""
 
             Dim CadenaConexion As String = CType(Application("Conexion"), String)
-            Dim NumSer As String
+            Dim Concepto As String
 
-            NumSer = ""
+            Concepto = ""
 
             EscribirENBitacora("REALIZANDO FACTURA..." & LUsuario.Text)
 
@@ -1063,29 +1063,29 @@ Public Class factura_pv
             Dim TipoPago As String = "3"
 
             Dim i As Integer
-            Dim Producto As String
+            Dim Cantidad As String
             Dim Descripcion As String
-            Dim Volumen As String
+            Dim Precio As String
             Dim Monto As String
             Dim IEPS As Double
             Dim TotalIEPS As Double
             Dim TotalIVA As Double
 
             For i = 0 To DatosFactura.Items.Count - 1
-                Producto = Math.Round(CDbl(DatosFactura.Items(i).Cells(1).Text), 2)
+                Cantidad = Math.Round(CDbl(DatosFactura.Items(i).Cells(1).Text), 2)
                 Descripcion = DatosFactura.Items(i).Cells(2).Text
-                Volumen = Math.Round(CDbl(DatosFactura.Items(i).Cells(3).Text), 2)
+                Precio = Math.Round(CDbl(DatosFactura.Items(i).Cells(3).Text), 2)
                 Monto = Math.Round(CDbl(DatosFactura.Items(i).Cells(4).Text), 2)
                 IEPS = DatosFactura.Items(i).Cells(9).Text
                 TotalIEPS = CDbl(DatosFactura.Items(i).Cells(10).Text)
                 TotalIVA = CDbl(DatosFactura.Items(i).Cells(11).Text)
                 If DatosFactura.Items(i).Cells(7).Text <> "0" Then
-                    NumSer = NumSer & FormatNumber(Producto, , , , ).ToString & " Litros de " & Trim(Descripcion) & " (" & Volumen & ") "
+                    Concepto = Concepto & FormatNumber(Cantidad, , , , ).ToString & " Litros de " & Trim(Descripcion) & " (" & Precio & ") "
                 Else
-                    NumSer = NumSer & FormatNumber(Producto, , , , ).ToString & " " & Trim(Descripcion) & " (" & Volumen & ") "
+                    Concepto = Concepto & FormatNumber(Cantidad, , , , ).ToString & " " & Trim(Descripcion) & " (" & Precio & ") "
                 End If
                 Try
-                    Sql = "Insert Into TArticulosFactura (NumFactura, NumSerie, Volumen, Descripcion, Precio, Monto, IEPS, TotalIEPS, TotalIVA) Values (@NumFactura, @NumSerie," & Producto & ",@Descripcion," & Volumen & "," & Monto & ", " & IEPS.ToString & ", " & TotalIEPS.ToString & ", " & TotalIVA.ToString & ")"
+                    Sql = "Insert Into TArticulosFactura (NumFactura, NumSerie, Volumen, Descripcion, Precio, Monto, IEPS, TotalIEPS, TotalIVA) Values (@NumFactura, @NumSerie," & Cantidad & ",@Descripcion," & Precio & "," & Monto & ", " & IEPS.ToString & ", " & TotalIEPS.ToString & ", " & TotalIVA.ToString & ")"
                     Comm.CommandTimeout = TimeOutCommand
                     Comm.CommandText = Sql
                     Comm.Parameters.Clear()
@@ -1100,16 +1100,16 @@ Public Class factura_pv
             Next
 
             For i = 0 To DatosFacturaAUX.Items.Count - 1
-                Producto = Math.Round(CDbl(DatosFacturaAUX.Items(i).Cells(1).Text), 2)
+                Cantidad = Math.Round(CDbl(DatosFacturaAUX.Items(i).Cells(1).Text), 2)
                 Descripcion = DatosFacturaAUX.Items(i).Cells(2).Text
-                Volumen = Math.Round(CDbl(DatosFacturaAUX.Items(i).Cells(3).Text), 2)
+                Precio = Math.Round(CDbl(DatosFacturaAUX.Items(i).Cells(3).Text), 2)
                 Monto = Math.Round(CDbl(DatosFacturaAUX.Items(i).Cells(4).Text), 2)
                 IEPS = DatosFacturaAUX.Items(i).Cells(9).Text
                 TotalIEPS = CDbl(DatosFacturaAUX.Items(i).Cells(10).Text)
                 TotalIVA = CDbl(DatosFacturaAUX.Items(i).Cells(11).Text)
                 If Left(DatosFacturaAUX.Items(i).Cells(7).Text, 1) = "0" Then
                     Try
-                        Sql = "Insert Into TMovs (NumEs, NumDespachador, NumEmpresa, NumConductor, NumVehiculo, NumUsuario, NumDepto, TipoMov, Descripcion, SaldoAnt, Saldo, Monto, SecDespacho, Producto, Volumen, Precio, NumFactura, NumSerie, Totalizador) Values (@NumEs, 0, @NumEmpresa, 0, 0, @NumUsuario, 0, 2, 'Venta Mostrador PV', " & Saldo.ToString & ", " & Saldo.ToString & ", " & Monto & ", 0, @Producto, " & Producto & ", " & Volumen & ", @NumFactura, @NumSerie, 0)"
+                        Sql = "Insert Into TMovs (NumEs, NumDespachador, NumEmpresa, NumConductor, NumVehiculo, NumUsuario, NumDepto, TipoMov, Descripcion, SaldoAnt, Saldo, Monto, SecDespacho, Producto, Volumen, Precio, NumFactura, NumSerie, Totalizador) Values (@NumEs, 0, @NumEmpresa, 0, 0, @NumUsuario, 0, 2, 'Venta Mostrador PV', " & Saldo.ToString & ", " & Saldo.ToString & ", " & Monto & ", 0, @Producto, " & Cantidad & ", " & Precio & ", @NumFactura, @NumSerie, 0)"
                         Comm.CommandTimeout = TimeOutCommand
                         Comm.CommandText = Sql
                         Comm.Parameters.Clear()
@@ -1160,7 +1160,7 @@ Public Class factura_pv
                 Comm.Parameters.AddWithValue("@NumSerie", CNumSerie.Text)
                 Comm.Parameters.AddWithValue("@NumFactura", CNumFactura.Text)
                 Comm.Parameters.AddWithValue("@Total", CTotal.Text)
-                Comm.Parameters.AddWithValue("@Descripcion", Left(NumSer, 255))
+                Comm.Parameters.AddWithValue("@Descripcion", Left(Concepto, 255))
                 Comm.Parameters.AddWithValue("@TipoPago", CTipoPago.SelectedItem.Value.ToString)
                 Comm.Parameters.AddWithValue("@NumCtaPago", txtNumCtaPago.Text.Trim)
                 Comm.ExecuteNonQuery()
@@ -1193,10 +1193,10 @@ Public Class factura_pv
                 chequeado = False
             End If
             Dim nombrearchivoFE As String = ""
-            Dim pyCadena As String
-            pyCadena = ImprimirFactura(CadenaConexion, CInt(CNumFactura.Text), CInt(CNumSerie.Text), CDbl(CIVA.Text), CDate(LFechaEmision.Text), True, Application("BD_FEC"), chequeado, False)
+            Dim ResultadoImpresion As String
+            ResultadoImpresion = ImprimirFactura(CadenaConexion, CInt(CNumFactura.Text), CInt(CNumSerie.Text), CDbl(CIVA.Text), CDate(LFechaEmision.Text), True, Application("BD_FEC"), chequeado, False)
             Try
-                Select Case pyCadena
+                Select Case ResultadoImpresion
                     Case "0" 'No se conecto con la BD
                         Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
                     Case "1" 'No se genero la factura
@@ -1204,13 +1204,13 @@ Public Class factura_pv
                     Case Else 'No hubieron problemas
                         nombrearchivoFE = Server.MapPath(Application.Item("FolderFacturas") + "F" + Trim(CDescripcionSerie.Text) & ".txt")
 
-                        If Left(pyCadena, 2) = "00" Then
-                            arch = Right(pyCadena, pyCadena.Length - 2)
+                        If Left(ResultadoImpresion, 2) = "00" Then
+                            arch = Right(ResultadoImpresion, ResultadoImpresion.Length - 2)
                         End If
-                        If Left(pyCadena, 2) = "01" Or Left(pyCadena, 7) = "MENSAJE" Then
-                            arch = "MENSAJE " + Right(pyCadena, pyCadena.Length - 2)
+                        If Left(ResultadoImpresion, 2) = "01" Or Left(ResultadoImpresion, 7) = "MENSAJE" Then
+                            arch = "MENSAJE " + Right(ResultadoImpresion, ResultadoImpresion.Length - 2)
                         End If
-                        GenerarArchivoFactura(nombrearchivoFE, Trim(CDescripcionSerie.Text), pyCadena, Request.ServerVariables("REMOTE_ADDR"))
+                        GenerarArchivoFactura(nombrearchivoFE, Trim(CDescripcionSerie.Text), ResultadoImpresion, Request.ServerVariables("REMOTE_ADDR"))
                 End Select
             Catch
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))

@@ -263,8 +263,8 @@ Public Class factura_automatica
 
     Private Sub BtnRealizarFacturas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnRealizarFacturas.Click
         Dim iFactura, MesFacturado, Script As String
-        Dim NumEmpresa As Integer
-        Dim Resultado, Aux, AuxIva As String
+        Dim TipoPago As Integer
+        Dim Resultado, Aux, NumCtaPago As String
 
 
         Resultado = ""
@@ -274,15 +274,15 @@ Public Class factura_automatica
 
         For i As Integer = 0 To DatosFacturas.Items.Count - 1
             If CType(DatosFacturas.Items.Item(i).FindControl("ChkFacturar"), CheckBox).Checked = True Then
-                NumEmpresa = DatosFacturas.Items.Item(i).Cells(5).Text
+                TipoPago = DatosFacturas.Items.Item(i).Cells(5).Text
 
-                AuxIva = DatosFacturas.Items.Item(i).Cells(6).Text.Trim
-                If AuxIva = "&nbsp;" Then AuxIva = ""
+                NumCtaPago = DatosFacturas.Items.Item(i).Cells(6).Text.Trim
+                If NumCtaPago = "&nbsp;" Then NumCtaPago = ""
 
                 iFactura = Facturar(DatosFacturas.Items.Item(i).Cells(0).Text, _
                                     DatosFacturas.Items.Item(i).Cells(1).Text, _
-                                    NumEmpresa, _
-                                    AuxIva)
+                                    TipoPago, _
+                                    NumCtaPago)
                 If Left(iFactura, 2) = "00" Then
                     Dim separador As Array
 
@@ -329,8 +329,8 @@ Public Class factura_automatica
 
     End Sub
 
-    Protected Function Facturar(ByVal NumEmpresa As Integer, ByVal RazonSocia As String, ByVal TipoPago As Integer, ByVal NumCtaPago As String) As String
-        Dim Volumen, MaxFecha, Titulo As String, Factura, TipoMov As String
+    Protected Function Facturar(ByVal NumEmpresa As Integer, ByVal RazonSocial As String, ByVal TipoPago As Integer, ByVal NumCtaPago As String) As String
+        Dim TextoCargos, MaxFecha, Titulo As String, TipoMov As String
         Dim Data As SqlDataReader = Nothing
         Dim Comm As New SqlCommand
         Dim Str_BD As String
@@ -348,7 +348,7 @@ Public Class factura_automatica
         strSql = ""
         Str_BD = Application("Conexion")
         Titulo = CStr(True)
-        Volumen = ""
+        TextoCargos = ""
         TipoMov = ""
         MaxFecha = ""
         s = 0
@@ -438,7 +438,7 @@ Public Class factura_automatica
                             "(NumFactura, NumSerie, Descripcion, Monto, TotalIVA) Values " + _
                             "(" + CNumFactura.Text + ", " + CNumSerie.Text + "," + _
                              "'Cargos'," + aux.ToString + ", " + (aux / (1 + CDbl(CIVA.Text) / 100) * (CIVA.Text / 100)).ToString() + ")"
-                    Volumen = "Cargos " & FormatCurrency(aux) & " "
+                    TextoCargos = "Cargos " & FormatCurrency(aux) & " "
 
                     Comm.CommandTimeout = Variables.TimeOutCommand
                     Comm.CommandText = strSql
@@ -532,7 +532,7 @@ Public Class factura_automatica
         Next
 
 
-        Titulo = Titulo + " " + Volumen
+        Titulo = Titulo + " " + TextoCargos
         '**************************************************************************
 
         Try
@@ -553,15 +553,15 @@ Public Class factura_automatica
         ' Se hacen llamadas a los procedimientos que hacen de la factura con cargos a las empresas
 
         Dim nuevo As Boolean
-        Dim idFactura As Integer
+        Dim tipoImpresoraDestinoFacturas As Integer
 
         FE = False
 
         nuevo = False
 
-        idFactura = controlFacturacionElectronica.DameValor()
+        tipoImpresoraDestinoFacturas = controlFacturacionElectronica.DameValor()
 
-        If idFactura = 2 Then
+        If tipoImpresoraDestinoFacturas = 2 Then
             nuevo = True
         Else
             nuevo = False
@@ -649,9 +649,7 @@ Public Class factura_automatica
             Response.Redirect(Application("PaginaError") + "?back=-1&err=911" & "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSql))
         End Try
 
-        Factura = urlPDF
-
-        Return Factura
+        Return urlPDF
     End Function
 
     Public Function CreateDataSource() As ICollection

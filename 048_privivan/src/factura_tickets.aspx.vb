@@ -454,19 +454,19 @@ Public Partial Class factura_tickets
         Dim Con As String
         Dim ADR As SqlClient.SqlDataReader
         Dim Comentario As String = ""
-        Dim TipoPago As Integer
+        Dim tipoImpresoraDestinoFacturas As Integer
         Dim CarpetaEnFE_PDF As String
         Dim NombreArchivoFacturElectronica As String
         Dim Trans As SqlClient.SqlTransaction = Nothing
         Dim ImporteFacturado As Double
         Dim I As Integer
-        Dim NumEmpresa As String
-        Dim Fecha As String
-        Dim NumMov As String
-        Dim FechaModif As String
-        Dim RFC As Double
-        Dim Modif As Double
-        Dim Referencia As Double
+        Dim Volumen As String
+        Dim Descripcion As String
+        Dim Precio As String
+        Dim Monto As String
+        Dim IEPS As Double
+        Dim TotalIEPS As Double
+        Dim TotalIVA As Double
 
         ADR = Nothing
 
@@ -519,26 +519,26 @@ Public Partial Class factura_tickets
         BuscarTickets(Session("TicketsIn"))
         'Agrega los articulos de la factura
         For I = 0 To DatosFacturaAux.Items.Count - 1
-            NumEmpresa = DatosFacturaAux.Items(I).Cells(0).Text
-            Fecha = DatosFacturaAux.Items(I).Cells(1).Text
-            NumMov = DatosFacturaAux.Items(I).Cells(2).Text
-            FechaModif = DatosFacturaAux.Items(I).Cells(3).Text
-            RFC = CDbl(DatosFacturaAux.Items(I).Cells(6).Text)
-            Modif = CDbl(DatosFacturaAux.Items(I).Cells(7).Text)
-            Referencia = CDbl(DatosFacturaAux.Items(I).Cells(8).Text)
+            Volumen = DatosFacturaAux.Items(I).Cells(0).Text
+            Descripcion = DatosFacturaAux.Items(I).Cells(1).Text
+            Precio = DatosFacturaAux.Items(I).Cells(2).Text
+            Monto = DatosFacturaAux.Items(I).Cells(3).Text
+            IEPS = CDbl(DatosFacturaAux.Items(I).Cells(6).Text)
+            TotalIEPS = CDbl(DatosFacturaAux.Items(I).Cells(7).Text)
+            TotalIVA = CDbl(DatosFacturaAux.Items(I).Cells(8).Text)
 
             ImporteFacturado = ImporteFacturado + DatosFacturaAux.Items(I).Cells(3).Text   'Va a la columna de Monto
 
             If Not ChkComentarios.Checked Then           'Comentarios es el Concepto de la Factura
                 Sql = "Insert Into TArticulosFactura " &
                       "(NumFactura, NumSerie, Volumen, Descripcion, Precio, Monto, IEPS, TotalIEPS, TotalIVA) " &
-                      "Values (" & CNumFactura.Text & ", " & CNumSerie.Text & "," & NumEmpresa.ToString & ",'" &
-                      Fecha & "'," & NumMov.ToString & "," & FechaModif.ToString & ", " & RFC.ToString & ", " & Modif.ToString & ", " & Referencia.ToString & ")"
+                      "Values (" & CNumFactura.Text & ", " & CNumSerie.Text & "," & Volumen.ToString & ",'" &
+                      Descripcion & "'," & Precio.ToString & "," & Monto.ToString & ", " & IEPS.ToString & ", " & TotalIEPS.ToString & ", " & TotalIVA.ToString & ")"
 
-                If Fecha.ToUpper.IndexOf("MAGNA") >= 0 Or Fecha.ToUpper.IndexOf("PREMIUM") >= 0 Or Fecha.ToUpper.IndexOf("DIESEL") >= 0 Then
-                    Comentario = Comentario & FormatNumber(NumEmpresa).ToString & " Litros de " & Trim(Fecha) & " (" & FormatCurrency(NumMov) & ") "
+                If Descripcion.ToUpper.IndexOf("MAGNA") >= 0 Or Descripcion.ToUpper.IndexOf("PREMIUM") >= 0 Or Descripcion.ToUpper.IndexOf("DIESEL") >= 0 Then
+                    Comentario = Comentario & FormatNumber(Volumen).ToString & " Litros de " & Trim(Descripcion) & " (" & FormatCurrency(Precio) & ") "
                 Else
-                    Comentario = Comentario & FormatNumber(NumEmpresa).ToString & " " & Trim(Fecha) & " (" & FormatCurrency(NumMov) & ") "
+                    Comentario = Comentario & FormatNumber(Volumen).ToString & " " & Trim(Descripcion) & " (" & FormatCurrency(Precio) & ") "
 
                 End If
                 Try
@@ -558,11 +558,11 @@ Public Partial Class factura_tickets
         If ChkComentarios.Checked Then
             Comentario = CInfoAdicional.Text
             CInfoAdicional.Text = ""
-            Referencia = ImporteFacturado / (1 + CIVA.Text / 100) * (CIVA.Text / 100)
+            TotalIVA = ImporteFacturado / (1 + CIVA.Text / 100) * (CIVA.Text / 100)
             Try
                 Sql = "Insert Into TArticulosFactura " &
                       "(NumFactura, NumSerie, Descripcion, Monto, TotalIVA) " &
-                      "Values (" & CNumFactura.Text & ", " & CNumSerie.Text & ",@Descripcion," & ImporteFacturado.ToString & ", " & Referencia.ToString & ")"
+                      "Values (" & CNumFactura.Text & ", " & CNumSerie.Text & ",@Descripcion," & ImporteFacturado.ToString & ", " & TotalIVA.ToString & ")"
 
                 Cmd.CommandTimeout = Variables.TimeOutCommand
                 Cmd.CommandText = Sql
@@ -627,8 +627,8 @@ Public Partial Class factura_tickets
         Dim FacturaElectronica As Boolean
 
         CarpetaEnFE_PDF = String.Format("{0}{1}", CDate(CFechaEmision.Value).Year.ToString, CDate(CFechaEmision.Value).Month.ToString.PadLeft(2, "0"c))
-        TipoPago = controlFacturacionElectronica.DameValor
-        If TipoPago = 2 Then
+        tipoImpresoraDestinoFacturas = controlFacturacionElectronica.DameValor
+        If tipoImpresoraDestinoFacturas = 2 Then
             FacturaElectronica = True
         Else
             FacturaElectronica = False
@@ -664,7 +664,7 @@ Public Partial Class factura_tickets
         Conn.Close()
         Conn = Nothing
 
-        If TipoPago = 3 Then NombreArchivoFacturElectronica = ""       'aqui mandar vacio el nombre del archivo pdf, por que en cancel se hace tipo 3 cuando se comprar el archivo PDF, en las otras 3 se manda a pantalla
+        If tipoImpresoraDestinoFacturas = 3 Then NombreArchivoFacturElectronica = ""       'aqui mandar vacio el nombre del archivo pdf, por que en cancel se hace tipo 3 cuando se comprar el archivo PDF, en las otras 3 se manda a pantalla
 
         If CNumMov.Text <> "" Then
             Response.Redirect("/privivan/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=" & CarpetaEnFE_PDF & "&NombreArchivoFacturaElectronica=" & NombreArchivoFacturElectronica & "&opcion=5")

@@ -273,9 +273,9 @@ Public Class reimpresion_facturas
         Dim MontoPagado As Double
         Dim Dr As SqlClient.SqlDataReader = Nothing
         Dim Factura As String
-        Dim String1 As String
+        Dim NombreSerieArchivo As String
         Dim MensajeStr As String
-        Dim DirectorioStr As String
+        Dim ArchivoFac As String
         Dim ConexionStr As String
         Dim ArreglaFacturas As New ArrayList
 
@@ -548,9 +548,9 @@ Public Class reimpresion_facturas
         If ChkFacturasKiosco.Checked = True Then
             ' With ChkFacturasKiosco checked, the series description is doubled for the print file
             ' name: "XY" gives file FXYXY.txt under FolderFacturas.
-            String1 = Trim(CDescripcionSerie.Text) & Trim(CDescripcionSerie.Text)
+            NombreSerieArchivo = Trim(CDescripcionSerie.Text) & Trim(CDescripcionSerie.Text)
         Else
-            String1 = Trim(CDescripcionSerie.Text)
+            NombreSerieArchivo = Trim(CDescripcionSerie.Text)
         End If
 
         Try
@@ -562,8 +562,8 @@ Public Class reimpresion_facturas
                 Case "1"
                     Response.Redirect(Application("PaginaError") + "?back=-1&err=911&ref=en el select case&error=" + Codificar.QuitarCambioDeLinea(Err.Description, SQL))
                 Case Else
-                    DirectorioStr = Server.MapPath(Application("FolderFacturas") + "F" + Trim(String1) & ".txt")
-                    Facturas.GenerarArchivoFactura(DirectorioStr, Trim(String1), Cadena, Request.ServerVariables("REMOTE_ADDR"))
+                    ArchivoFac = Server.MapPath(Application("FolderFacturas") + "F" + Trim(NombreSerieArchivo) & ".txt")
+                    Facturas.GenerarArchivoFactura(ArchivoFac, Trim(NombreSerieArchivo), Cadena, Request.ServerVariables("REMOTE_ADDR"))
             End Select
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=911&error=" + Codificar.QuitarCambioDeLinea(Err.Description, SQL))
@@ -582,10 +582,10 @@ Public Class reimpresion_facturas
         Dim Cmd As New SqlClient.SqlCommand
         Dim i As Integer
         Dim Dr As SqlClient.SqlDataReader = Nothing
-        Dim String1 As String
+        Dim NombreSerieArchivo As String
         Dim MensajeStr As String
         Dim MensajeProgress As String
-        Dim DirectorioStr As String
+        Dim ArchivoFac As String
         Dim SQL As String = ""
         Dim ConexionStr As String = Application("Conexion")
         Dim Factura As String
@@ -621,7 +621,7 @@ Public Class reimpresion_facturas
                 Catch
                     Response.Redirect(Application("PaginaError") + "?back=-1&err=45&error=" + Codificar.QuitarCambioDeLinea(Err.Description, SQL))
                 End Try
-                Factura = Facturas.ImprimirFactura(ConexionStr, DatosFacturas.Items(i).Cells(0).Text, CNumSerie.Text, CDbl(CIVA.Text), Now, False, Application("BD_FEC"), False, False).ToString
+                Factura = Facturas.ImprimirFactura(ConexionStr, DatosFacturas.Items(i).Cells(0).Text, CNumSerie.Text, CDbl(CIVA.Text), Now, False, Application("BD_FEC"), False, False)
                 Cadena &= Factura
 
                 If Left(Factura, 2) = "00" Then
@@ -658,14 +658,14 @@ Public Class reimpresion_facturas
         ' Revisamos el mensaje de Facturas 2 x 1
         '******
         If ChkFacturasKiosco.Checked = True Then
-            String1 = Trim(CDescripcionSerie.Text) & Trim(CDescripcionSerie.Text)
+            NombreSerieArchivo = Trim(CDescripcionSerie.Text) & Trim(CDescripcionSerie.Text)
         Else
-            String1 = Trim(CDescripcionSerie.Text)
+            NombreSerieArchivo = Trim(CDescripcionSerie.Text)
         End If
 
         Try
-            DirectorioStr = Server.MapPath(Application("FolderFacturas") + "F" + Trim(String1) & ".txt")
-            Facturas.GenerarArchivoFactura(DirectorioStr, Trim(String1), Cadena, Request.ServerVariables("REMOTE_ADDR"))
+            ArchivoFac = Server.MapPath(Application("FolderFacturas") + "F" + Trim(NombreSerieArchivo) & ".txt")
+            Facturas.GenerarArchivoFactura(ArchivoFac, Trim(NombreSerieArchivo), Cadena, Request.ServerVariables("REMOTE_ADDR"))
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=911&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
@@ -687,7 +687,6 @@ Public Class reimpresion_facturas
         Dim SQL As String = ""
         Dim Tabla As DataTable
         Dim ConexionStr As String = Application("Conexion")
-        Dim Vista As DataView
         Dim NoEncontradas As Integer = 0
 
         Tabla = New DataTable
@@ -775,9 +774,7 @@ Public Class reimpresion_facturas
 
         PanelFacturas.Visible = True
 
-        Vista = New DataView(Tabla)
-
-        DoDataBindFacturas = Vista
+        Return New DataView(Tabla)
     End Function
 
 End Class

@@ -403,7 +403,7 @@ Partial Public Class factura_rapida
         Dim CBD As SqlConnection = Nothing
         Dim Cmd As SqlCommand
 
-        Dim sSql, Producto, Cantidad, Importe, Volumen, PrecioFact As String
+        Dim sSql, Producto, Cantidad, Importe, Monto, PrecioFact As String
         Dim BaseFechaStr As String
         Dim Rs As SqlDataReader
         Dim SaldoActual, SaldoFinal As Double
@@ -535,7 +535,7 @@ Partial Public Class factura_rapida
             Producto = CType(DatosFactura.Items(i).FindControl("LProducto"), Label).Text
             PrecioFact = DatosFactura.Items(i).Cells(11).Text
             Importe = CType(DatosFactura.Items(i).FindControl("LImporte"), Label).Text
-            Volumen = DatosFactura.Items(i).Cells(7).Text 'Este es el Monto
+            Monto = DatosFactura.Items(i).Cells(7).Text 'Este es el Monto
             Dim IEPSFact As Double = DatosFactura.Items(i).Cells(8).Text
             Dim TotalIEPS As Double = DatosFactura.Items(i).Cells(9).Text
             Dim TotalIVA As Double = DatosFactura.Items(i).Cells(10).Text
@@ -551,7 +551,7 @@ Partial Public Class factura_rapida
                     If CVales.Text = "2" Then
                         'Dividir Producto y Precio
                         CantidadProducto = Split(CProductoX.SelectedItem.Value.ToString(), "#")
-                        Cantidad = Volumen / CantidadProducto(2)
+                        Cantidad = Monto / CantidadProducto(2)
                         Producto = CProductoX.SelectedItem.Text
                         PrecioFact = CantidadProducto(2)
                         IEPSFact = CDbl(CantidadProducto(3))
@@ -560,7 +560,7 @@ Partial Public Class factura_rapida
                             TotalIEPS = Cantidad * IEPSFact
                         End If
 
-                        TotalIVA = (Volumen - TotalIEPS) / (1 + (CDbl(CIVA.Text) / 100)) * (CDbl(CIVA.Text) / 100)
+                        TotalIVA = (Monto - TotalIEPS) / (1 + (CDbl(CIVA.Text) / 100)) * (CDbl(CIVA.Text) / 100)
 
                     End If
 
@@ -571,7 +571,7 @@ Partial Public Class factura_rapida
                             Cantidad.ToString() & "," & _
                             "@Descripcion," & _
                             PrecioFact & "," & _
-                            Volumen.ToString() & ", " & _
+                            Monto.ToString() & ", " & _
                             IEPSFact.ToString() & ", " & _
                             TotalIEPS.ToString() & ", " & _
                             TotalIVA.ToString() & ")"
@@ -593,7 +593,7 @@ Partial Public Class factura_rapida
             If CDbl(CMonto.Text) < CDbl(CTotal.Text) Then
                 'Si el importe que me pagaron es menor que el total de lo que facture
                 'entonces reste al saldo el importe
-                SaldoActual = SaldoActual - Volumen
+                SaldoActual = SaldoActual - Monto
             End If
 
             If TipoFactura = "4" Then
@@ -618,7 +618,7 @@ Partial Public Class factura_rapida
                 TipoPago & "'," & _
                 SaldoFinal.ToString() & "," & _
                 SaldoActual.ToString() & "," & _
-                Volumen.ToString() & "," & _
+                Monto.ToString() & "," & _
                 DatosFactura.Items(i).Cells(5).Text & "," & _
                 Cantidad.ToString() & ", " & _
                 Replace(FormatNumber(PrecioFact, 2), ",", "").ToString() & ", " & _
@@ -790,13 +790,13 @@ Partial Public Class factura_rapida
 
         Dim dt As New DataTable
         Dim dr As DataRow
-        Dim Cantidad, Monto, _
+        Dim PrecioUnitario, Cantidad, _
         PrecioReal, TotalIEPS, TotalIVA, IEPSFact As Double
 
         Dim CantidadProducto As System.Array
         Dim Producto As String
-        Dim PrecioFact, CodigoProducto As Integer
-        Dim TipoProductoY As Integer
+        Dim TipoProducto, CodigoProducto As Integer
+        Dim FolioInicial As Integer
         Dim PrecioUnitarioProducto As Double
         Dim dv As DataView
         Dim RowY As Integer
@@ -862,46 +862,46 @@ Partial Public Class factura_rapida
 
             For Vuelta = 0 To (CPrecioFact.Items.Count - 1)
                 If CDbl(CPrecioFact.Items(Vuelta).Cells(0).Text) = CodigoProducto Then
-                    PrecioFact = CInt(CPrecioFact.Items(Vuelta).Cells(2).Text) 'PrecioFact
-                    Cantidad = CDbl(CPrecioFact.Items(Vuelta).Cells(3).Text) 'Precio Para Calcular la Cantidad
+                    TipoProducto = CInt(CPrecioFact.Items(Vuelta).Cells(2).Text) 'PrecioFact
+                    PrecioUnitario = CDbl(CPrecioFact.Items(Vuelta).Cells(3).Text) 'Precio Para Calcular la Cantidad
                     PrecioUnitarioProducto = CDbl(CPrecioFact.Items(Vuelta).Cells(3).Text) 'PrecioReal
                     ProductoX = CInt(CPrecioFact.Items(Vuelta).Cells(0).Text) 'Codigo del Producto
-                    TipoProductoY = CInt(CPrecioFact.Items(Vuelta).Cells(4).Text)
+                    FolioInicial = CInt(CPrecioFact.Items(Vuelta).Cells(4).Text)
                     IEPSFact = CDbl(CPrecioFact.Items(Vuelta).Cells(5).Text) 'IEPSFact del Producto
                 End If
             Next
 
-            If PrecioFact = 1 Then 'Combustibles
+            If TipoProducto = 1 Then 'Combustibles
                 If chkUsarVolumen.Checked = False Then
-                    Monto = CDbl(FormatNumber(CDbl(CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CCantidad"), TextBox).Text) / Cantidad, 2))
+                    Cantidad = CDbl(FormatNumber(CDbl(CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CCantidad"), TextBox).Text) / PrecioUnitario, 2))
                     PrecioReal = CDbl(CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CCantidad"), TextBox).Text)
                 Else
-                    Monto = CDbl(FormatNumber(CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CCantidad"), TextBox).Text, 2))
-                    PrecioReal = CDbl(CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CCantidad"), TextBox).Text) * Cantidad
+                    Cantidad = CDbl(FormatNumber(CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CCantidad"), TextBox).Text, 2))
+                    PrecioReal = CDbl(CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CCantidad"), TextBox).Text) * PrecioUnitario
                 End If
                 Producto = CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CProducto"), DropDownList).SelectedItem.Text
                 CVales.Text = "0,1,3"
 
                 CProductoX.Visible = False
                 LProductoX.Visible = False
-            ElseIf PrecioFact = 0 Or PrecioFact = 3 Then 'Productos y Servicios
-                Monto = CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CCantidad"), TextBox).Text
-                PrecioReal = CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CCantidad"), TextBox).Text * Cantidad
+            ElseIf TipoProducto = 0 Or TipoProducto = 3 Then 'Productos y Servicios
+                Cantidad = CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CCantidad"), TextBox).Text
+                PrecioReal = CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CCantidad"), TextBox).Text * PrecioUnitario
                 Producto = CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CProducto"), DropDownList).SelectedItem.Text
                 CVales.Text = "0,1,3"
 
                 CProductoX.Visible = False
                 LProductoX.Visible = False
-            ElseIf PrecioFact = 2 Then 'Vales
-                Monto = CDbl(FormatNumber(CDbl(CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CCantidad"), TextBox).Text) / Cantidad, 2))
+            ElseIf TipoProducto = 2 Then 'Vales
+                Cantidad = CDbl(FormatNumber(CDbl(CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CCantidad"), TextBox).Text) / PrecioUnitario, 2))
                 PrecioReal = CDbl(CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CCantidad"), TextBox).Text)
-                Producto = Trim(CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CProducto"), DropDownList).SelectedItem.Text) & " (" & TipoProductoY.ToString() & "-" & (TipoProductoY + Monto - 1).ToString() & ")"
+                Producto = Trim(CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CProducto"), DropDownList).SelectedItem.Text) & " (" & FolioInicial.ToString() & "-" & (FolioInicial + Cantidad - 1).ToString() & ")"
 
-                CFolioInicial.Text = TipoProductoY.ToString()
-                CFolioFinal.Text = (TipoProductoY + Monto - 1).ToString()
+                CFolioInicial.Text = FolioInicial.ToString()
+                CFolioFinal.Text = (FolioInicial + Cantidad - 1).ToString()
                 CVales.Text = "2"
                 'Validar que el Monto de Vales sea Exacto sin que se quede una parte de una Vale
-                If Entero(Monto) = False Then
+                If Entero(Cantidad) = False Then
                     Mensaje.alert("Cantidad incorrecta de vales, el monto no coincide con una cantidad de vales")
                     Agrego.Text = "0"
                     GoTo CrearRowVacio
@@ -909,7 +909,7 @@ Partial Public Class factura_rapida
 
                 CProductoX.Visible = True
                 LProductoX.Visible = True
-            End If 'del PrecioFact
+            End If 'del TipoProducto
 
             CTotal.Text = CDbl(CTotal.Text) + PrecioReal
             CMonto.Text = CTotal.Text
@@ -923,21 +923,21 @@ Partial Public Class factura_rapida
 
             'solo si el Producto tiene IEPS se le calcula a Cada Producto
             If IEPSFact > 0 Then
-                TotalIEPS = Monto * IEPSFact
+                TotalIEPS = Cantidad * IEPSFact
             End If
 
             'Recalcular el Precio al Cliente
-            Cantidad = (Cantidad - IEPSFact) / (1 + CDbl(CIVA.Text) / 100) + IEPSFact
+            PrecioUnitario = (PrecioUnitario - IEPSFact) / (1 + CDbl(CIVA.Text) / 100) + IEPSFact
 
             'El Monto que debo saber es de cuanto es el IVA RECARGADO para hacerselo saber al Cliente
             TotalIVA = (PrecioReal - TotalIEPS) / (1 + (CDbl(CIVA.Text)) / 100) * (CDbl(CIVA.Text) / 100)
 
-            dr(0) = Monto
+            dr(0) = Cantidad
             dr(1) = Producto
-            dr(2) = FormatCurrency(Cantidad, 4)
+            dr(2) = FormatCurrency(PrecioUnitario, 4)
             dr(3) = FormatCurrency((PrecioReal - TotalIEPS) / (1 + (CDbl(CIVA.Text) / 100)) + TotalIEPS, -1) 'El Precio esta con IVA y si lo quito podre tener el Importe.
             dr(4) = ProductoX
-            dr(5) = PrecioFact
+            dr(5) = TipoProducto
             dr(6) = PrecioReal
 
             dr(7) = IEPSFact
@@ -1153,14 +1153,14 @@ CrearRowVacio:
         Dim CBD As SqlConnection = Nothing
         Dim Da As SqlDataAdapter = Nothing
         Dim Ds As DataSet = New DataSet
-        Dim Total As Integer
+        Dim Eliminados As Integer
         Dim sSql As String = ""
         Dim ConexionStr As String = CType(Application("Conexion"), String)
         'Veremos si hay que eliminar a Algun Cliente o Producto de la lista
         Dim i As Integer
         Dim Subtotal, IVATotal As Double
 
-        Total = 0
+        Eliminados = 0
         Try
             CBD = New SqlConnection(ConexionStr)
             CBD.Open()
@@ -1172,12 +1172,12 @@ CrearRowVacio:
 
         For i = 0 To DatosFactura.Items.Count - 2
             If CType(DatosFactura.Items(i).FindControl("ChkEliminar"), CheckBox).Checked Then
-                Total = Total + 1
+                Eliminados = Eliminados + 1
             End If
         Next
 
         DatosFactura.DataSource = CreateDataSource(True)
-        DatosFactura.EditItemIndex = (DatosFactura.Items.Count - 1) - Total
+        DatosFactura.EditItemIndex = (DatosFactura.Items.Count - 1) - Eliminados
         DatosFactura.DataBind()
 
 
