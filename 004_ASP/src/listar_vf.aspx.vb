@@ -21,9 +21,9 @@ Partial Class gasolinera_configuracion_vf_listar_vf
         End Try
         '---- doble validacion : FIN -----
 
-        Dim miConexion As New privivan.ClassSelvoto()
+        Dim Selvoto As New privivan.ClassSelvoto()
         'Bloque de Seguridad
-        Select Case miConexion.Permiso(Application("Conexion"), Session("idenvalidar"), 91)
+        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 91)
             ' Result 0 means the permission check could not run, so the error page is given the
             ' database and server names.
             Case 0
@@ -35,8 +35,8 @@ Partial Class gasolinera_configuracion_vf_listar_vf
                 Session("mensaje4") = ""
                 Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
             Case 1
-                LUsuario.Text = miConexion.SobreNombre
-                CNumUsuario.Text = miConexion.NumUsuario
+                LUsuario.Text = Selvoto.SobreNombre
+                CNumUsuario.Text = Selvoto.NumUsuario
             Case 2
                 Session("mensaje1") = "Usuario Suspendido"
                 Session("mensaje2") = "Pongase en Contacto con"

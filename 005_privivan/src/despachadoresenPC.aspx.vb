@@ -16,7 +16,7 @@ Public Class despachadoresenPC
 
         Dim usr As New ClassSelvoto
 
-        Select Case usr.Permiso(Application("Conexion"), Session("idenvalidar"), 53)
+        Select Case usr.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
             Case ESTADO_USR.ERR_DB 'Perdida o falla de la conexion
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + QuitarCambioDeLinea(Err.Description, ""))
 

@@ -36,7 +36,7 @@ Public Class corte_turno
         End Try
 
         Dim CR As New ClassSelvoto
-        Select Case CR.Permiso(Application("Conexion"), Session("idenvalidar"), 53)
+        Select Case CR.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
             Case 0 'Imposible conectar con la BD
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1 'Usuario sin privilegios

@@ -38,7 +38,7 @@ Partial Public Class ed_corte_turno
         ' Result codes are 0 for a database error, -1 for no privilege, 1 for allowed and 2 for a
         ' suspended user. Any other value skips every redirect and the page loads without the user
         ' fields.
-        Permiso = ClassSelvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 53)
+        Permiso = ClassSelvoto.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
 
         Select Case Permiso
             Case 0

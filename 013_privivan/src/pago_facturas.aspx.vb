@@ -42,9 +42,9 @@ Partial Public Class pago_facturas
         CNumSerie.Text = Request("NumSerie")
 
         '--------------------------------------------------------------------------------
-        Dim Configuracion As New ClassSelvoto
+        Dim Selvoto As New ClassSelvoto
 
-        Select Case Configuracion.Permiso(Application("Conexion"), Session("idenvalidar"), 87) '-----------------Aplicar Pagos a Facturas------------------------
+        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 87) '-----------------Aplicar Pagos a Facturas------------------------
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1
@@ -54,8 +54,8 @@ Partial Public Class pago_facturas
                 Session("mensaje4") = ""
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
             Case 1
-                LUsuario.Text = Configuracion.SobreNombre
-                CNumUsuario.Text = CStr(Configuracion.NumUsuario)
+                LUsuario.Text = Selvoto.SobreNombre
+                CNumUsuario.Text = CStr(Selvoto.NumUsuario)
             Case 2
                 Session("mensaje1") = "Usuario Suspendido"
                 Session("mensaje2") = "Pongase en Contacto con"

@@ -32,9 +32,9 @@ Partial Class capturar_aceites
         End Try
 
         'Permisos 
-        Dim rs As New ClassSelvoto
+        Dim Selvoto As New ClassSelvoto
 
-        Select Case rs.Permiso(Application.Item("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
+        Select Case Selvoto.Permiso(Application.Item("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
             Case 0
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application.Item("BD") + ", Servidor: " + Application.Item("Servidor") + "&error=" + QuitarCambioDeLinea(Err.Description))
             Case -1 'Privilegios
@@ -44,8 +44,8 @@ Partial Class capturar_aceites
                 Session("mensaje3") = "Opcion: Corte de Turno"
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
             Case 1
-                LUsuario.Text = rs.SobreNombre
-                CNumUsuario.Text = rs.NumUsuario
+                LUsuario.Text = Selvoto.SobreNombre
+                CNumUsuario.Text = Selvoto.NumUsuario
             Case 2 'Esta Suspendido
                 '  Debe cerrar su Sesion
                 Session("mensaje1") = "Usuario Suspendido"
@@ -56,9 +56,9 @@ Partial Class capturar_aceites
 
         If Not Page.IsPostBack Then
 
-            Dim rs1, rs2 As SqlClient.SqlCommand
+            Dim Comando, rs2 As SqlClient.SqlCommand
             Dim CnSqL As SqlClient.SqlConnection = Nothing
-            rs1 = New SqlClient.SqlCommand
+            Comando = New SqlClient.SqlCommand
             Dim dr As SqlDataReader = Nothing
             Dim sqlstr As String = ""
             Dim ConnSqlTexto As String = Application.Item("Conexion")
@@ -75,17 +75,17 @@ Partial Class capturar_aceites
             Try
                 CnSqL = New SqlClient.SqlConnection(ConnSqlTexto)
                 CnSqL.Open()
-                rs1.Connection = CnSqL
+                Comando.Connection = CnSqL
             Catch
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application.Item("BD") + ", Servidor: " + Application.Item("Servidor") + "&error=" + QuitarCambioDeLinea(Err.Description))
             End Try
 
             Try
                 sqlstr = "Select Descripcion, Fecha = Convert(Char(16), Fecha, 21) From TCortesTurnoPC Where NumCorteTurno = @NumCorteTurno"
-                rs1.Parameters.AddWithValue("@NumCorteTurno", CNumCorteTurno.Text)
-                rs1.CommandTimeout = TimeOutCommand
-                rs1.CommandText = sqlstr
-                dr = rs1.ExecuteReader
+                Comando.Parameters.AddWithValue("@NumCorteTurno", CNumCorteTurno.Text)
+                Comando.CommandTimeout = TimeOutCommand
+                Comando.CommandText = sqlstr
+                dr = Comando.ExecuteReader
                 dr.Read()
                 LDescripcion.Text = dr.Item("Descripcion")
                 LFecha.Text = dr.Item("Fecha")
@@ -103,9 +103,9 @@ Partial Class capturar_aceites
 "From TCortesTurnoDetallesDesp, TDespachadores Where " +
 "	TCortesTurnoDetallesDesp.NumDespachador = TDespachadores.NumDesp and NumCorteTurno = @NumCorteTurno Group By NumCorteTurno, NumDespachador, " +
 "Nombre, SobreNombre  Order By SobreNombre"
-                rs1.CommandTimeout = TimeOutCommand
-                rs1.CommandText = sqlstr
-                dr = rs1.ExecuteReader
+                Comando.CommandTimeout = TimeOutCommand
+                Comando.CommandText = sqlstr
+                dr = Comando.ExecuteReader
                 DatosCortes.DataSource = dr
                 DatosCortes.DataBind()
                 dr.Close()

@@ -43,11 +43,11 @@ Partial Class corte_turno2
             Response.Redirect(Application("PaginaError") & "?back=-1&err=1100" & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
-        Dim oCnx As ClassSelvoto = New ClassSelvoto
+        Dim Selvoto As ClassSelvoto = New ClassSelvoto
         ' Permission 53 is checked. A result of 0 goes to the database error page, -1 means no
         ' privilege, 2 means the user is suspended, and 1 fills in the user labels. Any other
         ' value leaves the labels empty.
-        Select Case oCnx.Permiso(Application("Conexion"), Session("idenvalidar"), 53)
+        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
             Case 0
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1
@@ -56,8 +56,8 @@ Partial Class corte_turno2
                 Session("mensaje3") = "Opcion: Corte de Turno"
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
             Case 1
-                LUsuario.Text = oCnx.SobreNombre
-                CNumUsuario.Text = oCnx.NumUsuario
+                LUsuario.Text = Selvoto.SobreNombre
+                CNumUsuario.Text = Selvoto.NumUsuario
             Case 2
                 Session("mensaje1") = "Usuario Suspendido"
                 Session("mensaje2") = "Pongase en Contacto con"

@@ -98,7 +98,7 @@ Public Class corte_turno_pc
         'Inicio de seguridad
         '------------------------------------------------------------------------------------------------------
         Dim Selvoto As New ClassSelvoto
-        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 53) 'El tercer argumento(número entero)identifica la opción que se va a verificar.
+        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE) 'El tercer argumento(número entero)identifica la opción que se va a verificar.
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1

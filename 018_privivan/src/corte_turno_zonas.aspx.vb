@@ -66,7 +66,7 @@ Public Class corte_turno_zonas
 
 
         Dim Clase As New ClassSelvoto
-        Select Case Clase.Permiso(Application("Conexion"), Session("idenvalidar"), 53)
+        Select Case Clase.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
 
             Case 0  'Error en Base de Datos
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))

@@ -56,8 +56,8 @@ Partial Class cancelar_movimientos
         Catch ex As Exception
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
-        Dim Rs As New ClassSelvoto
-        Select Case Rs.Permiso(Application("Conexion"), Session("idenvalidar"), 107)
+        Dim Selvoto As New ClassSelvoto
+        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 107)
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1
@@ -67,8 +67,8 @@ Partial Class cancelar_movimientos
                 Session("mensaje4") = ""
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
             Case 1
-                LUsuario.Text = Rs.SobreNombre
-                CNumUsuario.Text = Rs.NumUsuario
+                LUsuario.Text = Selvoto.SobreNombre
+                CNumUsuario.Text = Selvoto.NumUsuario
             Case 2
                 Session("mensaje1") = "Usuario Suspendido"
                 Session("mensaje2") = "Pongase en Contacto con"

@@ -58,12 +58,12 @@ Partial Public Class consulta_despachador
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         End Try
 
-        Dim Wallet As New ClassSelvoto
+        Dim Selvoto As New ClassSelvoto
 
         '******************************************************************
         '    Verificacion de Permisos de Usuario
         '******************************************************************
-        Select Case Wallet.Permiso(Application("Conexion"), Session("idenvalidar"), 25)
+        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 25)
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1
@@ -74,7 +74,7 @@ Partial Public Class consulta_despachador
             ' Only code 1 lets the page continue. The other handled codes redirect to an error or
             ' message page.
             Case 1
-                LUsuario.Text = Wallet.SobreNombre
+                LUsuario.Text = Selvoto.SobreNombre
             Case 2
                 Session("mensaje1") = "Usuario Suspendido"
                 Session("mensaje2") = "Pongase en Contacto con"

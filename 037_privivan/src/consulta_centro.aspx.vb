@@ -1,6 +1,6 @@
 Imports System
 Imports System.Data.SqlClient
-Imports System.XML.XPath
+Imports System.Xml.XPath
 Imports System.Web.UI.WebControls
 
 Partial Public Class consulta_centro
@@ -38,7 +38,7 @@ Partial Public Class consulta_centro
            ' Must run after the token is refreshed, because the check reads
            ' Session("idenvalidar"). The results handled are 0 (redirect to the error page), -1
            ' (no privilege), 1 (allowed) and 2 (suspended).
-           Select Case ObjetoPermiso.Permiso(Application("Conexion"), Session("idenvalidar"), 114)
+           Select Case ObjetoPermiso.Permiso(Application("Conexion"), Session("idenvalidar"), OpcionesSelvoto.DC_Consulta)
                Case 0
                    Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=" + "Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
                Case -1

@@ -41,7 +41,7 @@ Public Class modifica_centro
         '******************Fin de Obtenemos Parametros
 
         Dim usr As ClassSelvoto = New ClassSelvoto
-        Select Case usr.Permiso(Application("Conexion"), Session("idenvalidar"), 113)
+        Select Case usr.Permiso(Application("Conexion"), Session("idenvalidar"), OpcionesSelvoto.DC_Cambio)
             Case 0 ' ---------------------------No hay conexión con la Base de Datos
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1 ' ----------------------------Usuario no tiene Privilegios

@@ -52,7 +52,7 @@ Partial Public Class listar_cortes_turno_edicion
         ' VALIDAMOS EL PERMISO DE ENTRADA
         Dim Permiso As New ClassSelvoto
         ' Any result other than 0, -1, 1 or 2 matches no case, and the page goes on loading.
-        Select Case Permiso.Permiso(Application("Conexion"), Session("idenvalidar"), 53)
+        Select Case Permiso.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
             Case 0 ' La base de datos no reconoce el identificador de la session
                 Response.Redirect(Application("PaginaError") + "?back=-1" + "&err=0&ref=" + "Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + QuitarCambioDeLinea(Err.Description, ""))
             Case -1

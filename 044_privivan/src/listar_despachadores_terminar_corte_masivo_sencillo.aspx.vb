@@ -19,7 +19,7 @@ Partial Class gasolinera_administracion_corteturno_listar_despachadores_terminar
 
         ' The page continues normally only for result 1. The other results redirect away before
         ' the lists are filled.
-        Select Case Permiso.Permiso(Application("Conexion"), Session("idenvalidar"), 53)
+        Select Case Permiso.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
             Case 0
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1

@@ -18,7 +18,7 @@ Partial Public Class consulta_productos
         End Try
 
         Dim Privilegios As New ClassSelvoto
-        Select Case Privilegios.Permiso(Application("Conexion"), Session("idenvalidar"), 69)
+        Select Case Privilegios.Permiso(Application("Conexion"), Session("idenvalidar"), Enumeraciones.Privilegio.ManejoProductos)
             Case 0 'No pudo leer la opcion
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1 'No tiene permisos

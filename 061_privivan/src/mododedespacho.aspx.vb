@@ -29,7 +29,7 @@ Partial Public Class mododedespacho
         ' The permission check runs on every request, including postbacks, so the button handlers
         ' are reached only after a result of 1. Result 0 goes to the error page. Results -1 and 2
         ' return to the operations menu with the messages stored in the session.
-        Select Case ObjSelvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 53)
+        Select Case ObjSelvoto.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1

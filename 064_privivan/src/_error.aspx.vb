@@ -27,9 +27,9 @@ Public Class _error
         Dim Com As SqlCommand, Con As SqlConnection = Nothing
         Dim sSQL As String = "", Registro As SqlDataReader = Nothing
         Dim strconexion As String = Application.Item("Conexion")
-        Dim er, depto, param2, param3 As String
+        Dim er, Referencia, param2, param3 As String
         er = Request("err") 'Identificador del Mensaje de Error
-        depto = Request("ref") 'Descripcion
+        Referencia = Request("ref") 'Descripcion
         param2 = Request("ref2") 'Descripcion
         param3 = Request("ref3") 'Descripcion
         LError.Text = Server.HtmlEncode(Request("error")) 'No Se Utiliza
@@ -39,12 +39,12 @@ Public Class _error
 
         '-----------Errores Base de Datos id = 1 al 99-----------------------------------------------
         Select Case er
-            Case 0 : Label1.Text = "No se pudo Conectar a la Base de Datos" : Label2.Text = Server.HtmlEncode(depto) : LSQL.Text = ""
+            Case 0 : Label1.Text = "No se pudo Conectar a la Base de Datos" : Label2.Text = Server.HtmlEncode(Referencia) : LSQL.Text = ""
             Case 1 'Empresas
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "Razón Social ya Existe"
@@ -57,7 +57,7 @@ Public Class _error
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "Nombre Corto ya Existe"
@@ -70,7 +70,7 @@ Public Class _error
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "RFC ya Existe"
@@ -83,7 +83,7 @@ Public Class _error
                 sSQL = "Select RazonSocial, Siglas, IDBandaMagnetica From TEmpresas Where NumEmpresa = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "IDBanda Magnetica ya Existe"
@@ -93,12 +93,12 @@ Public Class _error
                 Label4.Font.Bold = True
                 Con.Close() : Con = Nothing
 
-            Case 18 : Label1.Text = "No se Encontraron los Datos de la Estacion de Servicio" : Label2.Text = "NumEs: " & Server.HtmlEncode(depto)
-            Case 19 : Label1.Text = "No se Encontro un Numero de Estacion asignado a esta Estacion de Trabajo" : Label2.Text = "Adaptador: " & Server.HtmlEncode(depto)
+            Case 18 : Label1.Text = "No se Encontraron los Datos de la Estacion de Servicio" : Label2.Text = "NumEs: " & Server.HtmlEncode(Referencia)
+            Case 19 : Label1.Text = "No se Encontro un Numero de Estacion asignado a esta Estacion de Trabajo" : Label2.Text = "Adaptador: " & Server.HtmlEncode(Referencia)
             Case 20 : Label1.Text = "Problema al leer la tabla TEstados"
             Case 21 : Label1.Text = "Problema al leer la tabla TTipoEmpresa"
             Case 22 : Label1.Text = "Problema al leer la tabla TTEstadoOper"
-            Case 23 : Label1.Text = "Problema al leer la tabla TTSecDespacho" : Label2.Text = Server.HtmlEncode(depto)
+            Case 23 : Label1.Text = "Problema al leer la tabla TTSecDespacho" : Label2.Text = Server.HtmlEncode(Referencia)
             Case 25 : Label1.Text = "Problema al leer la tabla TTipoPeriodo"
             Case 26 : Label1.Text = "Problema al leer la tabla TTUnidadDeSaldo"
             Case 27 : Label1.Text = "Problema al leer la tabla TTipoSaldo"
@@ -147,17 +147,17 @@ Public Class _error
                 '-----------Errores Insertar 101-199----------------------------------------
 
             Case 101 : Label1.Text = "No se pudo Insertar la Empresa"
-            Case 102 : Label1.Text = "No se pudo Insertar el Conductor" : Label2.Text = Server.HtmlEncode(depto)
+            Case 102 : Label1.Text = "No se pudo Insertar el Conductor" : Label2.Text = Server.HtmlEncode(Referencia)
             Case 103 : Label1.Text = "No se pudo Insertar el Vehiculo"
             Case 104 : Label1.Text = "No se pudo Insertar el Despachador"
             Case 105 : Label1.Text = "No se pudo Insertar el Usuario"
-            Case 106 : Label1.Text = "No se pudo Insertar el Departamento" : Label2.Text = "Departamento: " & Server.HtmlEncode(depto)
+            Case 106 : Label1.Text = "No se pudo Insertar el Departamento" : Label2.Text = "Departamento: " & Server.HtmlEncode(Referencia)
 
             Case 107
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Insertar el Abono a Empresa"
@@ -169,7 +169,7 @@ Public Class _error
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Insertar el Cargo a Empresa"
@@ -178,22 +178,22 @@ Public Class _error
                 Label4.Text = "RFC: " + Registro("RFC")
                 Con.Close() : Con = Nothing
 
-            Case 110
+            Case PTmp.Abono_Despachador
                 sSQL = "Select Nombre, SobreNombre From TDespachador Where NumDesp = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Insertar el Abono a Despachador"
                 Label2.Text = "Nombre: " + Registro("Nombre")
                 Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
                 Con.Close() : Con = Nothing
-            Case 111
+            Case PTmp.Cargo_Despachador
                 sSQL = "Select Nombre, SobreNombre From TDespachador Where NumDesp = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Insertar el Cargo a Despachador"
@@ -201,16 +201,16 @@ Public Class _error
                 Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
                 Con.Close() : Con = Nothing
 
-            Case 112 : Label1.Text = "No se pudo Insertar el Producto" : Label2.Text = Server.HtmlEncode(depto)
+            Case 112 : Label1.Text = "No se pudo Insertar el Producto" : Label2.Text = Server.HtmlEncode(Referencia)
             Case 116 : Label1.Text = "No se pudo Insertar la Serie de Facturación"
 
 
 
             Case 117
-                sSQL = "Select Descripcion From TProductos Where Producto in (" & ListaParametros(depto) & ")"
+                sSQL = "Select Descripcion From TProductos Where Producto in (" & ListaParametros(Referencia) & ")"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                AgregarLista(Com, depto)
+                AgregarLista(Com, Referencia)
                 Registro = Com.ExecuteReader
                 Label2.Text = "Productos: "
                 While Registro.Read
@@ -220,13 +220,13 @@ Public Class _error
                 Label1.Text = "No se pudo Insertar Producto Autorizado a la Empresa"
                 Con.Close() : Con = Nothing
             Case 118
-                Label1.Text = "No se pudo Insertar el Evento en la Bitacora" : Label2.Text = Server.HtmlEncode(depto)
+                Label1.Text = "No se pudo Insertar el Evento en la Bitacora" : Label2.Text = Server.HtmlEncode(Referencia)
 
             Case 119
-                sSQL = "Select Descripcion From TProductos Where Producto in (" & ListaParametros(depto) & ")"
+                sSQL = "Select Descripcion From TProductos Where Producto in (" & ListaParametros(Referencia) & ")"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                AgregarLista(Com, depto)
+                AgregarLista(Com, Referencia)
                 Registro = Com.ExecuteReader
                 Label2.Text = "Productos: "
                 While Registro.Read
@@ -236,10 +236,10 @@ Public Class _error
                 Label1.Text = "No se pudo Insertar Producto Autorizado al Conductor/Vehiculo"
                 Con.Close() : Con = Nothing
             Case 1190
-                sSQL = "Select Descripcion From TProductos Where Producto in (" & ListaParametros(depto) & ")"
+                sSQL = "Select Descripcion From TProductos Where Producto in (" & ListaParametros(Referencia) & ")"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                AgregarLista(Com, depto)
+                AgregarLista(Com, Referencia)
                 Registro = Com.ExecuteReader
                 Label2.Text = "Productos: "
                 While Registro.Read
@@ -250,10 +250,10 @@ Public Class _error
                 Con.Close() : Con = Nothing
 
             Case 11900
-                sSQL = "Select Descripcion From TOpciones Where Opcion in (" & ListaParametros(depto) & ")"
+                sSQL = "Select Descripcion From TOpciones Where Opcion in (" & ListaParametros(Referencia) & ")"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                AgregarLista(Com, depto)
+                AgregarLista(Com, Referencia)
                 Registro = Com.ExecuteReader
                 Label2.Text = "Opciones: "
                 While Registro.Read
@@ -270,7 +270,7 @@ Public Class _error
             Case 124 : Label1.Text = "No se pudo Insertar la Factura Rapida de Credito"
             Case 129 : Label1.Text = "No se pudo Insertar el Cambio de Precio" : Label2.Text = "Verifique la Fecha y Hora"
             Case 130 : Label1.Text = "No se pudo Insertar la Estacion de Trabajo"
-            Case 131 : Label1.Text = "No se pudo Insertar el Articulo de la Factura" : Label2.Text = Server.HtmlEncode(depto)
+            Case 131 : Label1.Text = "No se pudo Insertar el Articulo de la Factura" : Label2.Text = Server.HtmlEncode(Referencia)
 
                 '-----------Errores Insertar Todo Terminado 140-199----------------------------------------
 
@@ -287,21 +287,21 @@ Public Class _error
 
                 '-----------Errores Leer 150-199----------------------------------------
 
-            Case 160 : Label1.Text = "No se Encontraron los Datos de la Empresa" : Label2.Text = "Numero de Empresa: " & Server.HtmlEncode(depto)
-            Case 161 : Label1.Text = "No se Encontraron los Datos del Conductor" : Label2.Text = "Numero de Conductor: " & Server.HtmlEncode(depto) : Label3.Text = Server.HtmlEncode(param2)
-            Case 162 : Label1.Text = "No se Encontraron los Datos del Vehiculo" : Label2.Text = "Numero de Vehiculo: " & Server.HtmlEncode(depto) : Label3.Text = Server.HtmlEncode(param2)
-            Case 163 : Label1.Text = "No se Encontraron los Datos del Despachador" : Label2.Text = "Numero de Despachador: " & Server.HtmlEncode(depto) : Label3.Text = Server.HtmlEncode(param2)
-            Case 164 : Label1.Text = "No se Encontraron los Datos del Usuario" : Label2.Text = "Identificador: " & Server.HtmlEncode(depto) : Label3.Text = Server.HtmlEncode(param2)
-            Case 165 : Label1.Text = "No se Encontraron los Datos de el Departamento" : Label2.Text = Server.HtmlEncode(depto)
+            Case 160 : Label1.Text = "No se Encontraron los Datos de la Empresa" : Label2.Text = "Numero de Empresa: " & Server.HtmlEncode(Referencia)
+            Case 161 : Label1.Text = "No se Encontraron los Datos del Conductor" : Label2.Text = "Numero de Conductor: " & Server.HtmlEncode(Referencia) : Label3.Text = Server.HtmlEncode(param2)
+            Case 162 : Label1.Text = "No se Encontraron los Datos del Vehiculo" : Label2.Text = "Numero de Vehiculo: " & Server.HtmlEncode(Referencia) : Label3.Text = Server.HtmlEncode(param2)
+            Case 163 : Label1.Text = "No se Encontraron los Datos del Despachador" : Label2.Text = "Numero de Despachador: " & Server.HtmlEncode(Referencia) : Label3.Text = Server.HtmlEncode(param2)
+            Case 164 : Label1.Text = "No se Encontraron los Datos del Usuario" : Label2.Text = "Identificador: " & Server.HtmlEncode(Referencia) : Label3.Text = Server.HtmlEncode(param2)
+            Case 165 : Label1.Text = "No se Encontraron los Datos de el Departamento" : Label2.Text = Server.HtmlEncode(Referencia)
             Case 166 : Label1.Text = "No se Encontraron los Productos Autorizados de la Empresa"
             Case 167 : Label1.Text = "No se Encontraron los Productos Autorizados del Conductor"
             Case 168 : Label1.Text = "No se Encontraron los Productos Autorizados del Vehiculo"
-            Case 169 : Label1.Text = "No se Encontraron los Datos Predeterminados para Conductores y Vehiculos de esta Empresa" : Label2.Text = Server.HtmlEncode(depto)
+            Case 169 : Label1.Text = "No se Encontraron los Datos Predeterminados para Conductores y Vehiculos de esta Empresa" : Label2.Text = Server.HtmlEncode(Referencia)
             Case 170 : Label1.Text = "No se Encontraron los Productos Autorizados del Despachador"
-            Case 171 : Label1.Text = "No se Encontraron los Datos de el Producto" : Label2.Text = Server.HtmlEncode(depto) : Label3.Text = Server.HtmlEncode(param2)
-            Case 172 : Label1.Text = "No se Encontraron las Opciones Autorizadas del Usuario" : Label2.Text = Server.HtmlEncode(depto) : Label3.Text = Server.HtmlEncode(param2)
-            Case 173 : Label1.Text = "No se Encontraron los Datos del Cambio de Precio" : Label2.Text = Server.HtmlEncode(depto)
-            Case 174 : Label1.Text = "No se Encontro el Estado del Cambio de Precio" : Label2.Text = Server.HtmlEncode(depto)
+            Case 171 : Label1.Text = "No se Encontraron los Datos de el Producto" : Label2.Text = Server.HtmlEncode(Referencia) : Label3.Text = Server.HtmlEncode(param2)
+            Case 172 : Label1.Text = "No se Encontraron las Opciones Autorizadas del Usuario" : Label2.Text = Server.HtmlEncode(Referencia) : Label3.Text = Server.HtmlEncode(param2)
+            Case 173 : Label1.Text = "No se Encontraron los Datos del Cambio de Precio" : Label2.Text = Server.HtmlEncode(Referencia)
+            Case 174 : Label1.Text = "No se Encontro el Estado del Cambio de Precio" : Label2.Text = Server.HtmlEncode(Referencia)
 
                 '-----------Errores Eliminar 200-219----------------------------------------
 
@@ -309,7 +309,7 @@ Public Class _error
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Eliminar la Empresa"
@@ -321,7 +321,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TConductores Where NumConductor = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Eliminar el Conductor"
@@ -332,7 +332,7 @@ Public Class _error
                 sSQL = "Select Descripcion, Placas From TVehiculos Where NumVehiculo = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Eliminar el Vehiculo"
@@ -343,7 +343,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TDespachadores Where NumDesp = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Eliminar el Despachador"
@@ -354,7 +354,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TUsuarios Where NumUsuario = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Eliminar el Usuario"
@@ -363,10 +363,10 @@ Public Class _error
                 Con.Close() : Con = Nothing
 
             Case 206
-                sSQL = "Select Descripcion From TProductos Where Producto not in (0," & ListaParametros(depto) & ") and Producto in (Select Producto From TProductosAut Where TipoRegistro = 'e' and NumRegistro = @ref2)"
+                sSQL = "Select Descripcion From TProductos Where Producto not in (0," & ListaParametros(Referencia) & ") and Producto in (Select Producto From TProductosAut Where TipoRegistro = 'e' and NumRegistro = @ref2)"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                AgregarLista(Com, depto)
+                AgregarLista(Com, Referencia)
                 Com.Parameters.AddWithValue("@ref2", param2)
                 Registro = Com.ExecuteReader
                 Label2.Text = "Productos: "
@@ -378,10 +378,10 @@ Public Class _error
                 Con.Close() : Con = Nothing
 
             Case 207
-                sSQL = "Select Descripcion From TProductos Where Producto not in (0," & ListaParametros(depto) & ") and Producto in (Select Producto From TProductosAut Where TipoRegistro = 'c' and NumRegistro = @ref2)"
+                sSQL = "Select Descripcion From TProductos Where Producto not in (0," & ListaParametros(Referencia) & ") and Producto in (Select Producto From TProductosAut Where TipoRegistro = 'c' and NumRegistro = @ref2)"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                AgregarLista(Com, depto)
+                AgregarLista(Com, Referencia)
                 Com.Parameters.AddWithValue("@ref2", param2)
                 Registro = Com.ExecuteReader
                 Label2.Text = "Productos: "
@@ -392,10 +392,10 @@ Public Class _error
                 Label1.Text = "No se pudo Eliminar el Producto Autorizado a Conductor"
                 Con.Close() : Con = Nothing
             Case 208
-                sSQL = "Select Descripcion From TProductos Where Producto not in (0," & ListaParametros(depto) & ") and Producto in (Select Producto From TProductosAut Where TipoRegistro = 'v' and NumRegistro = @ref2)"
+                sSQL = "Select Descripcion From TProductos Where Producto not in (0," & ListaParametros(Referencia) & ") and Producto in (Select Producto From TProductosAut Where TipoRegistro = 'v' and NumRegistro = @ref2)"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                AgregarLista(Com, depto)
+                AgregarLista(Com, Referencia)
                 Com.Parameters.AddWithValue("@ref2", param2)
                 Registro = Com.ExecuteReader
                 Label2.Text = "Productos: "
@@ -406,10 +406,10 @@ Public Class _error
                 Label1.Text = "No se pudo Eliminar el Producto Autorizado a Vehiculo"
                 Con.Close() : Con = Nothing
             Case 209
-                sSQL = "Select Descripcion From TProductos Where Producto not in (0," & ListaParametros(depto) & ") and Producto in (Select Producto From TProductosAut Where TipoRegistro = 'd' and NumRegistro = @ref2)"
+                sSQL = "Select Descripcion From TProductos Where Producto not in (0," & ListaParametros(Referencia) & ") and Producto in (Select Producto From TProductosAut Where TipoRegistro = 'd' and NumRegistro = @ref2)"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                AgregarLista(Com, depto)
+                AgregarLista(Com, Referencia)
                 Com.Parameters.AddWithValue("@ref2", param2)
                 Registro = Com.ExecuteReader
                 Label2.Text = "Productos: "
@@ -420,13 +420,13 @@ Public Class _error
                 Label1.Text = "No se pudo Eliminar el Producto Autorizado a Despachador"
                 Con.Close() : Con = Nothing
 
-            Case 210 : Label1.Text = "No se pudo Eliminar el Producto" : Label2.Text = Server.HtmlEncode(depto)
+            Case 210 : Label1.Text = "No se pudo Eliminar el Producto" : Label2.Text = Server.HtmlEncode(Referencia)
 
             Case 211
-                sSQL = "Select Descripcion From TOpciones Where Opcion in (" & ListaParametros(depto) & ")"
+                sSQL = "Select Descripcion From TOpciones Where Opcion in (" & ListaParametros(Referencia) & ")"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                AgregarLista(Com, depto)
+                AgregarLista(Com, Referencia)
                 Registro = Com.ExecuteReader
                 Label2.Text = "Productos: "
                 While Registro.Read
@@ -440,7 +440,7 @@ Public Class _error
                 sSQL = "Select * From TCambiosDePrecio Where NumCambioDePrecio = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label2.Text = "NumCambioDePrecio: " + Registro("NumCambioDePrecio")
@@ -451,7 +451,7 @@ Public Class _error
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Terminar la Transaccion de Eliminar Empresa"
@@ -463,7 +463,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TConductores Where NumConductor = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Terminar la Transaccion de Eliminar Conductor"
@@ -474,7 +474,7 @@ Public Class _error
                 sSQL = "Select Descripcion, Placas From TVehiculos Where NumVehiculo= @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Terminar la Transaccion de Eliminar Vehiculo"
@@ -485,7 +485,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TDespachadores Where NumDesp = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Terminar la Transaccion de Eliminar Despachador"
@@ -496,7 +496,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TUsuarios Where NumUsuario = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Terminar la Transaccion de Eliminar Usuario"
@@ -511,7 +511,7 @@ Public Class _error
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Modificar la Empresa"
@@ -523,7 +523,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TConductores Where NumConductor = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Modificar el Conductor"
@@ -534,7 +534,7 @@ Public Class _error
                 sSQL = "Select Descripcion, Placas From TVehiculos Where NumVehiculo = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Modificar el Vehiculo"
@@ -545,7 +545,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TDespachadores Where NumDesp = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Modificar el Despachador"
@@ -556,15 +556,15 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TUsuarios Where NumUsuario= @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Modificar el Usuario"
                 Label2.Text = "Nombre: " + Registro("Nombre")
                 Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
                 Con.Close() : Con = Nothing
-            Case 245 : Label1.Text = "No se pudo Modificar el Departamento" : Label2.Text = "Departamento: " & Server.HtmlEncode(depto)
-            Case 251 : Label1.Text = "No se pudo Modificar el Producto" : Label2.Text = "Producto: " & Server.HtmlEncode(depto)
+            Case 245 : Label1.Text = "No se pudo Modificar el Departamento" : Label2.Text = "Departamento: " & Server.HtmlEncode(Referencia)
+            Case 251 : Label1.Text = "No se pudo Modificar el Producto" : Label2.Text = "Producto: " & Server.HtmlEncode(Referencia)
             Case 252 : Label1.Text = "No se pudo Modificar el Centro Selvoto"
 
                 '-----------Errores Suspender/Activar 270-299-----------------------------------------------------
@@ -572,7 +572,7 @@ Public Class _error
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Suspender la Empresa"
@@ -584,7 +584,7 @@ Public Class _error
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Activar la Empresa"
@@ -596,7 +596,7 @@ Public Class _error
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Suspender la Empresa"
@@ -608,7 +608,7 @@ Public Class _error
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Activar la Empresa"
@@ -620,7 +620,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TConductores Where NumConductor = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Suspender el Conductor"
@@ -631,7 +631,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TConductores Where NumConductor = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Activar el Conductor"
@@ -642,7 +642,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TConductores Where NumConductor = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Suspender el Conductor"
@@ -653,7 +653,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TConductores Where NumConductor = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Activar el Conductor"
@@ -664,7 +664,7 @@ Public Class _error
                 sSQL = "Select Descripcion, Placas From TVehiculos Where NumVehiculo = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Suspender el Vehiculo"
@@ -675,7 +675,7 @@ Public Class _error
                 sSQL = "Select Descripcion, Placas From TVehiculos Where NumVehiculo = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Activar el Vehiculo"
@@ -686,7 +686,7 @@ Public Class _error
                 sSQL = "Select Descripcion, Placas From TVehiculos Where NumVehiculo = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Suspender el Vehiculo"
@@ -697,7 +697,7 @@ Public Class _error
                 sSQL = "Select Descripcion, Placas From TVehiculos Where NumVehiculo = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Activar el Vehiculo"
@@ -708,7 +708,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TDespachadores Where NumDesp = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Suspender el Despachador"
@@ -719,7 +719,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TDespachadores Where NumDesp = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Activar el Despachador"
@@ -730,7 +730,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TDespachadores Where NumDesp = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Suspender el Despachador"
@@ -741,7 +741,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TDespachadores Where NumDesp = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Activar el Despachador"
@@ -752,7 +752,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TUsuarios Where NumUsuario = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Suspender el Usuario"
@@ -763,7 +763,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TUsuarios Where NumUsuario = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Activar el Usuario"
@@ -774,7 +774,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TUsuarios Where NumUsuario = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Suspender el Usuario"
@@ -785,7 +785,7 @@ Public Class _error
                 sSQL = "Select Nombre, SobreNombre From TUsuarios Where NumUsuario = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Activar el Usuario"
@@ -796,12 +796,12 @@ Public Class _error
                 '-----------Errores Identificadores----------------------------------------
             Case 359
                 Label1.Text = "No Existe el Identificador o Esta Asignado"
-                Label2.Text = "Identificador: " & Server.HtmlEncode(depto)
+                Label2.Text = "Identificador: " & Server.HtmlEncode(Referencia)
                 Try
                     sSQL = "Select Nombre, SobreNombre From TConductores Where Identificador = @ref"
                     Con = New SqlConnection(strconexion) : Con.Open()
                     Com = New SqlCommand(sSQL, Con)
-                    Com.Parameters.AddWithValue("@ref", depto)
+                    Com.Parameters.AddWithValue("@ref", Referencia)
                     Registro = Com.ExecuteReader
                     Registro.Read()
                     Label3.Text = "Nombre Conductor: " + Registro("Nombre") + ", " + Registro("SobreNombre")
@@ -813,7 +813,7 @@ Public Class _error
                     sSQL = "Select Descripcion, Placas From TVehiculos Where Identificador = @ref"
                     Con = New SqlConnection(strconexion) : Con.Open()
                     Com = New SqlCommand(sSQL, Con)
-                    Com.Parameters.AddWithValue("@ref", depto)
+                    Com.Parameters.AddWithValue("@ref", Referencia)
                     Registro = Com.ExecuteReader
                     Registro.Read()
                     Label3.Text = "Vehiculo: " + Registro("Descripcion") + "," + Registro("Placas")
@@ -824,7 +824,7 @@ Public Class _error
                     sSQL = "Select Nombre, SobreNombre From TDespachadores Where Identificador = @ref"
                     Con = New SqlConnection(strconexion) : Con.Open()
                     Com = New SqlCommand(sSQL, Con)
-                    Com.Parameters.AddWithValue("@ref", depto)
+                    Com.Parameters.AddWithValue("@ref", Referencia)
                     Registro = Com.ExecuteReader
                     Registro.Read()
                     Label3.Text = "Despachador: " + Registro("Nombre") + "," + Registro("SobreNombre")
@@ -835,33 +835,33 @@ Public Class _error
                     sSQL = "Select Nombre, SobreNombre From TUsuarios Where Identificador = @ref"
                     Con = New SqlConnection(strconexion) : Con.Open()
                     Com = New SqlCommand(sSQL, Con)
-                    Com.Parameters.AddWithValue("@ref", depto)
+                    Com.Parameters.AddWithValue("@ref", Referencia)
                     Registro = Com.ExecuteReader
                     Registro.Read()
                     Label3.Text = "Usuario: " + Registro("Nombre") + "," + Registro("SobreNombre")
                     Registro.Close() : Con.Close() : Con = Nothing
                 Catch
                 End Try
-            Case 370 : Label1.Text = "No se pudo Asignar el Identificador al Conductor" : Label2.Text = "Identificador: " & Server.HtmlEncode(depto)
-            Case 371 : Label1.Text = "No se pudo Asignar el Identificador al Vehiculo" : Label2.Text = "Identificador: " & Server.HtmlEncode(depto)
-            Case 372 : Label1.Text = "No se pudo Asignar el Identificador al Despachador" : Label2.Text = "Identificador: " & Server.HtmlEncode(depto)
-            Case 373 : Label1.Text = "No se pudo Asignar el Identificador al Usuario" : Label2.Text = "Identificador: " & Server.HtmlEncode(depto)
+            Case 370 : Label1.Text = "No se pudo Asignar el Identificador al Conductor" : Label2.Text = "Identificador: " & Server.HtmlEncode(Referencia)
+            Case 371 : Label1.Text = "No se pudo Asignar el Identificador al Vehiculo" : Label2.Text = "Identificador: " & Server.HtmlEncode(Referencia)
+            Case 372 : Label1.Text = "No se pudo Asignar el Identificador al Despachador" : Label2.Text = "Identificador: " & Server.HtmlEncode(Referencia)
+            Case 373 : Label1.Text = "No se pudo Asignar el Identificador al Usuario" : Label2.Text = "Identificador: " & Server.HtmlEncode(Referencia)
             Case 374
                 Select Case param2
                     Case 1 : Label1.Text = "No se pudo Asignar el Identificador como Devuelto"
                     Case 2 : Label1.Text = "No se pudo Asignar el Identificador como Extraviado"
                     Case 3 : Label1.Text = "No se pudo Asignar el Identificador como Destruido"
                 End Select
-                Label2.Text = "Identificador: " & Server.HtmlEncode(depto)
+                Label2.Text = "Identificador: " & Server.HtmlEncode(Referencia)
 
                 '--------------------- Corte 380-399
             Case 380 : Label1.Text = "No se Completo el Movimiento de Corte de Turno al Despachador"
                 '-----------------------Errores Facturacion 400-500zz-----------------------------------------------
-            Case 400 : Label1.Text = "No se pudo Actualizar la Tabla TMovs" : Label2.Text = Server.HtmlEncode(depto)
-            Case 401 : Label1.Text = "No se pudo Actualizar la Tabla TDeptos" : Label2.Text = Server.HtmlEncode(depto)
-            Case 402 : Label1.Text = "No se pudo Actualizar la Tabla TConductores" : Label2.Text = Server.HtmlEncode(depto)
-            Case 403 : Label1.Text = "No se pudo Actualizar la Tabla TVehiculos" : Label2.Text = Server.HtmlEncode(depto)
-            Case 404 : Label1.Text = "No se pudo Marcar el Movimiento como Facturado" : Label2.Text = Server.HtmlEncode(depto)
+            Case 400 : Label1.Text = "No se pudo Actualizar la Tabla TMovs" : Label2.Text = Server.HtmlEncode(Referencia)
+            Case 401 : Label1.Text = "No se pudo Actualizar la Tabla TDeptos" : Label2.Text = Server.HtmlEncode(Referencia)
+            Case 402 : Label1.Text = "No se pudo Actualizar la Tabla TConductores" : Label2.Text = Server.HtmlEncode(Referencia)
+            Case 403 : Label1.Text = "No se pudo Actualizar la Tabla TVehiculos" : Label2.Text = Server.HtmlEncode(Referencia)
+            Case 404 : Label1.Text = "No se pudo Marcar el Movimiento como Facturado" : Label2.Text = Server.HtmlEncode(Referencia)
             Case 405 : Label1.Text = "No se pudo Actualizar la Tabla TSeriesFact"
             Case 406 : Label1.Text = "No se pudo Cambiar la Ultima Fecha de Facturacion de la Empresa"
 
@@ -874,13 +874,13 @@ Public Class _error
 
 
                 '------------Transacciones--------500-700------------------------------------------
-            Case 500 : Label1.Text = "No se pudo Terminar la Transaccion de Transferir Departamento" : Label2.Text = Server.HtmlEncode(depto)
+            Case 500 : Label1.Text = "No se pudo Terminar la Transaccion de Transferir Departamento" : Label2.Text = Server.HtmlEncode(Referencia)
             Case 501 : Label1.Text = "No se pudo Terminar la Transaccion de Insertar el Cambio de Precio"
             Case 502 : Label1.Text = "No se pudo Terminar la Transaccion de Insertar la Factura de Contado"
 
-            Case 911 : Label1.Text = "No se pudo Imprimir la Factura" : Label2.Text = Server.HtmlEncode(depto)
-            Case 912 : Label1.Text = "Desmasiados Articulos para este Formato de Factura" : Label2.Text = Server.HtmlEncode(depto)
-            Case 913 : Label1.Text = "Inventario Insuficiente" : Label2.Text = Server.HtmlEncode(depto)
+            Case 911 : Label1.Text = "No se pudo Imprimir la Factura" : Label2.Text = Server.HtmlEncode(Referencia)
+            Case 912 : Label1.Text = "Desmasiados Articulos para este Formato de Factura" : Label2.Text = Server.HtmlEncode(Referencia)
+            Case 913 : Label1.Text = "Inventario Insuficiente" : Label2.Text = Server.HtmlEncode(Referencia)
             Case 914 : Label1.Text = "No se pudo Actualizar el Inventario"
             Case 915 : Label1.Text = "No se pudo Actualizar el Saldo de la Empresa"
             Case 916 : Label1.Text = "No se Encontro el Saldo de la Empresa"
@@ -889,8 +889,8 @@ Public Class _error
             Case 919 : Label1.Text = "No se pudo Transferir los Movimientos a la Factura Nueva"
             Case 920 : Label1.Text = "No se pudo Transferir los Articulos a la Factura Nueva"
             Case 921 : Label1.Text = "No se pudieron Encontrar Empresas para el Corte de Facturacion"
-            Case 922 : Label1.Text = "No se puede Cancelar la Factura" : Label2.Text = Server.HtmlEncode(depto) : Label3.Text = Server.HtmlEncode(param2)
-            Case 923 : Label1.Text = "No se pudo Insertar la Venta de Combustible (Manual)" : Label2.Text = Server.HtmlEncode(depto) : Label3.Text = Server.HtmlEncode(param2)
+            Case 922 : Label1.Text = "No se puede Cancelar la Factura" : Label2.Text = Server.HtmlEncode(Referencia) : Label3.Text = Server.HtmlEncode(param2)
+            Case 923 : Label1.Text = "No se pudo Insertar la Venta de Combustible (Manual)" : Label2.Text = Server.HtmlEncode(Referencia) : Label3.Text = Server.HtmlEncode(param2)
 
                 '------------Errores Insertar un NumeroID 1001-1090---------------------------------------------
             Case 1001 : Label1.Text = "No se encontro el Numero de Empresa que se acaba de Insertar"
@@ -929,7 +929,7 @@ Public Class _error
                     vbTab & "TVales.TipoVale = TProductos.Producto and TVales.EstadoVale = TTEstadoVale.EstadoVale and TipoVale = @ref and NumVale Between @ref2 and @ref3 and TVales.EstadoVale <> 3"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
-                Com.Parameters.AddWithValue("@ref", depto)
+                Com.Parameters.AddWithValue("@ref", Referencia)
                 Com.Parameters.AddWithValue("@ref2", param2)
                 Com.Parameters.AddWithValue("@ref3", param3)
                 Registro = Com.ExecuteReader
@@ -938,7 +938,7 @@ Public Class _error
                 Con.Close() : Con = Nothing
             Case -1
                 Label1.Text = "Pagina Debug"
-                Label2.Text = Server.HtmlEncode(depto)
+                Label2.Text = Server.HtmlEncode(Referencia)
                 Label3.Text = Server.HtmlEncode(param2)
                 Label4.Text = Server.HtmlEncode(param3)
         End Select

@@ -47,10 +47,10 @@ Public Class formatos1
             Response.Redirect(Application.Item("PaginaError") & "?back=-1&err=1100&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
-        Dim blanco As New ClassSelvoto
+        Dim Selvoto As New ClassSelvoto
         ' Only 0, -1, 1 and 2 are handled. Any other result leaves the page open without a user
         ' name shown.
-        Select Case blanco.Permiso(Application.Item("Conexion"), Session.Item("idenvalidar"), 137)
+        Select Case Selvoto.Permiso(Application.Item("Conexion"), Session.Item("idenvalidar"), 137)
             Case 0
                 Response.Redirect(Application.Item("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application.Item("BD") & ", Servidor: " & Application.Item("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1
@@ -60,7 +60,7 @@ Public Class formatos1
                 Session.Item("mensaje4") = ""
                 Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
             Case 1
-                LUsuario.Text = blanco.SobreNombre
+                LUsuario.Text = Selvoto.SobreNombre
             Case 2
                 Session.Item("mensaje1") = "Usuario Suspendido"
                 Session.Item("mensaje2") = "Pongase en Contacto con"

@@ -32,10 +32,10 @@ Partial Class alta_despachador
             Response.Redirect(Application("PaginaError") + "?back=-1&err=1100&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
-        Dim Equipo As New ClassSelvoto
+        Dim Selvoto As New ClassSelvoto
 
         'Check Privilegios
-        PrivOpc = Equipo.Permiso(CType(Application("Conexion"), String), CType(Session.Item("idenvalidar"), String), 22)
+        PrivOpc = Selvoto.Permiso(CType(Application("Conexion"), String), CType(Session.Item("idenvalidar"), String), 22)
         Select Case PrivOpc
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
@@ -45,8 +45,8 @@ Partial Class alta_despachador
                 Session.Item("mensaje3") = "Opcion: Editar Despachador"
                 Response.Redirect("/privivan/selvoto.asp?mensaje=1")
             Case 1
-                LUsuario.Text = Equipo.SobreNombre
-                CNumUsuario.Text = Equipo.NumUsuario
+                LUsuario.Text = Selvoto.SobreNombre
+                CNumUsuario.Text = Selvoto.NumUsuario
             Case 2
                 Session.Item("mensaje1") = "Usuario Suspendido"
                 Session.Item("mensaje2") = "Pongase en Contacto con"
@@ -168,7 +168,7 @@ Partial Class alta_despachador
     End Sub
 
     Private Sub BtnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAceptar.Click
-        Dim cnTemp As SqlClient.SqlConnection = Nothing, I As Integer, cmTemp As New SqlClient.SqlCommand, IptoNuevo As Integer, CadenaOpcionesKiosco As String = ""
+        Dim cnTemp As SqlClient.SqlConnection = Nothing, I As Integer, cmTemp As New SqlClient.SqlCommand, NumDespNuevo As Integer, CadenaOpcionesKiosco As String = ""
         Dim conex As String = CType(Application("Conexion"), String), Qry As String
         Dim rdtemp As SqlClient.SqlDataReader = Nothing, TTemp As SqlTransaction = Nothing
 
@@ -267,7 +267,7 @@ Partial Class alta_despachador
             cmTemp.CommandText = "Select @@IDENTITY as ident"
             rdtemp = cmTemp.ExecuteReader()
             rdtemp.Read()
-            IptoNuevo = CType(rdtemp("ident"), Integer)
+            NumDespNuevo = CType(rdtemp("ident"), Integer)
             rdtemp.Close()
         Catch
             TTemp.Rollback()
@@ -275,7 +275,7 @@ Partial Class alta_despachador
         End Try
 
         Try
-            Qry = "Update TIdentificadores set TLocalizacionId = 4, NumProp = " & IptoNuevo.ToString & " Where Identificador = @Identificador and Identificador <> '0000000000000000'"
+            Qry = "Update TIdentificadores set TLocalizacionId = 4, NumProp = " & NumDespNuevo.ToString & " Where Identificador = @Identificador and Identificador <> '0000000000000000'"
             cmTemp.Parameters.Clear()
             cmTemp.Parameters.AddWithValue("@Identificador", CIdentificador.Text)
 
@@ -296,7 +296,7 @@ Partial Class alta_despachador
             For I = 0 To DatosSplit.Length - 1
                 If (DatosSplit.GetValue(I).ToString()) <> "" Then
                     cmTemp.CommandTimeout = Variables.TimeOutCommand
-                    cmTemp.CommandText = "Insert Into TProductosAut Values ('D'," & IptoNuevo.ToString & ",@Producto)"
+                    cmTemp.CommandText = "Insert Into TProductosAut Values ('D'," & NumDespNuevo.ToString & ",@Producto)"
                     cmTemp.Parameters.Clear()
                     cmTemp.Parameters.AddWithValue("@Producto", DatosSplit.GetValue(I).ToString)
                     cmTemp.ExecuteNonQuery()
@@ -309,7 +309,7 @@ Partial Class alta_despachador
 
         Try
             Qry = "Insert Into TBitacora (NumUsuario, NumDespachador, Descripcion) " & _
-                   "Values (@NumUsuario, " & IptoNuevo.ToString & ",@Descripcion)"
+                   "Values (@NumUsuario, " & NumDespNuevo.ToString & ",@Descripcion)"
             cmTemp.Parameters.Clear()
             cmTemp.Parameters.AddWithValue("@NumUsuario", CNumUsuario.Text)
             cmTemp.Parameters.AddWithValue("@Descripcion", "Alta de Despachador: " & Left(CNombre.Text, 39))

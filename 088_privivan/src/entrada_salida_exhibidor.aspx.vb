@@ -39,7 +39,7 @@ Public Partial Class entrada_salida_exhibidor2
 
         Dim Seguridad As New ClassSelvoto
 
-        Select Case Seguridad.Permiso(Application("Conexion"), Session("idenvalidar"), 69)
+        Select Case Seguridad.Permiso(Application("Conexion"), Session("idenvalidar"), Enumeraciones.Privilegio.ManejoProductos)
             Case 0 'Error al Verificar Permisos
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1 'El usuario no Tiene Privilegios o los Datos están Incompletos

@@ -38,7 +38,7 @@ Partial Class entradas_salidas
         CProducto.Text = Request("Producto")
         Dim Permiso As New ClassSelvoto
         Dim TipoPer As Integer
-        TipoPer = Permiso.Permiso(CStr(Application("Conexion")), CStr(Session("idenvalidar")), 69)
+        TipoPer = Permiso.Permiso(CStr(Application("Conexion")), CStr(Session("idenvalidar")), Enumeraciones.Privilegio.ManejoProductos)
         Select Case TipoPer
             Case 0
                 'No Definido

@@ -33,8 +33,8 @@ Public Class manejo_productos
 
         CProducto.Text = Request("Producto")
 
-        Dim RadRec As New ClassSelvoto()
-        Select Case RadRec.Permiso(Application("Conexion"), Session("idenvalidar"), 69) '(bd, idUsuario, Opcion)
+        Dim Selvoto As New ClassSelvoto()
+        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), Enumeraciones.Privilegio.ManejoProductos) '(bd, idUsuario, Opcion)
             Case 0 'False
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1 'Previlegios Denegados
@@ -43,8 +43,8 @@ Public Class manejo_productos
                 Session("mensaje3") = "Opcion: Manejo de Productos"
                 Response.Redirect("/privivan/selvoto.aspx?mensaje=1")
             Case 1 'Ok 
-                LUsuario.Text = RadRec.SobreNombre
-                CNumUsuario.Text = RadRec.NumUsuario
+                LUsuario.Text = Selvoto.SobreNombre
+                CNumUsuario.Text = Selvoto.NumUsuario
             Case 2 'Suspendido
                 Session("mensaje1") = "Usuario Suspendido"
                 Session("mensaje2") = "Pongase en Contacto con"

@@ -52,10 +52,10 @@ Public Class reimpresion_tickets
             Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application.Item("BD") + ", Servidor: " + Application.Item("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
-        Dim Inicio As New ClassSelvoto
+        Dim Selvoto As New ClassSelvoto
         ' Only case 1 grants access. It also fills CNumUsuario, which the user query below depends
         ' on.
-        Select Case Inicio.Permiso(Application.Item("Conexion"), Session.Item("idenvalidar"), 101)
+        Select Case Selvoto.Permiso(Application.Item("Conexion"), Session.Item("idenvalidar"), 101)
             Case 0
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application.Item("BD") + ", Servidor: " + Application.Item("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1
@@ -64,8 +64,8 @@ Public Class reimpresion_tickets
                 Session.Item("mensaje3") = "Opcion: ReImpresión Tickets"
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
             Case 1
-                LUsuario.Text = Inicio.SobreNombre
-                CNumUsuario.Text = Inicio.NumUsuario
+                LUsuario.Text = Selvoto.SobreNombre
+                CNumUsuario.Text = Selvoto.NumUsuario
             Case 2
                 Session.Item("mensaje1") = "Usuario Suspendido"
                 Session.Item("mensaje2") = "Pongase en Contacto con"

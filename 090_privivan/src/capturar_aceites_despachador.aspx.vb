@@ -101,7 +101,7 @@ Public Class capturar_aceites_despachador
         'Se verifica si tiene permiso el usuario para editar el corte de turno
         Dim Privilegios As New ClassSelvoto
 
-        Select Case Privilegios.Permiso(Application("Conexion"), Session("idenvalidar"), 53)
+        Select Case Privilegios.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
             Case 0 'No hay conexion
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1 'No tiene privilegios

@@ -62,7 +62,7 @@ Public Class listar_despachadores_iniciar_corte
             Response.Redirect(Application("PaginaError") + "?back=-1&err=1100&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
         Dim Permiso As New ClassSelvoto
-        Select Case Permiso.Permiso(Application("Conexion"), Session("idenvalidar"), 53)
+        Select Case Permiso.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
             Case 0   'el tipo no tiene los permisos
                 'si se le manda 0 la funcion de permisos ya hace el proceso de error
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
