@@ -26,11 +26,11 @@ Public Module Fechas
         Dim FormatoDev As String = Fecha
         Select Case Formato
             Case "dmy"
-                FormatoDev = Dia(CDate(Fecha)).ToString & "-" & Mes(CDate(Fecha)).ToString & "-" & DateAndTime.Year(CDate(Fecha)).ToString
+                FormatoDev = Dia(CDate(Fecha)) & "-" & Mes(CDate(Fecha)) & "-" & DateAndTime.Year(CDate(Fecha)).ToString
             Case "mdy"
-                FormatoDev = Mes(CDate(Fecha)).ToString & "-" & Dia(CDate(Fecha)).ToString & "-" & DateAndTime.Year(CDate(Fecha)).ToString
+                FormatoDev = Mes(CDate(Fecha)) & "-" & Dia(CDate(Fecha)) & "-" & DateAndTime.Year(CDate(Fecha)).ToString
             Case "ymd"
-                FormatoDev = DateAndTime.Year(CDate(Fecha)).ToString & "-" & Mes(CDate(Fecha)).ToString & "-" & Dia(CDate(Fecha)).ToString
+                FormatoDev = DateAndTime.Year(CDate(Fecha)).ToString & "-" & Mes(CDate(Fecha)) & "-" & Dia(CDate(Fecha))
         End Select
         FormatoFecha = FormatoDev
     End Function
@@ -99,16 +99,16 @@ Public Module Fechas
     End Function
     Public Function FechaGeneracion() As String
         FechaGeneracion = DateAndTime.Year(Now()).ToString & _
-                	  Mes(Now()).ToString & _
-                	  Dia(Now()).ToString & "." & _
+                	  Mes(Now()) & _
+                	  Dia(Now()) & "." & _
                Horas(Now()) & _
                Minutos(Now()) & _
                Segundos(Now())
     End Function
     Public Function FechaDentro() As String
         FechaDentro = DateAndTime.Year(Now()).ToString & "-" & _
-                	  Mes(Now()).ToString & "-" & _
-                	  Dia(Now()).ToString & " " & _
+                	  Mes(Now()) & "-" & _
+                	  Dia(Now()) & " " & _
                Horas(Now()) & ":" & _
                Minutos(Now()) & ":" & _
                Segundos(Now()) & "." & _

@@ -334,7 +334,6 @@ Public Module Identificador
         Dim trans As SqlTransaction = Nothing
         Dim dr As SqlClient.SqlDataReader = Nothing
         Dim strSql As String = ""
-        Dim ImportConexio As String = StrConexion
         Dim TLocalizacionID As Integer
         Dim ID As Array
         Dim Errores As String = ""
@@ -342,7 +341,7 @@ Public Module Identificador
         Dim RegistrosInsertados As Integer = 0
 
         Try
-            SQLconnection = New SqlClient.SqlConnection(ImportConexio)
+            SQLconnection = New SqlClient.SqlConnection(StrConexion)
             SQLconnection.Open()
             trans = SQLconnection.BeginTransaction()
             Command.Connection = SQLconnection

@@ -6,7 +6,6 @@ Public Module corre_coves
         Dim cmdComando As New SqlCommand
         Dim cnxConecta As SqlConnection
         Dim Consulta As String = ""
-        Dim BaseDatos As String = StrConexionSql
         Dim FechaGene, FolderFecha, ClavePemex, Arch, rfcEstacion As String
         Dim rsLecturas As SqlDataReader
         Dim Error1 As String
@@ -63,7 +62,7 @@ Public Module corre_coves
 
         '-------------------------------------------------------Abrir Conexion
         Try
-            cnxConecta = New SqlConnection(BaseDatos)
+            cnxConecta = New SqlConnection(StrConexionSql)
             cnxConecta.Open()
             cmdComando.Connection = cnxConecta
         Catch

@@ -346,7 +346,7 @@ Public Class factFacturas
                 objConn.ConnectionString = SQLServer
                 objConn.Open()
             End If
-            objCmd.ExecuteNonQuery.ToString()
+            objCmd.ExecuteNonQuery()
         Catch ex As Exception
             ' Errors are returned as the message text instead of being thrown, so callers must
             ' compare the result with "OK".

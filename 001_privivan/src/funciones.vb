@@ -37,7 +37,7 @@ Public Module Funciones
         If p.SqlDbType = SqlDbType.NVarChar Then
             GetDBType = SqlDbType.VarChar
         Else
-            GetDBType = CType(p.SqlDbType, SqlDbType)
+            GetDBType = p.SqlDbType
         End If
     End Function
 

@@ -20,7 +20,6 @@ Partial Class kilometraje_remoto
     End Sub
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim bdr As String
         Session("Action") = "/privivan/remoto/kilometrajeremoto/kilometraje_remoto.aspx?nada=0"
         ' Bandera "1" means the request carries remote credentials, so the company is validated
         ' and stored in session before the numeric check below reads it.
@@ -41,8 +40,7 @@ Partial Class kilometraje_remoto
                 LKilometraje2.Text = Session("Kilometraje")
                 ' Attributes on a web control are kept in view state, so wiring the keypress once
                 ' on first load lasts across postbacks.
-                bdr = "javascript: submitbuscar('BtnAceptar');"
-                CKilometraje.Attributes.Add("onkeypress", bdr)
+                CKilometraje.Attributes.Add("onkeypress", "javascript: submitbuscar('BtnAceptar');")
             End If
         End If
     End Sub

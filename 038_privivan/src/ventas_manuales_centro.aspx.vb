@@ -117,7 +117,7 @@ Public Class ventas_manuales_centro
 
         Verificador = Right(CCodAut2.Text, 5)
         CCodAut2.Text = Replace(CCodAut2.Text, Verificador, "")
-        If CDbl(Codificar.CodificarCadena(Trim(CCodAut2.Text))) + CDbl(20419) = CInt(Trim(Verificador)) Then
+        If CDbl(Codificar.CodificarCadena(Trim(CCodAut2.Text))) + 20419 = CInt(Trim(Verificador)) Then
             Dim Cmd As SqlCommand
             Dim Cn As SqlConnection = Nothing
             Dim dr As SqlDataReader = Nothing

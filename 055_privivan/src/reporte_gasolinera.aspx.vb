@@ -63,7 +63,7 @@ Partial Class reporte_gasolinera
         'Variables para exportar archivo
         Dim sPath As String
         Dim fs
-        Dim a
+        Dim ArchivoTexto
 
         'Captura de variables
         FechaInicial = Replace(Request("FechaInicial"), "'", "''")
@@ -197,18 +197,18 @@ Partial Class reporte_gasolinera
 
                     fs = CreateObject("Scripting.FileSystemObject")
 
-                    a = fs.CreateTextFile(Server.MapPath(sPath))
+                    ArchivoTexto = fs.CreateTextFile(Server.MapPath(sPath))
 
                     SQL = "Select NumEs, Siglas, RazonSocial From TEstaciones Where NumEs = " & NumEs
                     myCmd1.CommandTimeout = Variables.TimeOutCommand
                     myCmd1.CommandText = SQL
                     cursor1 = myCmd1.ExecuteReader
                     cursor1.Read()
-                    a.writeLine(cursor1("NumEs").ToString() & " ," & cursor1("Siglas") & "  ," & cursor1("RazonSocial"))
+                    ArchivoTexto.writeLine(cursor1("NumEs").ToString() & " ," & cursor1("Siglas") & "  ," & cursor1("RazonSocial"))
                     cursor1.Close()
-                    a.writeLine("-------------------------------------------------------------------------------------------------------------------------")
-                    a.writeLine()
-                    a.writeLine("Fecha              ,Folio  ,Vehiculo  ,Conductor      ,Descripcion    ,Producto  ,Volumen   ,Monto     ,Kilometraje,Depto         ,NumFactura,RFC Empresa")
+                    ArchivoTexto.writeLine("-------------------------------------------------------------------------------------------------------------------------")
+                    ArchivoTexto.writeLine()
+                    ArchivoTexto.writeLine("Fecha              ,Folio  ,Vehiculo  ,Conductor      ,Descripcion    ,Producto  ,Volumen   ,Monto     ,Kilometraje,Depto         ,NumFactura,RFC Empresa")
                     cursor1.Close()
 
                     SQL = "Set DateFormat dmy Select convert(char(19),fecha,20)+','+str(nummov,7)+','+substring(tvehiculos.placas,1,15) +','+substring(tconductores.sobrenombre,1,15)+','+substring(tmovs.descripcion,1,15)"
@@ -223,11 +223,11 @@ Partial Class reporte_gasolinera
                     cursor1 = myCmd1.ExecuteReader
                     'llenar el archivo de texto
                     Do While cursor1.Read()
-                        a.writeLine(cursor1("Movim"))
+                        ArchivoTexto.writeLine(cursor1("Movim"))
                     Loop
 
-                    a.close()
-                    a = Nothing
+                    ArchivoTexto.close()
+                    ArchivoTexto = Nothing
                     fs = Nothing
                     cursor1 = Nothing
                     mycon1.Close()
@@ -584,24 +584,24 @@ Partial Class reporte_gasolinera
                 'FechaFinal   FechaFinal 
                 AgregarParametro(CDate(FechaFinal), "FechaFinal", False)
                 If ResumenOpcion <> 3 Then
-                    AgregarParametro(FormatCurrency(VentasEmpresas).ToString(), "VentasEmpresas", False)
-                    AgregarParametro(FormatCurrency(VentasContado).ToString(), "VentasContado", False)
-                    AgregarParametro(FormatCurrency(Abonos).ToString(), "TotalAbonos", False)
-                    AgregarParametro(FormatCurrency(Cargos).ToString(), "TotalCargos", False)
-                    AgregarParametro(FormatCurrency(Cortes).ToString(), "TotalCorte", False)
-                    AgregarParametro(FormatCurrency(TotalVentas).ToString(), "Ventas", False)
-                    AgregarParametro(FormatCurrency(Movimientos).ToString(), "Movimientos", False)
+                    AgregarParametro(FormatCurrency(VentasEmpresas), "VentasEmpresas", False)
+                    AgregarParametro(FormatCurrency(VentasContado), "VentasContado", False)
+                    AgregarParametro(FormatCurrency(Abonos), "TotalAbonos", False)
+                    AgregarParametro(FormatCurrency(Cargos), "TotalCargos", False)
+                    AgregarParametro(FormatCurrency(Cortes), "TotalCorte", False)
+                    AgregarParametro(FormatCurrency(TotalVentas), "Ventas", False)
+                    AgregarParametro(FormatCurrency(Movimientos), "Movimientos", False)
                 End If
             Case 2 ' Movimientos Diarios de Estaciones
                 'FechaInicial   FechaInicial 
                 AgregarParametro(CDate(FechaInicial), "FechaInicial", False)
                 'FechaFinal   FechaFinal 
                 AgregarParametro(CDate(FechaFinal), "FechaFinal", False)
-                AgregarParametro(FormatCurrency(Abonos).ToString(), "TotalAbonos", False)
-                AgregarParametro(FormatCurrency(Cargos).ToString(), "TotalCargos", False)
-                AgregarParametro(FormatCurrency(TotalVentas).ToString(), "Ventas", False)
-                AgregarParametro(FormatCurrency(VentasEmpresas).ToString(), "VentasEmpresas", False)
-                AgregarParametro(FormatCurrency(VentasContado).ToString(), "VentasContado", False)
+                AgregarParametro(FormatCurrency(Abonos), "TotalAbonos", False)
+                AgregarParametro(FormatCurrency(Cargos), "TotalCargos", False)
+                AgregarParametro(FormatCurrency(TotalVentas), "Ventas", False)
+                AgregarParametro(FormatCurrency(VentasEmpresas), "VentasEmpresas", False)
+                AgregarParametro(FormatCurrency(VentasContado), "VentasContado", False)
             Case 3 ' Movimientos por Usuario
                 'FechaInicial   FechaInicial 
                 AgregarParametro(CDate(FechaInicial), "FechaInicial", False)
@@ -611,9 +611,9 @@ Partial Class reporte_gasolinera
                 'NumUsuario   NumUsuario
                 AgregarParametro(NumUsuario, "NumUsuario", False)
 
-                AgregarParametro(FormatCurrency(Abonos).ToString(), "TotalAbonos", False)
-                AgregarParametro(FormatCurrency(Cargos).ToString(), "TotalCargos", False)
-                AgregarParametro(FormatCurrency(Movimientos).ToString(), "Movimientos", False)
+                AgregarParametro(FormatCurrency(Abonos), "TotalAbonos", False)
+                AgregarParametro(FormatCurrency(Cargos), "TotalCargos", False)
+                AgregarParametro(FormatCurrency(Movimientos), "Movimientos", False)
 
             Case 24 ' Ventas por Despachador Global
                 'FechaInicial   FechaInicial 
@@ -734,10 +734,10 @@ Partial Class reporte_gasolinera
                 AgregarParametro(CDate(FechaInicial), "FechaInicial", False)
                 'FechaFinal   FechaFinal 
                 AgregarParametro(CDate(FechaFinal), "FechaFinal", False)
-                AgregarParametro(FormatCurrency(Abonos).ToString(), "TotalAbonos", False)
-                AgregarParametro(FormatCurrency(Cargos).ToString(), "TotalCargos", False)
-                AgregarParametro(FormatCurrency(Cortes).ToString(), "TotalCorte", False)
-                AgregarParametro(FormatCurrency(Movimientos).ToString(), "Movimientos", False)
+                AgregarParametro(FormatCurrency(Abonos), "TotalAbonos", False)
+                AgregarParametro(FormatCurrency(Cargos), "TotalCargos", False)
+                AgregarParametro(FormatCurrency(Cortes), "TotalCorte", False)
+                AgregarParametro(FormatCurrency(Movimientos), "Movimientos", False)
                 'CargosYAbonos   CargosYAbonos
                 Parametro = New CrystalDecisions.Shared.ParameterField
                 Parametro.ParameterFieldName = "CargosYAbonos"

@@ -106,11 +106,11 @@ Partial Public Class identificadores
 
     Private Sub BtnBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBuscar.Click
         Select Case RadioBusqueda.SelectedItem.Value
-            Case CStr(1)
+            Case "1"
                 BuscarIdentificador(CBusquedaIden.Text)
-            Case CStr(2)
+            Case "2"
                 BuscarEnCentrosSelvoto()
-            Case CStr(3)
+            Case "3"
                 BuscarEnVELLARO()
         End Select
     End Sub
@@ -571,7 +571,7 @@ Partial Public Class identificadores
 
         Dim Respuesta As String
         For rv = 0 To DatosCentros.Items.Count - 1
-            Respuesta = Codificar.StringGetWebPage("http://" + Trim(DatosCentros.Items(rv).Cells(4).Text) + "/centro/centroradec/consultas/identificadores/identificadores_remoto.aspx?identificador=" + CBusquedaIden.Text, "3000")
+            Respuesta = Codificar.StringGetWebPage("http://" + Trim(DatosCentros.Items(rv).Cells(4).Text) + "/centro/centroradec/consultas/identificadores/identificadores_remoto.aspx?identificador=" + CBusquedaIden.Text, 3000)
 
             If InStr(Respuesta, "Se excedió el tiempo de espera de la operación") Or InStr(Respuesta, "Error en el servidor remoto") Or InStr(Respuesta, "The remote server returned an error") Then
                 DatosCentros.Items(rv).Cells(2).Text = "NO SE PUDO CONECTAR"
@@ -583,7 +583,7 @@ Partial Public Class identificadores
                 End If
             End If
 
-            Respuesta = Codificar.StringGetWebPage("http://" + Trim(DatosCentros.Items(rv).Cells(4).Text) + "/privivan/gasolinera/consultas/identificadores/identificadores_remoto.aspx?identificador=" + CBusquedaIden.Text, "3000")
+            Respuesta = Codificar.StringGetWebPage("http://" + Trim(DatosCentros.Items(rv).Cells(4).Text) + "/privivan/gasolinera/consultas/identificadores/identificadores_remoto.aspx?identificador=" + CBusquedaIden.Text, 3000)
 
             If InStr(Respuesta, "Se excedió el tiempo de espera de la operación") Or InStr(Respuesta, "Error en el servidor remoto") Or InStr(Respuesta, "The remote server returned an error") Then
                 DatosCentros.Items(rv).Cells(3).Text = "NO SE PUDO CONECTAR"
@@ -612,7 +612,7 @@ Partial Public Class identificadores
 
         Dim Respuesta As String
 
-        Respuesta = Codificar.StringGetWebPage("http://www.verificador-id.example/selvoto/verificar_id.aspx?Identificador=" + CBusquedaIden.Text, "3000")
+        Respuesta = Codificar.StringGetWebPage("http://www.verificador-id.example/selvoto/verificar_id.aspx?Identificador=" + CBusquedaIden.Text, 3000)
 
         If InStr(Respuesta, "Se excedió el tiempo de espera de la operación") Or InStr(Respuesta, "Error en el servidor remoto") Or InStr(Respuesta, "The remote server returned an error") Then
             LRespuestaVellaro.Text = "NO SE PUDO CONECTAR" + Respuesta

@@ -38,23 +38,23 @@ Public Class listar_empresas
                 Session("mensaje4") = ""
 
                 Select Case Request("opcion")
-                    Case CStr(11) 'Baja de Empresas
+                    Case "11" 'Baja de Empresas
                         Session("mensaje2") = "Privilegio Denegado: Baja Empresa"
                         Session("mensaje3") = "Opcion: Eliminar Empresa"
                         Response.Redirect("/privivan/selvoto.asp?mensaje=1")
-                    Case CStr(15) 'Consulta de Empresas
+                    Case "15" 'Consulta de Empresas
                         Session("mensaje2") = "Privilegio Denegado: Consulta Empresa"
                         Session("mensaje3") = "Opcion: Consultar Empresa"
                         Response.Redirect("/privivan/selvoto.asp?mensaje=1")
-                    Case CStr(12) 'Modificar Empresas
+                    Case "12" 'Modificar Empresas
                         Session("mensaje2") = "Privilegio Denegado: Modificar Empresa"
                         Session("mensaje3") = "Opcion: Editar Empresa"
                         Response.Redirect("/privivan/selvoto.asp?mensaje=1")
-                    Case CStr(14) 'Suspender Empresas
+                    Case "14" 'Suspender Empresas
                         Session("mensaje2") = "Privilegio Denegado: Suspender/Activar Empresa"
                         Session("mensaje3") = "Opcion: Suspender Empresa"
                         Response.Redirect("/privivan/selvoto.asp?mensaje=1")
-                    Case CStr(13) 'Abono/Cargo Empresas
+                    Case "13" 'Abono/Cargo Empresas
                         Session("mensaje2") = "Privilegio Denegado: Abono/Cargo Empresa"
                         Session("mensaje3") = "Opcion: Cargo y Abono a Empresa"
                         Response.Redirect("/privivan/selvoto.asp?mensaje=1")
@@ -66,27 +66,27 @@ Public Class listar_empresas
                 CNumUsuario.Text = Permisos.NumUsuario
 
                 Select Case Request("opcion")
-                    Case CStr(11) 'Baja de Empresas
+                    Case "11" 'Baja de Empresas
                         Titulo.Text = "Selección de Empresas para Baja"
                         hdnAccion.Value = "BAJA"
                         'Para la Baja de Empresas puede seleccionar de Las operando, de las Suspendidas y
                         '     no puede las Dadas de Baja Temporalmente
                         TipoEmpresas = "0,1,2"
-                    Case CStr(15) 'Consulta de Empresas
+                    Case "15" 'Consulta de Empresas
                         Titulo.Text = "Selección de Empresas para Consulta"
                         'Para Consulta puede seleccionar de Las operando, de las Suspendidas y
                         '     no puede las Dadas de Baja Temporalmente
                         TipoEmpresas = "0,1,2"
-                    Case CStr(12) 'Modificar Empresas
+                    Case "12" 'Modificar Empresas
                         Titulo.Text = "Selección de Empresas para Modificacion"
                         'Idem caso anterior
                         TipoEmpresas = "0,1,2"
-                    Case CStr(14) 'Suspender Empresas
+                    Case "14" 'Suspender Empresas
                         Titulo.Text = "Selección de Empresas para Susp/Activar"
                         hdnAccion.Value = "SUSPENDERACTIVAR"
                         'Idem a caso anterior
                         TipoEmpresas = "0,1,2"
-                    Case CStr(13) 'Abono/Cargo Empresas
+                    Case "13" 'Abono/Cargo Empresas
                         Titulo.Text = "Selección de Empresas para Cargo/Abono"
                         'Para el cargo y abono de empresas  puede seleccionar de Las operando, de las Suspendidas y
                         '     no puede las Dadas de Baja Temporalmente
@@ -259,19 +259,19 @@ Public Class listar_empresas
     Private Sub DatosEmpresa_EditCommand(ByVal source As Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles DatosEmpresa.EditCommand
         If e.Item.Cells(0).Text > "0" Then
             Select Case Request("opcion")
-                Case CStr(11)
+                Case "11"
                     CNumEmpresa.Text = e.Item.Cells(0).Text
                     CRazonSocial.Text = e.Item.Cells(3).Text
                     BajaEmpresa() 'Borrado Empresa
-                Case CStr(15) 'Consulta
+                Case "15" 'Consulta
                     Response.Redirect("/privivan/empresas/consulta_empresa.aspx?NumEmpresa=" & e.Item.Cells(0).Text & "&idenvalidar=" & idenvalidar.Value.ToString)
-                Case CStr(12) 'Modificacion
+                Case "12" 'Modificacion
                     Response.Redirect("/privivan/empresas/modifica_empresa.aspx?NumEmpresa=" & e.Item.Cells(0).Text & "&idenvalidar=" & idenvalidar.Value.ToString)
-                Case CStr(14) 'Activar Suspension
+                Case "14" 'Activar Suspension
                     CNumEmpresa.Text = e.Item.Cells(0).Text
                     CRazonSocial.Text = e.Item.Cells(3).Text
                     SuspenderActivar()
-                Case CStr(13) 'Abono/Cargo
+                Case "13" 'Abono/Cargo
                     Response.Redirect("/privivan/empresas/abono_cargo_empresa.aspx?NumEmpresa=" & e.Item.Cells(0).Text & "&idenvalidar=" & idenvalidar.Value.ToString)
             End Select
         End If

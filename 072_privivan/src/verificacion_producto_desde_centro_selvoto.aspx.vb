@@ -27,7 +27,7 @@ Partial Class verificacion_producto_desde_centro_selvoto
         Codigo = Request("Codigo")
         CodigoOK = CType(Request("CodigoOK"), Integer)
 
-        If CStr(Request("CodigoOK")) <> "" Then
+        If Request("CodigoOK") <> "" Then
             Dim Cmd As New SqlCommand
             Dim CnGnl As SqlConnection = Nothing
             Dim cons As String = CStr(Application("Conexion"))
@@ -38,10 +38,10 @@ Partial Class verificacion_producto_desde_centro_selvoto
                 CnGnl.Open()
                 Cmd.Connection = CnGnl
             Catch
-                Response.Redirect(CStr(Application("PaginaError")) & "?back=-1&err=0&ref=Base Datos: " & CStr(Application("BD")) & ", Servidor: " & CStr(Application("Servidor")) & "&error=" & Codificar.QuitarCambioDeLinea(CType(Err.Description, String), ""))
+                Response.Redirect(CStr(Application("PaginaError")) & "?back=-1&err=0&ref=Base Datos: " & CStr(Application("BD")) & ", Servidor: " & CStr(Application("Servidor")) & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             End Try
 
-            If CodigoOK = CType("1", Double) Then
+            If CodigoOK = 1 Then
                 LMensaje.Text = "El Producto si se Encuentra en el Centro Selvoto"
                 LMensaje.ForeColor = Drawing.Color.Black
                 LMensaje.Font.Bold = False

@@ -400,7 +400,7 @@ Partial Class importar_empresas
         Dim DV As New DataView(Tabla)
         ' The DataView is returned as ICollection so it can be bound directly as the grid's
         ' DataSource.
-        CreateDataSource = CType(DV, ICollection)
+        CreateDataSource = DV
 
     End Function
 

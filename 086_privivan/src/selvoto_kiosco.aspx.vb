@@ -480,9 +480,9 @@ Partial Class selvoto_kiosco
         DtsSeries = New System.Data.DataSet
         Try
             ' Serie is an Integer, so a non-numeric value throws here and leads to the error page.
-            Serie = CStr(Me.CSerie2.SelectedItem.Value)
+            Serie = Me.CSerie2.SelectedItem.Value
             sqlQuery = "Select NumSerie, Descripcion=Descripcion+Str(NumFacturaSerie) From TSeriesFact Where (NumEs = @NumEs or NumEs = 0) "
-            If CStr(Me.CSerie1.SelectedItem.Value) <> 0 Then
+            If Me.CSerie1.SelectedItem.Value <> 0 Then
                 sqlQuery = sqlQuery + "and NumSerie not in (@NumSerie)"
             End If
             DaSeries = New SqlDataAdapter(sqlQuery, conn)
@@ -524,9 +524,9 @@ Partial Class selvoto_kiosco
         DaSeries = Nothing
         DtsSeries = New System.Data.DataSet
         Try
-            Serie = CStr(Me.CSerie1.SelectedItem.Value)
+            Serie = Me.CSerie1.SelectedItem.Value
             sqlQuery = "Select NumSerie, Descripcion=Descripcion+Str(NumFacturaSerie) From TSeriesFact Where (NumEs = @NumEs or NumEs = 0) "
-            If CStr(Me.CSerie2.SelectedItem.Value) <> 0 Then
+            If Me.CSerie2.SelectedItem.Value <> 0 Then
                 sqlQuery = sqlQuery + "and NumSerie not in (@NumSerie)"
             End If
             DaSeries = New SqlDataAdapter(sqlQuery, conn)

@@ -62,8 +62,7 @@ namespace ASP {
         /// </summary>
         protected override bool SupportAutoEvents {
             get {
-                bool autoEventWireup = false;
-                return autoEventWireup;
+                return false;
             }
         }
         
@@ -664,18 +663,18 @@ namespace ASP {
                 System.Data.SqlClient.SqlConnection Conn = null;
                 Cmd = new System.Data.SqlClient.SqlCommand();
                 System.Data.SqlClient.SqlDataReader dr = null;
-                string vchar;
+                string sql;
                 string ConexionStr = System.Convert.ToString(Application["Conexion"]);
-                vchar = "";
+                sql = "";
                 Conn = new System.Data.SqlClient.SqlConnection(ConexionStr);
                 Conn.Open();
                 Cmd.Connection = Conn;
                 // ISNULL makes a company with no Definible1 value show the label 'Kilometraje'. If
                 // the company has no row, dr.Read() is false and the session value is left as it
                 // was.
-                vchar = "Select Definible1 = isnull(Definible1, \'Kilometraje\') from TEmpresas Where NumEmpr" +
+                sql = "Select Definible1 = isnull(Definible1, \'Kilometraje\') from TEmpresas Where NumEmpr" +
                             "esa = @NumEmpresa";
-                Cmd.CommandText = vchar;
+                Cmd.CommandText = sql;
                 // The company number is passed as a parameter rather than joined into the SQL
                 // text.
                 Cmd.Parameters.AddWithValue("@NumEmpresa", this.Session["Empresa_Remoto"]);
@@ -735,14 +734,12 @@ namespace ASP {
         public override int GetTypeHashCode() {
             // This fixed value identifies the page type for view state. Changing it makes view
             // state posted by older pages fail to load.
-            int hashCode = -1268116879;
-            return hashCode;
+            return -1268116879;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         public virtual System.IAsyncResult BeginProcessRequest(System.Web.HttpContext context, System.AsyncCallback cb, object data) {
-            System.IAsyncResult async = this.AsyncPageBeginProcessRequest(context, cb, data);
-            return async;
+            return this.AsyncPageBeginProcessRequest(context, cb, data);
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]

@@ -259,9 +259,7 @@ Public Class consulta_usuario
             TProductos.Rows.Add(row)
         End If
 
-        Dim TiposProd As DataView
-        TiposProd = New DataView(TProductos)
-        Return TiposProd
+        Return New DataView(TProductos)
     End Function
 
     Private Sub BtnCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancelar.Click

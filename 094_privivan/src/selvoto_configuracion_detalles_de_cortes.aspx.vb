@@ -102,8 +102,8 @@ Partial Public Class detalles_cortes
         Call DoDataBind(False, 0)
     End Sub
     Private Sub DatosDetallesCortes_EditCommand(ByVal source As Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles DatosDetallesCortes.EditCommand
-        DatosDetallesCortes.EditItemIndex = CInt(e.Item.ItemIndex)
-        DoDataBind(True, CInt(e.Item.ItemIndex))
+        DatosDetallesCortes.EditItemIndex = e.Item.ItemIndex
+        DoDataBind(True, e.Item.ItemIndex)
     End Sub
     Private Sub DatosDetallesCortes_CancelCommand(ByVal sender As System.Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles DatosDetallesCortes.CancelCommand
         DatosDetallesCortes.EditItemIndex = -1

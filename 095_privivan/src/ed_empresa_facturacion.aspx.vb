@@ -354,7 +354,7 @@ Partial Class ed_empresa_facturacion
                 End If
             Next
             cm.CommandTimeout = Variables.TimeOutCommand
-            cm.CommandText = "Delete TIDBandaMagnetica Where NumIDBandaMagnetica Not In (" & StrWhere.ToString & ") and NumEmpresa = @NumEmpresa"
+            cm.CommandText = "Delete TIDBandaMagnetica Where NumIDBandaMagnetica Not In (" & StrWhere & ") and NumEmpresa = @NumEmpresa"
             cm.Parameters.Clear()
             cm.Parameters.AddWithValue("@NumEmpresa", Me.CNumEmpresa.Text)
             cm.ExecuteNonQuery()

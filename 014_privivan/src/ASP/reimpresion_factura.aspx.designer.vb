@@ -39,8 +39,7 @@ Public Class facturacion_mantenimiento_facturas_reimpresion_factura_aspx
 
     Protected Overrides ReadOnly Property SupportAutoEvents As Boolean
         Get
-            Dim result As Boolean = False
-            Return result
+            Return False
         End Get
     End Property
 
@@ -172,8 +171,7 @@ Public Class facturacion_mantenimiento_facturas_reimpresion_factura_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Public Overrides Function GetTypeHashCode() As Integer
-        Dim result As Integer = 479533420
-        Return result
+        Return 479533420
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
