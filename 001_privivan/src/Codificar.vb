@@ -31,14 +31,14 @@ Public Module Codificar
     End Function
 
 
-    Public Function StringGetWebPage(ByVal connectionString As String, ByVal TimeOut As Integer) As String
+    Public Function StringGetWebPage(ByVal DireccionWeb As String, ByVal TimeOut As Integer) As String
         TimeOut = 10000
-        connectionString = connectionString.Replace(" ", "%20")
+        DireccionWeb = DireccionWeb.Replace(" ", "%20")
 
         Dim source As String
 
         Try
-            Dim url As New Uri(connectionString)
+            Dim url As New Uri(DireccionWeb)
 
             ' Creamos el objeto HttpWebRequest a partir de la URI:
             Dim request = DirectCast(WebRequest.Create(url), HttpWebRequest)
@@ -63,7 +63,7 @@ Public Module Codificar
             reader.Close()
             stream.Close()
         Catch
-            Return Err.Description & "<br />" & connectionString
+            Return Err.Description & "<br />" & DireccionWeb
         End Try
 
         Return source

@@ -118,11 +118,8 @@ Public Class WS_PagoElectronico
 
     <WebMethod()> _
     Public Function Estado_PC(ByVal NumPosCarga As Integer) As WS_PosCarga.WS_PC
-        Dim r As WS_PosCarga.WS_PC
-
-        Dim WS_PC As New WS_PosCarga
-        r = WS_PC.Estado_PC(NumPosCarga)
-        Return r
+        Dim PosCarga As New WS_PosCarga
+        Return PosCarga.Estado_PC(NumPosCarga)
     End Function
 
     <WebMethod()> _

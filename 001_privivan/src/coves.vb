@@ -24,11 +24,10 @@ Public Module coves
         Dim Res As SqlDataReader
 
         ' ---VARIABLES
-        Dim ConnStr As String = StrConexionSql
         Dim ClavePemex As String
         Dim RFC As String
         Dim Nombre As String = ""
-        Dim Dis As Object
+        Dim Fso As Object
 
         ' ---INICIALIZAMOS VARIABLES
         Fecha = FechaGeneracion()
@@ -36,7 +35,7 @@ Public Module coves
 
         'ABRE CONEXION SQL
         Try
-            Conn = New SqlConnection(ConnStr)
+            Conn = New SqlConnection(StrConexionSql)
             Conn.Open()
             Comm.Connection = Conn
         Catch ex As Exception
@@ -62,8 +61,8 @@ Public Module coves
             Return "-1"
         End Try
 
-        Dis = CreateObject("Scripting.FileSystemObject")
-        Dim AA As Object = Dis.CreateTextFile(Serve.MapPath(Nombre))
+        Fso = CreateObject("Scripting.FileSystemObject")
+        Dim Archivo As Object = Fso.CreateTextFile(Serve.MapPath(Nombre))
 
         ''GENERA VENTAS
         Try
@@ -71,14 +70,14 @@ Public Module coves
             ' Movimiento; dmy reads its date literals as day/month/year.
             Sql = "Set DateFormat dmy Select '" + Inicia1 + RFC + "|" + ClavePemex + "|'+ " + Sql1
             ' The sales query text goes first in the file, between blank lines.
-            AA.writeLine()
-            AA.writeLine(Sql)
-            AA.writeLine()
+            Archivo.writeLine()
+            Archivo.writeLine(Sql)
+            Archivo.writeLine()
             Comm.CommandText = Sql
 
             Res = Comm.ExecuteReader
             While Res.Read
-                AA.writeLine(Res("Movimiento"))
+                Archivo.writeLine(Res("Movimiento"))
             End While
 
             Res.Close()
@@ -94,15 +93,15 @@ Public Module coves
                 Comm.CommandText = Sql
                 Res = Comm.ExecuteReader
                 While Res.Read
-                    AA.writeLine(Res("Movimiento"))
+                    Archivo.writeLine(Res("Movimiento"))
                 End While
                 Res.Close()
-                AA.close()
+                Archivo.close()
             Catch ex As Exception
                 Return "-1"
             End Try
         Else
-            AA.close()
+            Archivo.close()
         End If
 
 

@@ -41,10 +41,10 @@ Public Module encripta
 
     End Function
 
-    Public Function encriptarARCHIVO(ByVal NombreArchivo) As String
+    Public Function encriptarARCHIVO(ByVal Texto) As String
 
         Dim SHA1HashSrv As New System.Security.Cryptography.SHA1CryptoServiceProvider()
-        Dim bteBuffer As Byte() = System.Text.Encoding.UTF8.GetBytes(NombreArchivo)
+        Dim bteBuffer As Byte() = System.Text.Encoding.UTF8.GetBytes(Texto)
         Dim arrbteHash As Byte() = SHA1HashSrv.ComputeHash(bteBuffer)
 
         SHA1HashSrv.Clear()

@@ -70,7 +70,7 @@ Partial Class controles_control_pos_carga
             ' before.
             If Rs.Read AndAlso Rs("EstadoActual") <> lblEstadoActual.Text Then
 
-                Dim Msj As String = "", img, imgPC, imgVolumen, imgPrecio As Array, Imagen As String
+                Dim Msj As String = "", imgMonto, imgPC, imgVolumen, imgPrecio As Array, Imagen As String
                 Dim Numero As String
 
                 ' Company, driver and vehicle lines appear only for ids above zero. Driver and
@@ -100,7 +100,7 @@ Partial Class controles_control_pos_carga
                 ' Two decimals, group commas removed, left-padded to 7 characters, e.g. 12.5
                 ' becomes "0012.50". Indexes 0-3 are whole digits, 4 is the point and 5-6 are
                 ' decimals. Amounts of 10000 or more give 8 characters and shift every position.
-                img = FormatNumber(Rs("Monto"), 2).Replace(",", "").ToString.PadLeft(7, "0").ToCharArray
+                imgMonto = FormatNumber(Rs("Monto"), 2).Replace(",", "").ToString.PadLeft(7, "0").ToCharArray
                 ' Padded to 5, e.g. 21.9 becomes "21.90". Indexes 0-1 are whole digits, 2 is the
                 ' point and 3-4 are decimals.
                 imgPrecio = FormatNumber(Rs("Precio"), 2).Replace(",", "").ToString.PadLeft(5, "0").ToCharArray
@@ -140,11 +140,11 @@ Partial Class controles_control_pos_carga
                 Numero = "0"
                 ' Numero carries the previous character so a zero that follows a zero is drawn as
                 ' 0.jpg.
-                For I As Integer = 0 To img.Length - 1
-                    If img(I) = "0" And Numero = "0" Then
+                For I As Integer = 0 To imgMonto.Length - 1
+                    If imgMonto(I) = "0" And Numero = "0" Then
                         Imagen = "/privivan/design/imagenes/numeros/0.jpg"
                     Else
-                        Imagen = "/privivan/design/imagenes/numeros/" + img(I) + ".jpg"
+                        Imagen = "/privivan/design/imagenes/numeros/" + imgMonto(I) + ".jpg"
                     End If
                     Select Case I
                         Case 0 : imgMonto1.ImageUrl = Imagen : imgMontoG1.ImageUrl = Imagen
@@ -155,7 +155,7 @@ Partial Class controles_control_pos_carga
                         Case 5 : imgMontoD1.ImageUrl = Imagen : imgMontoGD1.ImageUrl = Imagen
                         Case 6 : imgMontoD2.ImageUrl = Imagen : imgMontoGD2.ImageUrl = Imagen
                     End Select
-                    Numero = img(I)
+                    Numero = imgMonto(I)
                 Next
 
                 Numero = "0"

@@ -43,7 +43,7 @@ Partial Class gasolinera_configuracion_vf_terminal_vf
             Dim Tcon As SqlConnection = Nothing
             Dim Trec As SqlDataReader = Nothing
             Dim Tcad As String
-            Dim Tmsg As String = ""
+            Dim Tsql As String = ""
             Tcad = Application("Conexion")
             '** Conectar a la base de Datos
             Try
@@ -55,35 +55,35 @@ Partial Class gasolinera_configuracion_vf_terminal_vf
             End Try
             '***** Leer tipos de Terminal 
             Try
-                Tmsg = "Select * From TTipoTerminal Order by Descripcion"
+                Tsql = "Select * From TTipoTerminal Order by Descripcion"
                 Tcmd.CommandTimeout = Variables.TimeOutCommand
-                Tcmd.CommandText = Tmsg
+                Tcmd.CommandText = Tsql
                 Trec = Tcmd.ExecuteReader
                 CTipoTerminal.DataSource = Trec
                 CTipoTerminal.DataBind()
                 Trec.Close()
             Catch objError As Exception
-                Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tmsg))
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tsql))
             End Try
             '***** Leer tipos de Transaccion 
             Try
-                Tmsg = "Select * From TTipoTransaccionPagoElectronico Order by Descripcion"
+                Tsql = "Select * From TTipoTransaccionPagoElectronico Order by Descripcion"
                 Tcmd.CommandTimeout = Variables.TimeOutCommand
-                Tcmd.CommandText = Tmsg
+                Tcmd.CommandText = Tsql
                 Trec = Tcmd.ExecuteReader
                 CTipoTransaccion.DataSource = Trec
                 CTipoTransaccion.DataBind()
                 Trec.Close()
             Catch objError As Exception
-                Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tmsg))
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tsql))
             End Try
             '****Leer Terminal
             Try
-                Tmsg = "Select * From TTerminales Where NumTerminal = @NumTerminal"
+                Tsql = "Select * From TTerminales Where NumTerminal = @NumTerminal"
                 Tcmd.Parameters.Clear()
                 Tcmd.Parameters.AddWithValue("@NumTerminal", Request.Item("NumTerminal").ToString)
                 Tcmd.CommandTimeout = Variables.TimeOutCommand
-                Tcmd.CommandText = Tmsg
+                Tcmd.CommandText = Tsql
                 Trec = Tcmd.ExecuteReader
                 Trec.Read()
                 CNumTerminal.Text = Trec.Item("NumTerminal")
@@ -144,7 +144,7 @@ Partial Class gasolinera_configuracion_vf_terminal_vf
                 Next
                 Trec.Close()
             Catch objError As Exception
-                Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tmsg))
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tsql))
             End Try
             Tcon.close()
             Tcon = Nothing
@@ -156,7 +156,7 @@ Partial Class gasolinera_configuracion_vf_terminal_vf
         Dim Tcmd As New SqlCommand
         Dim Trec As SqlDataReader = Nothing
         Dim Tcad As String
-        Dim Tmsg As String = ""
+        Dim Tsql As String = ""
         Dim Ttrn As SqlTransaction = Nothing
         '** Cadena de Conexion 
         Tcad = Application("Conexion")
@@ -174,7 +174,7 @@ Partial Class gasolinera_configuracion_vf_terminal_vf
         End Try
         '****Actualizar Terminal
         Try
-            Tmsg = "Update TTerminales Set Descripcion = @Descripcion" & _
+            Tsql = "Update TTerminales Set Descripcion = @Descripcion" & _
                     ", DireccionIP = @DireccionIP" & _
                     ", NumSerie = @NumSerie" & _
                     ", EstadoConexion = @EstadoConexion" & _
@@ -194,30 +194,30 @@ Partial Class gasolinera_configuracion_vf_terminal_vf
             Tcmd.Parameters.AddWithValue("@Autorizacion", CAutorizacion.Text.Trim)
             Tcmd.Parameters.AddWithValue("@NumTerminal", CNumTerminal.Text)
             Tcmd.CommandTimeout = Variables.TimeOutCommand
-            Tcmd.CommandText = Tmsg
+            Tcmd.CommandText = Tsql
             Tcmd.ExecuteNonQuery()
         Catch objError As Exception
             Ttrn.Rollback()
-            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tmsg))
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tsql))
         End Try
         '***** Insertar en bitacora
         Try
-            Tmsg = "Insert Into TBitacora (NumUsuario, Descripcion) Values (@NumUsuario, @Descripcion)"
+            Tsql = "Insert Into TBitacora (NumUsuario, Descripcion) Values (@NumUsuario, @Descripcion)"
             Tcmd.Parameters.Clear()
             Tcmd.Parameters.AddWithValue("@NumUsuario", CNumUsuario.Text)
             Tcmd.Parameters.AddWithValue("@Descripcion", "Modif Terminal VF " & CNumTerminal.Text & "-" & CDescripcion.Text)
             Tcmd.CommandTimeout = Variables.TimeOutCommand
-            Tcmd.CommandText = Tmsg
+            Tcmd.CommandText = Tsql
             Tcmd.ExecuteNonQuery()
         Catch objError As Exception
             Ttrn.Rollback()
-            Response.Redirect(Application("PaginaError") & "?back=-1&err=118&ref=Alta de Posicion de Carga&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tmsg))
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=118&ref=Alta de Posicion de Carga&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tsql))
         End Try
         Try
             Ttrn.Commit()
         Catch objError As Exception
             Ttrn.Rollback()
-            Response.Redirect(Application("PaginaError") & "?err=-1&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tmsg))
+            Response.Redirect(Application("PaginaError") & "?err=-1&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tsql))
         Finally
             Tcon.close()
             Tcon = Nothing

@@ -30,7 +30,7 @@ Partial Public Class listar_cortes_turno_edicion_pc
             Response.Redirect(Application("PaginaError") + "?back=-1&err=1100&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
         Dim Selvoto As New ClassSelvoto
-        Select Case Selvoto.Permiso(CStr(Application("Conexion")), CStr(Session("idenvalidar")), 53)
+        Select Case Selvoto.Permiso(CStr(Application("Conexion")), CStr(Session("idenvalidar")), egPermisos.CorteTurnoE)
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1
@@ -227,9 +227,9 @@ Partial Public Class listar_cortes_turno_edicion_pc
         Dim Dr As System.Data.SqlClient.SqlDataReader = Nothing
         Dim ConexionBD As String
         Dim ImprimirCompleto As Integer
-        Dim I As Integer
-        Dim J As Integer
-        Dim K As Integer
+        Dim Detalles As Integer
+        Dim DetallesPosCarga As Integer
+        Dim DetallesDesp As Integer
         Dim Comando As String
 
         If ChkImprimirSimplificado.Checked Then
@@ -294,19 +294,19 @@ Partial Public Class listar_cortes_turno_edicion_pc
             End If
         End If
 
-        J = 0
-        K = 0
-        I = 0
+        DetallesPosCarga = 0
+        DetallesDesp = 0
+        Detalles = 0
         If ChkDetallesPosCarga.Checked Then
-            J = 1
+            DetallesPosCarga = 1
         End If
         If ChkDetallesDesp.Checked Then
-            K = 1
+            DetallesDesp = 1
         End If
         If ChkDetalles.Checked Then
-            I = 1
+            Detalles = 1
         End If
-        Response.Write("<script>window.open('" & System.Web.HttpUtility.JavaScriptStringEncode("/privivan/gasolinera/administracion/corteturno/reporte_corte_turno_pc.aspx?ImprimirCompleto=" & ImprimirCompleto.ToString & "&NumEs=" & Uri.EscapeDataString(CNumEs.Text) & "&NumCorteTurno=" & Uri.EscapeDataString(e.Item.Cells(0).Text) & "&DetallesPosCarga=" & J.ToString & "&DetallesDesp=" & K.ToString & "&Detalles=" & I.ToString) & "','ReporteCorteRe','resizable=no,scrollbars=yes,width=1023,height=690,left=0,top=0');</script>")
+        Response.Write("<script>window.open('" & System.Web.HttpUtility.JavaScriptStringEncode("/privivan/gasolinera/administracion/corteturno/reporte_corte_turno_pc.aspx?ImprimirCompleto=" & ImprimirCompleto.ToString & "&NumEs=" & Uri.EscapeDataString(CNumEs.Text) & "&NumCorteTurno=" & Uri.EscapeDataString(e.Item.Cells(0).Text) & "&DetallesPosCarga=" & DetallesPosCarga.ToString & "&DetallesDesp=" & DetallesDesp.ToString & "&Detalles=" & Detalles.ToString) & "','ReporteCorteRe','resizable=no,scrollbars=yes,width=1023,height=690,left=0,top=0');</script>")
     End Sub
     Private Sub DatosCortes_UpdateCommand(ByVal source As Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles DatosCortes.UpdateCommand
         CerrarCorte(CInt(e.Item.Cells(0).Text))

@@ -20,7 +20,7 @@ Partial Public Class redirigir_a_centro
         Dim cmd As SqlCommand
         Dim conn As SqlConnection = Nothing
         Dim consulta As String
-        Dim puerto As Integer
+        Dim PosicionHttp As Integer
         Dim dr As SqlDataReader = Nothing
 
 
@@ -83,8 +83,8 @@ Partial Public Class redirigir_a_centro
             End Try
 
             '---establece el valor del "re"
-            puerto = InStr(UCase(Request.Url.ToString()), "HTTP://")
-            Session("re") = "http://" + Mid(Request.Url.ToString(), puerto + 7, InStr(UCase(Mid(Request.Url.ToString(), puerto + 7)), "/") - 1) + "/privivan/selvoto_operacion.aspx"
+            PosicionHttp = InStr(UCase(Request.Url.ToString()), "HTTP://")
+            Session("re") = "http://" + Mid(Request.Url.ToString(), PosicionHttp + 7, InStr(UCase(Mid(Request.Url.ToString(), PosicionHttp + 7)), "/") - 1) + "/privivan/selvoto_operacion.aspx"
         End If
     End Sub
 End Class

@@ -84,7 +84,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
         Dim SQLCmd As New SqlCommand
         Dim SQLdr As SqlDataReader = Nothing
 
-        Dim SQLexec As WS_DatosBasicos_Namespace.WS_DatosBasicos
+        Dim WSDatosBasicos As WS_DatosBasicos_Namespace.WS_DatosBasicos
         Dim RespuestaWS As WS_DatosBasicos_Namespace.RespuestaWS
 
         Dim strCon As String = Application("Conexion")
@@ -127,8 +127,8 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
         SQLConn.Close() : SQLConn = Nothing
 
         ' Inicio_Proceso: Cargar DropDownList CProducto
-        SQLexec = New WS_DatosBasicos_Namespace.WS_DatosBasicos
-        SQLexec.Url = "http://" & CIPCentro.Text & "/centro/ws/WS_DatosBasicos.asmx"
+        WSDatosBasicos = New WS_DatosBasicos_Namespace.WS_DatosBasicos
+        WSDatosBasicos.Url = "http://" & CIPCentro.Text & "/centro/ws/WS_DatosBasicos.asmx"
 
         Try
             Dim sColumnas(0) As String
@@ -136,7 +136,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
 
             Dim sWhere As String = " Producto > 0 "
 
-            RespuestaWS = SQLexec.DatosBasicos("TProductos", sColumnas, sWhere, "Tipo Desc, Descripcion", 0)
+            RespuestaWS = WSDatosBasicos.DatosBasicos("TProductos", sColumnas, sWhere, "Tipo Desc, Descripcion", 0)
             CProducto.DataSource = RespuestaWS.DS.Tables("TProductos").DefaultView
             CProducto.DataBind()
         Catch
@@ -146,7 +146,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
         ' Termino_Proceso: Cargar DropDownList CProducto
 
         RespuestaWS = Nothing
-        SQLexec = Nothing
+        WSDatosBasicos = Nothing
     End Sub
 
     Private Sub BtnBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBuscar.Click
@@ -177,8 +177,8 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
 #Region "Sub rutinas Genericas"
 
     Protected Sub DoDataBind()
-        Dim SQLexec As New WS_DatosBasicos_Namespace.WS_DatosBasicos
-        SQLexec.Url = "http://" & CIPCentro.Text & "/centro/ws/WS_DatosBasicos.asmx"
+        Dim WSDatosBasicos As New WS_DatosBasicos_Namespace.WS_DatosBasicos
+        WSDatosBasicos.Url = "http://" & CIPCentro.Text & "/centro/ws/WS_DatosBasicos.asmx"
 
         Dim RespuestaWS As WS_DatosBasicos_Namespace.RespuestaWS
         Try
@@ -191,7 +191,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
             sCol(0) = " EstadoOperEmp=(Select Descripcion From TTEstadoOperEmpresas Where EstadoOperEmpresas = TEmpresas.EstadoOper) "
             Dim sWhere As String = " TipoEmpresa in (1,2) and NumEmpresa > 0 and (Select Count(*) From TDeptos Where NumEmpresa = TEmpresas.NumEmpresa) > 0 and RazonSocial <> 'BORRADO.' and " & _
                                         "(RazonSocial Like '%" & Busqueda & "%' or Siglas Like '%" & Busqueda & "%' or RFC Like '%" & Busqueda & "%') "
-            RespuestaWS = SQLexec.DatosBasicos("TEmpresas", sCol, sWhere, "RazonSocial", 3)
+            RespuestaWS = WSDatosBasicos.DatosBasicos("TEmpresas", sCol, sWhere, "RazonSocial", 3)
             DatosEmpresa.DataSource = RespuestaWS.DS.Tables("TEmpresas").DefaultView
             DatosEmpresa.DataBind()
             For i As Integer = 0 To DatosEmpresa.Items.Count - 1
@@ -213,7 +213,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
             Mensaje.alert("No se Encontro Ninguna Empresa")
         End If
 
-        RespuestaWS = Nothing : SQLexec = Nothing
+        RespuestaWS = Nothing : WSDatosBasicos = Nothing
     End Sub
 
     Protected Sub CargarDeptosCondVehi(ByVal NumEmpresa As Int32, Optional ByVal NumDeptoChanged As Boolean = False)
@@ -221,8 +221,8 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
         Dim strWhere As String
         Dim sColumnas() As String
 
-        Dim SQLexec As New WS_DatosBasicos_Namespace.WS_DatosBasicos
-        SQLexec.Url = "http://" & CIPCentro.Text & "/centro/ws/WS_DatosBasicos.asmx"
+        Dim WSDatosBasicos As New WS_DatosBasicos_Namespace.WS_DatosBasicos
+        WSDatosBasicos.Url = "http://" & CIPCentro.Text & "/centro/ws/WS_DatosBasicos.asmx"
 
         Dim RespuestaWS As WS_DatosBasicos_Namespace.RespuestaWS
 
@@ -231,7 +231,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
             Try
                 strSQL = "Select NumDepto, Descripcion From TDeptos Where NumEmpresa = " & NumEmpresa.ToString()
                 strWhere = "NumEmpresa = " & NumEmpresa.ToString()
-                RespuestaWS = SQLexec.DatosBasicos("TDeptos", sColumnas, strWhere, "Descripcion", 0)
+                RespuestaWS = WSDatosBasicos.DatosBasicos("TDeptos", sColumnas, strWhere, "Descripcion", 0)
                 CNumDepto.DataTextField = "Descripcion"
                 CNumDepto.DataValueField = "NumDepto"
                 CNumDepto.DataSource = RespuestaWS.DS.Tables("TDeptos").DefaultView
@@ -246,7 +246,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
         Try
             strSQL = "Select NumConductor, SobreNombre From TConductores Where NumEmpresa in (" & NumEmpresa.ToString() & ",0) and NumDepto in (" & CNumDepto.SelectedItem.Value.ToString() & ",0) Order By SobreNombre"
             strWhere = "NumEmpresa in (" & NumEmpresa.ToString() & ",0) and NumDepto in (" & CNumDepto.SelectedItem.Value.ToString() & ",0)"
-            RespuestaWS = SQLexec.DatosBasicos("TConductores", sColumnas, strWhere, "SobreNombre", 0)
+            RespuestaWS = WSDatosBasicos.DatosBasicos("TConductores", sColumnas, strWhere, "SobreNombre", 0)
             CNumConductor.DataTextField = "SobreNombre"
             CNumConductor.DataValueField = "NumConductor"
             CNumConductor.DataSource = RespuestaWS.DS.Tables("TConductores").DefaultView
@@ -260,7 +260,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
         Try
             strSQL = "Select NumVehiculo, Placas From TVehiculos Where NumEmpresa in (" & NumEmpresa.ToString() & ",0) and NumDepto in (" & CNumDepto.SelectedItem.Value.ToString() & ",0) Order By Placas"
             strWhere = "NumEmpresa in (" & NumEmpresa.ToString() & ",0) and NumDepto in (" & CNumDepto.SelectedItem.Value.ToString() & ",0) "
-            RespuestaWS = SQLexec.DatosBasicos("TVehiculos", sColumnas, strWhere, "Placas", 0)
+            RespuestaWS = WSDatosBasicos.DatosBasicos("TVehiculos", sColumnas, strWhere, "Placas", 0)
             CNumVehiculo.DataTextField = "Placas"
             CNumVehiculo.DataValueField = "NumVehiculo"
             CNumVehiculo.DataSource = RespuestaWS.DS.Tables("TVehiculos").DefaultView
@@ -271,7 +271,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
         ' Termino_Proceso: Cargar Vehiculos
 
         RespuestaWS = Nothing
-        SQLexec = Nothing
+        WSDatosBasicos = Nothing
     End Sub
 
     Private Sub DatosEmpresa_ItemCommand(ByVal source As Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles DatosEmpresa.ItemCommand
@@ -303,16 +303,16 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
             Volumen = (Monto / Precio)
         Else
             Volumen = CMonto.Text
-            Monto = CDec(Volumen) * LPrecio.Text
+            Monto = Volumen * LPrecio.Text
         End If
         Dim Hora As String = Now.ToShortTimeString()
-        Dim ArchivoEncriptado As String = privivan.encripta.encriptar("IMP" & Hora)
+        Dim Verificacion As String = privivan.encripta.encriptar("IMP" & Hora)
 
-        Dim SQLexec As New WS_ImportacionMovimientos
-        SQLexec.Url = "http://" & CIPCentro.Text.Trim() & "/centro/ws/ws_importacionmovimientos.asmx"
+        Dim WSImportacion As New WS_ImportacionMovimientos
+        WSImportacion.Url = "http://" & CIPCentro.Text.Trim() & "/centro/ws/ws_importacionmovimientos.asmx"
         Dim RespuestaWS As RespuestaWS_Int
 
-        RespuestaWS = SQLexec.ImportarVenta(NumEs, 0, Empresa, NumDepto, NumConductor, NumVehiculo, IdSesion, Fecha, Descripcion, Producto, Volumen, Precio, Monto, Hora, ArchivoEncriptado)
+        RespuestaWS = WSImportacion.ImportarVenta(NumEs, 0, Empresa, NumDepto, NumConductor, NumVehiculo, IdSesion, Fecha, Descripcion, Producto, Volumen, Precio, Monto, Hora, Verificacion)
 
         If RespuestaWS.NumError = 0 Then
             FolioFiscal = RespuestaWS.Int

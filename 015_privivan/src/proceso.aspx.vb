@@ -71,8 +71,8 @@ Public Class proceso
 
     Protected Sub DoDataBind()
 
-        Dim cnEstacion As SqlClient.SqlConnection = Nothing
-        Dim cmdGetTipposUsuario As SqlClient.SqlCommand = New SqlClient.SqlCommand
+        Dim cnProceso As SqlClient.SqlConnection = Nothing
+        Dim cmdProceso As SqlClient.SqlCommand = New SqlClient.SqlCommand
         Dim Adaptador As SqlClient.SqlDataAdapter = Nothing
         Dim Leer As SqlClient.SqlDataReader = Nothing
         Dim ConString As String
@@ -80,9 +80,9 @@ Public Class proceso
         ConString = Application("Conexion")
         Consulta = ""
         Try
-            cnEstacion = New SqlClient.SqlConnection(ConString)
-            cnEstacion.Open()
-            cmdGetTipposUsuario.Connection = cnEstacion
+            cnProceso = New SqlClient.SqlConnection(ConString)
+            cnProceso.Open()
+            cmdProceso.Connection = cnProceso
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + _
                 "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
@@ -101,10 +101,10 @@ Public Class proceso
                 " DescResultadoUP =Case When ResultadoUP = 0 Then 'Pendiente' Else Case When ResultadoUP = 1 Then	'Ok Repetir' Else Case When ResultadoUP = 2 Then 'Error Repetir'	Else Case When ResultadoUP = 3 Then	'Ok Fin' Else Case When ResultadoUP = 4 Then	'Error Fin' Else Case When ResultadoUP = 5 Then	'Cancelado' Else Str(ResultadoUP) End End End End End End " & _
                 "From TProcesos Where NumProceso = @NumProceso"
 
-            cmdGetTipposUsuario.Parameters.AddWithValue("@NumProceso", Me.CNumProceso.Text)
-            cmdGetTipposUsuario.CommandTimeout = Global.privivan.Variables.TimeOutCommand
-            cmdGetTipposUsuario.CommandText = Consulta
-            Leer = cmdGetTipposUsuario.ExecuteReader()
+            cmdProceso.Parameters.AddWithValue("@NumProceso", Me.CNumProceso.Text)
+            cmdProceso.CommandTimeout = Global.privivan.Variables.TimeOutCommand
+            cmdProceso.CommandText = Consulta
+            Leer = cmdProceso.ExecuteReader()
             ' The result of Read is not checked. If no row matches, the first field access throws
             ' and the Catch sends the user to the error page.
             Leer.Read()
@@ -141,8 +141,8 @@ Public Class proceso
 
             ' This Finally also runs when the Catch redirects, because Response.Redirect ends the
             ' request by throwing.
-            cnEstacion.Close()
-            cnEstacion = Nothing
+            cnProceso.Close()
+            cnProceso = Nothing
 
         End Try
 
@@ -150,9 +150,9 @@ Public Class proceso
 
     Private Sub BtnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAceptar.Click
 
-        Dim cnEstacion As SqlClient.SqlConnection = Nothing
+        Dim cnProceso As SqlClient.SqlConnection = Nothing
         Dim Leer As SqlClient.SqlDataReader = Nothing
-        Dim cmdEstacion As SqlClient.SqlCommand = New SqlClient.SqlCommand
+        Dim cmdProceso As SqlClient.SqlCommand = New SqlClient.SqlCommand
         Dim Consulta As String
         Dim ConString As String
         Dim tran As SqlClient.SqlTransaction = Nothing
@@ -161,13 +161,13 @@ Public Class proceso
         ConString = Application("Conexion")
 
         Try
-            cnEstacion = New SqlClient.SqlConnection(ConString)
-            cnEstacion.Open()
+            cnProceso = New SqlClient.SqlConnection(ConString)
+            cnProceso.Open()
             ' The update and its audit row share one transaction, so a change is never committed
             ' without its log entry.
-            tran = cnEstacion.BeginTransaction()
-            cmdEstacion.Connection = cnEstacion
-            cmdEstacion.Transaction = tran
+            tran = cnProceso.BeginTransaction()
+            cmdProceso.Connection = cnProceso
+            cmdProceso.Transaction = tran
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + _
                 "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
@@ -188,18 +188,18 @@ Public Class proceso
                        "IntervaloRep = @IntervaloRep " & _
                       " Where NumProceso = @NumProceso"
 
-            cmdEstacion.Parameters.Clear()
-            cmdEstacion.Parameters.AddWithValue("@Descripcion", Me.CDescripcion.Text)
+            cmdProceso.Parameters.Clear()
+            cmdProceso.Parameters.AddWithValue("@Descripcion", Me.CDescripcion.Text)
             ' Proceso is cut to 250 characters here, while the audit text below keeps only its
             ' first 100.
-            cmdEstacion.Parameters.AddWithValue("@Proceso", Left(Me.CProceso.Text, 250))
-            cmdEstacion.Parameters.AddWithValue("@Repeticion", Me.CRepeticion.SelectedItem.Value.ToString)
-            cmdEstacion.Parameters.AddWithValue("@Programa", Me.CPrograma.SelectedItem.Value.ToString)
-            cmdEstacion.Parameters.AddWithValue("@IntervaloRep", Me.CIntervaloRep.Text)
-            cmdEstacion.Parameters.AddWithValue("@NumProceso", Me.CNumProceso.Text)
-            cmdEstacion.CommandTimeout = Global.privivan.Variables.TimeOutCommand
-            cmdEstacion.CommandText = Consulta
-            cmdEstacion.ExecuteNonQuery()
+            cmdProceso.Parameters.AddWithValue("@Proceso", Left(Me.CProceso.Text, 250))
+            cmdProceso.Parameters.AddWithValue("@Repeticion", Me.CRepeticion.SelectedItem.Value.ToString)
+            cmdProceso.Parameters.AddWithValue("@Programa", Me.CPrograma.SelectedItem.Value.ToString)
+            cmdProceso.Parameters.AddWithValue("@IntervaloRep", Me.CIntervaloRep.Text)
+            cmdProceso.Parameters.AddWithValue("@NumProceso", Me.CNumProceso.Text)
+            cmdProceso.CommandTimeout = Global.privivan.Variables.TimeOutCommand
+            cmdProceso.CommandText = Consulta
+            cmdProceso.ExecuteNonQuery()
         Catch
             ' Response.Redirect ends the request, so after this rollback the audit insert and
             ' Commit never run.
@@ -212,12 +212,12 @@ Public Class proceso
         '**********************  DATOS DE LA BITACORA  *********************
         Try
             Consulta = "Insert Into TBitacora (NumUsuario, Descripcion) Values (@NumUsuario, @Descripcion)"
-            cmdEstacion.Parameters.Clear()
-            cmdEstacion.Parameters.AddWithValue("@NumUsuario", Me.CNumUsuario.Text)
-            cmdEstacion.Parameters.AddWithValue("@Descripcion", "Modif Proceso: " & Left(Me.CProceso.Text, 100))
-            cmdEstacion.CommandTimeout = Global.privivan.Variables.TimeOutCommand
-            cmdEstacion.CommandText = Consulta
-            cmdEstacion.ExecuteNonQuery()
+            cmdProceso.Parameters.Clear()
+            cmdProceso.Parameters.AddWithValue("@NumUsuario", Me.CNumUsuario.Text)
+            cmdProceso.Parameters.AddWithValue("@Descripcion", "Modif Proceso: " & Left(Me.CProceso.Text, 100))
+            cmdProceso.CommandTimeout = Global.privivan.Variables.TimeOutCommand
+            cmdProceso.CommandText = Consulta
+            cmdProceso.ExecuteNonQuery()
 
         Catch Exc As Exception
             tran.Rollback()
@@ -233,8 +233,8 @@ Public Class proceso
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + _
         Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         Finally
-            cnEstacion.Close()
-            cnEstacion = Nothing
+            cnProceso.Close()
+            cnProceso = Nothing
         End Try
 
 
@@ -249,9 +249,9 @@ Public Class proceso
 
     Private Sub BtnSuspender_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSuspender.Click
 
-        Dim cnEstacion As SqlClient.SqlConnection = Nothing
+        Dim cnProceso As SqlClient.SqlConnection = Nothing
         Dim Leer As SqlClient.SqlDataReader = Nothing
-        Dim cmdEstacion As SqlClient.SqlCommand = New SqlClient.SqlCommand
+        Dim cmdProceso As SqlClient.SqlCommand = New SqlClient.SqlCommand
         Dim Consulta As String
         Dim ConString As String
         Dim tran As SqlClient.SqlTransaction = Nothing
@@ -260,11 +260,11 @@ Public Class proceso
         ConString = Application("Conexion")
 
         Try
-            cnEstacion = New SqlClient.SqlConnection(ConString)
-            cnEstacion.Open()
-            tran = cnEstacion.BeginTransaction()
-            cmdEstacion.Connection = cnEstacion
-            cmdEstacion.Transaction = tran
+            cnProceso = New SqlClient.SqlConnection(ConString)
+            cnProceso.Open()
+            tran = cnProceso.BeginTransaction()
+            cmdProceso.Connection = cnProceso
+            cmdProceso.Transaction = tran
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + _
                 "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
@@ -286,11 +286,11 @@ Public Class proceso
 
             End If
 
-            cmdEstacion.Parameters.Clear()
-            cmdEstacion.Parameters.AddWithValue("@NumProceso", Me.CNumProceso.Text)
-            cmdEstacion.CommandTimeout = Global.privivan.Variables.TimeOutCommand
-            cmdEstacion.CommandText = Consulta
-            cmdEstacion.ExecuteNonQuery()
+            cmdProceso.Parameters.Clear()
+            cmdProceso.Parameters.AddWithValue("@NumProceso", Me.CNumProceso.Text)
+            cmdProceso.CommandTimeout = Global.privivan.Variables.TimeOutCommand
+            cmdProceso.CommandText = Consulta
+            cmdProceso.ExecuteNonQuery()
         Catch
             tran.Rollback()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=130&error=" + _
@@ -301,14 +301,14 @@ Public Class proceso
         '**********************  DATOS DE LA BITACORA  *********************
         Try
             Consulta = "Insert Into TBitacora (NumUsuario, Descripcion) Values (@NumUsuario, @Descripcion)"
-            cmdEstacion.Parameters.Clear()
-            cmdEstacion.Parameters.AddWithValue("@NumUsuario", Me.CNumUsuario.Text)
+            cmdProceso.Parameters.Clear()
+            cmdProceso.Parameters.AddWithValue("@NumUsuario", Me.CNumUsuario.Text)
             ' The log says "Canc." for reactivations as well, because the text is the same in both
             ' branches.
-            cmdEstacion.Parameters.AddWithValue("@Descripcion", "Canc. Proceso: " & Left(Me.CProceso.Text, 100))
-            cmdEstacion.CommandTimeout = Global.privivan.Variables.TimeOutCommand
-            cmdEstacion.CommandText = Consulta
-            cmdEstacion.ExecuteNonQuery()
+            cmdProceso.Parameters.AddWithValue("@Descripcion", "Canc. Proceso: " & Left(Me.CProceso.Text, 100))
+            cmdProceso.CommandTimeout = Global.privivan.Variables.TimeOutCommand
+            cmdProceso.CommandText = Consulta
+            cmdProceso.ExecuteNonQuery()
 
         Catch Exc As Exception
             tran.Rollback()
@@ -322,8 +322,8 @@ Public Class proceso
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + _
         Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         Finally
-            cnEstacion.Close()
-            cnEstacion = Nothing
+            cnProceso.Close()
+            cnProceso = Nothing
         End Try
 
 

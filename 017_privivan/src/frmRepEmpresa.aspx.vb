@@ -215,7 +215,7 @@ Partial Class reporte_empresa
 
                 Dim hEstado As Boolean
 
-                Dim OBJCON As Object
+                Dim ArchivoTexto As Object
                 Dim FSO As Object
                 Dim Archivo As String = "/privivan/temporales/MovimientosEmpresa.txt"
                 Dim Cadena, Formato As String
@@ -276,18 +276,18 @@ Partial Class reporte_empresa
 
 
                 FSO = CreateObject("Scripting.FileSystemObject") 'Crea Objeto
-                OBJCON = FSO.CreateTextFile(Server.MapPath(Archivo))
+                ArchivoTexto = FSO.CreateTextFile(Server.MapPath(Archivo))
 
                 comandoEXE.CommandTimeout = Variables.TimeOutCommand
                 comandoEXE.CommandText = ConsultaEXE
                 DataReaderEXE = comandoEXE.ExecuteReader
 
                 Do While DataReaderEXE.Read
-                    OBJCON.writeLine(DataReaderEXE("Cadena"))
+                    ArchivoTexto.writeLine(DataReaderEXE("Cadena"))
                 Loop
-                OBJCON.close()
+                ArchivoTexto.close()
 
-                OBJCON = Nothing
+                ArchivoTexto = Nothing
                 FSO = Nothing
                 DataReaderEXE = Nothing
 

@@ -26,11 +26,11 @@ Public Class listar_despachadores_iniciar_corte_masivo
         End Try
 
         Dim permiso As New ClassSelvoto
-        Dim aa As Integer
+        Dim Resultado As Integer
         ' Permission 53 returns 0 on a database error, -1 without the privilege, 1 when granted
         ' and 2 when the user is suspended; any other value falls through and the page renders.
-        aa = permiso.Permiso(Application("Conexion"), Session("idenvalidar"), 53)
-        Select Case aa
+        Resultado = permiso.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
+        Select Case Resultado
             Case 0
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1
@@ -49,15 +49,15 @@ Public Class listar_despachadores_iniciar_corte_masivo
 
         ' The lists are filled only on the first request, not on postbacks.
         If Not (Page.IsPostBack) Then
-            Dim dtsComercio As DataSet
-            Dim adpComercio As SqlDataAdapter
+            Dim dtsDespachadores As DataSet
+            Dim adpDespachadores As SqlDataAdapter
 
             Dim cadenaConexion As String
             Dim consulta As String = ""
 
             Dim SqlConn As SqlConnection = Nothing
-            adpComercio = Nothing
-            dtsComercio = New DataSet
+            adpDespachadores = Nothing
+            dtsDespachadores = New DataSet
 
             cadenaConexion = Application("Conexion")
 
@@ -78,14 +78,14 @@ Public Class listar_despachadores_iniciar_corte_masivo
                 '2009-03-12 : se cambio <> por not in
                 consulta = "Select NumDesp, SobreNombre From TDespachadores Where NumDesp > 0 and SobreNombre <> 'BORRADO.'  and EstadoOper = 2 and NumDesp not in (" & ListaNumerica(Request("DespAutBack")) & ")Order by SobreNombre"
                 Try
-                    Dim legajosSeleccionados As String
-                    legajosSeleccionados = "Select NumDesp, SobreNombre From TDespachadores Where NumDesp in (" & ListaNumerica(Request("DespAutBack")) & ")Order by SobreNombre"
+                    Dim SqlSeleccionados As String
+                    SqlSeleccionados = "Select NumDesp, SobreNombre From TDespachadores Where NumDesp in (" & ListaNumerica(Request("DespAutBack")) & ")Order by SobreNombre"
 
-                    adpComercio = New SqlDataAdapter(legajosSeleccionados, SqlConn)
-                    adpComercio.Fill(dtsComercio, "TDespachadores")
+                    adpDespachadores = New SqlDataAdapter(SqlSeleccionados, SqlConn)
+                    adpDespachadores.Fill(dtsDespachadores, "TDespachadores")
                     DespAut.DataTextField = "SobreNombre"
                     DespAut.DataValueField = "NumDesp"
-                    DespAut.DataSource = dtsComercio.Tables("TDespachadores").DefaultView
+                    DespAut.DataSource = dtsDespachadores.Tables("TDespachadores").DefaultView
                     DespAut.DataBind()
                 Catch
                     Response.Redirect(Application("PaginaError") & "?back=-1&err=39&error=" & Codificar.QuitarCambioDeLinea(Err.Description, consulta))
@@ -94,12 +94,12 @@ Public Class listar_despachadores_iniciar_corte_masivo
             Try
                 ' The chosen attendants were bound from this same DataSet table just above;
                 ' clearing it keeps those rows out of the available list.
-                dtsComercio.Clear()
-                adpComercio = New SqlDataAdapter(consulta, SqlConn)
-                adpComercio.Fill(dtsComercio, "TDespachadores")
+                dtsDespachadores.Clear()
+                adpDespachadores = New SqlDataAdapter(consulta, SqlConn)
+                adpDespachadores.Fill(dtsDespachadores, "TDespachadores")
                 DespDisp.DataTextField = "SobreNombre"
                 DespDisp.DataValueField = "NumDesp"
-                DespDisp.DataSource = dtsComercio.Tables("TDespachadores").DefaultView
+                DespDisp.DataSource = dtsDespachadores.Tables("TDespachadores").DefaultView
                 DespDisp.DataBind()
             Catch
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=39&error=" & Codificar.QuitarCambioDeLinea(Err.Description, consulta))

@@ -281,13 +281,13 @@ Partial Public Class alta_empresa
         Dim sql As String = ""
         Dim ConexionString As String = Application("Conexion")
 
-        Dim ListaDiv1 As Arreglos
+        Dim ListaDeptos As Arreglos
         Dim ListaDiv1Id As Integer
-        Dim ListaDiv2 As Arreglos
+        Dim ListaBandas As Arreglos
         Dim ListaDiv2Id As Integer
-        Dim datoDispHora As String = COpcion1.Text & COpcion2.Text & COpcion3.Text & COpcion4.Text & COpcion5.Text & COpcion6.Text & COpcion7.Text & COpcion8.Text & COpcion9.Text & COpcion10.Text
-        Dim datoDispHoraCond As String = COpcion1Cond.Value & COpcion2Cond.Value & COpcion3Cond.Value & COpcion4Cond.Value & COpcion5Cond.Value & COpcion6Cond.Value & COpcion7Cond.Value & COpcion8Cond.Value & COpcion9Cond.Value & COpcion10Cond.Value
-        Dim datoDispHoraVehi As String = COpcion1Vehi.Value & COpcion2Vehi.Value & COpcion3Vehi.Value & COpcion4Vehi.Value & COpcion5Vehi.Value & COpcion6Vehi.Value & COpcion7Vehi.Value & COpcion8Vehi.Value & COpcion9Vehi.Value & COpcion10Vehi.Value
+        Dim Opciones As String = COpcion1.Text & COpcion2.Text & COpcion3.Text & COpcion4.Text & COpcion5.Text & COpcion6.Text & COpcion7.Text & COpcion8.Text & COpcion9.Text & COpcion10.Text
+        Dim OpcionesCond As String = COpcion1Cond.Value & COpcion2Cond.Value & COpcion3Cond.Value & COpcion4Cond.Value & COpcion5Cond.Value & COpcion6Cond.Value & COpcion7Cond.Value & COpcion8Cond.Value & COpcion9Cond.Value & COpcion10Cond.Value
+        Dim OpcionesVehi As String = COpcion1Vehi.Value & COpcion2Vehi.Value & COpcion3Vehi.Value & COpcion4Vehi.Value & COpcion5Vehi.Value & COpcion6Vehi.Value & COpcion7Vehi.Value & COpcion8Vehi.Value & COpcion9Vehi.Value & COpcion10Vehi.Value
 
         'Se une el RFC a partir de sus dos partes
         If Len(CRFC.Text) <= 12 Then
@@ -412,9 +412,9 @@ Partial Public Class alta_empresa
             cmdSelect.Parameters.AddWithValue("@Definible1", CDefinible1.Text.Trim())
             cmdSelect.Parameters.AddWithValue("@Definible2", CDefinible2.Text.Trim())
             cmdSelect.Parameters.AddWithValue("@Definible3", CDefinible3.Text.Trim())
-            cmdSelect.Parameters.AddWithValue("@Opciones", datoDispHora)
-            cmdSelect.Parameters.AddWithValue("@OpcionesCond", datoDispHoraCond)
-            cmdSelect.Parameters.AddWithValue("@OpcionesVehi", datoDispHoraVehi)
+            cmdSelect.Parameters.AddWithValue("@Opciones", Opciones)
+            cmdSelect.Parameters.AddWithValue("@OpcionesCond", OpcionesCond)
+            cmdSelect.Parameters.AddWithValue("@OpcionesVehi", OpcionesVehi)
             cmdSelect.Parameters.AddWithValue("@Email", CEmail.Text.Trim())
             cmdSelect.Parameters.AddWithValue("@TipoPagoDefault", CTipoPago.SelectedItem.Value.ToString().Trim())
             cmdSelect.Parameters.AddWithValue("@NumCtaPagoDefault", txtNumCtaPago.Text.Trim())
@@ -443,47 +443,47 @@ Partial Public Class alta_empresa
         End Try
 
         'Crea los objetos de Arreglo
-        ListaDiv1 = New Arreglos
+        ListaDeptos = New Arreglos
         Try
             'Se cargan los datos en los objetos de Arreglo obtenidos los valores del html
-            ListaDiv1.Descripcion(Request("Deptos"))
+            ListaDeptos.Descripcion(Request("Deptos"))
             'Deptos
-            For ListaDiv1Id = 0 To ListaDiv1.Desripcions.Length - 1
+            For ListaDiv1Id = 0 To ListaDeptos.Desripcions.Length - 1
                 'Si existe, Inserta los datos
-                If Not (ListaDiv1.Desripcions.GetValue(ListaDiv1Id).ToString = "") Then
+                If Not (ListaDeptos.Desripcions.GetValue(ListaDiv1Id).ToString = "") Then
                     cmdSelect.CommandTimeout = Variables.TimeOutCommand
                     cmdSelect.CommandText = "Insert Into TDeptos (Descripcion, Numempresa) values (@Descripcion," & NumEmpresa.ToString & ")"
                     cmdSelect.Parameters.Clear()
-                    cmdSelect.Parameters.AddWithValue("@Descripcion", ListaDiv1.Desripcions.GetValue(ListaDiv1Id).ToString.Trim)
+                    cmdSelect.Parameters.AddWithValue("@Descripcion", ListaDeptos.Desripcions.GetValue(ListaDiv1Id).ToString.Trim)
                     cmdSelect.ExecuteNonQuery()
                 End If
             Next
 
         Catch
             transaction.Rollback()
-            Response.Redirect(Application("PaginaError") & "?back=-1&err=106&ref=" & ListaDiv1.Desripcions.GetValue(ListaDiv1Id).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=106&ref=" & ListaDeptos.Desripcions.GetValue(ListaDiv1Id).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
         End Try
 
         'Se crean los objetos de Arreglo
-        ListaDiv2 = New Arreglos
+        ListaBandas = New Arreglos
         Try
             'Se cargan los datos en los objetos de Arreglo obtenidos los valores del html
-            ListaDiv2.Descripcion(Request("IDBandasMagneticas"))
+            ListaBandas.Descripcion(Request("IDBandasMagneticas"))
             'IDBandasMagneticas
-            For ListaDiv2Id = 0 To ListaDiv2.Desripcions.Length - 1
+            For ListaDiv2Id = 0 To ListaBandas.Desripcions.Length - 1
                 'Si existe, Inserta los datos
-                If Not (ListaDiv2.Desripcions.GetValue(ListaDiv2Id).ToString.Trim = "") Then
+                If Not (ListaBandas.Desripcions.GetValue(ListaDiv2Id).ToString.Trim = "") Then
                     cmdSelect.CommandTimeout = Variables.TimeOutCommand
                     cmdSelect.CommandText = "Insert Into TIDBandaMagnetica (IDBandaMagnetica, Numempresa) values (@IDBandaMagnetica," & NumEmpresa.ToString & ")"
                     cmdSelect.Parameters.Clear()
-                    cmdSelect.Parameters.AddWithValue("@IDBandaMagnetica", ListaDiv2.Desripcions.GetValue(ListaDiv2Id).ToString.Trim)
+                    cmdSelect.Parameters.AddWithValue("@IDBandaMagnetica", ListaBandas.Desripcions.GetValue(ListaDiv2Id).ToString.Trim)
                     cmdSelect.ExecuteNonQuery()
                 End If
             Next
 
         Catch
             transaction.Rollback()
-            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & ListaDiv2.Desripcions.GetValue(ListaDiv2Id).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & ListaBandas.Desripcions.GetValue(ListaDiv2Id).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
         End Try
 
         Dim Seleccionados As Array

@@ -28,7 +28,7 @@ Partial Public Class modifica_empresa
         Dim Cmd As New SqlCommand
         Dim Rs As SqlDataReader = Nothing
         Dim Transaccion As SqlTransaction = Nothing
-        Dim Resultado As String = ""
+        Dim Sql As String = ""
         Dim CadenaProductos As String
         Dim PuedeVenderCTD As Integer
         Dim i As Integer
@@ -64,7 +64,7 @@ Partial Public Class modifica_empresa
             Transaccion = Conn.BeginTransaction
             Cmd.Connection = Conn
             Cmd.Transaction = Transaccion
-            Resultado = "Select " & vbTab & "RazonSocial=(Select NumEmpresa From TEmpresas Where NumEmpresa <> @NumEmpresa and RazonSocial=@RazonSocial), " & _
+            Sql = "Select " & vbTab & "RazonSocial=(Select NumEmpresa From TEmpresas Where NumEmpresa <> @NumEmpresa and RazonSocial=@RazonSocial), " & _
             "Siglas=(Select NumEmpresa From TEmpresas Where NumEmpresa <> @NumEmpresa and Siglas=@Siglas)," & _
             "RFC=(Select NumEmpresa From TEmpresas Where NumEmpresa <> @NumEmpresa and RFC=@RFC), " & _
             "TipoEmpresa=(Select TipoEmpresa From TEmpresas Where NumEmpresa = @NumEmpresa), " & _
@@ -75,23 +75,23 @@ Partial Public Class modifica_empresa
             Cmd.Parameters.AddWithValue("@Siglas", CSiglas.Text)
             Cmd.Parameters.AddWithValue("@RFC", CRFC.Text)
             Cmd.CommandTimeout = TimeOutCommand
-            Cmd.CommandText = Resultado
+            Cmd.CommandText = Sql
             Rs = Cmd.ExecuteReader
             Rs.Read()
             If IsNumeric(Rs("RazonSocial")) Then
                 Datos = Rs("Razonsocial")
                 Rs.Close()
-                Response.Redirect(Application("PaginaError") & "?back=-1&err=1&ref=" & Datos & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Resultado))
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=1&ref=" & Datos & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End If
             If IsNumeric(Rs("Siglas")) Then
                 Datos = Rs("Siglas")
                 Rs.Close()
-                Response.Redirect(Application("PaginaError") & "?back=-1&err=2&ref=" & Datos & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Resultado))
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=2&ref=" & Datos & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End If
             If IsNumeric(Rs("RFC")) Then
                 Datos = Rs("RFC")
                 Rs.Close()
-                Response.Redirect(Application("PaginaError") & "?back=-1&err=3&ref=" & Datos & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Resultado))
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=3&ref=" & Datos & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End If
             If (CTipoEmpresa.SelectedItem.Value = 0 Or CTipoEmpresa.SelectedItem.Value = 3) And Math.Round(Double.Parse(CCreditoMaximo.Text)) <> 0 Then
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=No se puede Dar de alta la Empresa de Efectivo o Esporadica si el Credito Maximo es diferente de CERO")
@@ -106,7 +106,7 @@ Partial Public Class modifica_empresa
 
             If CPermitirVentasCTD.Checked Then PuedeVenderCTD = 1 Else PuedeVenderCTD = 0
             'Modifica los Datos de la Empresa
-            Resultado = "Set DateFormat dmy Update TEmpresas Set RazonSocial = @RazonSocial, Siglas = @Siglas, Direccion = @Direccion, " & _
+            Sql = "Set DateFormat dmy Update TEmpresas Set RazonSocial = @RazonSocial, Siglas = @Siglas, Direccion = @Direccion, " & _
                    "Colonia = @Colonia, Estado = @Estado, Ciudad = @Ciudad, " & _
                    "CodigoPostal = @CodigoPostal, Telefono = @Telefono, Fax = @Fax, " & _
                    "RFC = @RFC, CURP = @CURP, DiasDeCorteSem = @DiasDeCorteSem, " & _
@@ -163,12 +163,12 @@ Partial Public Class modifica_empresa
             Cmd.Parameters.AddWithValue("@NumCtaPagoDefault", txtNumCtaPago.Text.Trim())
             Cmd.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
             Cmd.CommandTimeout = TimeOutCommand
-            Cmd.CommandText = Resultado
+            Cmd.CommandText = Sql
             Try
                 Cmd.ExecuteNonQuery()
             Catch
                 Transaccion.Rollback()
-                Response.Redirect(Application("PaginaError") & "?back=-1&err=240&ref=" & CNumEmpresa.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Resultado))
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=240&ref=" & CNumEmpresa.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
             'Modifica los Departamentos
             ArrDeptos = New Arreglos
@@ -197,7 +197,7 @@ Partial Public Class modifica_empresa
                             Cmd.ExecuteNonQuery()
                         Catch
                             Transaccion.Rollback()
-                            Response.Redirect(Application("PaginaError") & "?back=-1&err=106&ref=" & ArrDeptos.Desripcions.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Resultado))
+                            Response.Redirect(Application("PaginaError") & "?back=-1&err=106&ref=" & ArrDeptos.Desripcions.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                         End Try
                     Else
                         Try
@@ -211,7 +211,7 @@ Partial Public Class modifica_empresa
                             Cmd.ExecuteNonQuery()
                         Catch
                             Transaccion.Rollback()
-                            Response.Redirect(Application("PaginaError") & "?back=-1&err=245&ref=" & ArrDeptos.Desripcions.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Resultado))
+                            Response.Redirect(Application("PaginaError") & "?back=-1&err=245&ref=" & ArrDeptos.Desripcions.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                         End Try
                     End If
                 Next i
@@ -242,7 +242,7 @@ Partial Public Class modifica_empresa
                             Cmd.ExecuteNonQuery()
                         Catch
                             Transaccion.Rollback()
-                            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & ArrBandas.Desripcions.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Resultado))
+                            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & ArrBandas.Desripcions.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                         End Try
                     Else
                         Try
@@ -254,7 +254,7 @@ Partial Public Class modifica_empresa
                             Cmd.ExecuteNonQuery()
                         Catch
                             Transaccion.Rollback()
-                            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & ArrBandas.Desripcions.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Resultado))
+                            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & ArrBandas.Desripcions.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                         End Try
                     End If
                 Next i
@@ -267,7 +267,7 @@ Partial Public Class modifica_empresa
                     Cmd.ExecuteNonQuery()
                 Catch
                     Transaccion.Rollback()
-                    Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & ArrBandas.Desripcions.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Resultado))
+                    Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & ArrBandas.Desripcions.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                 End Try
             End If
             'Modifica los productos autorizados
@@ -275,11 +275,11 @@ Partial Public Class modifica_empresa
             CadenaProductos = New String("")
             If Request("ProductosAut") <> "" Then ArrProdsAut = Split(Request("ProductosAut"), ",") Else ArrProdsAut = Array.CreateInstance(GetType(System.Int32), 0)
             'Verifica si los productos estan en la Bd, en caso de que no esten los da de alta
-            Resultado = "Select Producto From TProductosAut Where TipoRegistro = 'e' and NumRegistro = @NumEmpresa"
+            Sql = "Select Producto From TProductosAut Where TipoRegistro = 'e' and NumRegistro = @NumEmpresa"
             Cmd.Parameters.Clear()
             Cmd.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
             Cmd.CommandTimeout = TimeOutCommand
-            Cmd.CommandText = Resultado
+            Cmd.CommandText = Sql
             Rs = Cmd.ExecuteReader
             While Rs.Read
                 CadenaProductos = CadenaProductos & Rs.GetInt16(0).ToString & ","
@@ -300,7 +300,7 @@ Partial Public Class modifica_empresa
                             Cmd.ExecuteNonQuery()
                         Catch
                             Transaccion.Rollback()
-                            Response.Redirect(Application("PaginaError") & "?back=-1&err=117&ref=" & ArrProdsAut.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Resultado))
+                            Response.Redirect(Application("PaginaError") & "?back=-1&err=117&ref=" & ArrProdsAut.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                         End Try
                     End If
 
@@ -322,7 +322,7 @@ Partial Public Class modifica_empresa
                     Cmd.ExecuteNonQuery()
                 Catch
                     Transaccion.Rollback()
-                    Response.Redirect(Application("PaginaError") & "?back=-1&err=206&ref=1&ref2=" & CNumEmpresa.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Resultado))
+                    Response.Redirect(Application("PaginaError") & "?back=-1&err=206&ref=1&ref2=" & CNumEmpresa.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                 End Try
             Else
                 Try
@@ -339,7 +339,7 @@ Partial Public Class modifica_empresa
                     Cmd.ExecuteNonQuery()
                 Catch
                     Transaccion.Rollback()
-                    Response.Redirect(Application("PaginaError") & "?back=-1&err=206&ref=" & CadenaDeptos.ToString & "&ref2=" & CNumEmpresa.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Resultado))
+                    Response.Redirect(Application("PaginaError") & "?back=-1&err=206&ref=" & CadenaDeptos.ToString & "&ref2=" & CNumEmpresa.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                 End Try
             End If
             Rs.Close()
@@ -347,23 +347,23 @@ Partial Public Class modifica_empresa
             Try
                 'Crear Bitacora con los cambios hechos
                 Cadena = CSiglas.Text.Trim & " CM:" & Math.Round(CDbl(CCreditoMaximo.Text), 2).ToString.Trim & " FV:" & CNumFactVencidas.Text.Trim & " DC:" & CDiasCreditoFact.Text.Trim & " TE:" & CTipoEmpresa.SelectedItem.Text.Substring(0, 2) & " EO:" & CEstadoOper.SelectedItem.Text.Substring(0, 2)
-                Resultado = "Insert Into TBitacora (NumUsuario, NumEmpresa, Descripcion) Values (@NumUsuario, @NumEmpresa, @Descripcion)"
+                Sql = "Insert Into TBitacora (NumUsuario, NumEmpresa, Descripcion) Values (@NumUsuario, @NumEmpresa, @Descripcion)"
                 Cmd.Parameters.Clear()
                 Cmd.Parameters.AddWithValue("@NumUsuario", CNumUsuario.Text)
                 Cmd.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
                 Cmd.Parameters.AddWithValue("@Descripcion", "Modif Emp: " & Cadena)
                 Cmd.CommandTimeout = TimeOutCommand
-                Cmd.CommandText = Resultado
+                Cmd.CommandText = Sql
                 Cmd.ExecuteNonQuery()
             Catch
                 Transaccion.Rollback()
-                Response.Redirect(Application("PaginaError") & "?back=-1&err=118&ref=Modificar Empresa: " & CRazonSocial.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Resultado))
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=118&ref=Modificar Empresa: " & CRazonSocial.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
             Try
                 Transaccion.Commit()
             Catch
                 Transaccion.Rollback()
-                Response.Redirect(Application("PaginaError") & "?err=145&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Resultado))
+                Response.Redirect(Application("PaginaError") & "?err=145&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             Finally
                 Conn.Close()
                 Conn = Nothing

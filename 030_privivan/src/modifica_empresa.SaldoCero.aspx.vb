@@ -20,7 +20,7 @@ Partial Public Class modifica_empresa
         Dim cmd1 As New SqlCommand
         Dim Comando As String = ""
 
-        Dim Dter As Integer
+        Dim NumEs As Integer
         Dim SaldoEmpr As Double = 0
         Dim StrConn As String = Application.Item("Conexion")
 
@@ -52,7 +52,7 @@ Partial Public Class modifica_empresa
             cmd.CommandText = Comando
             dr = cmd.ExecuteReader
             dr.Read()
-            Dter = dr.Item("NumEs")
+            NumEs = dr.Item("NumEs")
             dr.Close()
         Catch : Response.Redirect((Application("PaginaError") + "?err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Comando)))
         End Try
@@ -67,7 +67,7 @@ Partial Public Class modifica_empresa
             While dr.Read()
                 'Abonar las facturas
                 Try
-                    Comando = "Set Dateformat dmy Exec PagoFactura " & Dter.ToString & ", @NumUsuario, " & dr.Item("NumSerie").ToString & ", " & dr.Item("NumFactura").ToString & ", " & dr.Item("Adeudo").ToString & ", 'Cambio TipoEmpresa', '" & Fechas.FechaHora(CStr(Now)) & "'"
+                    Comando = "Set Dateformat dmy Exec PagoFactura " & NumEs.ToString & ", @NumUsuario, " & dr.Item("NumSerie").ToString & ", " & dr.Item("NumFactura").ToString & ", " & dr.Item("Adeudo").ToString & ", 'Cambio TipoEmpresa', '" & Fechas.FechaHora(CStr(Now)) & "'"
                     cmd1.CommandText = Comando
                     cmd1.ExecuteNonQuery()
                 Catch
@@ -97,9 +97,9 @@ Partial Public Class modifica_empresa
         'Dejamos en cero el saldo de la empresa
         Try
             If SaldoEmpr > 0 Then
-                Comando = "Set DateFormat dmy Exec CargoEmpresa " & Dter.ToString & ", @NumEmpresa, @NumUsuario, '" & Fechas.FechaHora(CStr(Now)) & "', " & Math.Abs(SaldoEmpr).ToString & ", 'Saldo a CERO' "
+                Comando = "Set DateFormat dmy Exec CargoEmpresa " & NumEs.ToString & ", @NumEmpresa, @NumUsuario, '" & Fechas.FechaHora(CStr(Now)) & "', " & Math.Abs(SaldoEmpr).ToString & ", 'Saldo a CERO' "
             Else
-                Comando = "Set DateFormat dmy Exec AbonoEmpresaMasivo " & Dter.ToString & ", @NumEmpresa, @NumUsuario, '" & Fechas.FechaHora(CStr(Now)) & "', " & Math.Abs(SaldoEmpr).ToString & ", 'Saldo a CERO' "
+                Comando = "Set DateFormat dmy Exec AbonoEmpresaMasivo " & NumEs.ToString & ", @NumEmpresa, @NumUsuario, '" & Fechas.FechaHora(CStr(Now)) & "', " & Math.Abs(SaldoEmpr).ToString & ", 'Saldo a CERO' "
             End If
             cmd.CommandTimeout = TimeOutCommand
             cmd.CommandText = Comando

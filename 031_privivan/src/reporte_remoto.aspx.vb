@@ -17,9 +17,9 @@ Partial Public Class reporte_remoto
     Public NumEmpresa As Double
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim TipoReporte, NumEs, Longitud, VarI As Integer
+        Dim TipoReporte, NumEs, VarI As Integer
         Dim SaldoInicial, SaldoFinal, Abonos, Cargos, Saldo, Consumos, Ventas As Double
-        Dim Mensaje As String = ""
+        Dim ArchivoReporte As String = ""
 
         Response.Expires = 0
 
@@ -52,11 +52,11 @@ Partial Public Class reporte_remoto
                 Ventas = SaldosVentas("TVentas")
                 Consumos = Cargos + Ventas
                 Saldo = Abonos - Consumos
-                Mensaje = "reportesempresas/edocuenta.rpt"
+                ArchivoReporte = "reportesempresas/edocuenta.rpt"
             Case 1 'Movimientos Por Consumo
-                If Detallado = 1 Then Mensaje = "reportesempresas/repmov_con.rpt" Else Mensaje = "reportesempresas/repmov_con_res.rpt"
+                If Detallado = 1 Then ArchivoReporte = "reportesempresas/repmov_con.rpt" Else ArchivoReporte = "reportesempresas/repmov_con_res.rpt"
             Case 2 'Movimientos Por Vehiculo
-                If enGrafico = 1 Then Mensaje = "reportesempresas/rep_grafico_ventas.rpt" Else Mensaje = "reportesempresas/repmov_veh.rpt"
+                If enGrafico = 1 Then ArchivoReporte = "reportesempresas/rep_grafico_ventas.rpt" Else ArchivoReporte = "reportesempresas/repmov_veh.rpt"
             Case 3 'Movimientos
                 SaldoInicial = SaldosVentas("SaldoI")
                 SaldoFinal = SaldosVentas("SaldoF")
@@ -65,30 +65,29 @@ Partial Public Class reporte_remoto
                 Ventas = SaldosVentas("TVentas")
                 Consumos = Cargos + Ventas
                 Saldo = Abonos - Consumos
-                If Detallado = 1 Then Mensaje = "reportesempresas/repmov.rpt" Else Mensaje = "reportesempresas/repmov_res.rpt"
+                If Detallado = 1 Then ArchivoReporte = "reportesempresas/repmov.rpt" Else ArchivoReporte = "reportesempresas/repmov_res.rpt"
             Case 4 'Cargos
                 Abonos = SaldosVentas("Abonos")
                 Cargos = SaldosVentas("Cargos")
                 Saldo = Abonos - Cargos
-                If Detallado = 1 Then Mensaje = "reportesempresas/repcargo.rpt" Else Mensaje = "reportesempresas/repcargo_res.rpt"
+                If Detallado = 1 Then ArchivoReporte = "reportesempresas/repcargo.rpt" Else ArchivoReporte = "reportesempresas/repcargo_res.rpt"
             Case 5 'Ventas Por Conductor
-                If Detallado = 1 Then Mensaje = "reportesempresas/repventas_con.rpt" Else Mensaje = "reportesempresas/repventas_con_res.rpt"
+                If Detallado = 1 Then ArchivoReporte = "reportesempresas/repventas_con.rpt" Else ArchivoReporte = "reportesempresas/repventas_con_res.rpt"
             Case 6 'Ventas Por Vehiculo
-                Mensaje = "reportesempresas/repventas_veh.rpt"
+                ArchivoReporte = "reportesempresas/repventas_veh.rpt"
             Case 9, 10 'Rendimiento Por Vehiculo
-                Mensaje = "reportesempresas/rendimientovehiculos.rpt"
+                ArchivoReporte = "reportesempresas/rendimientovehiculos.rpt"
             Case 7 'Facturas
                 Select Case Agrupado
                     Case 1
-                        Mensaje = "reportesempresas/repventas_fact_cond.rpt"
+                        ArchivoReporte = "reportesempresas/repventas_fact_cond.rpt"
                     Case 2
-                        Mensaje = "reportesempresas/repventas_fact_vehi.rpt"
+                        ArchivoReporte = "reportesempresas/repventas_fact_vehi.rpt"
                     Case 3
-                        Mensaje = "reportesempresas/repventas_fact_depto.rpt"
+                        ArchivoReporte = "reportesempresas/repventas_fact_depto.rpt"
                 End Select
-                Longitud = Detallado
             Case 8 'Facturas de la empresa
-                If Detallado = 1 Then Mensaje = "reportesempresas/rep_facturas_remoto.rpt" Else Mensaje = "reportesempresas/rep_facturas_remoto_res.rpt"
+                If Detallado = 1 Then ArchivoReporte = "reportesempresas/rep_facturas_remoto.rpt" Else ArchivoReporte = "reportesempresas/rep_facturas_remoto_res.rpt"
             Case 13 'Estado de Cuenta Flotilla
                 SaldoInicial = SaldosVentas("SaldoI")
                 SaldoFinal = SaldosVentas("SaldoF")
@@ -97,13 +96,13 @@ Partial Public Class reporte_remoto
                 Ventas = SaldosVentas("TVentas")
                 Consumos = Cargos + Ventas
                 Saldo = Abonos - Consumos
-                Mensaje = "reportesempresas/repmov_flotilla.rpt"
+                ArchivoReporte = "reportesempresas/repmov_flotilla.rpt"
             Case 14 'Bitacora
                 SaldosVentas("Procedimiento", "Set Dateformat dmy Exec dbo.BitacoraCombinada '" & TextoSQL(FechaInicial) & "', '" & TextoSQL(FechaFinal) & "', " & NumEmpresa & ", " & BitacoraCombinada)
-                Mensaje = "reportesempresas/bitacora.rpt"
+                ArchivoReporte = "reportesempresas/bitacora.rpt"
             Case 15 'Analiticos
                 SaldosVentas("Procedimiento", "Set DateFormat dmy Exec dbo.ReporteCredito  '" & TextoSQL(Siglas) & "', '" & TextoSQL(Siglas) & "', '" & TextoSQL(FechaHasta) & "'")
-                Mensaje = "reportesempresas/analitico.rpt"
+                ArchivoReporte = "reportesempresas/analitico.rpt"
         End Select
 
         'Pasa Parametros
@@ -156,7 +155,7 @@ Partial Public Class reporte_remoto
             Case 7
                 AgregarParametro(CType(FechaInicial, DateTime), "FechaInicial")
                 AgregarParametro(CType(FechaFinal, DateTime), "FechaFinal")
-                AgregarParametro(Longitud, "Tipo")
+                AgregarParametro(Detallado, "Tipo")
             Case 8
                 Parametro = New ParameterField
                 Parametro.ParameterFieldName = "TipoFactura"
@@ -180,7 +179,7 @@ Partial Public Class reporte_remoto
             Case 15
                 AgregarParametro(CType(FechaHasta, DateTime), "FechaFinal")
         End Select
-        CrystalReportSource1.Report.FileName = Mensaje
+        CrystalReportSource1.Report.FileName = ArchivoReporte
         CrystalReportViewer1.DataBind()
         CrystalReportViewer1.ParameterFieldInfo = Parametros
     End Sub

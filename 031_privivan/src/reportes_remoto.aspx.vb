@@ -848,75 +848,75 @@ Partial Class reportes_remoto
                 End While
 
                 Dim Texto As String = Mid(ParametrosSQL, 2 + ParametrosSQL.IndexOf("("), ParametrosSQL.IndexOf(")AS") - ParametrosSQL.IndexOf("(") - 1)
-                Dim Linea As Array = Texto.Split(",")
+                Dim Parametros As Array = Texto.Split(",")
 
-                Dim Comas As Array
+                Dim Partes As Array
 
-                For I = 1 To UBound(Linea)
-                    Comas = Split(Linea(I).ToString.Trim.Replace(Chr(10), "").Replace(Chr(13), ""), " ")
+                For I = 1 To UBound(Parametros)
+                    Partes = Split(Parametros(I).ToString.Trim.Replace(Chr(10), "").Replace(Chr(13), ""), " ")
                     If Session("ParametrosSQL") <> "" Then Session("ParametrosSQL") += ","
-                    Session("ParametrosSQL") += Comas(0)
+                    Session("ParametrosSQL") += Partes(0)
                     Try
-                        Comas(1) = Mid(Comas(1).ToString(), 1, Comas(1).ToString.IndexOf("("))
+                        Partes(1) = Mid(Partes(1).ToString(), 1, Partes(1).ToString.IndexOf("("))
                     Catch
                     End Try
 
                     Select Case I
                         Case 0
-                            Condicion_reporte1.Columna = Comas(0)
-                            Condicion_reporte1.TipoDato = Comas(1).ToString.ToUpper()
+                            Condicion_reporte1.Columna = Partes(0)
+                            Condicion_reporte1.TipoDato = Partes(1).ToString.ToUpper()
                             Condicion_reporte1.CargarSQL(Now, Now, Now)
                             Condicion_reporte1.Visible = True
                         Case 1
-                            Condicion_reporte2.Columna = Comas(0)
-                            Condicion_reporte2.TipoDato = Comas(1).ToString.ToUpper
+                            Condicion_reporte2.Columna = Partes(0)
+                            Condicion_reporte2.TipoDato = Partes(1).ToString.ToUpper
                             Condicion_reporte2.CargarSQL(Now, Now, Now)
                             Condicion_reporte2.Visible = True
 
                         Case 2
-                            Condicion_reporte3.Columna = Comas(0)
-                            Condicion_reporte3.TipoDato = Comas(1).ToString.ToUpper
+                            Condicion_reporte3.Columna = Partes(0)
+                            Condicion_reporte3.TipoDato = Partes(1).ToString.ToUpper
                             Condicion_reporte3.CargarSQL(Now, Now, Now)
                             Condicion_reporte3.Visible = True
                         Case 3
-                            Condicion_reporte4.Columna = Comas(0)
-                            Condicion_reporte4.TipoDato = Comas(1).ToString.ToUpper
+                            Condicion_reporte4.Columna = Partes(0)
+                            Condicion_reporte4.TipoDato = Partes(1).ToString.ToUpper
                             Condicion_reporte4.CargarSQL(Now, Now, Now)
                             Condicion_reporte4.Visible = True
                         Case 4
-                            Condicion_reporte5.Columna = Comas(0)
-                            Condicion_reporte5.TipoDato = Comas(1).ToString.ToUpper
+                            Condicion_reporte5.Columna = Partes(0)
+                            Condicion_reporte5.TipoDato = Partes(1).ToString.ToUpper
                             Condicion_reporte5.CargarSQL(Now, Now, Now)
                             Condicion_reporte5.Visible = True
                         Case 5
-                            Condicion_reporte6.Columna = Comas(0)
-                            Condicion_reporte6.TipoDato = Comas(1).ToString.ToUpper
+                            Condicion_reporte6.Columna = Partes(0)
+                            Condicion_reporte6.TipoDato = Partes(1).ToString.ToUpper
                             Condicion_reporte6.CargarSQL(Now, Now, Now)
                             Condicion_reporte6.Visible = True
                         Case 6
-                            Condicion_reporte7.Columna = Comas(0)
-                            Condicion_reporte7.TipoDato = Comas(1).ToString.ToUpper
+                            Condicion_reporte7.Columna = Partes(0)
+                            Condicion_reporte7.TipoDato = Partes(1).ToString.ToUpper
                             Condicion_reporte7.CargarSQL(Now, Now, Now)
                             Condicion_reporte7.Visible = True
                         Case 7
-                            Condicion_reporte8.Columna = Comas(0)
-                            Condicion_reporte8.TipoDato = Comas(1).ToString.ToUpper
+                            Condicion_reporte8.Columna = Partes(0)
+                            Condicion_reporte8.TipoDato = Partes(1).ToString.ToUpper
                             Condicion_reporte8.CargarSQL(Now, Now, Now)
                             Condicion_reporte8.Visible = True
                         Case 8
-                            Condicion_reporte9.Columna = Comas(0)
-                            Condicion_reporte9.TipoDato = Comas(1).ToString.ToUpper
+                            Condicion_reporte9.Columna = Partes(0)
+                            Condicion_reporte9.TipoDato = Partes(1).ToString.ToUpper
                             Condicion_reporte9.CargarSQL(Now, Now, Now)
                             Condicion_reporte9.Visible = True
 
                         Case 9
-                            Condicion_reporte10.Columna = Comas(0)
-                            Condicion_reporte10.TipoDato = Comas(1).ToString.ToUpper
+                            Condicion_reporte10.Columna = Partes(0)
+                            Condicion_reporte10.TipoDato = Partes(1).ToString.ToUpper
                             Condicion_reporte10.CargarSQL(Now, Now, Now)
                             Condicion_reporte10.Visible = True
 
                     End Select
-                    Comas = Nothing
+                    Partes = Nothing
                 Next I
             Catch
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=Verifique el Procedimiento Almacenado: " + Procedimiento + ", ya que no tiene el formato correcto&error=" + Codificar.QuitarCambioDeLinea(Err.Description, SQL))

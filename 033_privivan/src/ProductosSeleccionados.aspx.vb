@@ -27,7 +27,7 @@ Partial Public Class listar_productos_pv
 
     Protected Sub DoDataBind()
         Dim objConexion As SqlClient.SqlConnection = Nothing
-        Dim objComando As Sqlclient.SqlDataAdapter = Nothing
+        Dim Adaptador As SqlClient.SqlDataAdapter = Nothing
         Dim objDS As DataSet
         Dim strComando As String = ""
         Dim strConexion As String = CStr(Application("Conexion"))
@@ -51,12 +51,12 @@ Partial Public Class listar_productos_pv
                          "From TProductos " & _
                          "Where Producto > 0 and Tipo <> 1 /*and Tipo in (@TiposProductos)*/ " & _
                          "Order By Descripcion"
-            objComando = New SqlClient.SqlDataAdapter(strComando, objConexion)
-            objComando.SelectCommand.Parameters.AddWithValue("@NumEs", strNumEs)
-            objComando.SelectCommand.Parameters.AddWithValue("@TiposProductos", strTiposProductos)
+            Adaptador = New SqlClient.SqlDataAdapter(strComando, objConexion)
+            Adaptador.SelectCommand.Parameters.AddWithValue("@NumEs", strNumEs)
+            Adaptador.SelectCommand.Parameters.AddWithValue("@TiposProductos", strTiposProductos)
 
             objDS = New DataSet
-            objComando.Fill(objDS, "TProductos")
+            Adaptador.Fill(objDS, "TProductos")
 
             DatosProductos.DataSource = objDS.Tables("TProductos").DefaultView
             DatosProductos.DataBind()

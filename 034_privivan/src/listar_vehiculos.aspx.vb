@@ -204,7 +204,7 @@ Partial Class listar_vehiculos
     End Sub
     Private Sub BtnLeer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLeer.Click
         Try
-            CBusqueda2.Text = Identificador.ObtenerIdentificador(Application("Conexion"), Session("IDSession"), Request("idenvalidar"), Request("idenvalidar2"), TipoIdentificador.Normal Or TipoIdentificador.Denegar)
+            CBusqueda2.Text = Identificador.ObtenerIdentificador(Application("Conexion"), Session("IDSession"), Request("idenvalidar"), Request("idenvalidar2"), TipoIdentificador.Normal)
         Catch
             Response.Redirect(Application("PaginaError") + "?back=0&err=1100&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
@@ -310,7 +310,7 @@ Partial Class listar_vehiculos
         Avance.Value = "1"
     End Sub
     Protected Sub SuspenderActivar()
-        Dim ierrord As Integer
+        Dim CodigoError As Integer
         Dim cn As SqlClient.SqlConnection = Nothing
         Dim cmd As New SqlClient.SqlCommand
         Dim dr As SqlClient.SqlDataReader = Nothing
@@ -350,13 +350,13 @@ Partial Class listar_vehiculos
             Mensaje.alert("Operacion Completada con Exito")
         Catch
             tr.Rollback()
-            Response.Redirect(Application("PaginaError") + "?back=-1&err=" + ierrord.ToString + "&ref=" + CNumVehiculo.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=" + CodigoError.ToString + "&ref=" + CNumVehiculo.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
         Try
             tr.Commit()
         Catch
             tr.Rollback()
-            Response.Redirect(Application("PaginaError") + "?back=-1&err=" + (ierrord + 2).ToString + "&ref=" + CNumVehiculo.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=" + (CodigoError + 2).ToString + "&ref=" + CNumVehiculo.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         Finally
             cn.Close()
             cn = Nothing

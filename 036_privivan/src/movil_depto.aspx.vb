@@ -30,7 +30,7 @@ Public Class movil_depto
         'Introducir aquí el Código de Usuario para inicializar la página
         Dim Tabla As DataSet
         Dim ConexionA As SqlConnection
-        Dim DA_Comando As SqlDataAdapter
+        Dim Adaptador As SqlDataAdapter
 
         Dim Query As String
         Query = ""
@@ -38,7 +38,7 @@ Public Class movil_depto
         'Si es la primera vez que carga la página
         If Not Page.IsPostBack Then
             ConexionA = Nothing
-            DA_Comando = Nothing
+            Adaptador = Nothing
 
             Dim Conexion As String
 
@@ -54,11 +54,11 @@ Public Class movil_depto
             Try
                 Query = "Select * From TDeptos Where NumEmpresa = @NumEmpresa"
 
-                DA_Comando = New SqlDataAdapter(Query, ConexionA)
-                DA_Comando.SelectCommand.Parameters.AddWithValue("@NumEmpresa", Session("Empresa_Remoto").ToString)
+                Adaptador = New SqlDataAdapter(Query, ConexionA)
+                Adaptador.SelectCommand.Parameters.AddWithValue("@NumEmpresa", Session("Empresa_Remoto").ToString)
                 Tabla = New DataSet()
 
-                DA_Comando.Fill(Tabla, "TDeptos")
+                Adaptador.Fill(Tabla, "TDeptos")
 
                 CDepto.DataTextField = "Descripcion"
                 CDepto.DataValueField = "NumDepto"

@@ -106,7 +106,7 @@ Public Class ventas_basadas_tickets_centro
                     Comm.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                     Comm.CommandText = Consult
                     Comm.Parameters.Clear()
-                    Comm.Parameters.AddWithValue("@NumCentro", CStr(Request("NumCentro")))
+                    Comm.Parameters.AddWithValue("@NumCentro", Request("NumCentro"))
                     LeerReader = Comm.ExecuteReader()
 
                     LeerReader.Read()
@@ -200,9 +200,9 @@ Public Class ventas_basadas_tickets_centro
     End Sub
 
     Protected Sub DoDataBind()
-        Dim cmdSelect As SqlDataAdapter
+        Dim AdaptadorDatos As SqlDataAdapter
         Dim oConn As SqlConnection = Nothing
-        cmdSelect = Nothing
+        AdaptadorDatos = Nothing
         Dim Consult As String
         Dim Dsp As DataSet = Nothing
         Dim CadenaConexion As String = Application("Conexion")
@@ -224,10 +224,10 @@ Public Class ventas_basadas_tickets_centro
             & "(RazonSocial Like '%' + @Busqueda + '%' or Siglas Like '%' + @Busqueda + '%' or RFC Like '%' + @Busqueda + '%') " _
             & "Order By Prioridad, Descripcion "
 
-            cmdSelect = New SqlDataAdapter(Consult, oConn)
-            cmdSelect.SelectCommand.Parameters.AddWithValue("@Busqueda", Convert.ToString(Session("CBusqueda")))
+            AdaptadorDatos = New SqlDataAdapter(Consult, oConn)
+            AdaptadorDatos.SelectCommand.Parameters.AddWithValue("@Busqueda", Convert.ToString(Session("CBusqueda")))
             Dsp = New DataSet
-            cmdSelect.Fill(Dsp, "TEmpresas")
+            AdaptadorDatos.Fill(Dsp, "TEmpresas")
             DatosEmpresa.DataSource = Dsp.Tables("TEmpresas").DefaultView
             DatosEmpresa.DataBind()
 
@@ -259,10 +259,10 @@ Public Class ventas_basadas_tickets_centro
         If DatosEmpresa.Items.Count > 0 Then
             Try
                 Consult = "Select NumDepto, Descripcion From TDeptos Where NumEmpresa = @NumEmpresa"
-                cmdSelect.SelectCommand.CommandText = Consult
-                cmdSelect.SelectCommand.Parameters.Clear()
-                cmdSelect.SelectCommand.Parameters.AddWithValue("@NumEmpresa", DatosEmpresa.Items(0).Cells(0).Text)
-                cmdSelect.Fill(Dsp, "TDeptos")
+                AdaptadorDatos.SelectCommand.CommandText = Consult
+                AdaptadorDatos.SelectCommand.Parameters.Clear()
+                AdaptadorDatos.SelectCommand.Parameters.AddWithValue("@NumEmpresa", DatosEmpresa.Items(0).Cells(0).Text)
+                AdaptadorDatos.Fill(Dsp, "TDeptos")
                 CNumDepto.DataTextField = "Descripcion"
                 CNumDepto.DataValueField = "NumDepto"
                 CNumDepto.DataSource = Dsp.Tables("TDeptos").DefaultView
@@ -274,11 +274,11 @@ Public Class ventas_basadas_tickets_centro
             Try
                 Consult = "Select NumConductor, SobreNombre From TConductores Where NumEmpresa in (@NumEmpresa" & _
                             ",0) and NumDepto in (@NumDepto,0) Order By SobreNombre"
-                cmdSelect.SelectCommand.CommandText = Consult
-                cmdSelect.SelectCommand.Parameters.Clear()
-                cmdSelect.SelectCommand.Parameters.AddWithValue("@NumEmpresa", DatosEmpresa.Items(0).Cells(0).Text)
-                cmdSelect.SelectCommand.Parameters.AddWithValue("@NumDepto", CNumDepto.SelectedItem.Value.ToString)
-                cmdSelect.Fill(Dsp, "TConductores")
+                AdaptadorDatos.SelectCommand.CommandText = Consult
+                AdaptadorDatos.SelectCommand.Parameters.Clear()
+                AdaptadorDatos.SelectCommand.Parameters.AddWithValue("@NumEmpresa", DatosEmpresa.Items(0).Cells(0).Text)
+                AdaptadorDatos.SelectCommand.Parameters.AddWithValue("@NumDepto", CNumDepto.SelectedItem.Value.ToString)
+                AdaptadorDatos.Fill(Dsp, "TConductores")
                 CNumConductor.DataTextField = "SobreNombre"
                 CNumConductor.DataValueField = "NumConductor"
                 CNumConductor.DataSource = Dsp.Tables("TConductores").DefaultView
@@ -290,11 +290,11 @@ Public Class ventas_basadas_tickets_centro
             Try
                 Consult = "Select NumVehiculo, Placas From TVehiculos Where NumEmpresa in (@NumEmpresa" & _
                            ",0) and NumDepto in (@NumDepto,0) Order By Placas"
-                cmdSelect.SelectCommand.CommandText = Consult
-                cmdSelect.SelectCommand.Parameters.Clear()
-                cmdSelect.SelectCommand.Parameters.AddWithValue("@NumEmpresa", DatosEmpresa.Items(0).Cells(0).Text)
-                cmdSelect.SelectCommand.Parameters.AddWithValue("@NumDepto", CNumDepto.Items(0).Value.ToString)
-                cmdSelect.Fill(Dsp, "TVehiculos")
+                AdaptadorDatos.SelectCommand.CommandText = Consult
+                AdaptadorDatos.SelectCommand.Parameters.Clear()
+                AdaptadorDatos.SelectCommand.Parameters.AddWithValue("@NumEmpresa", DatosEmpresa.Items(0).Cells(0).Text)
+                AdaptadorDatos.SelectCommand.Parameters.AddWithValue("@NumDepto", CNumDepto.Items(0).Value.ToString)
+                AdaptadorDatos.Fill(Dsp, "TVehiculos")
                 CNumVehiculo.DataTextField = "Placas"
                 CNumVehiculo.DataValueField = "NumVehiculo"
                 CNumVehiculo.DataSource = Dsp.Tables("TVehiculos").DefaultView

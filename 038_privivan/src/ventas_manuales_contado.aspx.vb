@@ -59,9 +59,9 @@ Partial Public Class ventas_manuales_contado
         If Not Page.IsPostBack Then
 
 
-            Dim Cmd As SqlClient.SqlDataAdapter
+            Dim AdaptadorDatos As SqlClient.SqlDataAdapter
             Dim Con As SqlClient.SqlConnection = Nothing
-            Cmd = Nothing
+            AdaptadorDatos = Nothing
             Dim Rec As New DataSet
             Dim strQuery As String = ""
             Dim Conexion As String = CStr(Application.Item("Conexion"))
@@ -78,8 +78,8 @@ Partial Public Class ventas_manuales_contado
                 strQuery = "Select Producto=LTrim(RTrim(Str(Producto)))+'#'+LTrim(RTrim(Str(Tipo))), " & _
                              "Descripcion From TProductos Where Producto > 0 and " & _
                              "Tipo in (0, 1) Order by Tipo Desc, Descripcion"
-                Cmd = New SqlClient.SqlDataAdapter(strQuery, Con)
-                Cmd.Fill(Rec, "TProductos")
+                AdaptadorDatos = New SqlClient.SqlDataAdapter(strQuery, Con)
+                AdaptadorDatos.Fill(Rec, "TProductos")
                 CProducto.DataTextField = "Descripcion"
                 CProducto.DataValueField = "Producto"
                 CProducto.DataSource = Rec.Tables("TProductos").DefaultView
@@ -92,8 +92,8 @@ Partial Public Class ventas_manuales_contado
                 strQuery = "Select NumDesp, SobreNombre From TDespachadores " & _
                     "Where NumDesp > 0 and EstadoOper in (1) and SobreNombre <> 'BORRADO.' " & _
                     "Order by SobreNombre"
-                Cmd = New SqlClient.SqlDataAdapter(strQuery, Con)
-                Cmd.Fill(Rec, "TDespachadores")
+                AdaptadorDatos = New SqlClient.SqlDataAdapter(strQuery, Con)
+                AdaptadorDatos.Fill(Rec, "TDespachadores")
                 CNumDespachador.DataTextField = "SobreNombre"
                 CNumDespachador.DataValueField = "NumDesp"
                 CNumDespachador.DataSource = Rec.Tables("TDespachadores").DefaultView
@@ -105,8 +105,8 @@ Partial Public Class ventas_manuales_contado
             Try
                 strQuery = "Select NumPosCarga, Descripcion From TPosCarga " & _
                     "Where NumPosCarga > 0 Order by NumPosCarga "
-                Cmd = New SqlClient.SqlDataAdapter(strQuery, Con)
-                Cmd.Fill(Rec, "TPosCarga")
+                AdaptadorDatos = New SqlClient.SqlDataAdapter(strQuery, Con)
+                AdaptadorDatos.Fill(Rec, "TPosCarga")
                 CNumPosCarga.DataTextField = "Descripcion"
                 CNumPosCarga.DataValueField = "NumPosCarga"
                 CNumPosCarga.DataSource = Rec.Tables("TPosCarga").DefaultView

@@ -47,7 +47,7 @@ Public Class estado_de_centrosradec
 
         Dim cmd As SqlCommand
         Dim cn As SqlConnection = Nothing
-        Dim drTEmpresas As SqlDataReader = Nothing
+        Dim drDatos As SqlDataReader = Nothing
         Dim sql As String = ""
         Dim con As String
         cmd = New SqlCommand
@@ -65,13 +65,13 @@ Public Class estado_de_centrosradec
             cmd.Parameters.AddWithValue("@Identificador", Convert.ToString(Session("idenvalidar")))
             cmd.CommandTimeout = Variables.TimeOutCommand
             cmd.CommandText = sql
-            drTEmpresas = cmd.ExecuteReader
+            drDatos = cmd.ExecuteReader
             ' The result of Read is not checked. If no user matches the identifier, reading
             ' NumUsuario throws, and the Catch sends the user to the message page rather than the
             ' error page.
-            drTEmpresas.Read()
-            CNumUsuario.Text = CStr(drTEmpresas("NumUsuario"))
-            drTEmpresas.Close()
+            drDatos.Read()
+            CNumUsuario.Text = CStr(drDatos("NumUsuario"))
+            drDatos.Close()
         Catch
             Session("mensaje1") = "Usuario no Encontrado"
             Session("mensaje2") = "Conecte su Identificador"
@@ -88,9 +88,9 @@ Public Class estado_de_centrosradec
     Protected Sub DoDataBind()
         Dim cmd As SqlCommand
         Dim cn As SqlConnection = Nothing
-        Dim drTEmpresas As SqlDataReader = Nothing
-        Dim daTEmpresas As SqlDataAdapter = Nothing
-        Dim dsTEmpresas As DataSet
+        Dim drDatos As SqlDataReader = Nothing
+        Dim daCentros As SqlDataAdapter = Nothing
+        Dim dsCentros As DataSet
         Dim sql As String = ""
         Dim i As Integer
         Dim con As String
@@ -107,12 +107,12 @@ Public Class estado_de_centrosradec
             sql = "Select NumEs From TEstaciones Where NumEs > 0  "
             cmd.CommandTimeout = Variables.TimeOutCommand
             cmd.CommandText = sql
-            drTEmpresas = cmd.ExecuteReader
-            drTEmpresas.Read()
+            drDatos = cmd.ExecuteReader
+            drDatos.Read()
             ' Only the first row returned is used. An empty table raises an error and goes to the
             ' error page.
-            CNumEs.Text = CStr(drTEmpresas("NumEs"))
-            drTEmpresas.Close()
+            CNumEs.Text = CStr(drDatos("NumEs"))
+            drDatos.Close()
         Catch
             Response.Redirect(CStr(Application("PaginaError") & "?back=-2&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql)))
         End Try
@@ -121,11 +121,11 @@ Public Class estado_de_centrosradec
             ' Prioridad.
             sql = "Select * From TCentrosSelvoto Where NumCentro > 0 and Descripcion <> 'BORRADO.' Order By Prioridad"
 
-            daTEmpresas = New SqlDataAdapter(sql, cn)
-            dsTEmpresas = New DataSet
-            daTEmpresas.Fill(dsTEmpresas, "TEmpresas")
+            daCentros = New SqlDataAdapter(sql, cn)
+            dsCentros = New DataSet
+            daCentros.Fill(dsCentros, "TEmpresas")
 
-            DatosEmpresa.DataSource = (dsTEmpresas.Tables("TEmpresas").DefaultView)
+            DatosEmpresa.DataSource = (dsCentros.Tables("TEmpresas").DefaultView)
             DatosEmpresa.DataBind()
 
         Catch

@@ -29,9 +29,9 @@ Public Class listar_centros
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=1100&error=" + QuitarCambioDeLinea(Err.Description, ""))
         End Try
-        Dim Rlt As ClassSelvoto = New ClassSelvoto
+        Dim Selvoto As ClassSelvoto = New ClassSelvoto
         Dim Sql As String
-        Select Case Rlt.Permiso(Application("Conexion"), Session("idenvalidar"), CInt(Request("opcion")))
+        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), CInt(Request("opcion")))
             Case 0 'Error
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + QuitarCambioDeLinea(Err.Description, ""))
             Case -1 'Privilegios
@@ -53,8 +53,8 @@ Public Class listar_centros
                         Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
                 End Select
             Case 1 'Continua
-                Me.LUsuario.Text = Rlt.SobreNombre
-                Me.CNumUsuario.Text = Rlt.NumUsuario
+                Me.LUsuario.Text = Selvoto.SobreNombre
+                Me.CNumUsuario.Text = Selvoto.NumUsuario
                 Select Case Request("opcion")
                     Case OpcionesSelvoto.DC_Baja
                         Me.Titulo.Text = "Selección de Centros para Baja"
@@ -140,10 +140,10 @@ Public Class listar_centros
                 ' either date cell is within the last month. Under Option Strict Off the cell text
                 ' is converted to a date, and text that does not convert sends the request to the
                 ' Catch below.
-                If Request("opcion") = 111 And (DatosCentro.Items(Inc).Cells(7).Text <> "0" Or DatosCentro.Items(Inc).Cells(8).Text > Mes Or DatosCentro.Items(Inc).Cells(9).Text > Mes) Then
+                If Request("opcion") = OpcionesSelvoto.DC_Baja And (DatosCentro.Items(Inc).Cells(7).Text <> "0" Or DatosCentro.Items(Inc).Cells(8).Text > Mes Or DatosCentro.Items(Inc).Cells(9).Text > Mes) Then
                     DatosCentro.Items(Inc).Cells(6).Enabled = False
                 End If
-                If Request("opcion") = 111 Then
+                If Request("opcion") = OpcionesSelvoto.DC_Baja Then
                     ' The client sets Avance to 0 before the postback, so focus returns to the
                     ' search box only after a completed delete.
                     DatosCentro.Items(Inc).Cells(6).Attributes("onclick") = "document.forma.Avance.value=0"
@@ -206,7 +206,7 @@ Public Class listar_centros
     End Sub
     Protected Sub BajaCentro()
         Dim ConexionOK As SqlConnection = Nothing
-        Dim AdaptadorOK As SqlCommand = New SqlCommand
+        Dim Comando As SqlCommand = New SqlCommand
         Dim BaseDatosOK As String
         Dim TContBase As SqlDataReader
         Dim Sql As String
@@ -220,18 +220,18 @@ Public Class listar_centros
             ConexionOK.Open()
             ' Both the delete and the log insert run on this transaction through the same command.
             TransBase = ConexionOK.BeginTransaction("BajaCentro")
-            AdaptadorOK.Connection = ConexionOK
-            AdaptadorOK.Transaction = TransBase
+            Comando.Connection = ConexionOK
+            Comando.Transaction = TransBase
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + QuitarCambioDeLinea(Err.Description, ""))
         End Try
         Try
             Sql = "Delete From TCentrosSelvoto Where NumCentro = @NumCentro"
-            AdaptadorOK.CommandTimeout = TimeOutCommand
-            AdaptadorOK.CommandText = Sql
-            AdaptadorOK.Parameters.Clear()
-            AdaptadorOK.Parameters.AddWithValue("@NumCentro", Me.CNumCentro.Text)
-            AdaptadorOK.ExecuteNonQuery()
+            Comando.CommandTimeout = TimeOutCommand
+            Comando.CommandText = Sql
+            Comando.Parameters.Clear()
+            Comando.Parameters.AddWithValue("@NumCentro", Me.CNumCentro.Text)
+            Comando.ExecuteNonQuery()
         Catch
             ' Response.Redirect ends the request, so the log insert and commit below never run
             ' after a failed delete.
@@ -242,15 +242,15 @@ Public Class listar_centros
         Try
             Sql = "Insert Into TBitacora (NumUsuario, NumCentro, Descripcion) " & _
                   "Values (@NumUsuario, @NumCentro, @Descripcion)"
-            AdaptadorOK.CommandTimeout = TimeOutCommand
-            AdaptadorOK.CommandText = Sql
-            AdaptadorOK.Parameters.Clear()
-            AdaptadorOK.Parameters.AddWithValue("@NumUsuario", Me.CNumUsuario.Text)
-            AdaptadorOK.Parameters.AddWithValue("@NumCentro", Me.CNumCentro.Text)
+            Comando.CommandTimeout = TimeOutCommand
+            Comando.CommandText = Sql
+            Comando.Parameters.Clear()
+            Comando.Parameters.AddWithValue("@NumUsuario", Me.CNumUsuario.Text)
+            Comando.Parameters.AddWithValue("@NumCentro", Me.CNumCentro.Text)
             ' "Baja de Centro: " is 16 characters, so cutting the description to 44 keeps the log
             ' text at 60 characters at most.
-            AdaptadorOK.Parameters.AddWithValue("@Descripcion", "Baja de Centro: " & Left(Me.CDescripcion.Text, 44))
-            AdaptadorOK.ExecuteNonQuery()
+            Comando.Parameters.AddWithValue("@Descripcion", "Baja de Centro: " & Left(Me.CDescripcion.Text, 44))
+            Comando.ExecuteNonQuery()
         Catch
             ' Rolling back here also undoes the delete above, so a centre is only removed together
             ' with its log entry.

@@ -282,7 +282,7 @@ Partial Public Class pagos_facturas
         Dim MConn As SqlConnection = Nothing
         Dim cmdTmp As New SqlCommand 'Para uso Multiples temporales
         Dim strsql, strConn, Fecha As String
-        Dim NumEs, NumFLight As Integer
+        Dim NumEs, NumMov As Integer
         Dim Dr As SqlDataReader = Nothing 'Para uso de DataReader cuando se ejecute
 
         '//Aplicando Pago a la Cuenta en Caso de Sobrepago
@@ -327,7 +327,7 @@ Partial Public Class pagos_facturas
             cmdTmp.CommandText = "Select @@IDENTITY as ident"
             Dr = cmdTmp.ExecuteReader
             Dr.Read()
-            NumFLight = Dr("ident")
+            NumMov = Dr("ident")
             Dr.Close()
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=129" + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strsql))
@@ -336,7 +336,7 @@ Partial Public Class pagos_facturas
         MConn.Close()
         MConn = Nothing
         '//Termina Aplicación de Pago Cuenta
-        Return NumFLight
+        Return NumMov
     End Function
 
     Private Sub BtnBuscarFactura_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBuscarFactura.Click

@@ -142,22 +142,22 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
             Dim DrGas As SqlClient.SqlDataReader = Nothing
             Dim tra_sql As String = ""
             Dim str_ConnGas As String = Application.Item("Conexion")
-            Dim HoraInicial As String = ""
-            Dim HoraFinal As String = ""
+            Dim FechaInicial As String = ""
+            Dim FechaFinal As String = ""
 
             ' Builds 'date h:mm' from the 3 or 4 digit time. For example, "1745" becomes "17:45"
             ' and "930" becomes "9:30". Any length other than 4 takes only the first character as
             ' the hour.
             If Len(CHoraInicial.Text) = 4 Then
-                HoraInicial = CFechaInicial.Value & " " & Microsoft.VisualBasic.Left(CHoraInicial.Text, 2) & ":" & Microsoft.VisualBasic.Right(CHoraInicial.Text, 2)
+                FechaInicial = CFechaInicial.Value & " " & Microsoft.VisualBasic.Left(CHoraInicial.Text, 2) & ":" & Microsoft.VisualBasic.Right(CHoraInicial.Text, 2)
             Else
-                HoraInicial = CFechaInicial.Value & " " & Microsoft.VisualBasic.Left(CHoraInicial.Text, 1) & ":" & Microsoft.VisualBasic.Right(CHoraInicial.Text, 2)
+                FechaInicial = CFechaInicial.Value & " " & Microsoft.VisualBasic.Left(CHoraInicial.Text, 1) & ":" & Microsoft.VisualBasic.Right(CHoraInicial.Text, 2)
             End If
 
             If Len(CHoraFinal.Text) = 4 Then
-                HoraFinal = CFechaFinal.Value & " " & Microsoft.VisualBasic.Left(CHoraFinal.Text, 2) & ":" & Microsoft.VisualBasic.Right(CHoraFinal.Text, 2)
+                FechaFinal = CFechaFinal.Value & " " & Microsoft.VisualBasic.Left(CHoraFinal.Text, 2) & ":" & Microsoft.VisualBasic.Right(CHoraFinal.Text, 2)
             Else
-                HoraFinal = CFechaFinal.Value & " " & Microsoft.VisualBasic.Left(CHoraFinal.Text, 1) & ":" & Microsoft.VisualBasic.Right(CHoraFinal.Text, 2)
+                FechaFinal = CFechaFinal.Value & " " & Microsoft.VisualBasic.Left(CHoraFinal.Text, 1) & ":" & Microsoft.VisualBasic.Right(CHoraFinal.Text, 2)
             End If
 
             Try
@@ -250,8 +250,8 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
                 CmdGas.Parameters.Clear()
                 CmdGas.Parameters.AddWithValue("@TipoVenta", txtTipoVenta.Text)
                 CmdGas.Parameters.AddWithValue("@NumEmpresa", txtNumEmpresa.Text)
-                CmdGas.Parameters.AddWithValue("@FechaInicial", HoraInicial)
-                CmdGas.Parameters.AddWithValue("@FechaFinal", HoraFinal)
+                CmdGas.Parameters.AddWithValue("@FechaInicial", FechaInicial)
+                CmdGas.Parameters.AddWithValue("@FechaFinal", FechaFinal)
                 CmdGas.Parameters.AddWithValue("@NumDependencia", ddDependenciaSiggo.SelectedItem.Value.ToString)
                 CmdGas.CommandTimeout = Variables.TimeOutCommand
                 CmdGas.CommandText = tra_sql
@@ -285,7 +285,7 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
         Dim HoraImp As String
         Dim Usuario As String = Session.Item("idenvalidar")
         Dim Fecha As Date
-        Dim Kilometraje As String
+        Dim Descripcion As String
         Dim NumMov As Integer
         Dim Monto As Decimal
         Dim Volumen As Decimal
@@ -323,14 +323,14 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
                     ' The grid shows Fecha as Convert style 21 cut to 16 characters ('yyyy-mm-dd
                     ' hh:mi'), so the date sent has no seconds.
                     Fecha = .Cells(2).Text
-                    Kilometraje = .Cells(4).Text
+                    Descripcion = .Cells(4).Text
                     Monto = .Cells(5).Text
                     Volumen = .Cells(6).Text
                     Precio = .Cells(7).Text
                     Codigo = .Cells(8).Text
-                    Dim LecturaCentro As WS_ImportacionMovimientos = New WS_ImportacionMovimientos
-                    LecturaCentro.Url = "http://" + lblIpClientes.Text.Trim + "/centro/ws/ws_importacionmovimientos.asmx"
-                    Respuesta = LecturaCentro.ImportarVenta(NumEs, NumMov, SiglasEmpCentro, NumDepto, NumCaja, NumEmpleado, Usuario, Fecha, Kilometraje, Codigo, Volumen, Precio, Monto, HoraImp, Llave)
+                    Dim ImportacionCentro As WS_ImportacionMovimientos = New WS_ImportacionMovimientos
+                    ImportacionCentro.Url = "http://" + lblIpClientes.Text.Trim + "/centro/ws/ws_importacionmovimientos.asmx"
+                    Respuesta = ImportacionCentro.ImportarVenta(NumEs, NumMov, SiglasEmpCentro, NumDepto, NumCaja, NumEmpleado, Usuario, Fecha, Descripcion, Codigo, Volumen, Precio, Monto, HoraImp, Llave)
                     If Respuesta.NumError = 0 Then
                         Try
                             ' Marking the sale with Cancelado = 1 is what drops it from later

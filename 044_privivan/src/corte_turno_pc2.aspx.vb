@@ -62,7 +62,7 @@ Partial Class corte_turno_pc2
             'verificar si esta corriendo algun despachador
             Try
                 StrSql = "Select Top 1 NumPosCarga From TPosCarga Where EstadoActual = 7 "
-                Cmd.CommandTimeout = variables.TimeOutCommand
+                Cmd.CommandTimeout = Variables.TimeOutCommand
                 Cmd.CommandText = StrSql
                 Dr = Cmd.ExecuteReader
                 If Dr.Read Then
@@ -81,7 +81,7 @@ Partial Class corte_turno_pc2
             'Obrtener Fecha de corte y numero de estaciones
             Try
                 StrSql = "Select Min(FechaCorte) As FechaCorte, Max(NumES) as NumEs From dbo.TPosCarga Where NumPosCarga > 0"
-                Cmd.CommandTimeout = variables.TimeOutCommand
+                Cmd.CommandTimeout = Variables.TimeOutCommand
                 Cmd.CommandText = StrSql
                 Dr = Cmd.ExecuteReader
                 Dr.Read()
@@ -100,7 +100,7 @@ Partial Class corte_turno_pc2
                             "if exists (select * from dbo.sysobjects where id = object_id(N'[dbo].[TPosCargaAux]') and " & _
                             "OBJECTPROPERTY(id, N'IsUserTable') = 1) " & _
                             "drop table [dbo].[TPosCargaAux]"
-                Cmd.CommandTimeout = variables.TimeOutCommand
+                Cmd.CommandTimeout = Variables.TimeOutCommand
                 Cmd.CommandText = StrSql
                 Cmd.ExecuteNonQuery()
 
@@ -112,7 +112,7 @@ Partial Class corte_turno_pc2
 
             Try
                 StrSql = "Select NumEs, NumPosCarga, NumDispensario, FechaCorte, TProductos.Producto as Producto, TProductos.Descripcion as DescProd  into dbo.TPosCargaASP From TPosCarga, TProductos Where NumPosCarga > 0 and (Producto1 = TProductos.Producto or Producto2 = TProductos.Producto or Producto3 = TProductos.Producto) and NumEs > 0 and TProductos.Producto > 0"
-                Cmd.CommandTimeout = variables.TimeOutCommand
+                Cmd.CommandTimeout = Variables.TimeOutCommand
                 Cmd.CommandText = StrSql
                 Cmd.ExecuteNonQuery()
             Catch
@@ -130,7 +130,7 @@ Partial Class corte_turno_pc2
                 Cmd.Parameters.AddWithValue("@NumUsuario", CNumUsuario.Text)
                 Cmd.Parameters.AddWithValue("@Descripcion", CDescripcion.Text)
                 Cmd.Parameters.AddWithValue("@FechaFinal", FechaFinal)
-                Cmd.CommandTimeout = variables.TimeOutCommand
+                Cmd.CommandTimeout = Variables.TimeOutCommand
                 Cmd.CommandText = StrSql
                 Cmd.ExecuteNonQuery()
                 Cmd.Parameters.Clear()
@@ -142,7 +142,7 @@ Partial Class corte_turno_pc2
             'Update Estaciones 
             Try
                 StrSql = "Update TProcesos Set ResultadoUP = 0, Fecha = GetDate() Where Programa = 3 and TipoProceso = 3"
-                Cmd.CommandTimeout = variables.TimeOutCommand
+                Cmd.CommandTimeout = Variables.TimeOutCommand
                 Cmd.CommandText = StrSql
                 Cmd.ExecuteNonQuery()
             Catch
@@ -184,7 +184,7 @@ Partial Class corte_turno_pc2
         Dim HayProcesoDespacho As Boolean = False
         Dim Usuario As String = ""
         Dim Activo As Boolean = True
-        Dim XAreducir As String = "TODAS"
+        Dim FiltroPosCargas As String = "TODAS"
         Dim FechaUltimoCorte As Date
         Dim ErrorUltimoCorte As Exception
 
@@ -205,7 +205,7 @@ Partial Class corte_turno_pc2
         'obtener fecha de ultimo corte
         Try
             StrSql = "Select Top 1 Fecha From TCortesTurnoPC Order by Fecha Desc"
-            Cmd.CommandTimeout = variables.TimeOutCommand
+            Cmd.CommandTimeout = Variables.TimeOutCommand
             Cmd.CommandText = StrSql
             Dr = Cmd.ExecuteReader
             If Dr.Read Then
@@ -217,17 +217,17 @@ Partial Class corte_turno_pc2
         End Try
 
         Try
-            If XAreducir <> "TODAS" Then
-                XAreducir = " and NumPosCarga in (" & XAreducir & ") "
+            If FiltroPosCargas <> "TODAS" Then
+                FiltroPosCargas = " and NumPosCarga in (" & FiltroPosCargas & ") "
             Else
-                XAreducir = ""
+                FiltroPosCargas = ""
             End If
             StrSql = "Select *, EA = " & EA &
                         "  From TPosCarga Where NumEs > 0 " & _
-                        XAreducir & _
+                        FiltroPosCargas & _
                         " and Descripcion like '%" & Usuario & "%' " & _
                         " Order By NumPosCarga"
-            Cmd.CommandTimeout = variables.TimeOutCommand
+            Cmd.CommandTimeout = Variables.TimeOutCommand
             Cmd.CommandText = StrSql
             Dr = Cmd.ExecuteReader
             While Dr.Read

@@ -88,10 +88,10 @@ Public Class iniciar_turno
         '------------------------------------------ 
 
         Dim ClaseSelvoto As New ClassSelvoto
-        Dim TiposDespachador As String = ""
+        Dim DespachoPorZonas As String = ""
         ' Permiso results used here: 0 is an error, -1 means no privilege, 1 means allowed, 2
         ' means suspended. Any other value falls through with the user labels left empty.
-        Select Case ClaseSelvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 53)
+        Select Case ClaseSelvoto.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
             Case 0
 
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
@@ -194,11 +194,11 @@ Public Class iniciar_turno
                 Comm.CommandText = Sql
                 Reader = Comm.ExecuteReader()
                 Reader.Read()
-                TiposDespachador = CStr(Reader("DespachoPorZonas"))
+                DespachoPorZonas = CStr(Reader("DespachoPorZonas"))
                 Reader.Close()
 
                 'si desapacha toda la gasolinera
-                If CInt(TiposDespachador) = 0 Then
+                If CInt(DespachoPorZonas) = 0 Then
                     Dim Despachadores As Array
                     Dim i As Integer
 
@@ -229,7 +229,7 @@ Public Class iniciar_turno
             End Try
 
             'saltar ala pagina de inicio de selvoto: seleciona estacion
-            If CInt(TiposDespachador) = "0" Then
+            If CInt(DespachoPorZonas) = "0" Then
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
             End If
             If Request("ZonaPendiente") <> "" Then

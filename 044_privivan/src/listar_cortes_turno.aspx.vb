@@ -66,7 +66,7 @@ Public Class listar_cortes_turno
 
         Dim Usuario As ClassSelvoto = New ClassSelvoto()
 
-        Select Case Usuario.Permiso(Application("Conexion"), Session("idenvalidar"), 53)
+        Select Case Usuario.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
             Case 0 : Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
                 'False = 0  No existe el Pass
             Case -1 : Session("mensaje1") = "Usuario no tiene Privilegios" : Session("mensaje2") = "Privilegio Denegado: Corte de Turno" : Session("mensaje3") = "Opcion: Corte de Turno" : Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
@@ -138,7 +138,7 @@ Public Class listar_cortes_turno
     Protected Sub DoDataBind()
         ' Connect to the database
         Dim MyConnection As SqlConnection = Nothing
-        Dim MyCommand As SqlDataAdapter = Nothing
+        Dim AdaptadorDatos As SqlDataAdapter = Nothing
         Dim StrConn As String = Application("Conexion")
         Dim SQL As String = ""
 
@@ -161,10 +161,10 @@ Public Class listar_cortes_turno
             "and (Select Count(*) From TPosCarga Where EstadoActual = 7 and NumDespachador = TDespachadores.NumDesp) = 0" & _
             "Order By Nombre "
 
-            MyCommand = New SqlDataAdapter(SQL, MyConnection)
+            AdaptadorDatos = New SqlDataAdapter(SQL, MyConnection)
 
             Dim DS As New DataSet()
-            MyCommand.Fill(DS, "TDespachadores")
+            AdaptadorDatos.Fill(DS, "TDespachadores")
             DatosDespachadores.DataSource = DS.Tables("TDespachadores").DefaultView
             DatosDespachadores.DataBind()
         Catch
@@ -308,7 +308,7 @@ Public Class listar_cortes_turno
         Dim SQL As String = ""
         Dim StrConn As String = Application("Conexion")
         Dim Transaccion As SqlTransaction = Nothing
-        Dim NumES As Integer = 2
+        Dim EstadoOperDespachador As Integer = 2
 
         Registro = Nothing
 
@@ -417,7 +417,7 @@ Public Class listar_cortes_turno
             CTotal.Text = (CDbl(CTotalContado.Text) - CDbl(CAbonosParciales.Text)).ToString
 
             Try
-                SQL = "Exec  CorteTurnoDesp " & CInt(CNumEs.Text).ToString & ", " & CNumDespachador.Text & ", " & CNumUsuario.Text & ", " & CTotal.Text & ", 'Corte de Turno', " & NumES.ToString
+                SQL = "Exec  CorteTurnoDesp " & CInt(CNumEs.Text).ToString & ", " & CNumDespachador.Text & ", " & CNumUsuario.Text & ", " & CTotal.Text & ", 'Corte de Turno', " & EstadoOperDespachador.ToString
                 Comando.CommandTimeout = TimeOutCommand
                 Comando.CommandText = SQL
                 Comando.ExecuteNonQuery()
@@ -553,13 +553,13 @@ siguiente:
             Comando.CommandText = SQL
             Registro = Comando.ExecuteReader
 
-            Dim A, R As Double
+            Dim Abonos, Cargos As Double
             Try
                 Registro.Read()
                 If Registro("TipoMov") = "0" Then
-                    A = Registro("Monto")
+                    Abonos = Registro("Monto")
                 ElseIf Registro("TipoMov") = "1" Then
-                    R = Registro("Monto")
+                    Cargos = Registro("Monto")
                 End If
             Catch
 
@@ -568,14 +568,14 @@ siguiente:
             Try
                 Registro.Read()
                 If Registro("TipoMov") = "0" Then
-                    A = Registro("Monto")
+                    Abonos = Registro("Monto")
                 ElseIf Registro("TipoMov") = "1" Then
-                    R = Registro("Monto")
+                    Cargos = Registro("Monto")
                 End If
             Catch
 
             End Try
-            CAbonosParciales.Text = Replace((A - R).ToString, ",", "")
+            CAbonosParciales.Text = Replace((Abonos - Cargos).ToString, ",", "")
         Catch
             CAbonosParciales.Text = "0"
         Finally

@@ -15,8 +15,8 @@ Public Class gasolinera_administracion_corteturno_reporte_inicial
     ''' Shows only the HTML-encoded innermost exception message, then clears the error.
     ''' </summary>
     Protected Sub Page_Error(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Error
-        Dim theException217 As Exception = Server.GetLastError().GetBaseException()
-        Response.Write(Server.HtmlEncode(theException217.Message))
+        Dim ex As Exception = Server.GetLastError().GetBaseException()
+        Response.Write(Server.HtmlEncode(ex.Message))
         Server.ClearError()
 
     End Sub

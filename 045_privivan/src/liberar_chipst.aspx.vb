@@ -160,8 +160,8 @@ Partial Class liberar_chipst
         'Variables
         Dim Titulo As String
         Dim FechaCadena As String
-        Dim FechaHastaCond As String = ""
-        Dim FechaHastaVehi As String = ""
+        Dim TextoConductores As String = ""
+        Dim TextoVehiculos As String = ""
 
 
         'Validando si se puede gestionar la fila actual
@@ -175,26 +175,26 @@ Partial Class liberar_chipst
             'Verificando si alguna cadena de los conductores o vehiculos esta activa
             If e.Item.Cells(5).ForeColor <> Color.Gray Then 'Conductores
                 FechaCadena = e.Item.Cells(5).Text
-                FechaHastaCond = FechaCadena.Split(",")(0).Trim
-                CCond.Text = FechaHastaCond
+                TextoConductores = FechaCadena.Split(",")(0).Trim
+                CCond.Text = TextoConductores
             End If
 
             If e.Item.Cells(6).ForeColor <> Color.Gray Then 'Vehiculos
                 FechaCadena = e.Item.Cells(6).Text
-                FechaHastaVehi = FechaCadena.Split(",")(0).Trim
-                CVehi.Text = FechaHastaVehi
+                TextoVehiculos = FechaCadena.Split(",")(0).Trim
+                CVehi.Text = TextoVehiculos
             End If
 
             'Creando el titulo del Mensaje
-            If FechaHastaCond <> "" Then
-                Titulo &= "\n" & FechaHastaCond
+            If TextoConductores <> "" Then
+                Titulo &= "\n" & TextoConductores
             End If
 
-            If FechaHastaVehi <> "" Then
-                If FechaHastaCond <> "" Then
-                    Titulo &= " y \n" & FechaHastaVehi
+            If TextoVehiculos <> "" Then
+                If TextoConductores <> "" Then
+                    Titulo &= " y \n" & TextoVehiculos
                 Else
-                    Titulo &= "\n" & FechaHastaVehi
+                    Titulo &= "\n" & TextoVehiculos
                 End If
             End If
             LiberarChips(e.Item.Cells(0).Text)

@@ -92,7 +92,7 @@ Public Class ventas_combustibles_centro
 
         Try
             Session("CadenaLID") = Identificador.ObtenerCadenaLID(Request.ServerVariables("REMOTE_ADDR"))
-            Session("idenvalidar") = Identificador.ObtenerIdentificador(CType(Application("Conexion"), String), CType(Session("IDSession"), String), CType(Session("idenvalidar"), String), CType(Request("idenvalidar2"), String), 1)
+            Session("idenvalidar") = Identificador.ObtenerIdentificador(CType(Application("Conexion"), String), CType(Session("IDSession"), String), CType(Session("idenvalidar"), String), Request("idenvalidar2"), 1)
             idenvalidar.Value = CType(Session("idenvalidar"), String)
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=1100&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
@@ -467,7 +467,7 @@ Public Class ventas_combustibles_centro
 
             Dim Producto As Array
 
-            Dim RegSys As SqlClient.SqlTransaction = Nothing
+            Dim Transaccion As SqlClient.SqlTransaction = Nothing
             Dim DR As SqlClient.SqlDataReader = Nothing
 
             Dim SQL As String
@@ -476,11 +476,11 @@ Public Class ventas_combustibles_centro
             'Si es facturación separar la fecha de Facturación
             Dim FechaFullCentro As String
 
-            Dim Producto3 As String
+            Dim NumProducto As String
             Dim Tipo As String
 
             Producto = Split(CProducto.SelectedItem.Value, "#")
-            Producto3 = CType(Producto(0), String)
+            NumProducto = CType(Producto(0), String)
             Tipo = CType(Producto(1), String)
             If Tipo = "1" Then
                 Tipo = "10"
@@ -493,14 +493,14 @@ Public Class ventas_combustibles_centro
             Try
                 Myconexion = New SqlClient.SqlConnection(Conexion)
                 Myconexion.Open()
-                RegSys = Myconexion.BeginTransaction()
+                Transaccion = Myconexion.BeginTransaction()
                 Cmd.Connection = Myconexion
-                Cmd.Transaction = RegSys
+                Cmd.Transaction = Transaccion
             Catch
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             End Try
 
-            FechaFullCentro = CType(CFecha.Value, String) & " " & Left(CHora.Text, 2) & ":" & Right(CHora.Text, 2)
+            FechaFullCentro = CFecha.Value & " " & Left(CHora.Text, 2) & ":" & Right(CHora.Text, 2)
             Try
                 SQL = "Set DateFormat dmy Exec VentaManual @NumEs, @NumEmpresa, @NumDepto, 0, 0, @NumUsuario, @Fecha, @Monto, @Descripcion, @Producto, @Tipo"
 
@@ -514,12 +514,12 @@ Public Class ventas_combustibles_centro
                 Cmd.Parameters.AddWithValue("@Fecha", FechaFullCentro)
                 Cmd.Parameters.AddWithValue("@Monto", CMonto.Text)
                 Cmd.Parameters.AddWithValue("@Descripcion", CDescripcion.Text)
-                Cmd.Parameters.AddWithValue("@Producto", Producto3)
+                Cmd.Parameters.AddWithValue("@Producto", NumProducto)
                 Cmd.Parameters.AddWithValue("@Tipo", Tipo)
                 Cmd.ExecuteNonQuery()
 
             Catch
-                RegSys.Rollback()
+                Transaccion.Rollback()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=923&error=" + Codificar.QuitarCambioDeLinea(Err.Description, SQL))
             End Try
 
@@ -540,7 +540,7 @@ Public Class ventas_combustibles_centro
                 Cmd.Parameters.AddWithValue("@NumMov", CFolio.Text)
                 Cmd.ExecuteNonQuery()
             Catch
-                RegSys.Rollback()
+                Transaccion.Rollback()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, SQL))
             End Try
 
@@ -556,9 +556,9 @@ Public Class ventas_combustibles_centro
                 'La Venta existe en el Centro o se Inserto OK
                 'Commit a la Tx
                 Try
-                    RegSys.Commit()
+                    Transaccion.Commit()
                 Catch
-                    RegSys.Rollback()
+                    Transaccion.Rollback()
                     Response.Redirect(Application("PaginaError") + "?back=-1&err=501&error=" + Codificar.QuitarCambioDeLinea(Err.Description, SQL))
                 Finally
                     Myconexion.Close()
@@ -570,7 +570,7 @@ Public Class ventas_combustibles_centro
             Else
                 'La Venta NO existe en el Centro Selvoto
                 Try
-                    RegSys.Rollback()
+                    Transaccion.Rollback()
                     LMensaje.Text = Verificado
                 Catch
 
@@ -585,8 +585,8 @@ Public Class ventas_combustibles_centro
             End If
 
             DoDataBind()
-            Session("FechaFacturacion") = CType(CFecha.Value, String)
-            Session("HoraFacturacion") = CType(CHora.Text, String)
+            Session("FechaFacturacion") = CFecha.Value
+            Session("HoraFacturacion") = CHora.Text
             CDescripcion.Text = ""
             PanelEmpresa.Visible = False
             PanelMovimiento.Visible = False
@@ -609,8 +609,8 @@ Public Class ventas_combustibles_centro
 
         Dim Producto As Array
         Producto = Split(CProducto.SelectedItem.Value, "#")
-        Dim NumProducto As Integer
-        NumProducto = CType(Producto(1), Integer)
+        Dim TipoProducto As Integer
+        TipoProducto = CType(Producto(1), Integer)
         CPrecio.Text = CType(Producto(2), String)
         Dim Concepto As String
         Concepto = CType(Producto(3), String)
@@ -622,7 +622,7 @@ Public Class ventas_combustibles_centro
         Numero += Codificar.LlenarCeros(CNumCentro.Text, 3)
         Numero += Codificar.LlenarCeros("0", 2)
         Numero += Codificar.LlenarCeros("0", 1)
-        Numero += Codificar.LlenarCeros(NumProducto, 2)
+        Numero += Codificar.LlenarCeros(TipoProducto, 2)
 
         Suma = CDbl(Numero) * 5
 
@@ -648,28 +648,28 @@ Public Class ventas_combustibles_centro
     End Sub
 
     Protected Sub VerificarProducto()
-        Dim Producto, Producto2, Precio As String
-        Dim Producto0 As Array
+        Dim UrlVerificacion, Codigo, Respuesta As String
+        Dim PartesProducto As Array
 
-        Producto0 = Split(CProducto.SelectedItem.Value, "#")
-        Producto2 = CType(Producto0(3), String)
+        PartesProducto = Split(CProducto.SelectedItem.Value, "#")
+        Codigo = CType(PartesProducto(3), String)
         CIPClientes.Text = IPClientesCentro()
-        Producto = "http://" & Trim(CIPClientes.Text) & "/centro/centroradec/operacion/ventascombustibles/verificar_producto_desde_selvoto.aspx?Codigo=" & Producto2 & "&NumEs=" & CNumEs.Text
-        Precio = Codificar.StringGetWebPage(Producto, 3000)
+        UrlVerificacion = "http://" & Trim(CIPClientes.Text) & "/centro/centroradec/operacion/ventascombustibles/verificar_producto_desde_selvoto.aspx?Codigo=" & Codigo & "&NumEs=" & CNumEs.Text
+        Respuesta = Codificar.StringGetWebPage(UrlVerificacion, 3000)
 
-        If Precio = "1" Then
+        If Respuesta = "1" Then
             'El Producto si se encuentra en el Centro
             LMensaje2.Text = "El Producto si se Encuentra en el Centro " & LRazonSocial.Text
             LMensaje2.ForeColor = System.Drawing.Color.Black
         Else
-            If Precio = "0" Then
+            If Respuesta = "0" Then
                 'El Producto No se encuentra en el Centro
                 LMensaje2.Text = "El Producto NO se Encuentra dado de alta en el Centro " & LRazonSocial.Text
                 LMensaje2.ForeColor = System.Drawing.Color.Red
             Else
-                If Left(Precio, 11) = "La Estacion" Then
+                If Left(Respuesta, 11) = "La Estacion" Then
                     'El Centro no Pertenece
-                    LMensaje2.Text = Precio
+                    LMensaje2.Text = Respuesta
                     LMensaje2.ForeColor = System.Drawing.Color.Red
                 Else
                     'No pudo conectar

@@ -33,7 +33,7 @@ Partial Public Class alta_producto
 
         Dim laclase As New ClassSelvoto 'Creando el objeto Clase
 
-        Select Case laclase.Permiso(Application("Conexion"), Session("idenvalidar"), 69)
+        Select Case laclase.Permiso(Application("Conexion"), Session("idenvalidar"), Enumeraciones.Privilegio.ManejoProductos)
 
             Case 0 'No pudo leer la opcion
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & QuitarCambioDeLinea(Err.Description, ""))
@@ -94,9 +94,9 @@ Partial Public Class alta_producto
         Dim elComando As SqlCommand
         Dim laConexion As SqlConnection = Nothing
         Dim laCadena As String
-        Dim strNombre As String
+        Dim RutaCompleta As String
         Dim cadena As String
-        Dim strFullPath As String
+        Dim NombreArchivo As String
         Dim dataReader As SqlDataReader = Nothing
         Dim elTransaction As SqlTransaction = Nothing
 
@@ -104,15 +104,15 @@ Partial Public Class alta_producto
         laCadena = ""
         cadena = CStr(Application("Conexion"))
 
-        strFullPath = Path.GetFileName(Archivo.PostedFile.FileName)
+        NombreArchivo = Path.GetFileName(Archivo.PostedFile.FileName)
 
-        If strFullPath <> "" Then ' Es un archivo
+        If NombreArchivo <> "" Then ' Es un archivo
             Try
-                If Not EsImagen(Archivo.PostedFile, strFullPath) Then
+                If Not EsImagen(Archivo.PostedFile, NombreArchivo) Then
                     Throw New InvalidDataException("El archivo no es una imagen")
                 End If
-                strNombre = Server.MapPath("/privivan/gasolinera/administracion/productos/imagenesproductos") & "\" & strFullPath
-                Archivo.PostedFile.SaveAs(strNombre)
+                RutaCompleta = Server.MapPath("/privivan/gasolinera/administracion/productos/imagenesproductos") & "\" & NombreArchivo
+                Archivo.PostedFile.SaveAs(RutaCompleta)
             Catch
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & QuitarCambioDeLinea(Err.Description, "No se pudo Subir el Archivo de Imagen"))
             End Try
@@ -135,7 +135,7 @@ Partial Public Class alta_producto
             elComando.Parameters.AddWithValue("@Precio", CPrecio.Text)
             elComando.Parameters.AddWithValue("@PrecioFact", CPrecio.Text)
             elComando.Parameters.AddWithValue("@Tipo", CTipo.SelectedItem.Value.ToString)
-            elComando.Parameters.AddWithValue("@ImageName", strFullPath)
+            elComando.Parameters.AddWithValue("@ImageName", NombreArchivo)
             elComando.Parameters.AddWithValue("@NumFormatoVale", CFormatoVales.SelectedItem.Value.ToString)
             elComando.Parameters.AddWithValue("@Unidad", CUnidad.Text)
             elComando.Parameters.AddWithValue("@ManejoInventario", CManejoInventario.SelectedItem.Value.ToString)

@@ -75,7 +75,7 @@ Public Class entrada_salida_exhibidor
 
         Dim v As New privivan.ClassSelvoto
 
-        Select Case v.Permiso(Application.Item("Conexion"), Session("idenvalidar"), 69)
+        Select Case v.Permiso(Application.Item("Conexion"), Session("idenvalidar"), Enumeraciones.Privilegio.ManejoProductos)
             Case 0 : Response.Redirect(Application.Item("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application.Item("BD") & ", Servidor: " & Application.Item("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1 : Session.Item("mensaje1") = "Usuario no tiene Privilegios" : Session.Item("mensaje2") = "Privilegio Denegado: Entrada Salida de Producto" : Session.Item("mensaje3") = "Opcion: Manejo de Productos" : Response.Redirect("/privivan/selvoto.aspx?mensaje=1")
             Case 1 : LUsuario.Text = v.SobreNombre : CNumUsuario.Text = v.NumUsuario
@@ -261,7 +261,7 @@ Public Class entrada_salida_exhibidor
         Dim Sqlcmd As New SqlCommand
         Dim SqlDtr As SqlDataReader = Nothing
         Dim Sqltran As SqlTransaction = Nothing
-        Dim w, x, y As Double
+        Dim ExistenciaFinalOrigen, ExistenciaOrigen, ExistenciaFinalDestino As Double
 
         SelectSQL = ""
         Dim strConex As String = Application.Item("Conexion")
@@ -297,8 +297,8 @@ Public Class entrada_salida_exhibidor
             SqlDtr = Sqlcmd.ExecuteReader()
             SqlDtr.Read()
 
-            x = SqlDtr.Item("Existencia")
-            w = x - CCantidad.Text
+            ExistenciaOrigen = SqlDtr.Item("Existencia")
+            ExistenciaFinalOrigen = ExistenciaOrigen - CCantidad.Text
             SqlDtr.Close()
 
         Catch
@@ -307,9 +307,9 @@ Public Class entrada_salida_exhibidor
         End Try
 
 
-        If CCantidad.Text > x Then
+        If CCantidad.Text > ExistenciaOrigen Then
             Sqltran.Rollback()
-            Response.Redirect(Application.Item("PaginaError") & "?back=-1&ref=La Cantidad a traspasar no puede ser mayor de las Existencias en el Almacen Origen&ref2=Inventario en Almacen Origen = " & x.ToString & "&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SelectSQL))
+            Response.Redirect(Application.Item("PaginaError") & "?back=-1&ref=La Cantidad a traspasar no puede ser mayor de las Existencias en el Almacen Origen&ref2=Inventario en Almacen Origen = " & ExistenciaOrigen.ToString & "&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SelectSQL))
         End If
         Try
             SelectSQL = "Declare @NumCorteTurno int " & _
@@ -352,7 +352,7 @@ Public Class entrada_salida_exhibidor
             SqlDtr = Sqlcmd.ExecuteReader()
             SqlDtr.Read()
 
-            y = SqlDtr.Item("Existencia")
+            ExistenciaFinalDestino = SqlDtr.Item("Existencia")
 
             SqlDtr.Close()
         Catch
@@ -369,8 +369,8 @@ Public Class entrada_salida_exhibidor
             Sqltran.Rollback()
             Response.Redirect(Application.Item("PaginaError") & "?err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SelectSQL))
         End Try
-        Session.Item("InventarioFinalOrigen") = CNumExhibidorOrigen.SelectedItem.Text & ": " & w.ToString
-        Session.Item("InventarioFinalDestino") = CNumExhibidorDestino.SelectedItem.Text & ": " & y.ToString
+        Session.Item("InventarioFinalOrigen") = CNumExhibidorOrigen.SelectedItem.Text & ": " & ExistenciaFinalOrigen.ToString
+        Session.Item("InventarioFinalDestino") = CNumExhibidorDestino.SelectedItem.Text & ": " & ExistenciaFinalDestino.ToString
 
         Try
             SelectSQL = "Select Existencia From TExistenciasProductos " & _

@@ -16,7 +16,7 @@ Imports CrystalDecisions.CrystalReports.Engine
 Partial Class exporta
     Inherits System.Web.UI.Page
 
-    Private Const Archivo As String = "/privivan/temporales/"
+    Private Const CarpetaTemporales As String = "/privivan/temporales/"
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim FechaInicial, FechaFinal As Date
@@ -135,10 +135,10 @@ Partial Class exporta
         Dim NombreArchivo As String = "Exporta_" & NumFormato.ToString & ".csv"
         Dim Reporte As New ReportDocument
         Try
-            Directory.CreateDirectory(Server.MapPath(Archivo))
+            Directory.CreateDirectory(Server.MapPath(CarpetaTemporales))
             Reporte.Load("Exporta_" & NumFormato.ToString & ".rpt")
             Reporte.SetDataSource(Datos)
-            Reporte.ExportToDisk(ExportFormatType.CharacterSeparatedValues, Path.Combine(Server.MapPath(Archivo), NombreArchivo))
+            Reporte.ExportToDisk(ExportFormatType.CharacterSeparatedValues, Path.Combine(Server.MapPath(CarpetaTemporales), NombreArchivo))
         Catch ex As Exception
             Label1.Text = "No se pudo exportar: " & Server.HtmlEncode(ex.Message)
             Exit Sub
@@ -148,7 +148,7 @@ Partial Class exporta
 
         Label1.Text = "Formato " & Server.HtmlEncode(Nombre) & ": " & Datos.Rows.Count.ToString & " movimientos exportados del " & _
                       FechaInicial.ToString("dd/MM/yyyy HH:mm") & " al " & FechaFinal.ToString("dd/MM/yyyy HH:mm") & _
-                      "<br /><a href=""" & Archivo & NombreArchivo & """>" & NombreArchivo & "</a>"
+                      "<br /><a href=""" & CarpetaTemporales & NombreArchivo & """>" & NombreArchivo & "</a>"
     End Sub
 
     ''' <summary>The format's table codes, as frmRepEmpresa.TipoDato reads them.</summary>

@@ -115,20 +115,20 @@ Namespace Global.remoto
                 CTelefono.Text = Dr("Telefono").ToString.Trim
                 CFax.Text = Dr("Fax").ToString.Trim
                 CCodAccesoRem.Text = Dr("CodAccesoRem").ToString.Trim
-                CCreditoMaximo.Text = FormatCurrency(Dinero(Dr("CreditoMaximo")))
+                CCreditoMaximo.Text = FormatCurrency(NumeroONulo(Dr("CreditoMaximo")))
                 CTipoEmpresa.Text = Dr("TipoEmpresa").ToString
-                CSaldo.Text = FormatCurrency(Dinero(Dr("Saldo")))
-                CDiasCreditoFact.Text = Dinero(Dr("DiasCreditoFact")).ToString
-                CSaldoEnProceso.Text = FormatCurrency(Dinero(Dr("SaldoEnProceso")))
+                CSaldo.Text = FormatCurrency(NumeroONulo(Dr("Saldo")))
+                CDiasCreditoFact.Text = NumeroONulo(Dr("DiasCreditoFact")).ToString
+                CSaldoEnProceso.Text = FormatCurrency(NumeroONulo(Dr("SaldoEnProceso")))
                 CNumConductores.Text = Dr("NumConductores").ToString & " Conductores"
                 CEstadoOper.Text = Dr("EstadoOper").ToString
                 CNumVehiculos.Text = Dr("NumVehiculos").ToString & " Vehiculos"
-                CPermitirVentasCTD.Checked = (Dinero(Dr("PermitirVentasCtd")) = 1)
+                CPermitirVentasCTD.Checked = (NumeroONulo(Dr("PermitirVentasCtd")) = 1)
 
                 CSecDespCond.Text = Dr("SecDespCond").ToString
                 CSecDespVehi.Text = Dr("SecDespVehi").ToString
                 CTipoPeriodo.Text = Dr("TipoPeriodo").ToString
-                CCargaMaxPeriodo.Text = FormatNumber(Dinero(Dr("CargaMaxPeriodo")), 2)
+                CCargaMaxPeriodo.Text = FormatNumber(NumeroONulo(Dr("CargaMaxPeriodo")), 2)
                 CUnidadDeSaldo.Text = Dr("UnidadDeSaldo").ToString
                 CTipoSaldo.Text = Dr("TipoSaldo").ToString
                 If IsDBNull(Dr("FechaCaducidad")) Then
@@ -136,7 +136,7 @@ Namespace Global.remoto
                 Else
                     CFechaCaducidad.Text = FormatDateTime(CDate(Dr("FechaCaducidad")), DateFormat.ShortDate)
                 End If
-                CCargaMaxpVenta.Text = FormatNumber(Dinero(Dr("CargaMaxpVenta")), 2)
+                CCargaMaxpVenta.Text = FormatNumber(NumeroONulo(Dr("CargaMaxpVenta")), 2)
 
                 ' Billing days: 31 day-of-month flags and 7 weekday flags, as the company edit page
                 ' keeps them. DiasFacturacion records the mode: 7 weekly, 31 monthly, -1 both.
@@ -278,7 +278,7 @@ Namespace Global.remoto
         ''' <summary>
         ''' A number from a column that may be NULL (NULL counts as 0).
         ''' </summary>
-        Private Function Dinero(ByVal Valor As Object) As Decimal
+        Private Function NumeroONulo(ByVal Valor As Object) As Decimal
             If IsDBNull(Valor) OrElse Valor Is Nothing OrElse Not IsNumeric(Valor) Then Return 0
             Return CDec(Valor)
         End Function

@@ -115,7 +115,7 @@ Partial Public Class listar_empresas_vehiculo
 
     Protected Sub DoDataBind(ByVal Sql As String)
         Dim Conn As SqlConnection = Nothing
-        Dim Dr As SqlDataAdapter = Nothing
+        Dim Da As SqlDataAdapter = Nothing
         Dim Ds As DataSet
         Dim Conexion As String = Application("Conexion")
         Try
@@ -125,13 +125,13 @@ Partial Public Class listar_empresas_vehiculo
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
         Try
-            Dr = New SqlDataAdapter(Sql, Conn)
+            Da = New SqlDataAdapter(Sql, Conn)
             ' Convert.ToString turns a missing session value into "". The pattern '%' + '' + '%'
             ' then matches every non-null value, so an empty search lists all companies of the
             ' allowed types.
-            Dr.SelectCommand.Parameters.AddWithValue("@Busqueda", Convert.ToString(Session("CBusqueda")))
+            Da.SelectCommand.Parameters.AddWithValue("@Busqueda", Convert.ToString(Session("CBusqueda")))
             Ds = New DataSet
-            Dr.Fill(Ds, "TEmpresas")
+            Da.Fill(Ds, "TEmpresas")
             DatosEmpresa.DataSource = Ds.Tables("TEmpresas").DefaultView
             DatosEmpresa.DataBind()
 

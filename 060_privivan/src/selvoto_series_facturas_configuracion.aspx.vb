@@ -151,7 +151,7 @@ Public Class series_facturas_configuracion
 
         Dim MiConexion As SqlConnection = Nothing
         Dim MiComando As New SqlCommand
-        Dim Marca As SqlDataReader = Nothing
+        Dim Lector As SqlDataReader = Nothing
         Dim MiSQL As String = ""
         Dim StrConn As String = Application("Conexion")
 
@@ -173,11 +173,11 @@ Public Class series_facturas_configuracion
             MiComando.CommandText = MiSQL
             MiComando.Parameters.Clear()
             MiComando.Parameters.AddWithValue("@Identificador", Session("adaptador").ToString())
-            Marca = MiComando.ExecuteReader
-            Marca.Read()
-            CNumEs.Text = Marca.Item("NumEs")
-            LRazonSocialES.Text = Marca.Item("RazonSocial")
-            Marca.Close()
+            Lector = MiComando.ExecuteReader
+            Lector.Read()
+            CNumEs.Text = Lector.Item("NumEs")
+            LRazonSocialES.Text = Lector.Item("RazonSocial")
+            Lector.Close()
         Catch
             Response.Redirect("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx")
         End Try
@@ -222,7 +222,7 @@ Public Class series_facturas_configuracion
         Dim MiAdaptador As SqlDataAdapter = Nothing
         Dim MiData As DataSet
         Dim I As Integer
-        Dim Marca As SqlDataReader = Nothing
+        Dim Lector As SqlDataReader = Nothing
         Dim MiSQL As String
         Dim StrConn As String = Application("Conexion")
 
@@ -482,7 +482,7 @@ Public Class series_facturas_configuracion
     Private Sub BtnAlta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAlta.Click
         Dim MiConexion As SqlConnection = Nothing
         Dim MiComando As New SqlCommand
-        Dim Marca As SqlDataReader = Nothing
+        Dim Lector As SqlDataReader = Nothing
         Dim StrConn As String = Application("Conexion")
         Dim MiSQL As String = ""
         Dim NumSerie As Integer
@@ -521,10 +521,10 @@ Public Class series_facturas_configuracion
             ' @@IDENTITY is per connection, so this must run on the same open connection as the
             ' insert above and before anything else is inserted on it.
             MiComando.CommandText = "Select @@IDENTITY as ident"
-            Marca = MiComando.ExecuteReader
-            Marca.Read()
-            NumSerie = CInt(Marca.Item("ident"))
-            Marca.Close()
+            Lector = MiComando.ExecuteReader
+            Lector.Read()
+            NumSerie = CInt(Lector.Item("ident"))
+            Lector.Close()
         Catch
             Response.Redirect(Application("PaginaError") & "?back=-1&err=1001&error=" & Codificar.QuitarCambioDeLinea(Err.Description, MiSQL))
         End Try

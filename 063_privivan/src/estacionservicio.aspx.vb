@@ -77,13 +77,13 @@ Partial Class estacionservicio
         ' Lists and the station number load only on the first request. On postbacks the controls
         ' keep their values through view state.
         If Not Page.IsPostBack Then
-            Dim Cmd As SqlClient.SqlDataAdapter = Nothing
+            Dim AdaptadorDatos As SqlClient.SqlDataAdapter = Nothing
             Dim DsEst As DataSet = Nothing
             Try
                 com = "Select * From TEstados"
-                Cmd = New SqlClient.SqlDataAdapter(com, Cnx)
+                AdaptadorDatos = New SqlClient.SqlDataAdapter(com, Cnx)
                 DsEst = New DataSet
-                Cmd.Fill(DsEst, "TEstados")
+                AdaptadorDatos.Fill(DsEst, "TEstados")
                 'Cada uno de los Estados se ligarán al control que contiene su ID
                 'y al combo que los contiene se escogerá el que contenga el comentario "ESCOGE UNA OPCION"
                 'los demás se llenNarán con los datos contenidos en la tabla de Estados
@@ -140,10 +140,10 @@ Partial Class estacionservicio
                 com = "Select NumImpresora, Descripcion From TImpresoras Where NumImpresora > 0 and NumEs = @NumEs"
                 ' This reuses the adapter and DataSet from the states query, adding a second
                 ' table. Any failure is ignored and leaves the printer list empty.
-                Cmd.SelectCommand.CommandText = com
-                Cmd.SelectCommand.Parameters.Clear()
-                Cmd.SelectCommand.Parameters.AddWithValue("@NumEs", CNumEs.Text)
-                Cmd.Fill(DsEst, "TImpresoras")
+                AdaptadorDatos.SelectCommand.CommandText = com
+                AdaptadorDatos.SelectCommand.Parameters.Clear()
+                AdaptadorDatos.SelectCommand.Parameters.AddWithValue("@NumEs", CNumEs.Text)
+                AdaptadorDatos.Fill(DsEst, "TImpresoras")
                 CNumImpAutoServicio.DataSource = DsEst.Tables("TImpresoras").DefaultView
                 CNumImpAutoServicio.DataBind()
             Catch

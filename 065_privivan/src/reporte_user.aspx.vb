@@ -65,9 +65,9 @@ Public Class reporte_especial
                     Dim UrlWS As String = "http://" & IP.Trim & "/centro/ws/WS_ReportesPersonalizados.asmx"
                     ConsumirWSReportePersonalizado(UrlWS, "RPVentasGeneral", ParametrosWS)
                     If DirectoEXCEL = "1" Or DirectoTEXTO = "1" Then
-                        Dim myREsporte As New ClassReporteEspecial
+                        Dim myReporte As New ClassReporteEspecial
                         Dim vArchivo As String = (Server.MapPath("/privivan/temporales/") & "VentasGeneral_" & FechaPoliza.ToShortDateString.Replace("/", "") & "_" & Left(Int(Rnd() * 100000), 3) & If(DirectoEXCEL = "1", ".xls", ".txt"))
-                        DataTableToExcel(myREsporte.REP_VentasDesglosadoEXCEL(FechaInicial, FechaFinal, TipoPoliza, NumPoliza, ConceptoPoliza, FechaPoliza).Tables(0), vArchivo)
+                        DataTableATextoTabulado(myReporte.REP_VentasDesglosadoEXCEL(FechaInicial, FechaFinal, TipoPoliza, NumPoliza, ConceptoPoliza, FechaPoliza).Tables(0), vArchivo)
                     Else
                         Reporte.Load(Server.MapPath("/privivan/reportespersonalizados/RPVentasDesglosado.rpt"))
                         vReporteActivo = "RPVentasDesglosado.rpt"
@@ -105,9 +105,9 @@ Public Class reporte_especial
                     ConsumirWSReportePersonalizado(UrlWS, "RPVentasGeneral", ParametrosWS)
 
                     If DirectoEXCEL = "1" Or DirectoTEXTO = "1" Then
-                        Dim myREsporte As New ClassReporteEspecial
+                        Dim myReporte As New ClassReporteEspecial
                         Dim vArchivo As String = (Server.MapPath("/privivan/temporales/") & "VentasEmpresas" & FechaPoliza.ToShortDateString.Replace("/", "-") & "_" & Left(Int(Rnd() * 100000), 3) & If(DirectoEXCEL = "1", ".xls", ".txt"))
-                        DataTableToExcel(myREsporte.REP_VentasDesglosadoEmpresasEXCEL(FechaInicial, FechaFinal, TipoEmpresa, TipoPoliza, NumPoliza, ConceptoPoliza, FechaPoliza).Tables(0), vArchivo)
+                        DataTableATextoTabulado(myReporte.REP_VentasDesglosadoEmpresasEXCEL(FechaInicial, FechaFinal, TipoEmpresa, TipoPoliza, NumPoliza, ConceptoPoliza, FechaPoliza).Tables(0), vArchivo)
                     Else
                         Reporte.Load(Server.MapPath("/privivan/reportespersonalizados/RPVentasDesglosadoEmpresas.rpt"))
                         vReporteActivo = "RPVentasDesglosadoEmpresas.rpt"
@@ -166,9 +166,9 @@ Public Class reporte_especial
         End If
     End Sub
 
-    Public Sub DataTableToExcel(ByVal pDataTable As DataTable, ByVal vFileName As String)
-        Dim vext As String
-        Dim vDirectoryName As String
+    Public Sub DataTableATextoTabulado(ByVal pDataTable As DataTable, ByVal vFileName As String)
+        Dim vRuta As String
+        Dim vNombreArchivo As String
 
         FileOpen(1, vFileName, OpenMode.Output, OpenAccess.Default, OpenShare.Default, -1)
 
@@ -193,10 +193,10 @@ Public Class reporte_especial
         Next
 
         FileClose(1)
-        vext = vFileName
-        vDirectoryName = Path.GetFileName(vFileName)
-        lblArchivoTXT.Text = vext
-        lblArchivoTXT0.Text = vDirectoryName
+        vRuta = vFileName
+        vNombreArchivo = Path.GetFileName(vFileName)
+        lblArchivoTXT.Text = vRuta
+        lblArchivoTXT0.Text = vNombreArchivo
     End Sub
 
     Protected Function FechaCorte(ByVal NumCorteTurno As Integer, ByVal Inicial As Boolean) As Date

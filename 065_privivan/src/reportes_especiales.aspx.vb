@@ -285,11 +285,11 @@ Partial Class reportes_especiales
     Private Sub BtnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAceptar.Click
 
         Dim mUrlExtra As String
-        Dim mImpDirecto As String
         Dim mImpDirectoEXCEL As String
+        Dim mImpDirectoTEXTO As String
         Dim mImpDirectoPDF As String
         Dim mVarRequest As String
-        Dim mUsuarios As String
+        Dim mPosCargaAut As String
         Dim mUrl As String = "/privivan/reportes/reportesespeciales/reporte_especial.aspx?"
         mUrlExtra = ""
         Dim mOpcionesVentana As String = "scrollbars=yes,resizable=no,width=1023,height=690,left=0,top=0"
@@ -332,18 +332,18 @@ Partial Class reportes_especiales
         End If
 
         mImpDirectoPDF = "0"
-        mImpDirecto = "0"
         mImpDirectoEXCEL = "0"
+        mImpDirectoTEXTO = "0"
 
         ' Exactly one flag becomes "1" for options 1, 3 and 4. Any other choice leaves all three
         ' at "0". In the URL below, the option 4 flag travels as DirectoTEXTO and the option 3
         ' flag as DirectoEXCEL.
         mImpDirectoPDF = If(rbOpcionesImpresion.SelectedValue = "1", "1", "0")
-        mImpDirecto = If(rbOpcionesImpresion.SelectedValue = "3", "1", "0")
-        mImpDirectoEXCEL = If(rbOpcionesImpresion.SelectedValue = "4", "1", "0")
+        mImpDirectoEXCEL = If(rbOpcionesImpresion.SelectedValue = "3", "1", "0")
+        mImpDirectoTEXTO = If(rbOpcionesImpresion.SelectedValue = "4", "1", "0")
 
         ' Asignar valor de posiciones de carga 
-        mUsuarios = Request("PosCargaAut")
+        mPosCargaAut = Request("PosCargaAut")
         Dim mExhibidoresAut As String = Request("ExhibidoresAut")
 
         Dim Filtro As String
@@ -359,7 +359,7 @@ Partial Class reportes_especiales
                 Exit Sub
         End Select
 
-        mUrl = mUrl & "&NumEs=" & System.Web.HttpUtility.UrlEncode(CNumEs.Text) & "&DirectoTEXTO=" & mImpDirectoEXCEL & "&DirectoEXCEL=" & mImpDirecto & "&DirectoPDF=" & mImpDirectoPDF & "&TipoReporte=" & System.Web.HttpUtility.UrlEncode(TipoReporte.SelectedItem.Value.ToString) & mUrlExtra
+        mUrl = mUrl & "&NumEs=" & System.Web.HttpUtility.UrlEncode(CNumEs.Text) & "&DirectoTEXTO=" & mImpDirectoTEXTO & "&DirectoEXCEL=" & mImpDirectoEXCEL & "&DirectoPDF=" & mImpDirectoPDF & "&TipoReporte=" & System.Web.HttpUtility.UrlEncode(TipoReporte.SelectedItem.Value.ToString) & mUrlExtra
 
         ' JavaScriptStringEncode keeps quotes in the URL from ending the script string. Using the
         ' fixed window name 'ReporteGasolinera' makes later reports reuse the same window.

@@ -49,9 +49,9 @@ Public Class tipo_ventas
 
         Dim Comando As SqlClient.SqlCommand
         Dim Conexion As SqlClient.SqlConnection
-        Dim DRUsuario As SqlClient.SqlDataReader
+        Dim DREstacion As SqlClient.SqlDataReader
         Dim SqlStr As String
-        Dim Cuenta As String
+        Dim CadenaConexion As String
 
         Try
             Session("CadenaLID") = Identificador.ObtenerCadenaLID(Request.ServerVariables("REMOTE_ADDR"))
@@ -68,8 +68,8 @@ Public Class tipo_ventas
         End Try
 
         'Verificando Privilegio de Usuario
-        Dim objermp As New ClassSelvoto()
-        Select Case objermp.Permiso(Application("Conexion"), Session("idenvalidar"), 91)
+        Dim Selvoto As New ClassSelvoto()
+        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 91)
             Case 0 'Error '
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1 'Priv Denegado
@@ -79,8 +79,8 @@ Public Class tipo_ventas
                 Session("mensaje4") = ""
                 Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
             Case 1
-                LUsuario.Text = objermp.SobreNombre
-                CNumUsuario.Text = objermp.NumUsuario
+                LUsuario.Text = Selvoto.SobreNombre
+                CNumUsuario.Text = Selvoto.NumUsuario
             Case 2 'Usuario Suspendido
                 Session("mensaje1") = "Usuario Suspendido"
                 Session("mensaje2") = "Pongase en Contacto con"
@@ -91,13 +91,13 @@ Public Class tipo_ventas
 
         Conexion = Nothing
         Comando = New SqlClient.SqlCommand
-        DRUsuario = Nothing
+        DREstacion = Nothing
         SqlStr = ""
-        Cuenta = Application("Conexion")
+        CadenaConexion = Application("Conexion")
 
         'Conexion con la Base de Datos
         Try
-            Conexion = New SqlClient.SqlConnection(Cuenta)
+            Conexion = New SqlClient.SqlConnection(CadenaConexion)
             Conexion.Open()
             Comando.Connection = Conexion
         Catch
@@ -111,12 +111,12 @@ Public Class tipo_ventas
             Comando.Parameters.AddWithValue("@Identificador", Session("adaptador").ToString())
             Comando.CommandTimeout = Variables.TimeOutCommand
             Comando.CommandText = SqlStr
-            DRUsuario = Comando.ExecuteReader()
+            DREstacion = Comando.ExecuteReader()
 
-            DRUsuario.Read()
-            CNumEs.Text = DRUsuario("NumEs")
-            LRazonSocialES.Text = DRUsuario("RazonSocial")
-            DRUsuario.Close()
+            DREstacion.Read()
+            CNumEs.Text = DREstacion("NumEs")
+            LRazonSocialES.Text = DREstacion("RazonSocial")
+            DREstacion.Close()
         Catch
             Response.Redirect("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx")
         End Try
@@ -138,12 +138,12 @@ Public Class tipo_ventas
         Dim DRConsulta As SqlClient.SqlDataReader = Nothing
         Dim SqlStr As String
 
-        Dim Cuenta As String = Application("Conexion")
+        Dim CadenaConexion As String = Application("Conexion")
         SqlStr = ""
 
         'Abriendo la Conexion con la Base de Datos
         Try
-            Conexion = New SqlClient.SqlConnection(Cuenta)
+            Conexion = New SqlClient.SqlConnection(CadenaConexion)
             Conexion.Open()
             Comando.Connection = Conexion
         Catch

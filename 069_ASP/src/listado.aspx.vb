@@ -16,17 +16,17 @@ Partial Public Class reportes_listados_listado
         Dim ruta As String
         Dim ConexionAsp, Detallado As String
         Dim indice As Integer
-        Dim num_e As Integer
+        Dim NumEmpresa As Integer
 
 
         ruta = ""
         Detallado = Request("Detallado")
-        num_e = Request("NumEmpresa")
+        NumEmpresa = Request("NumEmpresa")
 
-        Dim mvEmpresa As Array
-        Dim mEmpresas As String
+        Dim mvTiposEmpresa As Array
+        Dim mTiposEmpresa As String
         Dim TipoReporte As Integer = Request("TipoReporte")
-        mEmpresas = Request("TipoEmpresa")
+        mTiposEmpresa = Request("TipoEmpresa")
         ConexionAsp = Request("ConexionAsp")
         Dim NumEs As Integer = Request("NumEs")
 
@@ -67,9 +67,9 @@ Partial Public Class reportes_listados_listado
             Case 0
                 Parametro = New CrystalDecisions.Shared.ParameterField
                 Parametro.ParameterFieldName = "TipoEmpresa"
-                mvEmpresa = Split(mEmpresas, ",")
-                For indice = 0 To UBound(mvEmpresa)
-                    AgregarParametro(CInt(mvEmpresa(indice)), "TipoEmpresa", True)
+                mvTiposEmpresa = Split(mTiposEmpresa, ",")
+                For indice = 0 To UBound(mvTiposEmpresa)
+                    AgregarParametro(CInt(mvTiposEmpresa(indice)), "TipoEmpresa", True)
                 Next
 
                 Parametros.Add(Parametro)
@@ -84,10 +84,10 @@ Partial Public Class reportes_listados_listado
             Case 5
 
             Case 6
-                AgregarParametro(num_e, "NumEmpresa", False)
+                AgregarParametro(NumEmpresa, "NumEmpresa", False)
 
             Case 7
-                AgregarParametro(num_e, "NumEmpresa", False)
+                AgregarParametro(NumEmpresa, "NumEmpresa", False)
             Case 8
 
             Case 9

@@ -25,7 +25,7 @@ Partial Public Class comunes_bitacora
         Dim DConnection As SqlConnection = Nothing
         cmd = New SqlCommand()
         DAdapter = Nothing
-        Dim DTable As DataSet
+        Dim DsDatos As DataSet
         Dim connString As String = CStr(Application("Conexion"))
 
         Try
@@ -41,14 +41,14 @@ Partial Public Class comunes_bitacora
             cmd.CommandText = Sql
             cmd.Parameters.AddRange(Parametros)
             DAdapter = New SqlDataAdapter(cmd)
-            DTable = New DataSet
-            DAdapter.Fill(DTable, "TablaSQL")
+            DsDatos = New DataSet
+            DAdapter.Fill(DsDatos, "TablaSQL")
 
-            GResultados.DataSource = DTable.Tables("TablaSQL").DefaultView
+            GResultados.DataSource = DsDatos.Tables("TablaSQL").DefaultView
             GResultados.DataBind()
 
             ' The count is the number of rows loaded, at most 200.
-            lblErrores.Text = DTable.Tables("TablaSQL").Rows.Count.ToString & " row(s) affected"
+            lblErrores.Text = DsDatos.Tables("TablaSQL").Rows.Count.ToString & " row(s) affected"
             lblErrores.ForeColor = Color.Black
             GResultados.Visible = True
 
@@ -82,16 +82,16 @@ Partial Public Class comunes_bitacora
     End Sub
 
     Protected Sub CincoMinutos()
-        Dim Fecha As Date
-        Dim Hora As Date = DateAdd(DateInterval.Minute, -5, Now)
-        Fecha = Now
-        CFechaInicial.Value = Hora.ToShortDateString
-        CFechaFinal.Value = Fecha.ToShortDateString
+        Dim Fin As Date
+        Dim Inicio As Date = DateAdd(DateInterval.Minute, -5, Now)
+        Fin = Now
+        CFechaInicial.Value = Inicio.ToShortDateString
+        CFechaFinal.Value = Fin.ToShortDateString
 
         ' Joins the first two and last two characters of the short time, e.g. "14:05" becomes
         ' "1405", for Hora5 to rebuild.
-        CHoraInicial.Text = Left(FormatDateTime(Hora, DateFormat.ShortTime), 2) & Right(FormatDateTime(Hora, DateFormat.ShortTime), 2)
-        CHoraFinal.Text = Left(FormatDateTime(Fecha, DateFormat.ShortTime), 2) & Right(FormatDateTime(Fecha, DateFormat.ShortTime), 2)
+        CHoraInicial.Text = Left(FormatDateTime(Inicio, DateFormat.ShortTime), 2) & Right(FormatDateTime(Inicio, DateFormat.ShortTime), 2)
+        CHoraFinal.Text = Left(FormatDateTime(Fin, DateFormat.ShortTime), 2) & Right(FormatDateTime(Fin, DateFormat.ShortTime), 2)
 
         Cargar()
     End Sub

@@ -20,14 +20,14 @@ Partial Public Class Reporte_Rapido_Remoto
     
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim Transaccion As SqlConnection = Nothing
+        Dim Conexion As SqlConnection = Nothing
         Dim Cmd As New SqlCommand
-        Dim Conexion As String = Application("Conexion")
+        Dim CadenaConexion As String = Application("Conexion")
 
         Try
-            Transaccion = New SqlConnection(Conexion)
-            Transaccion.Open()
-            Cmd.Connection = Transaccion
+            Conexion = New SqlConnection(CadenaConexion)
+            Conexion.Open()
+            Cmd.Connection = Conexion
         Catch ex As Exception
             Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
@@ -196,8 +196,8 @@ Partial Public Class Reporte_Rapido_Remoto
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         Finally
             Dr.Close()
-            Transaccion.Close()
-            Transaccion = Nothing
+            Conexion.Close()
+            Conexion = Nothing
         End Try
 
         LConsumos.Text = FormatCurrency(Ventas + Cargos)

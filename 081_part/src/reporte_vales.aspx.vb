@@ -13,14 +13,14 @@ Partial Class reportes_repvales_reporte_vales
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Expires = 0 keeps the browser from reusing a cached report.
         Response.Expires = 0
-        Dim dblTipoReporte As Integer
-        Dim dblDetallado As Integer
+        Dim TipoReporte As Integer
+        Dim Detallado As Integer
         Dim ReportName As String
         ReportName = ""
         Dim strFechaInicial, strFechaFinal, strFechaHasta As String
         ' A missing parameter converts to 0. An empty or non-numeric value throws on conversion.
-        dblTipoReporte = Request("TipoReporte")
-        dblDetallado = Request("Detallado")
+        TipoReporte = Request("TipoReporte")
+        Detallado = Request("Detallado")
         strFechaInicial = Request("FechaInicial")
         strFechaFinal = Request("FechaFinal")
         strFechaHasta = Request("FechaHasta")
@@ -43,7 +43,7 @@ Partial Class reportes_repvales_reporte_vales
 
 
         ' Report type 0 or an unlisted value leaves ReportName empty and adds no parameters.
-        Select Case dblTipoReporte
+        Select Case TipoReporte
             Case 0
             Case 1
                 ReportName = "reportevales/inventario_vales.rpt"
@@ -60,10 +60,10 @@ Partial Class reportes_repvales_reporte_vales
         ' Each report takes its own parameter set, and the names must match those defined in the
         ' .rpt file. Only types 3 and 4 filter by company, and type 1 uses a cut-off date instead
         ' of a date range.
-        Select Case dblTipoReporte
+        Select Case TipoReporte
             Case 0
             Case 1
-                AgregarParametro(dblDetallado, "Detallado")
+                AgregarParametro(Detallado, "Detallado")
                 AgregarParametro(CDbl(strValeInicial), "ValeInicial")
                 AgregarParametro(CDbl(strValeFinal), "ValeFinal")
                 AgregarParametro(intTipoVale, "TipoVale")
@@ -71,14 +71,14 @@ Partial Class reportes_repvales_reporte_vales
             Case 2
                 AgregarParametro(CDate(strFechaInicial), "FechaInicial")
                 AgregarParametro(CDate(strFechaFinal), "FechaFinal")
-                AgregarParametro(dblDetallado, "Detallado")
+                AgregarParametro(Detallado, "Detallado")
                 AgregarParametro(CDbl(strValeInicial), "ValeInicial")
                 AgregarParametro(CDbl(strValeFinal), "ValeFinal")
                 AgregarParametro(intTipoVale, "TipoVale")
             Case 3
                 AgregarParametro(CDate(strFechaInicial), "FechaInicial")
                 AgregarParametro(CDate(strFechaFinal), "FechaFinal")
-                AgregarParametro(dblDetallado, "Detallado")
+                AgregarParametro(Detallado, "Detallado")
                 AgregarParametro(CDbl(strValeInicial), "ValeInicial")
                 AgregarParametro(CDbl(strValeFinal), "ValeFinal")
                 AgregarParametro(strEmpresaInicial, "EmpresaInicial")
@@ -87,7 +87,7 @@ Partial Class reportes_repvales_reporte_vales
             Case 4
                 AgregarParametro(CDate(strFechaInicial), "FechaInicial")
                 AgregarParametro(CDate(strFechaFinal), "FechaFinal")
-                AgregarParametro(dblDetallado, "Detallado")
+                AgregarParametro(Detallado, "Detallado")
                 AgregarParametro(CDbl(strValeInicial), "ValeInicial")
                 AgregarParametro(CDbl(strValeFinal), "ValeFinal")
                 AgregarParametro(strEmpresaInicial, "EmpresaInicial")
@@ -96,7 +96,7 @@ Partial Class reportes_repvales_reporte_vales
             Case 5
                 AgregarParametro(CDate(strFechaInicial), "FechaInicial")
                 AgregarParametro(CDate(strFechaFinal), "FechaFinal")
-                AgregarParametro(dblDetallado, "Detallado")
+                AgregarParametro(Detallado, "Detallado")
                 AgregarParametro(CDbl(strValeInicial), "ValeInicial")
                 AgregarParametro(CDbl(strValeFinal), "ValeFinal")
                 AgregarParametro(intTipoVale, "TipoVale")

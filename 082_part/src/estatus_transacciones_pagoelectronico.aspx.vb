@@ -66,10 +66,10 @@ Partial Class gasolinera_operacion_transaccionespagoelectronico_estatus_transacc
             CnBaseDatos.Close()
             CnBaseDatos = Nothing
 
-            ' Sets the state filter's visibility before the first bind. CincoMinutos(-60) then
+            ' Sets the state filter's visibility before the first bind. UltimosMinutos(-60) then
             ' fills the window with the last hour and binds the grid.
             CambioTipoTransaccion()
-            CincoMinutos(-60)
+            UltimosMinutos(-60)
 
         End If
 
@@ -217,13 +217,13 @@ Partial Class gasolinera_operacion_transaccionespagoelectronico_estatus_transacc
 
     Protected Sub BtnCincoMinutos_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnCincoMinutos.Click
 
-        CincoMinutos(-5)
+        UltimosMinutos(-5)
 
     End Sub
 
     Protected Sub BtnUltimaHora_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnUltimaHora.Click
 
-        CincoMinutos(-60)
+        UltimosMinutos(-60)
 
     End Sub
 
@@ -232,19 +232,19 @@ Partial Class gasolinera_operacion_transaccionespagoelectronico_estatus_transacc
     ''' Sets the window to [now + Minutos, now] and rebinds. For example, Minutos -60 at 00:20 gives
     ''' yesterday 23:20 to today 00:20, because both dates are filled separately.
     ''' </summary>
-    Protected Sub CincoMinutos(ByVal Minutos As Integer)
+    Protected Sub UltimosMinutos(ByVal Minutos As Integer)
 
         Dim FechaHoraActual As Date
-        Dim FechaHoraCincoMinutos As Date
+        Dim FechaHoraDesde As Date
 
-        FechaHoraCincoMinutos = DateAdd(DateInterval.Minute, Minutos, Now)
+        FechaHoraDesde = DateAdd(DateInterval.Minute, Minutos, Now)
         FechaHoraActual = Now
 
-        CFechaInicial.Value = FechaHoraCincoMinutos.ToShortDateString
+        CFechaInicial.Value = FechaHoraDesde.ToShortDateString
         CFechaFinal.Value = FechaHoraActual.ToShortDateString
         ' Keeps the first and last two characters of the short time, so "14:07" becomes "1407",
         ' the form passed to Hora5.
-        CHoraInicial.Text = Left(FormatDateTime(FechaHoraCincoMinutos, DateFormat.ShortTime), 2) & Right(FormatDateTime(FechaHoraCincoMinutos, DateFormat.ShortTime), 2)
+        CHoraInicial.Text = Left(FormatDateTime(FechaHoraDesde, DateFormat.ShortTime), 2) & Right(FormatDateTime(FechaHoraDesde, DateFormat.ShortTime), 2)
         CHoraFinal.Text = Left(FormatDateTime(FechaHoraActual, DateFormat.ShortTime), 2) & Right(FormatDateTime(FechaHoraActual, DateFormat.ShortTime), 2)
 
         DoDataBind()

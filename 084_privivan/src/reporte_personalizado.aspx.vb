@@ -482,9 +482,9 @@ Salir:
     End Sub
 
     Protected Function ConsumirWSReportePersonalizado(ByVal UrlWS As String, ByVal Procedimiento As String) As String
-        Dim Finanzas As New WS_ReportesPersonalizados_
+        Dim ServicioReportes As New WS_ReportesPersonalizados_
 
-        Finanzas.Url = UrlWS
+        ServicioReportes.Url = UrlWS
 
         'Cargar Parametros
         Dim Valores() As String = Session("ParametrosSQL").ToString.Trim().Split(",")
@@ -517,7 +517,7 @@ Salir:
             End Try
         Next
 
-        Dim Respuesta As RespuestaWS = Finanzas.ReportePersonalizado(Procedimiento, Parametros, "YOUR_SERVICE_KEY")
+        Dim Respuesta As RespuestaWS = ServicioReportes.ReportePersonalizado(Procedimiento, Parametros, "YOUR_SERVICE_KEY")
         If Respuesta.Respuesta = "OK" Then
             'Se insertan los datos 
             Dim MyConnection As SqlConnection = Nothing
@@ -551,13 +551,13 @@ Salir:
                             Dim xTipo As SqlDbType = Funciones.GetDBType(dt.Columns(y).DataType)
                             Sql = Sql & "[" & xTipo.ToString & "] "
                             If xTipo = SqlDbType.VarChar Then
-                                Dim [long] As Integer = 1
+                                Dim Longitud As Integer = 1
                                 For xR As Integer = 0 To dt.Rows.Count - 1
-                                    If dt.Rows(xR).Item(y).ToString.Length > [long] Then
-                                        [long] = dt.Rows(xR).Item(y).ToString.Length
+                                    If dt.Rows(xR).Item(y).ToString.Length > Longitud Then
+                                        Longitud = dt.Rows(xR).Item(y).ToString.Length
                                     End If
                                 Next
-                                Sql = Sql & "(" & [long].ToString & ") "
+                                Sql = Sql & "(" & Longitud.ToString & ") "
                             End If
                         Next
                         Sql = Sql & ")"

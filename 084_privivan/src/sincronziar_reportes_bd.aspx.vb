@@ -72,7 +72,7 @@ Partial Class sincronziar_reportes_bd
         Dim cnr As SqlConnection = Nothing 'Conexion de la Aplicacion
         Dim cmr As New SqlCommand 'Command de la Aplicacion
 
-        Dim canTablas As Integer
+        Dim CrearTabla As Integer
 
         Dim dr As SqlDataReader = Nothing
         Dim sSQL As String
@@ -131,14 +131,14 @@ Partial Class sincronziar_reportes_bd
             cn = Nothing
         End Try
 
-        canTablas = 0
+        CrearTabla = 0
         Try
             sSQL = "Select Count(*) as Cuantos From sysobjects Where name = 'TFormatosReportes'"
             cmr.CommandText = sSQL
             dr = cmr.ExecuteReader()
             dr.Read()
             If dr("Cuantos") = 0 Then
-                canTablas = 1
+                CrearTabla = 1
             End If
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sSQL))
@@ -146,7 +146,7 @@ Partial Class sincronziar_reportes_bd
             dr.Close()
         End Try
 
-        If canTablas = 1 Then
+        If CrearTabla = 1 Then
             Try
                 sSQL = "CREATE TABLE [dbo].[TFormatosReportes] ( [NumFormatoReporte] [int] IDENTITY (1, 1) NOT NULL , [Descripcion] [char] (30) COLLATE Traditional_Spanish_CI_AS NOT NULL , [Detallado] [tinyint] NOT NULL , [TipoReporte] [char] (10) COLLATE Traditional_Spanish_CI_AS NOT NULL , [Procedimiento] [char] (30) COLLATE Traditional_Spanish_CI_AS NOT NULL , [SQL1] [char] (3000) COLLATE Traditional_Spanish_CI_AS NULL , [SQL2] [char] (3000) COLLATE Traditional_Spanish_CI_AS NULL , [RepGas] [tinyint] NOT NULL , [TipoOpcion] [tinyint] NOT NULL ) ON [PRIMARY]"
                 cmr.CommandText = sSQL

@@ -174,7 +174,7 @@ Public Class alta_kiosco
         Dim Registros As SqlClient.SqlDataReader = Nothing
         Dim SQL As String = ""
         Dim StrConn As String = Application("Conexion")
-        Dim Cont, permisoDTickets, permisoDFactura, permisoDPreVenta As Integer
+        Dim EstadoKR, permisoDTickets, permisoDFactura, permisoDPreVenta As Integer
 
         Comando = New SqlClient.SqlCommand
 
@@ -207,9 +207,9 @@ Public Class alta_kiosco
         End If
 
         If CIdentificador.Text = "" Then
-            Cont = 0
+            EstadoKR = 0
         Else
-            Cont = 1
+            EstadoKR = 1
         End If
 
         If ChkPermitirTickets.Checked Then
@@ -231,7 +231,7 @@ Public Class alta_kiosco
         End If
 
         Try
-            SQL = "Insert Into TKioscosSelvoto (NumEs, NumKioscoSelvoto, Descripcion, EstadoKR, NumImpresora, NumSerie1, NumSerie2, Identificador, PermitirTickets, PermitirFactura, PermitirPV, NumDespKiosco, TipoImpresora) Values (@NumEs, @NumKioscoSelvoto, @Descripcion, " & Cont & ", @NumImpresora, @NumSerie1, @NumSerie2, @Identificador, " & permisoDTickets & ", " & permisoDFactura & ", " & permisoDPreVenta & ", @NumDespKiosco, @TipoImpresora) "
+            SQL = "Insert Into TKioscosSelvoto (NumEs, NumKioscoSelvoto, Descripcion, EstadoKR, NumImpresora, NumSerie1, NumSerie2, Identificador, PermitirTickets, PermitirFactura, PermitirPV, NumDespKiosco, TipoImpresora) Values (@NumEs, @NumKioscoSelvoto, @Descripcion, " & EstadoKR & ", @NumImpresora, @NumSerie1, @NumSerie2, @Identificador, " & permisoDTickets & ", " & permisoDFactura & ", " & permisoDPreVenta & ", @NumDespKiosco, @TipoImpresora) "
             Comando.CommandTimeout = TimeOutCommand
             Comando.CommandText = SQL
             Comando.Parameters.Clear()
@@ -370,7 +370,7 @@ Public Class alta_kiosco
         Dim DSet As DataSet
         Dim SQL As String = ""
         Dim StrConn As String = Application("Conexion")
-        Dim PosSel As Integer
+        Dim SerieSel As Integer
 
         Try
             Conexion = New SqlClient.SqlConnection(StrConn)
@@ -383,7 +383,7 @@ Public Class alta_kiosco
         Adaptador = Nothing
         DSet = New DataSet
         Try
-            PosSel = CSerie2.SelectedItem.Value
+            SerieSel = CSerie2.SelectedItem.Value
             SQL = "Select NumSerie, Descripcion=Descripcion+Str(NumFacturaSerie) From TSeriesFact Where (NumEs = @NumEs or NumEs = 0) "
             If CSerie1.SelectedItem.Value <> 0 Then
                 SQL = SQL & "and NumSerie not in (" & CSerie1.SelectedItem.Value & ")"
@@ -395,7 +395,7 @@ Public Class alta_kiosco
             CSerie2.DataValueField = "NumSerie"
             CSerie2.DataSource = DSet.Tables("TSeriesFact").DefaultView()
             CSerie2.DataBind()
-            CSerie2.SelectedIndex = CSerie2.Items.IndexOf(CSerie2.Items.FindByValue(PosSel))
+            CSerie2.SelectedIndex = CSerie2.Items.IndexOf(CSerie2.Items.FindByValue(SerieSel))
 
         Catch
             Response.Redirect(Application("PaginaError") & "?back=-1&err=59&error=" & QuitarCambioDeLinea(Err.Description, SQL))
@@ -413,7 +413,7 @@ Public Class alta_kiosco
         Dim DSet As DataSet
         Dim SQL As String = ""
         Dim StrConn As String = Application("Conexion")
-        Dim PosSel As Int32
+        Dim SerieSel As Int32
 
         Try
             Conexion = New SqlClient.SqlConnection(StrConn)
@@ -426,7 +426,7 @@ Public Class alta_kiosco
         Adaptador = Nothing
         DSet = New DataSet
         Try
-            PosSel = CSerie1.SelectedItem.Value
+            SerieSel = CSerie1.SelectedItem.Value
             SQL = "Select NumSerie, Descripcion=Descripcion+Str(NumFacturaSerie) From TSeriesFact Where (NumEs = @NumEs or NumEs = 0) "
             If CSerie2.SelectedItem.Value <> 0 Then
                 SQL = SQL & "and NumSerie not in (" & CSerie2.SelectedItem.Value.ToString & ")"
@@ -438,7 +438,7 @@ Public Class alta_kiosco
             CSerie1.DataValueField = "NumSerie"
             CSerie1.DataSource = DSet.Tables("TSeriesFact").DefaultView()
             CSerie1.DataBind()
-            CSerie1.SelectedIndex = CSerie1.Items.IndexOf(CSerie1.Items.FindByValue(PosSel))
+            CSerie1.SelectedIndex = CSerie1.Items.IndexOf(CSerie1.Items.FindByValue(SerieSel))
 
         Catch
             Response.Redirect(Application("PaginaError") & "?back=-1&err=59&error=" & QuitarCambioDeLinea(Err.Description, SQL))

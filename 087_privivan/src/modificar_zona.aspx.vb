@@ -173,7 +173,7 @@ Partial Public Class zona_gasolinera
         Dim DtsCargarDatos As SqlDataReader
         Dim Sql As String
         Dim strConexion As String
-        Dim TrsAgrx As SqlTransaction = Nothing
+        Dim Transaccion As SqlTransaction = Nothing
         Dim datos As String
 
         DtsCargarDatos = Nothing
@@ -184,9 +184,9 @@ Partial Public Class zona_gasolinera
         Try
             Cn = New SqlConnection(strConexion)
             Cn.Open()
-            TrsAgrx = Cn.BeginTransaction()
+            Transaccion = Cn.BeginTransaction()
             SqlCmd.Connection = Cn
-            SqlCmd.Transaction = TrsAgrx
+            SqlCmd.Transaction = Transaccion
         Catch
 
         End Try
@@ -207,7 +207,7 @@ Partial Public Class zona_gasolinera
             SqlCmd.Parameters.AddWithValue("@NumEsAnt", CNumEsAnt.Text)
             SqlCmd.ExecuteNonQuery()
         Catch
-            TrsAgrx.Rollback()
+            Transaccion.Rollback()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -248,7 +248,7 @@ Partial Public Class zona_gasolinera
                 SqlCmd.ExecuteNonQuery()
             End If
         Catch
-            TrsAgrx.Rollback()
+            Transaccion.Rollback()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -261,14 +261,14 @@ Partial Public Class zona_gasolinera
             SqlCmd.Parameters.AddWithValue("@Descripcion", "Modif de Zona Gas: " & Left(CDescripcion.Text, 42))
             SqlCmd.ExecuteNonQuery()
         Catch
-            TrsAgrx.Rollback()
+            Transaccion.Rollback()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=118&ref=Modificar Zona Gasolinera: " + CDescripcion.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
         Try
-            TrsAgrx.Commit()
+            Transaccion.Commit()
         Catch
-            TrsAgrx.Rollback()
+            Transaccion.Rollback()
             Response.Redirect(Application("PaginaError") + "?err=145&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         Finally
             Cn.Close()

@@ -35,7 +35,7 @@ Public Class gasolinera_administracion_corteturno_listar_despachadores_iniciar_c
         End Try
         Dim ClsUs As New privivan.ClassSelvoto
         Dim Privilegio As Integer
-        Privilegio = ClsUs.Permiso(CStr(Application("Conexion")), CStr(Session("idenvalidar")), 53)
+        Privilegio = ClsUs.Permiso(CStr(Application("Conexion")), CStr(Session("idenvalidar")), egPermisos.CorteTurnoE)
         ' Response.Redirect ends the request, so values 0, -1 and 2 stop here. For 1 the user's
         ' nickname is shown and the page goes on.
         Select Case Privilegio
@@ -229,17 +229,17 @@ Public Class gasolinera_administracion_corteturno_listar_despachadores_iniciar_c
             CType(DatosExhibidores.Items(numexh).FindControl("CDespachador"), DropDownList).Visible = True
             CType(DatosExhibidores.Items(numexh).FindControl("LDespachador"), Label).Visible = False
 
-            Dim CuentasConsecutivo As Integer
+            Dim NumDespachador As Integer
             ' CInt throws if the cell text is not a whole number.
-            CuentasConsecutivo = CInt(DatosExhibidores.Items(numexh).Cells(1).Text)
+            NumDespachador = CInt(DatosExhibidores.Items(numexh).Cells(1).Text)
 
             Dim ddl As New DropDownList
             ddl = CType(DatosExhibidores.Items(numexh).FindControl("CDespachador"), DropDownList)
             ' For 0 nothing is set, since NINGUNO is already the first item.
-            If CuentasConsecutivo <> "0" Then
+            If NumDespachador <> "0" Then
                 ' If the value is not in the list, FindByValue returns Nothing and IndexOf returns
                 ' -1, which clears the selection.
-                ddl.SelectedIndex = ddl.Items.IndexOf(ddl.Items.FindByValue(CStr(CuentasConsecutivo)))
+                ddl.SelectedIndex = ddl.Items.IndexOf(ddl.Items.FindByValue(CStr(NumDespachador)))
             End If
         Next
     End Sub

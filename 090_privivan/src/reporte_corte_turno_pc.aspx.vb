@@ -81,18 +81,18 @@ Partial Class reporte_corte_turno_pc
         DetallesDesp = Request.Item("DetallesDesp")
         Detalles = Request.Item("Detalles")
 
-        Dim ruta As String
-        ruta = Server.MapPath("/privivan/temporales/") & "corte_turno_pc.pdf"
-        Dim ReporteARUT As String
+        Dim RutaPDF As String
+        RutaPDF = Server.MapPath("/privivan/temporales/") & "corte_turno_pc.pdf"
+        Dim RutaReporte As String
         If (Request.Item("ImprimirCompleto") = "1") Then
-            ReporteARUT = Server.MapPath("/privivan/gasolinera/administracion/corteturno/") & "corte_turno_pc.rpt"
+            RutaReporte = Server.MapPath("/privivan/gasolinera/administracion/corteturno/") & "corte_turno_pc.rpt"
         Else
-            ReporteARUT = Server.MapPath("/privivan/gasolinera/administracion/corteturno/") & "corte_turno_pc_ras.rpt"
+            RutaReporte = Server.MapPath("/privivan/gasolinera/administracion/corteturno/") & "corte_turno_pc_ras.rpt"
         End If
         Try
 
             rptDocument = New CrystalDecisions.CrystalReports.Engine.ReportDocument()
-            rptDocument.Load(ReporteARUT)
+            rptDocument.Load(RutaReporte)
             '____________________________________________________________________
             '____________________________________________________________________
             '********************************** Codigo para agregar  de manera manual los parametros para el Reporte de Crystal(PDF)
@@ -107,7 +107,7 @@ Partial Class reporte_corte_turno_pc
 
             '____________________________________________________________________
             Try
-                rptDocument.ExportToDisk(CrystalDecisions.Shared.ExportFormatType.PortableDocFormat, ruta)
+                rptDocument.ExportToDisk(CrystalDecisions.Shared.ExportFormatType.PortableDocFormat, RutaPDF)
                 rptDocument.Close()
                 rptDocument = Nothing
                 lblEjecutar.Text = "<script>location='/privivan/temporales/corte_turno_pc.pdf';</script>"

@@ -23,11 +23,11 @@ Public Class gasolinera_administracion_corteturno_reporte_movimientos_corte
         Dim Ds As New DataSet
         Dim Consulta As String = ""
         Dim i As Integer
-        Dim Red As String
+        Dim CadenaConexion As String
         Dim NumCorteTurno As Integer
         Dim NumDespachador As Integer
 
-        Red = Application("Conexion")
+        CadenaConexion = Application("Conexion")
 
         ' Both values are held as Integer, so only their numeric text is spliced into the queries
         ' below; a missing or non-numeric value fails here, before any Try.
@@ -35,7 +35,7 @@ Public Class gasolinera_administracion_corteturno_reporte_movimientos_corte
         NumDespachador = Request("NumDespachador")
 
         Try
-            Cn = New SqlConnection(Red)
+            Cn = New SqlConnection(CadenaConexion)
             Cn.Open()
             CmdCmd.Connection = Cn
         Catch

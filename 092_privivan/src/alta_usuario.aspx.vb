@@ -124,10 +124,10 @@ Partial Class alta_usuario
 
         Dim prodaut As Array
         Dim listaproductos As String
-        Dim vafech As Boolean = False
-        Dim vboper As Boolean = False
-        Dim vcmovs As Boolean = False
-        Dim vgrept As Boolean = False
+        Dim conProductos As Boolean = False
+        Dim conCombustibles As Boolean = False
+        Dim conVales As Boolean = False
+        Dim conServicios As Boolean = False
         Dim vfechacadena As String = ""
 
         listaproductos = ""
@@ -135,38 +135,38 @@ Partial Class alta_usuario
         prodaut = Split(Request("ProductosAut"), ",")
         For indice = 0 To UBound(prodaut)
             If prodaut(indice) = "0" Then
-                vafech = True
+                conProductos = True
             End If
             If prodaut(indice) = "1" Then
-                vboper = True
+                conCombustibles = True
             End If
             If prodaut(indice) = "2" Then
-                vcmovs = True
+                conVales = True
             End If
             If prodaut(indice) = "3" Then
-                vgrept = True
+                conServicios = True
             End If
         Next
 
-        If vafech Then
+        If conProductos Then
             listaproductos = listaproductos & "1"
         Else
             listaproductos = listaproductos & "0"
         End If
 
-        If vboper Then
+        If conCombustibles Then
             listaproductos = listaproductos & "1"
         Else
             listaproductos = listaproductos & "0"
         End If
 
-        If vcmovs Then
+        If conVales Then
             listaproductos = listaproductos & "1"
         Else
             listaproductos = listaproductos & "0"
         End If
 
-        If vgrept Then
+        If conServicios Then
             listaproductos = listaproductos & "1"
         Else
             listaproductos = listaproductos & "0"

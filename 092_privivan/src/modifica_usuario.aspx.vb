@@ -301,12 +301,8 @@ Public Class modifica_usuario
             myTable.Rows.Add(aRow)
         End If
 
-        Dim dv As DataView
         ' Creates a new DataView based on the table.
-        dv = New DataView(myTable)
-        Dim ICol As ICollection
-        ICol = dv
-        Return ICol
+        Return New DataView(myTable)
     End Function
 
     Private Sub BtnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAceptar.Click
@@ -318,11 +314,11 @@ Public Class modifica_usuario
 
         Dim strSQL As String = ""
         Dim Bd As String = CStr(Application("Conexion"))
-        Dim tCadenaLID As String = ""
+        Dim IdentificadorAnt As String = ""
         Dim FechaCadMovs As String = ""
         Dim tProductosAut As String = ""
 
-        Dim Etiqueta As Array
+        Dim OpcionesNuevas As Array
         Dim lRenglon As Integer
 
 
@@ -395,7 +391,7 @@ Public Class modifica_usuario
             dr = cm.ExecuteReader
             dr.Read()
 
-            tCadenaLID = dr("Identificador") 'Se guardan en la variable el identificador anterior
+            IdentificadorAnt = dr("Identificador") 'Se guardan en la variable el identificador anterior
 
         Catch
             dr.Close()
@@ -404,7 +400,7 @@ Public Class modifica_usuario
 
         dr.Close()
 
-        If tCadenaLID <> CIdentificador.Text Then
+        If IdentificadorAnt <> CIdentificador.Text Then
             '**********************************************************************
             '*** AFECTA EL IDENTIFICADOR DE LA NUEVA BASE DE DATOS DEL USUARIO ****
             '**********************************************************************
@@ -482,13 +478,13 @@ Public Class modifica_usuario
         '*********** BORRAR LOS PRIVILEGIOS *************************
         '*********************************************************************
         Dim cadena1 As String = New String("")
-        Dim Etiqueta1 As String = New String("")
+        Dim OpcionesActuales As String = New String("")
         Dim listaOpciones As String = ""
 
         If Request.Item("OpcionesAut") <> "" Then
-            Etiqueta = Split(Request.Item("OpcionesAut"), ",")
+            OpcionesNuevas = Split(Request.Item("OpcionesAut"), ",")
         Else
-            Etiqueta = Array.CreateInstance(GetType(Integer), 0)
+            OpcionesNuevas = Array.CreateInstance(GetType(Integer), 0)
         End If
 
 
@@ -498,33 +494,33 @@ Public Class modifica_usuario
         cm.CommandText = strSQL
         dr = cm.ExecuteReader
         While dr.Read()
-            Etiqueta1 = Etiqueta1 & dr("Opcion").ToString & ","
+            OpcionesActuales = OpcionesActuales & dr("Opcion").ToString & ","
         End While
-        Etiqueta1 = "," & Etiqueta1
+        OpcionesActuales = "," & OpcionesActuales
         dr.Close()
 
-        If Etiqueta.Length <> 0 Then
-            For lRenglon = 0 To Etiqueta.Length - 1
-                cm.Parameters.AddWithValue("@Opcion" & lRenglon, Etiqueta.GetValue(lRenglon).ToString)
-                If InStr(Etiqueta1, "," & Etiqueta(lRenglon).ToString & ",") = 0 Then
+        If OpcionesNuevas.Length <> 0 Then
+            For lRenglon = 0 To OpcionesNuevas.Length - 1
+                cm.Parameters.AddWithValue("@Opcion" & lRenglon, OpcionesNuevas.GetValue(lRenglon).ToString)
+                If InStr(OpcionesActuales, "," & OpcionesNuevas(lRenglon).ToString & ",") = 0 Then
                     Try
                         cm.CommandTimeout = TimeOutCommand
                         cm.CommandText = "Insert Into TOpcionesAut Select @NumUsuario, Opcion From TOpcionesAut Where NumUsuario = @NumUsuarioMaster and Opcion = @Opcion" & lRenglon
                         cm.ExecuteNonQuery()
                     Catch
                         tra.Rollback()
-                        Response.Redirect(Application("PaginaError") + "?back=-1&err=11900&ref=" + Etiqueta.GetValue(lRenglon).ToString + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
+                        Response.Redirect(Application("PaginaError") + "?back=-1&err=11900&ref=" + OpcionesNuevas.GetValue(lRenglon).ToString + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
                     End Try
                 End If
                 If cadena1 <> "" Then cadena1 = cadena1 & ","
-                cadena1 = cadena1 & Etiqueta.GetValue(lRenglon).ToString
+                cadena1 = cadena1 & OpcionesNuevas.GetValue(lRenglon).ToString
                 If listaOpciones <> "" Then listaOpciones = listaOpciones & ","
                 listaOpciones = listaOpciones & "@Opcion" & lRenglon
             Next
         End If
 
 
-        If Etiqueta.Length = 0 Then
+        If OpcionesNuevas.Length = 0 Then
             Try
                 cm.CommandTimeout = TimeOutCommand
                 cm.CommandText = "Delete TOpcionesAut Where NumUsuario = @NumUsuario"

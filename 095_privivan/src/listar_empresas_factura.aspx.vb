@@ -61,30 +61,30 @@ Public Class listar_empresas_factura
 
         Dim SelvotoAux As ClassSelvoto = New ClassSelvoto
         Dim CEmpresas As String = ""
-        Dim Grabar As Integer
+        Dim OpcionPermiso As Integer
         ' Maps opcion to the permission code checked by Permiso. Options 2 and 7 share a code, as
-        ' do 3 and 6. An opcion outside 1 to 9 leaves Grabar at 0.
+        ' do 3 and 6. An opcion outside 1 to 9 leaves OpcionPermiso at 0.
         Select Case Request.Item("opcion")
             Case 1
-                Grabar = 73
+                OpcionPermiso = 73
             Case 2, 7
-                Grabar = 75
+                OpcionPermiso = 75
             Case 3, 6
-                Grabar = 77
+                OpcionPermiso = 77
             Case 4
-                Grabar = 79
+                OpcionPermiso = 79
             Case 5
-                Grabar = 99
+                OpcionPermiso = 99
             Case 8
-                Grabar = 150
+                OpcionPermiso = 150
             Case 9
-                Grabar = 133
+                OpcionPermiso = 133
         End Select
         EscribirENBitacora("Comienza Validacion del Usuario...")
         ' A result of 0 goes to the error page, -1 to the denial message and 2 to the suspension
         ' message. Only 1 sets up the title and buttons. The denial and suspension branches store
         ' their text in Session("mensaje1".."mensaje4") for the message page.
-        Select Case SelvotoAux.Permiso(Application("Conexion"), Session("idenvalidar"), Grabar)
+        Select Case SelvotoAux.Permiso(Application("Conexion"), Session("idenvalidar"), OpcionPermiso)
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0" + "&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + QuitarCambioDeLinea(Err.Description, ""))
             Case -1
@@ -278,7 +278,7 @@ Public Class listar_empresas_factura
     Protected Overloads Sub DoDataBind()
         Try
             Dim Datos As ClassEmpresas = New ClassEmpresas
-            Dim Count As Integer
+            Dim Fila As Integer
             Dim TipoEmpresa As String = ""
             Select Case Request.Item("opcion")
                 Case 1
@@ -300,22 +300,22 @@ Public Class listar_empresas_factura
             ' order. Cell 1 "0" gives a red row and "2" gives red text. Only cell 8 = "3" enables
             ' the edit button in cell 4. Cell 9 other than "SI" (trimmed, any case) reddens cell 5
             ' and disables cell 7.
-            For Count = 0 To DatosEmpresa.Items.Count - 1
-                If DatosEmpresa.Items(Count).Cells(1).Text = "0" Then
-                    DatosEmpresa.Items(Count).BackColor = Drawing.Color.Red
-                    DatosEmpresa.Items(Count).ForeColor = Drawing.Color.White
-                ElseIf DatosEmpresa.Items(Count).Cells(1).Text = "2" Then
-                    DatosEmpresa.Items(Count).BackColor = Drawing.Color.White
-                    DatosEmpresa.Items(Count).ForeColor = Drawing.Color.Red
+            For Fila = 0 To DatosEmpresa.Items.Count - 1
+                If DatosEmpresa.Items(Fila).Cells(1).Text = "0" Then
+                    DatosEmpresa.Items(Fila).BackColor = Drawing.Color.Red
+                    DatosEmpresa.Items(Fila).ForeColor = Drawing.Color.White
+                ElseIf DatosEmpresa.Items(Fila).Cells(1).Text = "2" Then
+                    DatosEmpresa.Items(Fila).BackColor = Drawing.Color.White
+                    DatosEmpresa.Items(Fila).ForeColor = Drawing.Color.Red
                 End If
-                If DatosEmpresa.Items(Count).Cells(8).Text <> "3" Then
-                    DatosEmpresa.Items(Count).Cells(4).Enabled = False 'deshabilita boton de modificar empresa
+                If DatosEmpresa.Items(Fila).Cells(8).Text <> "3" Then
+                    DatosEmpresa.Items(Fila).Cells(4).Enabled = False 'deshabilita boton de modificar empresa
                 Else
-                    DatosEmpresa.Items(Count).Cells(4).Enabled = True
+                    DatosEmpresa.Items(Fila).Cells(4).Enabled = True
                 End If
-                If DatosEmpresa.Items(Count).Cells(9).Text.ToUpper.Trim <> "SI" Then
-                    DatosEmpresa.Items(Count).Cells(5).ForeColor = Drawing.Color.Red
-                    DatosEmpresa.Items(Count).Cells(7).Enabled = False
+                If DatosEmpresa.Items(Fila).Cells(9).Text.ToUpper.Trim <> "SI" Then
+                    DatosEmpresa.Items(Fila).Cells(5).ForeColor = Drawing.Color.Red
+                    DatosEmpresa.Items(Fila).Cells(7).Enabled = False
                 End If
             Next
 
