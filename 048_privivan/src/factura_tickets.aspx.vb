@@ -456,7 +456,7 @@ Public Partial Class factura_tickets
         Dim Comentario As String = ""
         Dim tipoImpresoraDestinoFacturas As Integer
         Dim CarpetaEnFE_PDF As String
-        Dim NombreArchivoFacturElectronica As String
+        Dim NombreArchivoFacturaElectronica As String
         Dim Trans As SqlClient.SqlTransaction = Nothing
         Dim ImporteFacturado As Double
         Dim I As Integer
@@ -623,7 +623,7 @@ Public Partial Class factura_tickets
 
         Dim ResFacturaCopia As String
         Dim ResFactura As String = ""
-        NombreArchivoFacturElectronica = ""
+        NombreArchivoFacturaElectronica = ""
         Dim FacturaElectronica As Boolean
 
         CarpetaEnFE_PDF = String.Format("{0}{1}", CDate(CFechaEmision.Value).Year.ToString, CDate(CFechaEmision.Value).Month.ToString.PadLeft(2, "0"c))
@@ -647,12 +647,12 @@ Public Partial Class factura_tickets
                     ResFactura = Server.MapPath(Application("FolderFacturas") + "F" + Trim(CDescripcionSerie.Text) & ".txt")
                     'viene el archivo de la factura electronica
                     If Left(ResFacturaCopia, 2) = "00" Then
-                        NombreArchivoFacturElectronica = Right(ResFacturaCopia, ResFacturaCopia.Length - 2)
+                        NombreArchivoFacturaElectronica = Right(ResFacturaCopia, ResFacturaCopia.Length - 2)
                     End If
                     If Left(ResFacturaCopia, 2) = "01" Then
-                        NombreArchivoFacturElectronica = "MENSAJE " & Right(ResFacturaCopia, ResFacturaCopia.Length - 2)
+                        NombreArchivoFacturaElectronica = "MENSAJE " & Right(ResFacturaCopia, ResFacturaCopia.Length - 2)
                     End If
-                    If Left(ResFacturaCopia, 7) = "MENSAJE" Then NombreArchivoFacturElectronica = ResFacturaCopia
+                    If Left(ResFacturaCopia, 7) = "MENSAJE" Then NombreArchivoFacturaElectronica = ResFacturaCopia
 
                     Facturas.GenerarArchivoFactura(ResFactura, Trim(CDescripcionSerie.Text), ResFacturaCopia, Request.ServerVariables("REMOTE_ADDR"))
             End Select
@@ -664,12 +664,12 @@ Public Partial Class factura_tickets
         Conn.Close()
         Conn = Nothing
 
-        If tipoImpresoraDestinoFacturas = 3 Then NombreArchivoFacturElectronica = ""       'aqui mandar vacio el nombre del archivo pdf, por que en cancel se hace tipo 3 cuando se comprar el archivo PDF, en las otras 3 se manda a pantalla
+        If tipoImpresoraDestinoFacturas = 3 Then NombreArchivoFacturaElectronica = ""       'aqui mandar vacio el nombre del archivo pdf, por que en cancel se hace tipo 3 cuando se comprar el archivo PDF, en las otras 3 se manda a pantalla
 
         If CNumMov.Text <> "" Then
-            Response.Redirect("/privivan/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=" & CarpetaEnFE_PDF & "&NombreArchivoFacturaElectronica=" & NombreArchivoFacturElectronica & "&opcion=5")
+            Response.Redirect("/privivan/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=" & CarpetaEnFE_PDF & "&NombreArchivoFacturaElectronica=" & NombreArchivoFacturaElectronica & "&opcion=5")
         Else
-            Response.Redirect("/privivan/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=" & CarpetaEnFE_PDF & "&NombreArchivoFacturaElectronica=" & NombreArchivoFacturElectronica & "&opcion=5")
+            Response.Redirect("/privivan/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=" & CarpetaEnFE_PDF & "&NombreArchivoFacturaElectronica=" & NombreArchivoFacturaElectronica & "&opcion=5")
         End If
 
     End Sub

@@ -356,10 +356,10 @@ Public Class reporte_especial
 
     Protected Sub btnDescargaArchivo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnDescargaArchivo.Click
         Dim vPath As String = Me.lblArchivoTXT.Text
-        Dim vDirectoryName As String = Me.lblArchivoTXT0.Text
+        Dim vNombreArchivo As String = Me.lblArchivoTXT0.Text
         Response.Clear()
         Response.ContentType = "application/octet-stream"
-        Response.AddHeader("Content-Disposition", "attachment; filename=" & vDirectoryName)
+        Response.AddHeader("Content-Disposition", "attachment; filename=" & vNombreArchivo)
         Response.Flush()
         Response.WriteFile(vPath)
         Response.End()

@@ -862,7 +862,7 @@ Partial Public Class factura_rapida
 
             For Vuelta = 0 To (CPrecioFact.Items.Count - 1)
                 If CDbl(CPrecioFact.Items(Vuelta).Cells(0).Text) = CodigoProducto Then
-                    TipoProducto = CInt(CPrecioFact.Items(Vuelta).Cells(2).Text) 'PrecioFact
+                    TipoProducto = CInt(CPrecioFact.Items(Vuelta).Cells(2).Text) 'TipoProducto
                     PrecioUnitario = CDbl(CPrecioFact.Items(Vuelta).Cells(3).Text) 'Precio Para Calcular la Cantidad
                     PrecioUnitarioProducto = CDbl(CPrecioFact.Items(Vuelta).Cells(3).Text) 'PrecioReal
                     ProductoX = CInt(CPrecioFact.Items(Vuelta).Cells(0).Text) 'Codigo del Producto
