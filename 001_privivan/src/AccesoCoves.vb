@@ -41,6 +41,7 @@ Public Class AccesoCoves
             conn.Open()
             cmd.Connection = conn
         Catch
+            Throw
         End Try
 
         Try
@@ -57,6 +58,9 @@ Public Class AccesoCoves
             SobreN = respuesta("SobreNombre")
             TipoUsu = respuesta("TipoUsuarioCoves")
 
+        Catch ex As SqlClient.SqlException
+            conn.Close()
+            Throw
         Catch
             NumUsu = -1
             SobreN = "-1"
