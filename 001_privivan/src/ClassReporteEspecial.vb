@@ -51,8 +51,9 @@ Public Class ClassReporteEspecial
 
         Catch ex As Exception
             Throw ex
+        Finally
+            objConn.Close()
         End Try
-        objConn.Close()
         Return objDS
     End Function
     Function REP_VentasDesglosadoEmpresasEXCEL(FechaInicial As Date, FechaFinal As Date, TipoEmpresa As Integer, TipoPoliza As String, NumPoliza As Integer, ConceptoPoliza As String, FechaPoliza As Date) As DataSet
@@ -103,8 +104,9 @@ Public Class ClassReporteEspecial
 
         Catch ex As Exception
             Throw ex
+        Finally
+            objConn.Close()
         End Try
-        objConn.Close()
         Return objDS
     End Function
 
