@@ -49,19 +49,21 @@ Public Module Codificar
             request.Credentials = CredentialCache.DefaultCredentials
 
             ' Obtenemos el objeto HttpWebResponse a través del método GetResponse()
-            Dim response As WebResponse = request.GetResponse()
+            Using response As WebResponse = request.GetResponse()
 
             ' Obtenemos el contenido en un stream de lectura:
             Dim stream As Stream = response.GetResponseStream()
 
             ' Instanciamos un StreamReader para poder traer el contenido…
-            Dim reader = New StreamReader(stream)
+            Using reader As New StreamReader(stream)
 
             ' … y lo volcamos a la variable source:
             source = reader.ReadToEnd()
 
             reader.Close()
             stream.Close()
+            End Using
+            End Using
         Catch
             Return Err.Description & "<br />" & DireccionWeb
         End Try
