@@ -6,12 +6,12 @@ Public Class Example
         Dim rk As RegistryKey = Registry.CurrentUser
         Dim rkTest As RegistryKey = rk.OpenSubKey("RegistryOpenSubKeyExample")
         Console.WriteLine("Test key: {0}", rkTest)
-        rkTest.Close()
+        If rkTest IsNot Nothing Then rkTest.Close()
         rk.Close()
 
         rkTest = Registry.CurrentUser.OpenSubKey("RegistryOpenSubKeyExample")
         Console.WriteLine("Test key: {0}", rkTest)
-        rkTest.Close()
+        If rkTest IsNot Nothing Then rkTest.Close()
     End Sub
 
 End Class
