@@ -19,15 +19,18 @@ Public Class GuardarArchivosBaseDatos
             GuardarArchivoBaseDatos = "0"
             Exit Function
         End Try
-        'Almacenamos los bytes del Archivo
-        Dim imgByteData(txtUpload.PostedFile.InputStream.Length - 1) As Byte
-        txtUpload.PostedFile.InputStream.Read(imgByteData, 0, imgByteData.Length)
-        'Asignamos los parámetros a la consulta
-        Command.Parameters.AddWithValue("@ImageData", imgByteData)
-        'ejecutamos el comando
-        Command.ExecuteNonQuery()
-        'Archivo Guardado En la base de Datos
-        SQLconnection.Close()
+        Try
+            'Almacenamos los bytes del Archivo
+            Dim imgByteData(txtUpload.PostedFile.InputStream.Length - 1) As Byte
+            txtUpload.PostedFile.InputStream.Read(imgByteData, 0, imgByteData.Length)
+            'Asignamos los parámetros a la consulta
+            Command.Parameters.AddWithValue("@ImageData", imgByteData)
+            'ejecutamos el comando
+            Command.ExecuteNonQuery()
+            'Archivo Guardado En la base de Datos
+        Finally
+            SQLconnection.Close()
+        End Try
         SQLconnection = Nothing
         GuardarArchivoBaseDatos = "Archivo guardado en la base de datos"
     End Function
