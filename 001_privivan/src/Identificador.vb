@@ -84,6 +84,8 @@ Public Module Identificador
 
         Catch ex As Exception
             ValidarAdap = "02 ERROR NO CONTROLADO.."
+            If dr IsNot Nothing Then dr.Close()
+            SQLconnection.Close()
             Exit Function
         End Try
         SQLconnection.Close()
@@ -182,7 +184,7 @@ Public Module Identificador
                 Exit Function
             End If
         Catch ex As Exception
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             SQLconnection.Close()
             SQLconnection = Nothing
             ' The message includes the SQL text after the error description.
@@ -268,7 +270,8 @@ Public Module Identificador
         'Prepara la conexion TCPIP
         Dim intentos As Integer
         Dim sndpkg As Byte()
-        Dim direccion As IPAddress = System.Net.IPAddress.Parse(IP)
+        Dim direccion As IPAddress = Nothing
+        If Not System.Net.IPAddress.TryParse(IP, direccion) Then Return "ERROR"
         Dim sockEnvio As New System.Net.Sockets.TcpClient
         Dim datStream As Sockets.NetworkStream
         Dim puerto As Integer = 8001
@@ -297,11 +300,15 @@ Public Module Identificador
                     Largo = Parte2(0)
                     'Reiniciamos el arreglo despues de utilizar el byte de la longitud
                     Bytesread = datStream.Read(Parte2, 0, Largo)
+                    Dim Leidos As Integer = Bytesread
+                    Do While Bytesread > 0 AndAlso Leidos < Largo
+                        Bytesread = datStream.Read(Parte2, Leidos, Largo - Leidos)
+                        Leidos += Bytesread
+                    Loop
                     Dim Respuesta As String
-                    If Bytesread = Largo Then
-                        ' The whole buffer is decoded, so the returned string is always 101
-                        ' characters, with zero characters after the reply.
-                        Respuesta = System.Text.Encoding.ASCII.GetString(Parte2)
+                    If Leidos = Largo Then
+                        ' Only the Largo bytes announced by the adapter are decoded.
+                        Respuesta = System.Text.Encoding.ASCII.GetString(Parte2, 0, Largo)
                         datStream.Close()
                         sockEnvio.Close()
                         Return Respuesta
@@ -321,6 +328,7 @@ Public Module Identificador
             intentos = intentos + 1
             sockEnvio.Close()
         End Try
+        sockEnvio.Close()
         Return "ERROR"
     End Function
 
@@ -399,7 +407,7 @@ Public Module Identificador
                     End If
                 Catch
                     ' The reader must be closed before another command runs on this connection.
-                    If Not dr.IsClosed = True Then
+                    If dr IsNot Nothing AndAlso Not dr.IsClosed = True Then
                         dr.Close()
                     End If
                     '   *******************Si el ID no ha sido registrado*********************************
@@ -424,7 +432,7 @@ Public Module Identificador
                     End Try
                 End Try
             Finally
-                If Not dr.IsClosed = True Then
+                If dr IsNot Nothing AndAlso Not dr.IsClosed = True Then
                     dr.Close()
                 End If
             End Try
@@ -440,6 +448,8 @@ Public Module Identificador
             trans.Rollback()
             ImportarID = "1105"
             Exit Function
+        Finally
+            SQLconnection.Close()
         End Try
         ' An empty string means every item succeeded. Otherwise the messages are separated by
         ' commas.
