@@ -11,19 +11,23 @@ Public Module Matematicas
     End Function
 
     Public Function Truncate(value As Double, decimals As Integer) As Double
-        ' Subtracting half a unit before rounding cuts the value down, e.g. Truncate(2.348, 2):
-        ' 2.348 - 0.005 = 2.343, which rounds to 2.34.
-        Return Math.Round(value - 0.5 / 10 ^ decimals, decimals)
+        ' Scaling up, dropping the fraction and scaling back cuts the value toward zero, e.g. Truncate(2.348, 2):
+        ' 234.8 truncates to 234, which gives 2.34.
+        Return Math.Truncate(value * 10 ^ decimals) / 10 ^ decimals
     End Function
+
+    Private ReadOnly Generador As New Random
 
     Public Function Aleatorio(Minimo As Integer, Maximo As Integer) As Integer
 
 
-        Dim Rnd As New Random
+        Dim Rnd As Random = Generador
 
 
         ' Maximo is exclusive.
-        Return Rnd.Next(Minimo, Maximo)
+        SyncLock Generador
+            Return Rnd.Next(Minimo, Maximo)
+        End SyncLock
 
 
     End Function
