@@ -42,7 +42,12 @@ Public Module ReportesPDF
         pCrystalReportSource1.Report.Parameters.Add(pParameter)
 
 
-        pCrystalReportSource1.ReportDocument.ExportToDisk(ExportFormatType.PortableDocFormat, "C:d.pdf")
+        Try
+            pCrystalReportSource1.ReportDocument.ExportToDisk(ExportFormatType.PortableDocFormat, PathDestinoArchivoPDF)
+        Finally
+            pCrystalReportSource1.ReportDocument.Close()
+            pCrystalReportSource1.ReportDocument.Dispose()
+        End Try
 
         CrearArchivoPDF = "0"
     End Function
