@@ -29,9 +29,11 @@ Public Class ReportesWS
             objCmd.Connection = objConexion
         Catch ex As Exception
             r.DS = ds
-            r.Respuesta = "NO SE CONECTO A LA BD " + strconexion + " ex:" + ex.Message
+            r.Respuesta = "NO SE CONECTO A LA BD ex:" + ex.Message
             Return r
         End Try
+
+        Try
 
         Try
             consulta = "Select Count(*) as Cuantos From TEmpresas Where RFC = @RFC and CodAccesoRem = @Contra"
@@ -57,9 +59,11 @@ Public Class ReportesWS
         objCmd = New SqlClient.SqlCommand(Procedimiento, objConexion)
         datos = New SqlClient.SqlDataAdapter(objCmd)
         datos.SelectCommand.CommandType = CommandType.StoredProcedure
+        If Parametros IsNot Nothing Then
         For i As Integer = 0 To Parametros.Length - 1
             agregarParametroDA(Parametros(i).Nombre, Parametros(i).Valor, Parametros(i).Tipo, param, datos)
         Next
+        End If
         Try
             datos.Fill(ds)
         Catch ex As Exception
@@ -70,10 +74,13 @@ Public Class ReportesWS
         r.DS = ds
         r.Respuesta = "OK"
         Return r
+        Finally
+            objConexion.Close()
+        End Try
     End Function
 
     Protected Sub agregarParametroDA(ByVal param As String, ByVal valor As String, ByVal tipo As SqlDbType, ByRef objParam As SqlParameter, ByRef objDA As SqlDataAdapter)
-        objParam = New SqlParameter(param, CObj(tipo))
+        objParam = New SqlParameter(param, tipo)
         objParam.Value = valor
         objDA.SelectCommand.Parameters.Add(objParam)
     End Sub
