@@ -19,6 +19,13 @@ Public Class WS_PagoElectronico
         objConn = New SqlConnection(ConfigurationManager.ConnectionStrings("SelvotoSqlServer").ConnectionString.Replace("@USUARIO", Variables.UserBD).Replace("@PASSWORD", Variables.PassBD).Replace("@SERVIDORSQL", Variables.ServidorSQL).Replace("@BASEDATOS", Variables.NombreBD))
     End Sub
 
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso objConn IsNot Nothing Then
+            objConn.Close()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
     <WebMethod()> _
     Public Function IniciarSesion(ByVal NumSerie As String, ByVal DireccionIP As String, ByVal Descripcion As String) As WS_Terminal
         Dim dr As SqlDataReader
@@ -57,6 +64,7 @@ Public Class WS_PagoElectronico
                 End If
             End With
         Else
+            dr.Close()
             r.NumError = 1
             r.DescripcionError = "NO SE ENCONTRO EL TIPO DE TRANSACCION"
         End If
@@ -91,6 +99,7 @@ Public Class WS_PagoElectronico
             dr.Close()
             r.Config = CargarConfiguracion(TipoTransaccion)
         Else
+            dr.Close()
             r.NumError = 1
             r.DescripcionError = "NO SE ENCONTRO EL TIPO DE TRANSACCION"
         End If
@@ -318,6 +327,7 @@ Public Class WS_PagoElectronico
                 .Valor = dr("Valor")
             End With
         Loop
+        dr.Close()
         Return cls
     End Function
 
