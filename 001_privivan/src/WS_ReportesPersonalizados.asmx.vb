@@ -57,9 +57,11 @@ Public Class WS_ReportesPersonalizados
 		objDa.SelectCommand.CommandType = CommandType.StoredProcedure
 
 
-		For i = 0 To Parametros.Length - 1
-			Me.agregarParametroDA(Parametros(i).Nombre, Parametros(i).Valor, Parametros(i).Tipo, objParam, objDa)
-		Next
+		If Parametros IsNot Nothing Then
+			For i = 0 To Parametros.Length - 1
+				Me.agregarParametroDA(Parametros(i).Nombre, Parametros(i).Valor, Parametros(i).Tipo, objParam, objDa)
+			Next
+		End If
 
 		Try
 			objDa.Fill(Ds)
@@ -67,6 +69,8 @@ Public Class WS_ReportesPersonalizados
 			RespuestaWS.DS = Ds
 			RespuestaWS.Respuesta = exSQL.Message
 			Return RespuestaWS
+		Finally
+			objConn.Dispose()
 		End Try
 
 		RespuestaWS.DS = Ds
