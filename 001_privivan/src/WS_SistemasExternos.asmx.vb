@@ -40,6 +40,7 @@ Public Class WS_SistemasExternos
             cmd.Connection = con
         Catch ex As Exception
             res.DS = DS
+            res.HuboError = True
             res.Respuesta = "NO SE CONECTO A LA BD " + Variables.ServidorSQL + " ex:" + ex.Message
             Return res
         End Try
@@ -53,7 +54,10 @@ Public Class WS_SistemasExternos
             da.Fill(DS)
         Catch ex As Exception
             res.DS = DS
+            res.HuboError = True
             res.Respuesta = ex.Message
+            con.Close()
+            con.Dispose()
             Return res
         End Try
         res.DS = DS
@@ -102,6 +106,8 @@ Public Class WS_SistemasExternos
             res.HuboError = True
             res.DS = DS
             res.Respuesta = ex.Message
+            con.Close()
+            con.Dispose()
             Return res
         End Try
         res.DS = DS
@@ -138,6 +144,7 @@ Public Class WS_SistemasExternos
             cmd.Connection = con
         Catch ex As Exception
             res.DS = DS
+            res.HuboError = True
             res.Respuesta = "NO SE CONECTO A LA BD " + Variables.ServidorSQL + " ex:" + ex.Message
             Return res
         End Try
@@ -159,7 +166,10 @@ Public Class WS_SistemasExternos
             da.Fill(DS)
         Catch ex As Exception
             res.DS = DS
+            res.HuboError = True
             res.Respuesta = ex.Message
+            con.Close()
+            con.Dispose()
             Return res
         End Try
         res.DS = DS
