@@ -117,9 +117,8 @@ Public Module corre_coves
             ' With Verificar False the file is created even when the query returns no rows. With
             ' True it is opened only when the first row arrives.
             Try
-                ' OpenOrCreate does not truncate, so an existing file is written over from its
-                ' start.
-                fs = New FileStream(FolderFecha & "\" & Arch, FileMode.OpenOrCreate, FileAccess.Write)
+                ' Create truncates an existing file, so it holds only the new lines.
+                fs = New FileStream(FolderFecha & "\" & Arch, FileMode.Create, FileAccess.Write)
                 stwEscritor = New StreamWriter(fs)
             Catch
                 cnxConecta.Close()     'Cerramos la conexion
@@ -141,7 +140,7 @@ Public Module corre_coves
             While rsLecturas.Read
                 If Abrir = False Then
                     Try
-                        fs = New FileStream(FolderFecha & "\" & Arch, FileMode.OpenOrCreate, FileAccess.Write)
+                        fs = New FileStream(FolderFecha & "\" & Arch, FileMode.Create, FileAccess.Write)
                         stwEscritor = New StreamWriter(fs)
                     Catch
 
@@ -156,6 +155,10 @@ Public Module corre_coves
             End While
         Catch
             cnxConecta.Close()
+            If Abrir = True Then
+                stwEscritor.Close()
+                fs.Close()
+            End If
             Error1 = "4ERROR"
             Return Error1
         Finally
@@ -173,11 +176,20 @@ Public Module corre_coves
                     cmdComando.Parameters.Add("@Encabezado", SqlDbType.VarChar).Value = Inicia2 & rfcEstacion & "|" & ClavePemex & "|"
                     rsLecturas = cmdComando.ExecuteReader
                     While rsLecturas.Read
+                        If Abrir = False Then
+                            fs = New FileStream(FolderFecha & "\" & Arch, FileMode.Create, FileAccess.Write)
+                            stwEscritor = New StreamWriter(fs)
+                            Abrir = True
+                        End If
                         stwEscritor.WriteLine(rsLecturas.Item("Movimiento"))
                     End While
                     rsLecturas.Close()
                 Catch
                     cnxConecta.Close()
+                    If Abrir = True Then
+                        stwEscritor.Close()
+                        fs.Close()
+                    End If
                     Error1 = "5ERROR"
                     Return Error1
                 End Try
