@@ -199,6 +199,7 @@ Public Class factFacturas
 
         End While
 
+        objRS.Close()
 
         Return objDirectorio
     End Function
@@ -233,6 +234,7 @@ Public Class factFacturas
 
         End While
 
+        objRS.Close()
 
         Return resultado
     End Function
@@ -407,10 +409,12 @@ Public Class factFacturas
                             objRespuesta.NombreArchivo = objRS.Item("NombreArchivo").ToString.Trim
                             objRespuesta.HuboError = False
                             objRespuesta.Respuesta = "00"
+                            objRS.Close()
                             Return objRespuesta
                         Else
                             objRespuesta.HuboError = True
                             objRespuesta.Respuesta = "01 " + objRS.Item("Respuesta")
+                            objRS.Close()
                             Return objRespuesta
                         End If
                     Else
@@ -428,11 +432,13 @@ Public Class factFacturas
                     If objRS.Item("Estado") = 2 Then
                         objRespuesta.HuboError = False
                         objRespuesta.Respuesta = "Nota de Credito Cancelada Correctamente"
+                        objRS.Close()
                         Return objRespuesta
 
                     ElseIf objRS.Item("Estado") = 3 Then
                         objRespuesta.HuboError = True
                         objRespuesta.Respuesta = "01 " + objRS.Item("Respuesta")
+                        objRS.Close()
                         Return objRespuesta
                     Else
                         objRS.Close()
@@ -447,6 +453,7 @@ Public Class factFacturas
             ' CANCELACFD. The caller gets the same "02" answer as for the time limit.
             objRespuesta.HuboError = True
             objRespuesta.Respuesta = "02 MENSAJE No HUBO RESPUESTA DEL PROGRAMA DE FACTURACION ELECTRONICA, REVISE QUE SE ESTE EJECUTANDO EN EL SERVIDOR"
+            objRS.Close()
             Return objRespuesta
 
         End If
