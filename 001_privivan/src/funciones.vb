@@ -32,6 +32,7 @@ Public Module Funciones
                 '## In case the above fails.
                 p.DbType = CType(tc.ConvertFrom(theType.Name), DbType)
             Catch ex As Exception
+                Throw New ArgumentException("No database type matches " & theType.FullName & ".", "theType", ex)
             End Try
         End If
         If p.SqlDbType = SqlDbType.NVarChar Then
