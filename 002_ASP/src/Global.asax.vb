@@ -69,6 +69,7 @@ Public Class global_asax
         If Not clave Is Nothing Then
             ' Obtiene el valor de la clave antes creada.      
             valor = CType(clave.GetValue(NombreClave), String)
+            clave.Close()
         End If
         Leer = valor
 
