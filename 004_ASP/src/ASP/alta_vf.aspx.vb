@@ -729,6 +729,7 @@ Namespace ASP
             Dim permiso69 As Boolean = False
 
             conexion = New SqlConnection(cadenaConexion)
+            Try
             conexion.Open()
             comando.Connection = conexion
             ' The left outer join returns one row per option the user holds. A user with no
@@ -744,7 +745,7 @@ Namespace ASP
             While lector.Read()
                 ' Each listed option code turns its flag on. Repeated rows for the same code just
                 ' set it again, and codes not listed here change nothing.
-                Select Case lector("opcion")
+                Select Case lector("opcion").ToString()
                     Case "12"
                         permisoImportarEmpresas = True
                     Case "69"
@@ -781,8 +782,10 @@ Namespace ASP
             End While
             ' The reader is closed before the connection, and both are closed before any menu
             ' output is written.
-            lector.Close()
+            Finally
+            If lector IsNot Nothing Then lector.Close()
             conexion.Close()
+            End Try
 
             Me.WriteUTF8ResourceString(escritor, 1916, 2017, True)
             escritor.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
