@@ -608,6 +608,7 @@ Partial Public Class gasolinera_configuracion_vf_listar_vf_aspx
         Dim nocambie As Boolean = False
 
         ConexionV = New SqlConnection(Conexion) 'se utiliza la conexion general
+        Try
         ConexionV.Open()
         cmd.Connection = ConexionV
 
@@ -622,7 +623,7 @@ Partial Public Class gasolinera_configuracion_vf_listar_vf_aspx
             ' Codes are matched as strings, and any code not listed here is ignored. A repeated
             ' code just sets the same flag again. Flags only move from False to True, so row order
             ' does not matter.
-            Select Case dr.Item("opcion")
+            Select Case dr.Item("opcion").ToString()
                 Case "12"
                     altas = True
                 Case "69"
@@ -659,8 +660,10 @@ Partial Public Class gasolinera_configuracion_vf_listar_vf_aspx
         End While
         ' The reader and connection are closed before any menu output is written, so the
         ' connection is not held open for the rest of rendering.
-        dr.Close()
-        ConexionV.Close()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            ConexionV.Close()
+        End Try
 
         ' Output order is menu order. Resource chunks and conditional aI(...) lines interleave, so
         ' a new entry must go between the right chunks to land in the right submenu.
