@@ -740,6 +740,7 @@ Namespace ASP
             Dim ConsultasOpc As Boolean = False
             MantenimientoOpc = False
             cn = New SqlConnection(cnnstring)
+            Try
             cn.Open()
             cmd.Connection = cn
             roprog = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusuario=TopcionesAut.numusuario where identificador=@identificador"
@@ -747,7 +748,7 @@ Namespace ASP
             cmd.Parameters.AddWithValue("@identificador", If(identvalidar, String.Empty))
             dr = cmd.ExecuteReader()
             While dr.Read()
-                Select Case dr("opcion")
+                Select Case dr("opcion").ToString()
                     Case "12"
                         ImportarEmp = True
                     Case "69"
@@ -782,8 +783,10 @@ Namespace ASP
                         AjusteSaldoOpc = True
                 End Select
             End While
-            dr.Close()
-            cn.Close()
+            Finally
+                If dr IsNot Nothing Then dr.Close()
+                cn.Close()
+            End Try
             Me.WriteUTF8ResourceString(__w, 19042, 2017, True)
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
             If MenuCentros Then
