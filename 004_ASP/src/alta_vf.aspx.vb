@@ -133,6 +133,7 @@ Public Class gasolinera_configuracion_vf_alta_vf
                 CNumTerminal.Text = wDR("NumTerminal")
                 wDR.Close()
             Catch
+                wconexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1" + "&err=-1" + "&ref=" + "&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, wsql))
             End Try
 
@@ -171,12 +172,14 @@ Public Class gasolinera_configuracion_vf_alta_vf
             wcomando.Connection = wconexion                 ' identificar la conexion del comando
             wcomando.Transaction = wtransaccion             ' identificar la transaccion del comando
         Catch
+            If wconexion IsNot Nothing Then wconexion.Close()
+            Response.Redirect(Application("PaginaError") + "?back=-1" + "&err=0" + "&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
         Try
             ' The number is worked out again here, inside the save transaction, and overwrites the
             ' one proposed at first load. The insert and the audit entry use this value, not what
             ' the user saw.
-            wsql = "Select isnull(Max(NumTerminal)+1, 1) as NumTerminal From TTerminales Where NumTerminal > 0 "
+            wsql = "Select isnull(Max(NumTerminal)+1, 1) as NumTerminal From TTerminales WITH (UPDLOCK, HOLDLOCK) Where NumTerminal > 0 "
             wcomando.CommandTimeout = Variables.TimeOutCommand
             wcomando.CommandText = wsql
             wDR = wcomando.ExecuteReader
@@ -184,6 +187,9 @@ Public Class gasolinera_configuracion_vf_alta_vf
             CNumTerminal.Text = wDR("NumTerminal")
             wDR.Close()
         Catch
+            If wDR IsNot Nothing Then wDR.Close()
+            wtransaccion.Rollback()
+            wconexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1" + "&err=-1" + "&ref=" + "&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, wsql))
         End Try
         Try
@@ -211,6 +217,7 @@ Public Class gasolinera_configuracion_vf_alta_vf
             ' Roll back before redirecting, because the redirect ends the request and nothing
             ' would be committed or rolled back afterwards.
             wtransaccion.Rollback()
+            wconexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1" + "&err=-1" + "&ref=" + "&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, wsql))
         End Try
         Try
@@ -227,6 +234,7 @@ Public Class gasolinera_configuracion_vf_alta_vf
             ' This rollback removes the terminal row already inserted above, so a terminal is
             ' never stored without its audit entry.
             wtransaccion.Rollback()
+            wconexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1" + "&err=118" + "&ref=Alta de Posicion de Carga" + "&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, wsql))
         End Try
 
