@@ -147,6 +147,7 @@ Partial Class gasolinera_configuracion_vf_listar_vf
             ' Roll back before redirecting, because the redirect ends the request and the commit
             ' below would never run.
             Trans.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&ref=" + key.ToString)
         End Try
         Try
@@ -161,6 +162,7 @@ Partial Class gasolinera_configuracion_vf_listar_vf
             Comando.ExecuteNonQuery()
         Catch
             Trans.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=118&ref=Baja de Posicion e Carga&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
         Try
