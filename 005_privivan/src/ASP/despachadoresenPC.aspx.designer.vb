@@ -779,6 +779,7 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
             facturaPV = False
 
             strConnection = New SqlConnection(cnn)
+            Try
             strConnection.Open()
             strCommand.Connection = strConnection
 
@@ -788,7 +789,7 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
 
             strdatareader = strCommand.ExecuteReader
             Do While strdatareader.Read()
-                Select Case strdatareader("opcion")
+                Select Case Convert.ToString(strdatareader("opcion"))
                     Case "11"
                         permiso11 = True
                     Case "12"
@@ -969,6 +970,10 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
 
             strdatareader.Close()
             strConnection.Close()
+            Finally
+                If strdatareader IsNot Nothing Then strdatareader.Close()
+                strConnection.Close()
+            End Try
 
             Me.WriteUTF8ResourceString(__w, 3090, 2127, False)
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
