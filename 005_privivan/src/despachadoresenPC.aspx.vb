@@ -66,9 +66,9 @@ Public Class despachadoresenPC
             Catch ex As Exception
                 PaginaError = Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + QuitarCambioDeLinea(Err.Description, FuenteDatos)
                 Response.Redirect(PaginaError)
+            Finally
+                cnn.Close()
             End Try
-
-            cnn.Close()
 
             DoDataBind()
         End If
@@ -93,9 +93,8 @@ Public Class despachadoresenPC
 
         Try
             FuenteDatos = _
-            "if exists (select * from dbo.sysobjects where id = object_id(N'[dbo].[DespachadoresPC]') " & _
-            "and OBJECTPROPERTY(id, N'IsUserTable') = 1) " & _
-            " Drop Table [dbo].[DespachadoresPC] " & _
+            "if object_id(N'tempdb..#DespachadoresPC') is not null " & _
+            " Drop Table #DespachadoresPC " & _
             " Select Descripcion as Dispensario, " & _
             " NumPosCarga1 = (Select NumPosCarga From TPosCarga Where NumDispensario = TDispensarios.NumDispensario and NumLadoDisp = 1), " & _
             " NumPosCarga2 = (Select NumPosCarga From TPosCarga Where NumDispensario = TDispensarios.NumDispensario and NumLadoDisp = 2), " & _
@@ -107,23 +106,23 @@ Public Class despachadoresenPC
             "NumDespachador2 = 0, " & _
             "Despachador1 = '                              ', " & _
             "Despachador2 = '                              ' " & _
-            "into dbo.DespachadoresPC " & _
+            "into #DespachadoresPC " & _
             "From TDispensarios " & _
             " Where NumDispensario > 0 and Substring(Descripcion, 11, 10) like '%' + @Lado + '%' " & _
-            " Update dbo.DespachadoresPC Set " & _
-            "PosCarga1 = (Select Descripcion From TPosCarga Where NumPosCarga = DespachadoresPC.NumPosCarga1), " & _
-            " PosCarga2 = (Select Descripcion From TPosCarga Where NumPosCarga = DespachadoresPC.NumPosCarga2), " & _
-            "idPrepago1 = (Select idPrepago From TPosCarga Where NumPosCarga = DespachadoresPC.NumPosCarga1), " & _
-            " idPrepago2 = (Select idPrepago From TPosCarga Where NumPosCarga = DespachadoresPC.NumPosCarga2)	" & _
-            " Update dbo.DespachadoresPC  Set NumDespachador1 = isnull((Select NumDesp From TDespachadores Where Identificador = DespachadoresPC.idPrepago1), 0) " & _
-            "Where ltrim(Rtrim(DespachadoresPC.idPrepago1)) <> '' and ltrim(Rtrim(DespachadoresPC.idPrepago1)) <> '0000000000000000' " & _
-            "Update dbo.DespachadoresPC Set NumDespachador2 = isnull((Select NumDesp From TDespachadores Where Identificador = DespachadoresPC.idPrepago2),0) " & _
-            "Where ltrim(Rtrim(DespachadoresPC.idPrepago2)) <> '' and ltrim(Rtrim(DespachadoresPC.idPrepago2)) <> '0000000000000000' " & _
-            "Update dbo.DespachadoresPC Set Despachador1 = (Select LTrim(RTrim(SobreNombre)) From TDespachadores Where NumDesp = DespachadoresPC.NumDespachador1) " & _
+            " Update #DespachadoresPC Set " & _
+            "PosCarga1 = (Select Descripcion From TPosCarga Where NumPosCarga = #DespachadoresPC.NumPosCarga1), " & _
+            " PosCarga2 = (Select Descripcion From TPosCarga Where NumPosCarga = #DespachadoresPC.NumPosCarga2), " & _
+            "idPrepago1 = (Select idPrepago From TPosCarga Where NumPosCarga = #DespachadoresPC.NumPosCarga1), " & _
+            " idPrepago2 = (Select idPrepago From TPosCarga Where NumPosCarga = #DespachadoresPC.NumPosCarga2)	" & _
+            " Update #DespachadoresPC  Set NumDespachador1 = isnull((Select NumDesp From TDespachadores Where Identificador = #DespachadoresPC.idPrepago1), 0) " & _
+            "Where ltrim(Rtrim(#DespachadoresPC.idPrepago1)) <> '' and ltrim(Rtrim(#DespachadoresPC.idPrepago1)) <> '0000000000000000' " & _
+            "Update #DespachadoresPC Set NumDespachador2 = isnull((Select NumDesp From TDespachadores Where Identificador = #DespachadoresPC.idPrepago2),0) " & _
+            "Where ltrim(Rtrim(#DespachadoresPC.idPrepago2)) <> '' and ltrim(Rtrim(#DespachadoresPC.idPrepago2)) <> '0000000000000000' " & _
+            "Update #DespachadoresPC Set Despachador1 = (Select LTrim(RTrim(SobreNombre)) From TDespachadores Where NumDesp = #DespachadoresPC.NumDespachador1) " & _
             "Where NumDespachador1 > 0 " & _
-            "Update dbo.DespachadoresPC Set Despachador2 = (Select LTrim(RTrim(SobreNombre)) From TDespachadores Where NumDesp = DespachadoresPC.NumDespachador2) " & _
+            "Update #DespachadoresPC Set Despachador2 = (Select LTrim(RTrim(SobreNombre)) From TDespachadores Where NumDesp = #DespachadoresPC.NumDespachador2) " & _
             "Where NumDespachador2 > 0 " & _
-            "Select * From dbo.DespachadoresPC "
+            "Select * From #DespachadoresPC "
 
             cmd.CommandTimeout = TimeOutCommand
             cmd.CommandText = FuenteDatos
@@ -137,8 +136,9 @@ Public Class despachadoresenPC
         Catch ex As Exception
             PaginaError = Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + QuitarCambioDeLinea(Err.Description, "")
             Response.Redirect(PaginaError)
+        Finally
+            cnn.Close()
         End Try
-        cnn.Close()
     End Sub
 
 
@@ -285,6 +285,8 @@ Public Class despachadoresenPC
 
                     cmd.ExecuteNonQuery()
                 Catch ex As Exception
+                    CType(dlPosCargas.Items(indice).FindControl("lblMensaje1"), Label).Text = ex.Message
+                    CType(dlPosCargas.Items(indice).FindControl("lblMensaje1"), Label).ForeColor = Drawing.Color.Red
                 End Try
 
                 FuenteDatos = "Exec dbo.sp_Update_DespPC " & PosCarga2.ToString() & ", " & Desp1.ToString()
@@ -294,6 +296,8 @@ Public Class despachadoresenPC
 
                     cmd.ExecuteNonQuery()
                 Catch ex As Exception
+                    CType(dlPosCargas.Items(indice).FindControl("lblMensaje2"), Label).Text = ex.Message
+                    CType(dlPosCargas.Items(indice).FindControl("lblMensaje2"), Label).ForeColor = Drawing.Color.Red
                 End Try
 
             Next
