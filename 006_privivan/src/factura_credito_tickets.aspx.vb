@@ -58,6 +58,7 @@ Partial Class factura_credito_tickets
         CNumEmpresa.Text = Request("NumEmpresa")
 
         Try
+        Try
             Conn = New SqlClient.SqlConnection(ConexionIn)
             Conn.Open()
             Cmd.Connection = Conn
@@ -139,8 +140,10 @@ Partial Class factura_credito_tickets
             DR = Cmd.ExecuteReader
             DR.Read()
             CNumEs.Text = DR("NumEs")
-            DR.Close()
         Catch
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Selecciona))
+        Finally
+            If DR IsNot Nothing Then DR.Close()
         End Try
 
         If Not Page.IsPostBack Then
@@ -237,8 +240,10 @@ Partial Class factura_credito_tickets
         If CInt(CIVA.Text) < 0 Then
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea("No se pudo obtener el valor del IVA", ""))
         End If
-        Conn.Close()
-        Conn = Nothing
+        Finally
+            If Conn IsNot Nothing Then Conn.Close()
+            Conn = Nothing
+        End Try
     End Sub
 
     Private Sub BtnBuscarTickets_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBuscarTickets.Click
@@ -310,6 +315,8 @@ Partial Class factura_credito_tickets
                 End If
                 ResumenTickets(clientesMovs)
                 Mensaje.alert("Estos Movimientos Ya estan Facturados o No son Ventas de Contado. Vea el Resumen para identificar cuantos movimientos de cada tipo se encontraron")
+                Conn.Close()
+                Conn = Nothing
                 Return False
             End If
             Try
@@ -535,6 +542,7 @@ Partial Class factura_credito_tickets
         Dim DR As SqlClient.SqlDataReader = Nothing
 
         Try
+        Try
             Conn = New SqlClient.SqlConnection(ConexionIn)
             Conn.Open()
             Trans = Conn.BeginTransaction
@@ -631,13 +639,16 @@ Partial Class factura_credito_tickets
             Selecciona = "Update TMovs " &
                          "Set   NumFactura = @NumFactura, " &
                                 "NumSerie = @NumSerie" &
-                        " Where NumMov in (" & ListaNumerica(CTickets.Text) & ")"
+                        " Where NumMov in (" & ListaNumerica(CTickets.Text) & ") and NumFactura = 0 and TipoMov = 3 and NumEmpresa = @NumEmpresa"
             Cmd.Parameters.Clear()
             Cmd.Parameters.AddWithValue("@NumFactura", CNumFactura.Text)
             Cmd.Parameters.AddWithValue("@NumSerie", CNumSerie.Text)
+            Cmd.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
             Cmd.CommandTimeout = Variables.TimeOutCommand
             Cmd.CommandText = Selecciona
-            Cmd.ExecuteNonQuery()
+            If Cmd.ExecuteNonQuery() = 0 Then
+                Throw New Exception("No hay movimientos pendientes de facturar")
+            End If
         Catch
             Trans.Rollback()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Selecciona))
@@ -748,6 +759,9 @@ Partial Class factura_credito_tickets
         Else
             Response.Redirect("/privivan/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=" & rutaEnFacturaElectronicaPDF & "&NombreArchivoFacturaElectronica=" & ArchivoFacturaElectro & "&opcion=6")
         End If
+        Finally
+            If Conn IsNot Nothing Then Conn.Close()
+        End Try
     End Sub
 
     Private Sub BtnCambiarSerie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCambiarSerie.Click
@@ -887,6 +901,12 @@ Partial Class factura_credito_tickets
                 End Try
             Next
 
+            If Tickets = "" Then
+                Conn.Close()
+                Mensaje.alert("Ingrese los Numeros de Folio separados por comas")
+                Exit Sub
+            End If
+
             Try
                 Selecciona = "Select NumMov " & _
                              "From TMovs " & _
@@ -904,7 +924,7 @@ Partial Class factura_credito_tickets
             Catch
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Finally
-                DR.Close()
+                If DR IsNot Nothing Then DR.Close()
             End Try
 
             Try
