@@ -77,6 +77,7 @@ Public Class reporte_rapido_factura
             LRFC.Text = Reader.Item("RFC")
             Reader.Close()
         Catch
+            If Reader IsNot Nothing Then Reader.Close()
         End Try
 
         Try
@@ -111,6 +112,8 @@ Public Class reporte_rapido_factura
 
             Reader.Close()
         Catch
+            If Reader IsNot Nothing Then Reader.Close()
+            If Conex IsNot Nothing Then Conex.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
@@ -153,6 +156,8 @@ Public Class reporte_rapido_factura
             LTotal.Text = (CDbl(LTVentas.Text) + CDbl(LTCargos.Text) - CDbl(LTAbonos.Text)).ToString
             Reader.Close()
         Catch
+            If Reader IsNot Nothing Then Reader.Close()
+            If Conex IsNot Nothing Then Conex.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
