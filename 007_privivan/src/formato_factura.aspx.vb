@@ -144,6 +144,7 @@ Partial Class formato_factura
 
             lector.Close()
         Catch
+            cnSQL.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&error=" + QuitarCambioDeLinea(Err.Description, sentenciaSQL))   '-1 Error en Select
         End Try
 
@@ -258,6 +259,7 @@ Partial Class formato_factura
             cmdSQL.CommandTimeout = TimeOutCommand : cmdSQL.CommandText = sentenciaSQL : cmdSQL.ExecuteNonQuery()
         Catch
             transaccion.Rollback()
+            cnSQL.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=130&error=" + QuitarCambioDeLinea(Err.Description, sentenciaSQL))
         End Try
         'Fin de Modificar Formato de Factura
@@ -296,6 +298,7 @@ Partial Class formato_factura
                         cmdSQL.CommandTimeout = TimeOutCommand : cmdSQL.CommandText = sentenciaSQL : cmdSQL.ExecuteNonQuery()
                     Catch
                         transaccion.Rollback()
+                        cnSQL.Close()
                         Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + QuitarCambioDeLinea(Err.Description, sentenciaSQL))   '-1 Error en Insert
                     End Try
                 End Try
@@ -324,6 +327,7 @@ Partial Class formato_factura
                 cmdSQL.CommandTimeout = TimeOutCommand : cmdSQL.CommandText = sentenciaSQL : cmdSQL.ExecuteNonQuery()
             Catch
                 transaccion.Rollback()
+                cnSQL.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + QuitarCambioDeLinea(Err.Description, sentenciaSQL))
             End Try
         End If
@@ -339,6 +343,7 @@ Partial Class formato_factura
             cmdSQL.CommandTimeout = TimeOutCommand : cmdSQL.CommandText = sentenciaSQL : cmdSQL.ExecuteNonQuery()
         Catch
             transaccion.Rollback()
+            cnSQL.Close()
             ' Limite de Caracteres 40
             Response.Redirect(Application("PaginaError") + "?back=-1&err=118&ref=Modificacion de Formato de Factura: " + Me.CFormatoFactura.Text + "&error=" + QuitarCambioDeLinea(Err.Description, sentenciaSQL))
         End Try
@@ -357,7 +362,7 @@ Partial Class formato_factura
             FolioNumSerie = lector.Item("NumSerie")
         Catch
         Finally
-            lector.Close()
+            If lector IsNot Nothing Then lector.Close()
         End Try
         'Fin de Obtener Numeros de serie y Factura
         Try
@@ -474,6 +479,8 @@ Partial Class formato_factura
             cmdSQL.Parameters.AddWithValue("@Descripcion", Me.CElementoFact.Text)
             cmdSQL.CommandTimeout = TimeOutCommand : cmdSQL.CommandText = sentenciaSQL : cmdSQL.ExecuteNonQuery()
         Catch ex As Exception
+            cnSQL.Close()
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + QuitarCambioDeLinea(Err.Description, sentenciaSQL))   '-1 Error en Insert
         End Try
         cnSQL.Close() : cnSQL = Nothing
         ' Reloading by URL runs a fresh first load, so the grid is rebound and shows the new
@@ -510,6 +517,7 @@ Partial Class formato_factura
             ' without an exception.
             sentenciaSQL = "OK"
         Catch ex As Exception
+            cnSQL.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + QuitarCambioDeLinea(Err.Description, sentenciaSQL))   '-1 Error en Insert
         End Try
         cnSQL.Close() : cnSQL = Nothing
