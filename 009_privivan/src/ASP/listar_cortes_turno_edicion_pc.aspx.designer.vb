@@ -673,6 +673,7 @@ Public Class gasolinera_administracion_corteturno_listar_cortes_turno_edicion_pc
         Dim menuCentros As String
 
         conexion = New SqlConnection(cadenaConexion)
+        Try
         conexion.Open()
         comando.Connection = conexion
         sql = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusuario=TopcionesAut.numusuario where identificador=@identificador"
@@ -680,7 +681,7 @@ Public Class gasolinera_administracion_corteturno_listar_cortes_turno_edicion_pc
         comando.Parameters.AddWithValue("@identificador", If(identificador, ""))
         lector = comando.ExecuteReader()
         While lector.Read()
-            Select Case lector("opcion")
+            Select Case If(IsDBNull(lector("opcion")), "", lector("opcion"))
                 Case "11"
                     opcion11 = True
                 Case "12"
@@ -850,8 +851,10 @@ Public Class gasolinera_administracion_corteturno_listar_cortes_turno_edicion_pc
         If Not opcion69 And Not opcion95 And opcion12 And Not opcion53 And opcion114 Then
             permitido = False
         End If
-        lector.Close()
-        conexion.Close()
+        Finally
+            If lector IsNot Nothing Then lector.Close()
+            conexion.Close()
+        End Try
 
         Me.WriteUTF8ResourceString(__w, 11347, 2127, False)
         __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
