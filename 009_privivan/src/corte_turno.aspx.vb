@@ -84,6 +84,7 @@ Public Class corte_turno
                 dr.Close()
 
             Catch
+                cn.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=19&ref=" & Session("adaptador") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sentencia))
             End Try
             Try
@@ -148,7 +149,7 @@ Public Class corte_turno
         Catch
 
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
         End Try
         Try
             sentencia = "Set dateformat dmy Select Sum(Monto) as Monto From TMovs Where " & _
@@ -165,7 +166,7 @@ Public Class corte_turno
             LTotalCredito.Text = FormatCurrency(0, 2)
             CTotalCredito.Text = "0"
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
         End Try
         Try
             sentencia = "Set dateformat dmy Select Sum(Monto) as Monto From TMovs Where " & _
@@ -182,7 +183,7 @@ Public Class corte_turno
             LTotalDebito.Text = FormatCurrency(0, 2)
             CTotalDebito.Text = "0"
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
         End Try
         LTotalEmpresas.Text = FormatCurrency(CDbl(LTotalCredito.Text) + CDbl(LTotalDebito.Text), 2)
         Try
@@ -218,7 +219,7 @@ Public Class corte_turno
             CAbonosParciales.Text = "0"
             CTotalTurno.Text = CStr(0)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
         End Try
         Try
             sentencia = "Set dateformat dmy Select Sum(Monto) as Monto From TMovs Where " & _
@@ -234,7 +235,7 @@ Public Class corte_turno
             LTotalEfectivo.Text = FormatCurrency(0, 2)
             CTotalContado.Text = CStr(0)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             cn.Close()
             cn = Nothing
         End Try
@@ -336,6 +337,7 @@ Public Class corte_turno
             cm.ExecuteNonQuery()
         Catch
             t.Rollback()
+            cn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sentencia))
         End Try
         '------------------------------------------------------------------
