@@ -131,7 +131,7 @@ Partial Public Class listar_cortes_turno_edicion_pc
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=19&ref=" + Session("adaptador") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Comando))
         Finally
-            Dr.Close()
+            If Dr IsNot Nothing Then Dr.Close()
         End Try
         Try
             Comando = "Set DateFormat dmy " & _
@@ -288,6 +288,9 @@ Partial Public Class listar_cortes_turno_edicion_pc
                     End If
                 Catch
                     Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Comando))
+                Finally
+                    If Dr IsNot Nothing AndAlso Not Dr.IsClosed Then Dr.Close()
+                    If Cn IsNot Nothing Then Cn.Close()
                 End Try
             Else
                 Exit Sub
@@ -332,6 +335,7 @@ Partial Public Class listar_cortes_turno_edicion_pc
             Cmd.Parameters.AddWithValue("@NumUsuario", CNumUsuario.Text)
             Cmd.ExecuteNonQuery()
         Catch
+            Cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Comando))
         End Try
         Try
@@ -340,6 +344,7 @@ Partial Public Class listar_cortes_turno_edicion_pc
             Cmd.CommandText = Comando
             Cmd.ExecuteNonQuery()
         Catch
+            Cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Comando))
         End Try
         Cn.Close()
@@ -383,8 +388,9 @@ Partial Public Class listar_cortes_turno_edicion_pc
 
                 DoDataBind()
             End If
-        Catch ex As Exception
-
+        Catch ex As Exception When Not TypeOf ex Is System.Threading.ThreadAbortException
+            Cn.Close()
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(ex.Message, Comando))
         End Try
 
         Cn.Close()
