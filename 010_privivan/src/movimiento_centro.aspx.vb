@@ -91,17 +91,17 @@ Partial Public Class movimiento_centro
             Reg = Comm.ExecuteReader
 
             Reg.Read()
-            LNumEs.Text = Reg.Item("NumEs")
-            LFolio.Text = Reg.Item("NumMov")
-            LPosCarga.Text = Reg.Item("NumPosCarga")
-            LFechaFact.Text = Reg.Item("FechaFact")
-            LFecha.Text = Reg.Item("Fecha")
-            LSaldo.Text = FormatCurrency(Reg.Item("Saldo"))
-            LRazonSocial.Text = Reg.Item("RazonSocial")
-            LSiglas.Text = Reg.Item("Siglas")
-            LDespachador.Text = Reg.Item("Despachador")
-            LFactura.Text = Reg.Item("Factura")
-            LNumCentro.Text = Reg.Item("NumCentro")
+            LNumEs.Text = If(IsDBNull(Reg.Item("NumEs")), "", Reg.Item("NumEs"))
+            LFolio.Text = If(IsDBNull(Reg.Item("NumMov")), "", Reg.Item("NumMov"))
+            LPosCarga.Text = If(IsDBNull(Reg.Item("NumPosCarga")), "", Reg.Item("NumPosCarga"))
+            LFechaFact.Text = If(IsDBNull(Reg.Item("FechaFact")), "", Reg.Item("FechaFact"))
+            LFecha.Text = If(IsDBNull(Reg.Item("Fecha")), "", Reg.Item("Fecha"))
+            LSaldo.Text = If(IsDBNull(Reg.Item("Saldo")), "", FormatCurrency(Reg.Item("Saldo")))
+            LRazonSocial.Text = If(IsDBNull(Reg.Item("RazonSocial")), "", Reg.Item("RazonSocial"))
+            LSiglas.Text = If(IsDBNull(Reg.Item("Siglas")), "", Reg.Item("Siglas"))
+            LDespachador.Text = If(IsDBNull(Reg.Item("Despachador")), "", Reg.Item("Despachador"))
+            LFactura.Text = If(IsDBNull(Reg.Item("Factura")), "", Reg.Item("Factura"))
+            LNumCentro.Text = If(IsDBNull(Reg.Item("NumCentro")), "", Reg.Item("NumCentro"))
             Panel.Visible = True
             PanelNo.Visible = False
         Catch
