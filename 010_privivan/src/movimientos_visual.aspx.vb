@@ -95,7 +95,7 @@ Partial Public Class movimientos_visual
                 CNumPosCarga.Items.Insert(0, "Todas")
             Catch
             Finally
-                JMovs.Close()
+                If JMovs IsNot Nothing Then JMovs.Close()
             End Try
 
             Try
@@ -154,6 +154,7 @@ Partial Public Class movimientos_visual
             comando.CommandText = Sql
             comando.ExecuteNonQuery()
         Catch
+            Conexion.Close()
             Response.Redirect(CType(Application("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql), String))
         End Try
 
@@ -270,7 +271,7 @@ Partial Public Class movimientos_visual
                     Me.lblTablas.Text &= vbCr & vbCr & DameFacturaContado(CType(Me.DatosTickets.Items(i).Cells(2).Text, Integer), i)
                 Case Is = "10" 'Cancelación de Pagos Factura de Contado
                     Img = "CancPagoFacturaContado.gif"
-                    Me.lblTablas.Text &= vbCr & vbCr & DameFacturaContado(CType(Me.DatosTickets.Items(i).Cells(2).Text, Integer), i)
+                    Me.lblTablas.Text &= vbCr & vbCr & DameFacturaContado(CType(Me.DatosTickets.Items(i).Cells(2).Text, Integer), i).Replace("<strong>Pago Factura Contado</strong>", "<strong>Cancelacion de Pago Factura Contado</strong>").Replace("/PagoFacturaContado.gif", "/CancPagoFacturaContado.gif")
                 Case Is = "11" 'Pago a Cuenta
                     Img = "Pago.gif"
                     Me.lblTablas.Text &= vbCr & vbCr & DamePagoaCuenta(CType(Me.DatosTickets.Items(i).Cells(2).Text, Integer), i)
@@ -339,8 +340,9 @@ Partial Public Class movimientos_visual
         respuesta = "<font face='Eras Demi ITC'><table bgcolor='#e9ebaa' border='1' cellspacing='0'" & _
                     " width='749' height='144' name='T" & i.ToString & "' id='T" & i.ToString & "' style='display:none'" & _
                     " style='LEFT: 1px; POSITION: absolute; TOP: 50px'>" & _
-                    " <tr><td><table width='100%'><tr><td rowspan='2' width='80' valign='center' align='middle'><img src='/privivan/design/iconosmovs/Correccion.gif'><br /></td><td align='middle' colspan='2'><strong>Abono a Empresa</strong></td></tr><tr><td><table><tr><td>Razon Social</td><td>" & RazonSocial & "</td></tr><tr><td>Descripcion</td><td>" & Descripcion & "</td></tr><tr><td>Fecha</td><td>" & Fechas.FechaHora(Fecha) & "</td></tr><tr><td>Usuario</td><td>" & Usuario & "</td></tr><tr><td>Monto</td><td>" & FormatCurrency(Monto) & "</td></tr></table></td></tr></table></td></tr></table></font>"
+                    " <tr><td><table width='100%'><tr><td rowspan='2' width='80' valign='center' align='middle'><img src='/privivan/design/iconosmovs/Correccion.gif'><br /></td><td align='middle' colspan='2'><strong>Abono a Empresa</strong></td></tr><tr><td><table><tr><td>Razon Social</td><td>" & Server.HtmlEncode(RazonSocial) & "</td></tr><tr><td>Descripcion</td><td>" & Server.HtmlEncode(Descripcion) & "</td></tr><tr><td>Fecha</td><td>" & Fechas.FechaHora(Fecha) & "</td></tr><tr><td>Usuario</td><td>" & Server.HtmlEncode(Usuario) & "</td></tr><tr><td>Monto</td><td>" & FormatCurrency(Monto) & "</td></tr></table></td></tr></table></td></tr></table></font>"
 
+        CerrarLectura(JMovs, ConnJMovs)
         DameAbono = respuesta
     End Function
 
@@ -394,8 +396,9 @@ Partial Public Class movimientos_visual
         respuesta = "<font face='Eras Demi ITC'><table bgcolor='#e9ebaa' border='1' cellspacing='0'" & _
                     " width='749' height='144' name='T" & i.ToString & "' id='T" & i.ToString & "' style='display:none'" & _
                     " style='LEFT: 1px; POSITION: absolute; TOP: 50px'>" & _
-                    " <tr><td><table width='100%'><tr><td rowspan='2' width='80' valign='center' align='middle'><img src='/privivan/design/iconosmovs/Correccion.gif'><br /></td><td align='middle' colspan='2'><strong>Cargo a Empresa</strong></td></tr><tr><td><table><tr><td>Razon Social</td><td>" & RazonSocial & "</td></tr><tr><td>Descripcion</td><td>" & Descripcion & "</td></tr><tr><td>Fecha</td><td>" & Fechas.FechaHora(Fecha) & "</td></tr><tr><td>Usuario</td><td>" & Usuario & "</td></tr><tr><td>Monto</td><td>" & FormatCurrency(Monto) & "</td></tr></table></td></tr></table></td></tr></table></font>"
+                    " <tr><td><table width='100%'><tr><td rowspan='2' width='80' valign='center' align='middle'><img src='/privivan/design/iconosmovs/Correccion.gif'><br /></td><td align='middle' colspan='2'><strong>Cargo a Empresa</strong></td></tr><tr><td><table><tr><td>Razon Social</td><td>" & Server.HtmlEncode(RazonSocial) & "</td></tr><tr><td>Descripcion</td><td>" & Server.HtmlEncode(Descripcion) & "</td></tr><tr><td>Fecha</td><td>" & Fechas.FechaHora(Fecha) & "</td></tr><tr><td>Usuario</td><td>" & Server.HtmlEncode(Usuario) & "</td></tr><tr><td>Monto</td><td>" & FormatCurrency(Monto) & "</td></tr></table></td></tr></table></td></tr></table></font>"
 
+        CerrarLectura(JMovs, ConnJMovs)
         DameCargo = respuesta
 
     End Function
@@ -452,6 +455,7 @@ Partial Public Class movimientos_visual
                     " style='LEFT: 1px; POSITION: absolute; TOP: 50px'>" & _
                     " <tr><td><table width='100%'><tr><td rowspan='2' width='80' valign='center' align='middle'><img src='/privivan/design/iconosmovs/Correccion.gif'><br /></td><td align='middle' colspan='2'><strong>Abono a Despachador</strong></td></tr><tr><td><table><tr><td>Despachador</td><td>" & Despachadora & "</td></tr><tr><td>Descripcion</td><td>" & Descripcion & "</td></tr><tr><td>Fecha</td><td>" & Fechas.FechaHora(Fechaa) & "</td></tr><tr><td>Usuario</td><td>" & Usuario & "</td></tr><tr><td>Monto</td><td>" & FormatCurrency(Monto) & "</td></tr></table></td></tr></table></td></tr></table></font>"
 
+        CerrarLectura(JMovs, ConnJMovs)
         DameAbonoDesp = respuesta
     End Function
 
@@ -507,6 +511,7 @@ Partial Public Class movimientos_visual
                     " style='LEFT: 1px; POSITION: absolute; TOP: 50px'>" & _
                     " <tr><td><table width='100%'><tr><td rowspan='2' width='80' valign='center' align='middle'><img src='/privivan/design/iconosmovs/Correccion.gif'><br /></td><td align='middle' colspan='2'><strong>Cargo</strong></td></tr><tr><td><table><tr><td>Despachador</td><td>" & Despachadora & "</td></tr><tr><td>Descripcion</td><td>" & Descripcion & "</td></tr><tr><td>Fecha</td><td>" & Fechas.FechaHora(Fechaa) & "</td></tr><tr><td>Usuario</td><td>" & Usuario & "</td></tr><tr><td>Monto</td><td>" & FormatCurrency(Monto) & "</td></tr></table></td></tr></table></td></tr></table></font>"
 
+        CerrarLectura(JMovs, ConnJMovs)
         DameCargoDesp = respuesta
 
     End Function
@@ -612,6 +617,7 @@ Partial Public Class movimientos_visual
 
         respuesta = respuesta & "</td></tr></table></td></tr></table></font>"
 
+        CerrarLectura(JMovs, ConnJMovs)
         DameTablaVentaContado = respuesta
 
     End Function
@@ -683,7 +689,7 @@ Partial Public Class movimientos_visual
             End If
 
         Catch
-
+            Response.Redirect(CType(Application("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql), String))
         End Try
 
         respuesta = "<font face='Eras Demi ITC'><table bgcolor='#e9ebaa' border='1' cellspacing='0'" & _
@@ -707,6 +713,7 @@ Partial Public Class movimientos_visual
 
         respuesta = respuesta & "</td></tr></table></font>"
 
+        CerrarLectura(JMovs, ConnJMovs)
         DameTablaVentaContadoAceite = respuesta
 
     End Function
@@ -784,13 +791,14 @@ Partial Public Class movimientos_visual
             "</td><td align='middle' colspan='2'><strong>Pago Factura Contado</strong></td></tr>" & _
             "<tr><td><table><tr><td>Razon Social</td><td>" & RazonSocial & "</td></tr>" & _
             "<tr><td>Concepto</td><td>" & Concepto & "</td></tr>" & _
-            "<tr><td>Fecha Emision</td><td>" & FormatDateTime(Now, DateFormat.ShortDate) & "</td></tr>" & _
+            "<tr><td>Fecha Emision</td><td>" & FormatDateTime(Fecha_Emision, DateFormat.ShortDate) & "</td></tr>" & _
             "<tr><td>Usuario</td><td>" & Usuario & "</td></tr>" & _
             "<tr><td>MontoPago</td><td>" & FormatCurrency(MontoPago) & "</td></tr>" & _
             "<tr><td>MontoFactura</td><td>" & FormatCurrency(MontoFactura) & "</td></tr>" & _
             "</table></td></tr></table></td></tr></table></font>"
 
 
+        CerrarLectura(JMovs, ConnJMovs)
         DameFacturaContado = respuesta
 
     End Function
@@ -869,13 +877,14 @@ Partial Public Class movimientos_visual
                     "</td><td align='middle' colspan='2'><strong>Pago Factura</strong></td></tr>" & _
                     "<tr><td><table><tr><td>Razon Social</td><td>" & RazonSocial & "</td></tr>" & _
                     "<tr><td width='20%'>Concepto</td><td width='80%'>" & Concepto & "</td></tr>" & _
-                    "<tr><td>Fecha Emision</td><td>" & FormatDateTime(Now, DateFormat.ShortDate) & "</td></tr>" & _
+                    "<tr><td>Fecha Emision</td><td>" & FormatDateTime(Fecha_Emision, DateFormat.ShortDate) & "</td></tr>" & _
                     "<tr><td>Usuario</td><td>" & Usuario & "</td></tr>" & _
                     "<tr><td>Monto Pago</td><td>" & FormatCurrency(MontoPago) & "</td></tr>" & _
                     "<tr><td>Monto Factura</td><td>" & FormatCurrency(MontoFactura) & "</td></tr>" & _
                     "</table></td></tr></table></td></tr></table></font>"
 
 
+        CerrarLectura(JMovs, ConnJMovs)
         DamePagoFactura = respuesta
     End Function
 
@@ -958,6 +967,7 @@ Partial Public Class movimientos_visual
                     "<tr><td>Monto Factura</td><td>" & FormatCurrency(MontoFactura) & "</td></tr>" & _
                     "</table></td></tr></table></td></tr></table></font>"
 
+        CerrarLectura(JMovs, ConnJMovs)
         DameCancPagoFactura = respuesta
 
     End Function
@@ -1013,6 +1023,7 @@ Partial Public Class movimientos_visual
                     " style='LEFT: 1px; POSITION: absolute; TOP: 50px'>" & _
                     " <tr><td><table width='100%'><tr><td rowspan='2' width='80' valign='center' align='middle'><img src='/privivan/design/iconosmovs/Pago.gif'><br /></td><td align='middle' colspan='2'><strong>Pago a la Cuenta</strong></td></tr><tr><td><table><tr><td>Razon Social</td><td>" & RazonSocial & "</td></tr><tr><td>Descripcion</td><td>" & Descripcion & "</td></tr><tr><td>Fecha</td><td>" & Fechas.FechaHora(Fecha) & "</td></tr><tr><td>Usuario</td><td>" & Usuario & "</td></tr><tr><td>Monto</td><td>" & FormatCurrency(Monto) & "</td></tr></table></td></tr></table></td></tr></table></font>"
 
+        CerrarLectura(JMovs, ConnJMovs)
         DamePagoaCuenta = respuesta
     End Function
 
@@ -1067,6 +1078,7 @@ Partial Public Class movimientos_visual
                     " style='LEFT: 1px; POSITION: absolute; TOP: 50px'>" & _
                     " <tr><td><table width='100%'><tr><td rowspan='2' width='80' valign='center' align='middle'><img src='/privivan/design/iconosmovs/Pago.gif'><br /></td><td align='middle' colspan='2'><strong>Cancelacion de Pago a la Cuenta</strong></td></tr><tr><td><table><tr><td>Razon Social</td><td>" & RazonSocial & "</td></tr><tr><td>Descripcion</td><td>" & Descripcion & "</td></tr><tr><td>Fecha</td><td>" & Fechas.FechaHora(Fecha) & "</td></tr><tr><td>Usuario</td><td>" & Usuario & "</td></tr><tr><td>Monto</td><td>" & FormatCurrency(Monto) & "</td></tr></table></td></tr></table></td></tr></table></font>"
 
+        CerrarLectura(JMovs, ConnJMovs)
         DameCancPagoaCuenta = respuesta
 
     End Function
@@ -1160,6 +1172,7 @@ Partial Public Class movimientos_visual
 
         respuesta = respuesta & "</td></tr></table></td></tr></table></font>"
 
+        CerrarLectura(JMovs, ConnJMovs)
         DameTablaVentaCreditoVehiculo = respuesta
 
 
@@ -1256,6 +1269,7 @@ Partial Public Class movimientos_visual
 
         respuesta = respuesta & "</td></tr></table></td></tr></table></font>"
 
+        CerrarLectura(JMovs, ConnJMovs)
         DameTablaVentaCreditoConductor = respuesta
 
     End Function
@@ -1349,6 +1363,7 @@ Partial Public Class movimientos_visual
 
         respuesta = respuesta & "</td></tr></table></td></tr></table></font>"
 
+        CerrarLectura(JMovs, ConnJMovs)
         DameTablaVentaCreditoManual = respuesta
 
     End Function
@@ -1444,6 +1459,7 @@ Partial Public Class movimientos_visual
 
         respuesta = respuesta & "</td></tr></table></td></tr></table></font>"
 
+        CerrarLectura(JMovs, ConnJMovs)
         DameTablaVentaCentro = respuesta
 
     End Function
@@ -1567,6 +1583,7 @@ Partial Public Class movimientos_visual
                     " style='LEFT: 1px; POSITION: absolute; TOP: 50px'>" & _
                     " <tr><td><table width='100%'><tr><td rowspan='2' width='80' valign='center' align='middle'><img src='/privivan/design/iconosmovs/CorteTurno.gif'><br /></td><td align='middle' colspan='2'><strong>Corte de Turno</strong></td></tr><tr><td><table><tr><td>Despachador</td><td>" & Despachador & "</td><td>Fecha </td><td>" & Fechas.FechaHora(Fecha) & "</td></tr><tr><td>Monto</td><td>" & MontoT.ToString & "</td><td></td><td></td></tr><tr><td>Saldo</td><td>" & Saldo.ToString & "</td><td></td><td></td></tr><tr><td>Usuario</td><td>" & Usuario & "</td><td></td><td></td></tr><tr><td></td><td></td><td></td><td></td></tr></table></td></tr></table></td></tr></table></font>"
 
+        CerrarLectura(JMovs, ConnJMovs)
         DameCorteTurno = respuesta
     End Function
 
@@ -1623,6 +1640,11 @@ Partial Public Class movimientos_visual
         Next
         Return String.Join(",", Partes)
     End Function
+
+    Private Sub CerrarLectura(ByVal JMovs As SqlClient.SqlDataReader, ByVal ConnJMovs As SqlClient.SqlConnection)
+        If JMovs IsNot Nothing Then JMovs.Close()
+        If ConnJMovs IsNot Nothing Then ConnJMovs.Close()
+    End Sub
     Private Sub btnCincoMinutos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCincoMinutos.Click
 
         Dim Sql As String = ""
