@@ -73,9 +73,17 @@ Public Class movimiento
         ' Hidden first so the linked panel of an earlier search does not stay on screen. It
         ' becomes visible again only after a linked row is fully read.
         PanelAsignado.Visible = False
-        ' The text is converted to Integer here, so text that cannot convert throws at this call
-        ' rather than inside BuscaMov's Catch.
-        BuscaMov(CBusquedaMov.Text)
+        ' The text is converted to Integer here, so text that cannot convert is caught at this
+        ' call and shown as not found.
+        Try
+            BuscaMov(CBusquedaMov.Text)
+        Catch ex As InvalidCastException
+            Panel.Visible = False
+            PanelNo.Visible = True
+        Catch ex As OverflowException
+            Panel.Visible = False
+            PanelNo.Visible = True
+        End Try
     End Sub
 
     Private Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
@@ -88,7 +96,12 @@ Public Class movimiento
         ' followed by Buscar calls BuscaMov twice. IsNumeric also accepts decimals, which round
         ' when converted to Integer, for example "2.5" becomes 2.
         If IsNumeric(CBusquedaMov.Text) Then
-            BuscaMov(CBusquedaMov.Text)
+            Try
+                BuscaMov(CBusquedaMov.Text)
+            Catch ex As OverflowException
+                Panel.Visible = False
+                PanelNo.Visible = True
+            End Try
         Else
             Return
         End If
@@ -140,48 +153,50 @@ Public Class movimiento
 
             LNumEs.Text = rdDB1("NumEs")
             LPosCarga.Text = rdDB1("NumPosCarga")
-            ' Only Kilometraje is null-guarded in the query. A null in any other column throws
-            ' when it is assigned to a label, and the whole lookup then shows PanelNo.
+            ' Only Kilometraje is null-guarded in the query. Text columns below are read through
+            ' TextoCampo, so a null shows as empty; a null in a formatted column still throws and
+            ' the whole lookup then shows PanelNo.
             LKilometraje.Text = rdDB1("Kilometraje")
 
-            LDescripcion.Text = rdDB1("Descripcion")
-            LFechaIni.Text = rdDB1("FechaIni")
-            LFecha.Text = rdDB1("Fecha")
-            LFechaFact.Text = rdDB1("FechaFact")
+            LDescripcion.Text = TextoCampo(rdDB1("Descripcion"))
+            LFechaIni.Text = TextoCampo(rdDB1("FechaIni"))
+            LFecha.Text = TextoCampo(rdDB1("Fecha"))
+            LFechaFact.Text = TextoCampo(rdDB1("FechaFact"))
             LVolumen.Text = FormatNumber(rdDB1("Volumen"), 2)
             LMonto.Text = FormatCurrency(rdDB1("Monto"))
             LMontoAut.Text = FormatCurrency(rdDB1("MontoAut"))
             LSaldo.Text = FormatCurrency(rdDB1("Saldo"))
             Try
-                ' Guarded on its own, so a null or unreadable Totalizador leaves the label as it
-                ' was instead of hiding the panel.
+                ' Guarded on its own, so a null or unreadable Totalizador clears the label
+                ' instead of hiding the panel.
                 LTotalizador.Text = rdDB1("Totalizador")
             Catch
+                LTotalizador.Text = ""
             End Try
-            LFolioCR.Text = rdDB1("FolioCR")
-            LNumMovFact.Text = rdDB1("NumMovFact")
+            LFolioCR.Text = TextoCampo(rdDB1("FolioCR"))
+            LNumMovFact.Text = TextoCampo(rdDB1("NumMovFact"))
 
-            LRazonSocial.Text = rdDB1("RazonSocial")
-            LSiglas.Text = rdDB1("Siglas")
+            LRazonSocial.Text = TextoCampo(rdDB1("RazonSocial"))
+            LSiglas.Text = TextoCampo(rdDB1("Siglas"))
 
-            LDepartamento.Text = rdDB1("Departamento")
-            LConductor.Text = rdDB1("Conductor")
-            LVehiculo.Text = rdDB1("Vehiculo")
+            LDepartamento.Text = TextoCampo(rdDB1("Departamento"))
+            LConductor.Text = TextoCampo(rdDB1("Conductor"))
+            LVehiculo.Text = TextoCampo(rdDB1("Vehiculo"))
 
-            LUsuarioMov.Text = rdDB1("Usuario")
-            LDespachador.Text = rdDB1("Despachador")
-            LSecDespacho.Text = rdDB1("SecDespacho")
-            LFactura.Text = rdDB1("Factura")
+            LUsuarioMov.Text = TextoCampo(rdDB1("Usuario"))
+            LDespachador.Text = TextoCampo(rdDB1("Despachador"))
+            LSecDespacho.Text = TextoCampo(rdDB1("SecDespacho"))
+            LFactura.Text = TextoCampo(rdDB1("Factura"))
 
-            LTipoMov.Text = rdDB1("TipoMov")
+            LTipoMov.Text = TextoCampo(rdDB1("TipoMov"))
             LIEPS.Text = rdDB1("IEPS")
             LPrecio.Text = FormatCurrency(rdDB1("Precio"))
-            LTipoVenta.Text = rdDB1("TipoVenta")
-            LProducto.Text = rdDB1("Producto")
+            LTipoVenta.Text = TextoCampo(rdDB1("TipoVenta"))
+            LProducto.Text = TextoCampo(rdDB1("Producto"))
 
             ' A non-zero NumFactura counts as True and loads the linked movement. A null
-            ' NumFactura throws and ends in the outer Catch.
-            If rdDB1("NumFactura") Then
+            ' NumFactura is treated like zero.
+            If Not IsDBNull(rdDB1("NumFactura")) AndAlso rdDB1("NumFactura") Then
                 ' The first reader must be closed before the same command and connection can run
                 ' the second query.
                 rdDB1.Close()
@@ -258,5 +273,10 @@ Public Class movimiento
             CnDB1 = Nothing
         End Try
     End Sub
+
+    Private Function TextoCampo(ByVal Valor As Object) As String
+        If IsDBNull(Valor) Then Return ""
+        Return CStr(Valor)
+    End Function
 
 End Class
