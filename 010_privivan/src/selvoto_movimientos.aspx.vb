@@ -98,6 +98,8 @@ Try
     CNumEs.Text = Dat.Item("NumEs")
     Dat.Close()
 Catch
+    If Not Dat Is Nothing Then Dat.Close()
+    Con.Close()
     Response.Redirect(Application("PaginaError") + "?back=-1&err=19&ref=" + Session("adaptador") + _
                       "&error=" + QuitarCambioDeLinea(Err.Description, Sql))
 End Try
@@ -210,9 +212,9 @@ For I = 0 To DatosTickets.Items.Count - 1
     ' EmpresaFactura replaces any reassigned company set just above.
     If InStr(Factura, "-") <> 0 Then EstaFacturado = False Else If Trim(Factura) <> "0" Then EstaFacturado = True : RazonSocial = EmpresaFactura
 
-    ' Only type "2" builds a detail table and sets Img. Img is not reset per row, so a row of any
-    ' other type shows the icon of the last type-2 row before it, or an empty name if none came
-    ' first.
+    ' Only type "2" builds a detail table and sets Img. Img is reset per row, so a row of any
+    ' other type shows no icon.
+    Img = ""
     Select Case DatosTickets.Items(I).Cells(7).Text
         Case "0"
         Case "1"
@@ -236,7 +238,8 @@ For I = 0 To DatosTickets.Items.Count - 1
     ' FindControl returns Nothing if the row has no control named lblImg, and setting Text would
     ' then throw.
     Dim LabImg As Label = DatosTickets.Items(I).FindControl("lblImg")
-    LabImg.Text = "<img src='/privivan/design/iconosmovs/" & Img & "' onmouseover='mostrar(T" & I.ToString & ")' onmouseout='quitar(T" & I.ToString & ")'>"
+    LabImg.Text = ""
+    If Img <> "" Then LabImg.Text = "<img src='/privivan/design/iconosmovs/" & Img & "' onmouseover='mostrar(T" & I.ToString & ")' onmouseout='quitar(T" & I.ToString & ")'>"
 Next
 End Sub
 
@@ -250,8 +253,8 @@ Dim Cad As String
     ' The table starts hidden and absolutely positioned. Its id is the element that mostrar and
     ' quitar receive from the icon's mouse events.
     Cad = "<table bgcolor='#e9ebaa' border='1' cellspacing='0' width='749' height='144' " & _
-          "name='T" & i.ToString & "' id='T" & i.ToString & "' style='display:none' " & _
-          "style='LEFT: 1px; POSITION: absolute; TOP: 50px'> " & _
+          "name='T" & i.ToString & "' id='T" & i.ToString & "' " & _
+          "style='display:none; LEFT: 1px; POSITION: absolute; TOP: 50px'> " & _
           "<tr><td><table width='100%'><tr><td rowspan='2' valign='center' align='middle'><img src='/privivan/design/iconosmovs/VentaContado.bmp'><br /><font face='Eras Demi ITC'>" & _
                 CodificarHtml(Producto) & "</font></td><td align='middle' colspan='2'><strong><font face='Eras Demi ITC' size='5'>" & _
                 CodificarHtml(DescTipoMov) & "</font></strong></td></tr>" & _
@@ -285,6 +288,7 @@ Dim Cad As String
                                 NumMovFact.ToString & "</font></td></tr></table></td></tr></table>"
     End If
 
+    If Not Facturado AndAlso Not Asignado Then Cad = Cad & "</td></tr></table>"
     Cad = Cad & "</td></tr></table>"
 
     Return Cad
