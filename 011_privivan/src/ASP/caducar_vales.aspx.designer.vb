@@ -509,6 +509,7 @@ Public Class vales_caducar_vales_aspx
         Dim opcion150 As Boolean = False
         Dim centros As String
 
+        Try
         conexion = New SqlConnection(cadenaConexion)
         conexion.Open()
         cmd.Connection = conexion
@@ -517,7 +518,7 @@ Public Class vales_caducar_vales_aspx
         cmd.Parameters.AddWithValue("@identificador", If(identificador, ""))
         lector = cmd.ExecuteReader()
         While lector.Read()
-            Select Case lector("opcion")
+            Select Case lector("opcion").ToString()
                 Case "11"
                     opcion11 = True
                 Case "12"
@@ -689,6 +690,10 @@ Public Class vales_caducar_vales_aspx
         End If
         lector.Close()
         conexion.Close()
+        Finally
+            If lector IsNot Nothing Then lector.Close()
+            If conexion IsNot Nothing Then conexion.Close()
+        End Try
 
         Me.WriteUTF8ResourceString(writer, 20267, 2127, False)
         writer.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
