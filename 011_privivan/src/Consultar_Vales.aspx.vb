@@ -193,6 +193,8 @@ Public Class consultar_vales
                 Dts.Close()
 
             Catch
+                If Not Dts Is Nothing Then Dts.Close()
+                If Not Conexion Is Nothing Then Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Cadena))
             End Try
 
