@@ -72,6 +72,7 @@ Partial Class crear_vales
                 Comando.CommandText = Qry : Leer = Comando.ExecuteReader
                 CProducto.DataSource = Leer : CProducto.DataBind() : Leer.Close()
             Catch
+                Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
             End Try
 
@@ -83,6 +84,7 @@ Partial Class crear_vales
                 Comando.CommandText = Qry : Leer = Comando.ExecuteReader : Leer.Read()
                 CValeInicial.Text = Leer("ValeSiguiente") : Leer.Close()
             Catch
+                Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
             End Try
 
@@ -117,6 +119,7 @@ Partial Class crear_vales
             Comando.CommandText = Qry : Leer = Comando.ExecuteReader : Leer.Read()
             CValeInicial.Text = Leer("ValeSiguiente") : Leer.Close()
         Catch
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
         End Try
 
@@ -182,6 +185,7 @@ Partial Class crear_vales
             Comando.CommandTimeout = Variables.TimeOutCommand
             Comando.CommandText = Qry : Comando.ExecuteNonQuery()
         Catch
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=ERROR AL MOMENTO DE INSERTAR LOS VALES&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
         End Try
 
@@ -192,6 +196,7 @@ Partial Class crear_vales
             Comando.CommandTimeout = Variables.TimeOutCommand
             Comando.CommandText = Qry : Comando.ExecuteNonQuery()
         Catch
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=ERROR AL MOMENTO DE INSERTAR EL EVENTO EN LA BITACORA&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
         End Try
 
@@ -203,6 +208,7 @@ Partial Class crear_vales
                     Comando.CommandTimeout = Variables.TimeOutCommand
                     Comando.CommandText = Qry : Comando.ExecuteNonQuery()
                 Catch
+                    Conexion.Close()
                     Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=ERROR AL MOMENTO DE IMPRIMIR LOS VALES&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
                 End Try
 
@@ -212,8 +218,10 @@ Partial Class crear_vales
 
                     Select Case SalidaVale
                         Case "0"
+                            Conexion.Close()
                             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
                         Case "1"
+                            Conexion.Close()
                             Response.Redirect(Application("PaginaError") + "?back=-1&err=911&ref=en el select case&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
                         Case Else
                             If TextoVales <> "" Then TextoVales = TextoVales & vbNewLine
@@ -226,6 +234,7 @@ Partial Class crear_vales
                     Dim ArchivoTXT As String = Server.MapPath(Application("FolderFacturas") + "F" + Trim(CProducto.SelectedItem.Text.Replace(" ", "")) & ".txt")
                     Facturas.GenerarArchivoFactura(ArchivoTXT, Trim(CProducto.SelectedItem.Text), TextoVales, Request.ServerVariables("REMOTE_ADDR"))
                 Catch
+                    Conexion.Close()
                     Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=No se pudo generar el archivo de los Vales&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
                 End Try
 
@@ -235,6 +244,7 @@ Partial Class crear_vales
                     Comando.CommandTimeout = Variables.TimeOutCommand
                     Comando.CommandText = Qry : Comando.ExecuteNonQuery()
                 Catch
+                    Conexion.Close()
                     Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=ERROR AL MOMENTO DE MARCAR VALES POR IMPRESOS&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
                 End Try
 
@@ -245,6 +255,7 @@ Partial Class crear_vales
                     Comando.CommandTimeout = Variables.TimeOutCommand
                     Comando.CommandText = Qry : Comando.ExecuteNonQuery()
                 Catch
+                    Conexion.Close()
                     Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=ERROR AL MOMENTO DE INSERTAR EL EVENTO EN LA BITACORA&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
                 End Try
 
@@ -256,6 +267,7 @@ Partial Class crear_vales
                 Comando.CommandTimeout = Variables.TimeOutCommand
                 Comando.CommandText = Qry : Comando.ExecuteNonQuery()
             Catch
+                Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=ERROR AL MOMENTO DE MARCAR VALES POR IMPRESOS&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
             End Try
 
@@ -266,6 +278,7 @@ Partial Class crear_vales
                 Comando.CommandTimeout = Variables.TimeOutCommand
                 Comando.CommandText = Qry : Comando.ExecuteNonQuery()
             Catch
+                Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=ERROR AL MOMENTO DE INSERTAR EL EVENTO EN LA BITACORA&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
             End Try
 
