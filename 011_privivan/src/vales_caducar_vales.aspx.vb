@@ -69,10 +69,13 @@ Public Class vales_caducar_vales
         Catch ex As System.Exception
             Conn.Close()
             lblError.Text = ex.Message
+            DatosVales.Visible = False
+            btnCaducar.Visible = False
+            Exit Sub
         End Try
         Conn.Close()
-        ' A failed query also leaves zero items, and then the not-found text replaces the
-        ' exception message.
+        ' A failed query returns before this point, so only an empty result shows the
+        ' not-found text.
         If DatosVales.Items.Count > 0 Then
             DatosVales.Visible = True
             btnCaducar.Visible = True
