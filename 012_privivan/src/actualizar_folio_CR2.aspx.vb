@@ -68,7 +68,7 @@ Public Class actualizar_folio_CR2
             OK = False
             Msg = "02 NO SE ENCONTRO EL NUMERO DE EMPRESA DEL CENTRO SELVOTO"
         Finally
-            Rs.Close()
+            If Rs IsNot Nothing Then Rs.Close()
         End Try
 
         'Buscar el movimiento
@@ -107,6 +107,7 @@ Public Class actualizar_folio_CR2
             End If
 
         Catch ex As Exception
+            If Rs IsNot Nothing AndAlso Not Rs.IsClosed Then Rs.Close()
             OK = False
             Msg = "06 MOVIMIENTOS NO ENCONTRADOS O NO SON DE CONTADO"
         End Try
