@@ -82,7 +82,7 @@ Public Class actualizar_folio_CR3
             Exito = False
             Resultado = "02 NO SE ENCONTRO EL NUMERO DE EMPRESA DEL CENTRO SELVOTO"
         Finally
-            Dr.Close()
+            If Dr IsNot Nothing Then Dr.Close()
         End Try
 
         Try
@@ -96,14 +96,14 @@ Public Class actualizar_folio_CR3
             Exito = False
             Resultado = "03 NO SE ENCONTRO EL NUMERO ESTACION"
         Finally
-            Dr.Close()
+            If Dr IsNot Nothing Then Dr.Close()
         End Try
 
         If Exito Then
             Try
                 SQL = "Set DateFormat dmy Exec VentaManual " & NumEs.ToString & ", " & NumEmpresa.ToString & ", " & NumDepto.ToString & ", 0, 0, " & NumUsuario.ToString & ", @Fecha, " & Monto.ToString & ", @Descripcion, " & Producto.ToString & ", " & Tipo.ToString
                 Cmd.Parameters.AddWithValue("@Fecha", If(Fecha, ""))
-                Cmd.Parameters.AddWithValue("@Descripcion", Descripcion.ToString)
+                Cmd.Parameters.AddWithValue("@Descripcion", If(Descripcion, ""))
                 Cmd.CommandTimeout = Variables.TimeOutCommand
                 Cmd.CommandText = SQL
                 Cmd.ExecuteNonQuery()
@@ -112,12 +112,18 @@ Public Class actualizar_folio_CR3
                 Resultado = "04 ERROR AL INSERTAR LA VENTA MANUAL"
             End Try
 
-            Cmd.CommandTimeout = Variables.TimeOutCommand
-            Cmd.CommandText = "Select @@IDENTITY as ident"
-            Dr = Cmd.ExecuteReader()
-            Dr.Read()
-            NumMov = Dr.Item("ident")
-            Dr.Close()
+            Try
+                Cmd.CommandTimeout = Variables.TimeOutCommand
+                Cmd.CommandText = "Select @@IDENTITY as ident"
+                Dr = Cmd.ExecuteReader()
+                Dr.Read()
+                NumMov = Dr.Item("ident")
+            Catch
+                Exito = False
+                Resultado = "04 ERROR AL INSERTAR LA VENTA MANUAL"
+            Finally
+                If Dr IsNot Nothing Then Dr.Close()
+            End Try
 
             Try
                 SQL = "Update TMovs Set NumCentro = " & NumCentro.ToString & ",  FolioCR = " & FolioCR.ToString & " Where NumMov = " & NumMov.ToString
@@ -143,7 +149,7 @@ Public Class actualizar_folio_CR3
             End Try
         Else
             Try
-                Trans.Rollback()
+                If Trans IsNot Nothing Then Trans.Rollback()
             Catch
                 Resultado = "10 ERROR AL MOMENTO DE HECHAR ATRAS LA TRANSACCION"
             Finally
