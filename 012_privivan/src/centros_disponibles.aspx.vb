@@ -85,6 +85,7 @@ Public Class centros_disponibles
             Me.CNumEs.Text = datareader("NumEs")
             datareader.Close()
         Catch ex As Exception
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=ee&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sentencia))
         End Try
 
