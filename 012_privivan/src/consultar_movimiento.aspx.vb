@@ -36,6 +36,7 @@ Public Class consultar_movimiento
         Dim Conexion, Resultado As String, Cmd As SqlCommand, Dr As SqlDataReader
         Dim Db As SqlConnection = Nothing
         Dim NumFactura, NumMovFact, vCentro As Integer
+        Dim vNoEncontrado As Boolean = False
         Cmd = New SqlCommand
         Resultado = ""
         Conexion = Application.Item("Conexion")
@@ -63,7 +64,9 @@ Public Class consultar_movimiento
             Cmd.CommandTimeout = Variables.TimeOutCommand
             Cmd.CommandText = SQL
             Dr = Cmd.ExecuteReader()
-            Dr.Read()
+            If Not Dr.Read() Then
+                vNoEncontrado = True
+            End If
 
             vCentro = Dr.Item("VentaCentro")
 
@@ -98,6 +101,11 @@ Public Class consultar_movimiento
                 End If
             End If
         Catch
+            If Not vNoEncontrado Then
+                Dim vError As String = Codificar.QuitarCambioDeLinea(Err.Description, "")
+                Db.Close()
+                Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application.Item("BD") + ", Servidor: " + Application.Item("Servidor") + "&error=" + vError)
+            End If
             Resultado = "04 Movimientos no Encontrados"
         End Try
 
