@@ -107,6 +107,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
             CNumES.Text = SQLdr("NumES")
             SQLdr.Close()
         Catch ex As Exception
+            SQLConn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-2&err=-1&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
         End Try
 
@@ -122,6 +123,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
             CIPCentro.Text = SQLdr("IPClientes").ToString().Trim()
             SQLdr.Close()
         Catch
+            SQLConn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-2&err=-1&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
         End Try
         SQLConn.Close() : SQLConn = Nothing
@@ -372,6 +374,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
             Else
                 ' 20090722 facturadora se pedira por separado para CV manual
                 Volumen = Monto
+                Monto = Volumen * CDec(LPrecio.Text)
                 ClaveCadena = "20" ' Facturadora Manual
             End If
 
@@ -391,6 +394,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
                 SQLCmd.Parameters.Clear()
             Catch
                 SQLTran.Rollback()
+                SQLConn.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=923&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, sSQL))
             End Try
 
@@ -430,6 +434,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
                 End If
             Catch
                 SQLTran.Rollback()
+                SQLConn.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & Session("adaptador") & "&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
             End Try
 
@@ -517,6 +522,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
             End If
             objSQLdr.Close()
         Catch
+            objSQLConn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-2&err=-1&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, sSQL))
         End Try
         objSQLConn.Close()
