@@ -40,7 +40,7 @@ Public Class verificar_producto_desde_selvoto
             'Introducir los objetos al SqlCommand
             Cm.Connection = Cn
         Catch ex As Exception
-            Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Err.Description + "&sql=" + ConexionString)
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos&error=" + Err.Description + "&sql=")
         End Try
 
 
