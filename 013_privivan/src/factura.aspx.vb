@@ -303,6 +303,7 @@ Protected Sub DoDataBindElectronica()
     DatosFacturaElectronica.DataSource = dstDatos.Tables("Electronica").DefaultView
     DatosFacturaElectronica.DataBind()
   Catch
+    cnnDatos.Close()
     Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, S_Consulta))
   End Try
 
