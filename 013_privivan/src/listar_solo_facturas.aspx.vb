@@ -117,15 +117,20 @@ Partial Class listar_solo_facturas1
         End Try
 
         Try
+
+        Try
             SqlString = "Select NumEs From TEstacionesTrabajo Where Identificador = '" & Convert.ToString(Session("adaptador")).Replace("'", "''") & "'"
             Comm.CommandTimeout = TimeOutCommand
             Comm.CommandText = SqlString
             Datos = Comm.ExecuteReader()
-            Datos.Read()
-            CNumEs.Text = Datos.Item("NumEs")
+            If Datos.Read() Then
+                CNumEs.Text = Datos.Item("NumEs")
+            End If
             Datos.Close()
         Catch
 
+        Finally
+            If Datos IsNot Nothing Then Datos.Close()
         End Try
 
         SqlString = "Select Opcion, NumUsuario From TOpcionesAut " & _
@@ -290,8 +295,10 @@ Partial Class listar_solo_facturas1
             End If
         End If
 
-        Conn.Close()
-        Conn = Nothing
+        Finally
+            If Conn IsNot Nothing Then Conn.Close()
+            Conn = Nothing
+        End Try
 
     End Sub
 
