@@ -160,9 +160,10 @@ Partial Public Class pago_facturas
                 LTipoFactura.Text = Reader("TipoFactura")
                 LUsuarioF.Text = Reader("UsuarioF")
         Catch
+            BaseDatos.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         Finally
-            reader.Close()
+            If Reader IsNot Nothing Then reader.Close()
         End Try
 
         '=================================================================================================
@@ -181,6 +182,7 @@ Partial Public Class pago_facturas
                 rbTipoPago.Items.RemoveAt(1)
             End If
         Catch x As Exception
+            BaseDatos.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         End Try
 
@@ -284,6 +286,7 @@ Partial Public Class pago_facturas
             NumEs = Reader("NumEs")
             Reader.Close()
         Catch
+            BaseDatos.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         End Try
 
@@ -311,6 +314,7 @@ Partial Public Class pago_facturas
             ComandoSql.Parameters.AddWithValue("@FechaPago", FechaPago)
             ComandoSql.ExecuteNonQuery()
         Catch
+            BaseDatos.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         End Try
 
@@ -330,6 +334,7 @@ Partial Public Class pago_facturas
             ComandoSql.Parameters.AddWithValue("@Descripcion", "Pago Factura: " & LFactura.Text)
             ComandoSql.ExecuteNonQuery()
         Catch
+            BaseDatos.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=118&ref=Pago a Factura: " + LFactura.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         End Try
 
