@@ -63,12 +63,16 @@ Partial Public Class Cancelar_Factura
         Dim SelvotoCred As New ClassSelvoto
         Select Case SelvotoCred.Permiso(CType(Application("Conexion"), String), CType(Session("idenvalidar"), String), 82)
             Case 0 ' Problemas con la Base de Datos
+                transaction.Rollback()
+                mycnn.Close()
                 Response.Redirect(CType(Application("PaginaError"), String) + "?back=-1&err=0&ref=Base Datos: " + CType(Application("BD"), String) + ", Servidor: " + CType(Application("Servidor"), String) + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1 ' Usuario no tiene Privilegios
                 Session("mensaje1") = "Usuario no tiene Privilegios"
                 Session("mensaje2") = "Privilegio Denegado: Cancelar Factura"
                 Session("mensaje3") = "Opcion: Cancelar Facturas"
                 Session("mensaje4") = ""
+                transaction.Rollback()
+                mycnn.Close()
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
             Case 1 ' Procesar la solicitud
                 NumUsuario = SelvotoCred.NumUsuario
@@ -77,6 +81,8 @@ Partial Public Class Cancelar_Factura
                 Session("mensaje2") = "Pongase en Contacto con"
                 Session("mensaje3") = "el Administrador del Sistema"
                 Session("mensaje4") = ""
+                transaction.Rollback()
+                mycnn.Close()
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
         End Select
 
@@ -90,7 +96,10 @@ Partial Public Class Cancelar_Factura
             NumEs = CType(rsc("NumEs"), Integer)
             rsc.Close()
         Catch
-            rsc.Close()
+            If rsc IsNot Nothing Then rsc.Close()
+            transaction.Rollback()
+            mycnn.Close()
+            Response.Redirect(CType(Application("PaginaError"), String) + "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sconsulta))
         End Try
 
         Try
@@ -130,6 +139,10 @@ Partial Public Class Cancelar_Factura
                 sconsulta = "Set DateFormat dmy " & "Exec CancelarFacturaUnoPorciento " & NumEs.ToString() + "," + NumEmpresa.ToString() + "," + NumUsuario.ToString() + ",'" + Fecha + "'," + NumSerie.ToString() + "," + NumFactura.ToString()
             Case "9"
                 sconsulta = "Set DateFormat dmy " & "Exec CancelarFacturaCredito1IVA " & NumEs.ToString() + "," + NumEmpresa.ToString() + "," + NumUsuario.ToString() + ",'" + Fecha + "'," + NumSerie.ToString() + "," + NumFactura.ToString()
+            Case Else
+                transaction.Rollback()
+                mycnn.Close()
+                Response.Redirect(CType(Application("PaginaError"), String) + "?back=-1&err=-1&error=Tipo de Factura no valido")
         End Select
 
         Try
@@ -137,6 +150,8 @@ Partial Public Class Cancelar_Factura
             mycmd.CommandText = sconsulta
             mycmd.ExecuteNonQuery()
         Catch
+            transaction.Rollback()
+            mycnn.Close()
             Response.Redirect(CType(Application("PaginaError"), String) + "?back=-1&err=922&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sconsulta))
         End Try
 
@@ -150,6 +165,7 @@ Partial Public Class Cancelar_Factura
             mycmd.ExecuteNonQuery()
         Catch
             transaction.Rollback()
+            mycnn.Close()
             Response.Redirect(CType(Application("PaginaError"), String) + "?back=-1&err=118&ref=Cancelacion de Factura: " + Serie_Factura + "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sconsulta))
         End Try
 
