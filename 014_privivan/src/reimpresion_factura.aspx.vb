@@ -115,12 +115,16 @@ Public Class reimpresion_factura
         ' listed leaves it at 0 and the page goes on.
         Select Case ClassSelvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 83)
             Case 0
+                SqlTrans.Rollback()
+                Cnx.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + QuitarCambioDeLinea(Err.Description, ""))
             Case -1
                 Session("mensaje1") = "Usuario no tiene Privilegios"
                 Session("mensaje2") = "Privilegio Denegado: ReImprimir Factura"
                 Session("mensaje3") = "Opcion: ReImprimir Facturas"
                 Session("mensaje4") = ""
+                SqlTrans.Rollback()
+                Cnx.Close()
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
             Case 1
                 NumUsuario = ClassSelvoto.NumUsuario
@@ -129,6 +133,8 @@ Public Class reimpresion_factura
                 Session("mensaje2") = "Pongase en Contacto con"
                 Session("mensaje3") = "el Administrador del Sistema"
                 Session("mensaje4") = ""
+                SqlTrans.Rollback()
+                Cnx.Close()
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
         End Select
 
@@ -157,7 +163,7 @@ Public Class reimpresion_factura
         If Request("NuevoFolio") = "1" Then
             b_NuevoFolio = True
             Try
-                SQL = "Select 	NumSerie, Descripcion, NumFacturaSerie From TSeriesFact " & _
+                SQL = "Select 	NumSerie, Descripcion, NumFacturaSerie From TSeriesFact WITH (UPDLOCK, ROWLOCK) " & _
                         "Where NumSerie = @NumSerie1"
                 ComandoSQL.Parameters.Clear()
                 ComandoSQL.Parameters.AddWithValue("@NumSerie1", Session("NumSerie1"))
@@ -254,6 +260,9 @@ Public Class reimpresion_factura
                 ComandoSQL.CommandText = SQL
                 ComandoSQL.ExecuteNonQuery()
             Catch
+                If DtrDatos IsNot Nothing AndAlso Not DtrDatos.IsClosed Then DtrDatos.Close()
+                SqlTrans.Rollback()
+                Cnx.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=251&ref=&error=" + QuitarCambioDeLinea(Err.Description, SQL))
             End Try
 
@@ -456,12 +465,14 @@ Public Class reimpresion_factura
                     ' A "01" or "MENSAJE" response carries a message rather than a file, and the
                     ' name passed to the list page is marked with "MENSAJE ".
                     If Left(Resp_Emite_Factura, 2) = "01" Or Left(Resp_Emite_Factura, 7) = "MENSAJE" Then
-                        NombreArchivoFacturaElectronica = "MENSAJE " + Right(Resp_Emite_Factura, Resp_Emite_Factura.Length - 2)
+                        NombreArchivoFacturaElectronica = "MENSAJE " + Right(Resp_Emite_Factura, Resp_Emite_Factura.Length - If(Left(Resp_Emite_Factura, 7) = "MENSAJE", 7, 2))
                     End If
 
                     GenerarArchivoFactura(ArchivoF, Trim(CDescripcionSerie.Text), Resp_Emite_Factura, Request.ServerVariables("REMOTE_ADDR"))
 
             End Select
+        Catch ex As System.Threading.ThreadAbortException
+            Throw
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=911&error=" + QuitarCambioDeLinea(Err.Description, SQL))
         End Try
@@ -474,11 +485,11 @@ Public Class reimpresion_factura
 
         ' Any value other than 1, 2 or 3 causes no redirect, and this page is rendered instead.
         If TipoBusqueda = "1" Then
-            Response.Redirect("/privivan/facturacion/mantenimiento_facturas/listar_facturas.aspx?CarpetaEnFE_PDF=" & RutaCarpetaEnFE_PDF & "&NombreArchivoFacturaElectronica=" & NombreArchivoFacturaElectronica & "&NumEmpresa=" & Request("NumEmpresa"))
+            Response.Redirect("/privivan/facturacion/mantenimiento_facturas/listar_facturas.aspx?CarpetaEnFE_PDF=" & RutaCarpetaEnFE_PDF & "&NombreArchivoFacturaElectronica=" & Server.UrlEncode(NombreArchivoFacturaElectronica) & "&NumEmpresa=" & Request("NumEmpresa"))
         ElseIf TipoBusqueda = "2" Then
-            Response.Redirect("/privivan/facturacion/mantenimiento_facturas/listar_solo_facturas.aspx?CarpetaEnFE_PDF=" & RutaCarpetaEnFE_PDF & "&NombreArchivoFacturaElectronica=" & NombreArchivoFacturaElectronica & "&FacturaInicial=" & Request("FacturaInicial") & "&FacturaFinal=" & Request("FacturaFinal"))
+            Response.Redirect("/privivan/facturacion/mantenimiento_facturas/listar_solo_facturas.aspx?CarpetaEnFE_PDF=" & RutaCarpetaEnFE_PDF & "&NombreArchivoFacturaElectronica=" & Server.UrlEncode(NombreArchivoFacturaElectronica) & "&FacturaInicial=" & Request("FacturaInicial") & "&FacturaFinal=" & Request("FacturaFinal"))
         ElseIf TipoBusqueda = "3" Then
-            Response.Redirect("/privivan/facturacion/mantenimiento_facturas/listar_solo_facturas_adeudo.aspx?CarpetaEnFE_PDF=" & RutaCarpetaEnFE_PDF & "&NombreArchivoFacturaElectronica=" & NombreArchivoFacturaElectronica & "&Adeudo=" & Request("Adeudo"))
+            Response.Redirect("/privivan/facturacion/mantenimiento_facturas/listar_solo_facturas_adeudo.aspx?CarpetaEnFE_PDF=" & RutaCarpetaEnFE_PDF & "&NombreArchivoFacturaElectronica=" & Server.UrlEncode(NombreArchivoFacturaElectronica) & "&Adeudo=" & Request("Adeudo"))
         End If
 
     End Sub
