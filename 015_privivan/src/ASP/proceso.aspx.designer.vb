@@ -602,6 +602,7 @@ Namespace Global.ASP
             bandera69 = False
 
             conexion = New SqlConnection(cn)
+            Try
             conexion.Open()
             consulta.Connection = conexion
             opciones = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusuario=TopcionesAut.numusuario where identificador=@identificador"
@@ -610,7 +611,7 @@ Namespace Global.ASP
             rsopciones = consulta.ExecuteReader()
 
             While rsopciones.Read()
-                Select Case rsopciones("opcion")
+                Select Case If(Convert.IsDBNull(rsopciones("opcion")), "", rsopciones("opcion"))
                     Case "12"
                         bandera12 = True
                     Case "69"
@@ -646,8 +647,10 @@ Namespace Global.ASP
                 End Select
             End While
 
-            rsopciones.Close()
-            conexion.Close()
+            Finally
+                If rsopciones IsNot Nothing Then rsopciones.Close()
+                conexion.Close()
+            End Try
 
             Me.WriteUTF8ResourceString(__w, 1835, 2017, True)
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
