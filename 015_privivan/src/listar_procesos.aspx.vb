@@ -97,6 +97,8 @@ Partial Class listar_procesos
             LRazonSocialES.Text = RowX("RazonSocial")
             RowX.Close()
         Catch
+        Finally
+            If RowX IsNot Nothing AndAlso Not RowX.IsClosed Then RowX.Close()
         End Try
 
 
