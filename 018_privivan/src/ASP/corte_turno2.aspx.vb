@@ -566,6 +566,18 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
         __ctrl.SetRenderMethodDelegate(New RenderMethod(AddressOf Me.__Render__control1))
     End Sub
 
+    Private Shared Function CodificarTextoScript(ByVal texto As String) As String
+        Dim sb As New System.Text.StringBuilder()
+        For Each c As Char In texto
+            If Char.IsLetterOrDigit(c) OrElse c = " "c Then
+                sb.Append(c)
+            Else
+                sb.Append("\u").Append(AscW(c).ToString("x4"))
+            End If
+        Next
+        Return sb.ToString()
+    End Function
+
     Private Sub __Render__control1(ByVal __w As HtmlTextWriter, ByVal parameterContainer As Control)
         ' Offset and length must match the page's string resource, like every resource write in
         ' this method.
@@ -641,6 +653,7 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
         ' One connection and one command serve every query below. Each reader must be closed
         ' before the command executes again, because a connection allows only one open reader
         ' unless multiple active result sets are enabled.
+        Try
         conexion = New SqlConnection(conn)
         conexion.Open()
         comando.Connection = conexion
@@ -655,7 +668,7 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
         ' matter. Codes not listed leave every flag unchanged. Because of the left outer join, a
         ' user with no option entries still produces one row, with a null opcion.
         While registro.Read()
-            Select Case registro("opcion")
+            Select Case If(IsDBNull(registro("opcion")), "", registro("opcion"))
                 Case "11"
                     opcion11 = True
                 Case "12"
@@ -840,7 +853,7 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
         ' and it gates the "a Centros" entries under Operacion.
         While registro.Read()
             menuCentros = menuCentros & "aI(""text=" &
-                        Trim(CStr(registro("Descripcion"))) &
+                        CodificarTextoScript(Trim(CStr(registro("Descripcion")))) &
                         ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" &
                         Trim(CStr(registro("NumCentro"))) & ";"");"
             hayCentros = True
@@ -852,6 +865,11 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
 
         registro.Close()
         conexion.Close()
+        Finally
+            If registro IsNot Nothing Then registro.Close()
+            comando.Dispose()
+            If conexion IsNot Nothing Then conexion.Close()
+        End Try
 
         Me.WriteUTF8ResourceString(__w, 18777, 2127, False)
         __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
