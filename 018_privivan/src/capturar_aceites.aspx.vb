@@ -70,7 +70,7 @@ Partial Class capturar_aceites
             End If
 
             CNumCorteTurno.Text = Request.Item("NumCorteTurno")
-            LNumCorteTurno.Text = Request.Item("NumCorteTurno")
+            LNumCorteTurno.Text = Server.HtmlEncode(Request.Item("NumCorteTurno"))
 
             Try
                 CnSqL = New SqlClient.SqlConnection(ConnSqlTexto)
@@ -91,6 +91,7 @@ Partial Class capturar_aceites
                 LFecha.Text = dr.Item("Fecha")
                 dr.Close()
             Catch
+                CnSqL.Close()
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&error=" + QuitarCambioDeLinea(Err.Description, sqlstr))
             End Try
 
@@ -121,7 +122,7 @@ Partial Class capturar_aceites
                 If CInt(DatosCortes.Items(i).Cells(6).Text) = 0 Then
                     DatosCortes.Items(i).BackColor = Drawing.Color.Silver
                 End If
-                If Trim(DatosCortes.Items(i).Cells(4).Text) <> "" Then
+                If Trim(Replace(DatosCortes.Items(i).Cells(4).Text, "&nbsp;", "")) <> "" Then
                     Editando = True
                 End If
             Next i
@@ -167,6 +168,7 @@ Partial Class capturar_aceites
             rs.CommandText = sqlstr
             rs.ExecuteNonQuery()
         Catch
+            CnSqL.Close()
             Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&ref=&error=" + QuitarCambioDeLinea(Err.Description, sqlstr))
         End Try
 
@@ -182,6 +184,7 @@ Partial Class capturar_aceites
             rs.CommandText = sqlstr
             rs.ExecuteNonQuery()
         Catch
+            CnSqL.Close()
             Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&ref=&error=" + QuitarCambioDeLinea(Err.Description, sqlstr))
         End Try
 
