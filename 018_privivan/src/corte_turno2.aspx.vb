@@ -193,7 +193,9 @@ Partial Class corte_turno2
 
                     myDataReader.Close()
                 Catch
+                    If myDataReader IsNot Nothing Then myDataReader.Close()
                     myTransaction.Rollback()
+                    myConnection.Close()
                     Response.Redirect(Application("PaginaError") & "?back=-1&err=19&ref=" & Session("adaptador") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SQL))
                 End Try
 
@@ -211,6 +213,7 @@ Partial Class corte_turno2
                     myCommand.ExecuteNonQuery()
                 Catch
                     myTransaction.Rollback()
+                    myConnection.Close()
                     Response.Redirect(Application("PaginaError") & "?back=-1&err=380" & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SQL))
                 End Try
 
@@ -285,6 +288,7 @@ Partial Class corte_turno2
 
             myDataReader.Close()
         Catch
+            myConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=19&ref=" & Session("adaptador") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SQL))
         End Try
 
