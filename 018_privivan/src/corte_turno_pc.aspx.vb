@@ -135,6 +135,8 @@ Public Class corte_turno_pc
                 CNumEs.Text = DR("NumEs") : DR.Close()
             Catch
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=19&ref=" + Session("adaptador") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
+            Finally
+                Cn.Close() : Cn = Nothing
             End Try
 
             DoDataBindPosCargas("TODAS", True)
@@ -183,6 +185,7 @@ Public Class corte_turno_pc
 
             Cmd.CommandTimeout = Variables.TimeOutCommand : Cmd.CommandText = Sql : DR = Cmd.ExecuteReader()
             Dim Salida As String : Dim i As Integer
+            PosCargas.Value = ""
 
             Dim Fondo As String
             While DR.Read
@@ -324,7 +327,7 @@ Public Class corte_turno_pc
                 Cmd.CommandTimeout = Variables.TimeOutCommand : Cmd.CommandText = Sql : Dr = Cmd.ExecuteReader : Dr.Read()
                 FechaInicial = Fechas.FechaHora(Dr("FechaCorte")) : Dr.Close()
             Catch
-                T.Rollback()
+                T.Rollback() : Cn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
 
@@ -353,7 +356,7 @@ Public Class corte_turno_pc
 
                 Cmd.CommandTimeout = Variables.TimeOutCommand : Cmd.CommandText = Sql : Cmd.ExecuteNonQuery()
             Catch
-                T.Rollback()
+                T.Rollback() : Cn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
 
@@ -365,7 +368,7 @@ Public Class corte_turno_pc
                                       " and NumEs = " & ValoresNumericos(CNumEs.Text.ToString) & " and TProductos.Producto > 0"
                 Cmd.CommandTimeout = Variables.TimeOutCommand : Cmd.CommandText = Sql : Cmd.ExecuteNonQuery()
             Catch
-                T.Rollback()
+                T.Rollback() : Cn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
 
@@ -381,7 +384,7 @@ Public Class corte_turno_pc
                 Cmd.Parameters.AddWithValue("@FechaFinal", FechaFinal)
                 Cmd.CommandTimeout = Variables.TimeOutCommand : Cmd.CommandText = Sql : Cmd.CommandTimeout = 120 : Cmd.ExecuteNonQuery()
             Catch
-                T.Rollback()
+                T.Rollback() : Cn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
 
@@ -390,7 +393,7 @@ Public Class corte_turno_pc
                 Sql = "Update TProcesos Set ResultadoUP = 0, Fecha = GetDate() Where Programa = 3 and TipoProceso = 3"
                 Cmd.CommandTimeout = Variables.TimeOutCommand : Cmd.CommandText = Sql : Cmd.ExecuteNonQuery()
             Catch
-                T.Rollback()
+                T.Rollback() : Cn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
 
