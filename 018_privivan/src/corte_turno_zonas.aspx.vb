@@ -132,7 +132,7 @@ Public Class corte_turno_zonas
                 Lector.Close()
 
             Catch
-
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             Finally
                 Conexion.Close()
                 Conexion = Nothing
@@ -212,7 +212,7 @@ Public Class corte_turno_zonas
             LTotalCredito.Text = FormatCurrency(0, 2)
 
         Finally
-            Lector.Close()
+            If Lector IsNot Nothing Then Lector.Close()
         End Try
 
         Try
@@ -228,7 +228,7 @@ Public Class corte_turno_zonas
             LTotalDebito.Text = FormatCurrency(0, 2)
 
         Finally
-            Lector.Close()
+            If Lector IsNot Nothing Then Lector.Close()
         End Try
 
         LTotalEmpresas.Text = FormatCurrency(CDbl(LTotalCredito.Text) + CDbl(LTotalDebito.Text), 2)
@@ -246,7 +246,7 @@ Public Class corte_turno_zonas
             LTotalEfectivo.Text = FormatCurrency(0, 2)
 
         Finally
-            Lector.Close()
+            If Lector IsNot Nothing Then Lector.Close()
             Conexion.Close()
             Conexion = Nothing
         End Try
@@ -372,6 +372,7 @@ Public Class corte_turno_zonas
         Catch
             If Lector IsNot Nothing Then Lector.Close()
             transaction.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -393,6 +394,7 @@ Public Class corte_turno_zonas
             Comando.ExecuteNonQuery()
         Catch
             transaction.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -405,6 +407,7 @@ Public Class corte_turno_zonas
 
         Catch
             transaction.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaErrorKiosco") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
