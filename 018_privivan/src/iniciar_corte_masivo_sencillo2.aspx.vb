@@ -41,6 +41,7 @@ Partial Class gasolinera_administracion_corteturno_listar_despachadores_iniciar_
                 ' connection allows only one open reader by default.
                 MiDataReader.Close()
             Catch ex As Exception
+                MiConexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Err.Description)
             End Try
             Try
@@ -56,6 +57,7 @@ Partial Class gasolinera_administracion_corteturno_listar_despachadores_iniciar_
                 ChkDespachadoresTrabajando.DataBind()
                 MiDataReader.Close()
             Catch
+                MiConexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=39&error=" + Err.Description)
             End Try
             Try
@@ -72,6 +74,7 @@ Partial Class gasolinera_administracion_corteturno_listar_despachadores_iniciar_
                 ChkDespachadoresJarreos.DataBind()
                 MiDataReader.Close()
             Catch
+                MiConexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=39&error=" + Err.Description)
             End Try
             Try
@@ -116,7 +119,7 @@ Partial Class gasolinera_administracion_corteturno_listar_despachadores_iniciar_
 
         For i = 0 To ChkDespachadores.Items.Count - 1
             If ChkDespachadores.Items(i).Selected Then
-                ' A failed update is ignored, and the loop goes on with the remaining attendants.
+                ' A failed update closes the connection and shows the error page.
                 Try
                     MiSQL = "Update TDespachadores Set EstadoOper = 1 Where NumDesp = @NumDesp"
                     ' The command is reused for every attendant, so the previous @NumDesp must be
@@ -127,6 +130,8 @@ Partial Class gasolinera_administracion_corteturno_listar_despachadores_iniciar_
                     MiComando.CommandText = MiSQL
                     MiComando.ExecuteNonQuery()
                 Catch
+                    MiConexion.Close()
+                    Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Err.Description)
                 End Try
             End If
         Next
@@ -140,6 +145,8 @@ Partial Class gasolinera_administracion_corteturno_listar_despachadores_iniciar_
                     MiComando.CommandText = MiSQL
                     MiComando.ExecuteNonQuery()
                 Catch
+                    MiConexion.Close()
+                    Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Err.Description)
                 End Try
             End If
         Next
