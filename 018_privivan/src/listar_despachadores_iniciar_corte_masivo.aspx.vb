@@ -88,6 +88,7 @@ Public Class listar_despachadores_iniciar_corte_masivo
                     DespAut.DataSource = dtsDespachadores.Tables("TDespachadores").DefaultView
                     DespAut.DataBind()
                 Catch
+                    SqlConn.Close()
                     Response.Redirect(Application("PaginaError") & "?back=-1&err=39&error=" & Codificar.QuitarCambioDeLinea(Err.Description, consulta))
                 End Try
             End If
