@@ -895,6 +895,7 @@ Namespace Global.ASP
             opcion129 = False
             opcion150 = False
             conexion = New SqlConnection(conexionBD)
+            Try
             conexion.Open()
             comando.Connection = conexion
             ' The permission rows come from Tusuarios joined to TOpcionesAut on numusuario, for
@@ -912,7 +913,7 @@ Namespace Global.ASP
                 ' here are ignored. With the left outer join, a user who has no rows in
                 ' TOpcionesAut still returns one row. The comparison is late-bound against string
                 ' literals, so a numeric opcion column also matches, for example 11 = "11".
-                Select Case lector("opcion")
+                Select Case If(IsDBNull(lector("opcion")), "", lector("opcion"))
                     Case "11"
                         opcion11 = True
                     Case "12"
@@ -1109,7 +1110,10 @@ Namespace Global.ASP
             lector.Close()
             ' All database reads finish here, before any menu markup is written, so the writer
             ' never waits on the database.
-            conexion.Close()
+            Finally
+                If lector IsNot Nothing Then lector.Close()
+                conexion.Close()
+            End Try
             ' Everything after this point only writes output, based on the flags and strings
             ' gathered above.
             Me.WriteUTF8ResourceString(__w, 43541, 2127, False)
