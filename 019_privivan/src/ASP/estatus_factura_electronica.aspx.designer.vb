@@ -150,6 +150,7 @@ Namespace Global.ASP
             opcion129 = False
             opcion150 = False
             conexion = New SqlConnection(cadenaConexion)
+            Try
             conexion.Open()
             comando.Connection = conexion
             sql = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusuario=TopcionesAut.numusuario where identificador=@identificador"
@@ -157,7 +158,7 @@ Namespace Global.ASP
             comando.Parameters.AddWithValue("@identificador", If(identificador, ""))
             lector = comando.ExecuteReader()
             While lector.Read()
-                Select Case lector("opcion")
+                Select Case If(IsDBNull(lector("opcion")), "", lector("opcion"))
                     Case "11"
                         opcion11 = True
                     Case "12"
@@ -327,6 +328,10 @@ Namespace Global.ASP
             End If
             lector.Close()
             conexion.Close()
+            Finally
+                If lector IsNot Nothing Then lector.Close()
+                conexion.Close()
+            End Try
             Me.WriteUTF8ResourceString(__w, 11426, 2127, False)
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
             If opcion129 Then
@@ -806,7 +811,7 @@ Namespace Global.ASP
         End Sub
 
         Private Sub __Render__control1(ByVal __w As HtmlTextWriter, ByVal parameterContainer As Control)
-            __w.Write(vbCrLf & "<html xmlns=""http:/4/www.w3.org/1999/xhtml"">" & vbCrLf)
+            __w.Write(vbCrLf & "<html xmlns=""http://www.w3.org/1999/xhtml"">" & vbCrLf)
             parameterContainer.Controls(0).RenderControl(__w)
             __w.Write(vbCrLf & "<body>" & vbCrLf & "    ")
             __w.Write("<script>" & vbCrLf & "//<div id=""Div1"" style=""LEFT: 5px; POSITION: absolute; TOP: 45px""><img src=""/privivan/design//SelvotoFlotillas.png"" width=""130""></div>" & vbCrLf & "</script>" & vbCrLf & "<font size=""4"">")
