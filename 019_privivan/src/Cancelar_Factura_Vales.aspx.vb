@@ -119,6 +119,7 @@ Partial Public Class Cancelar_Factura_Vales
             LAdeudo.Text = FormatCurrency(oDatareader.Item("Adeudo"))
             LTipoFactura.Text = CType(oDatareader.Item("TipoFactura"), String)
         Catch
+            oConn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sql))
         Finally
             If oDatareader IsNot Nothing Then
@@ -141,6 +142,7 @@ Partial Public Class Cancelar_Factura_Vales
             DatosVendidos.DataSource = oDatareader
             DatosVendidos.DataBind()
         Catch
+            oConn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sql))
         Finally
             oDatareader.Close()
@@ -161,6 +163,7 @@ Partial Public Class Cancelar_Factura_Vales
             DatosRecibidos.DataSource = oDatareader
             DatosRecibidos.DataBind()
         Catch
+            oConn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sql))
         Finally
             oDatareader.Close()
@@ -181,6 +184,7 @@ Partial Public Class Cancelar_Factura_Vales
             DatosCancelados.DataSource = oDatareader
             DatosCancelados.DataBind()
         Catch
+            oConn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sql))
         Finally
             oDatareader.Close()
@@ -251,12 +255,10 @@ Partial Public Class Cancelar_Factura_Vales
             oCommand.CommandText = sql
             oCommand.ExecuteNonQuery()
         Catch
+            oTrans.Rollback()
+            oConn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=922&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sql))
         End Try
-
-        If CFacturaElectronica.Text = "1" Then
-            Facturas.CancelarFacturaElectronica(Connector, CNumFactura.Text, CNumSerie.Text)
-        End If
 
         Try
 
@@ -278,6 +280,10 @@ Partial Public Class Cancelar_Factura_Vales
             oConn.Close()
             oConn = Nothing
         End Try
+
+        If CFacturaElectronica.Text = "1" Then
+            Facturas.CancelarFacturaElectronica(Connector, CNumFactura.Text, CNumSerie.Text)
+        End If
 
         tipobusqueda = Request("tipobusqueda")
 
