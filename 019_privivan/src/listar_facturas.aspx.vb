@@ -71,6 +71,7 @@ Partial Class listar_facturas
 
         Dim Ambiente As String = CStr(Application.Item("Conexion"))
 
+        Try
         Dim Item As New ListItem
         Try
             Conn = New SqlClient.SqlConnection(Ambiente)
@@ -90,8 +91,9 @@ Partial Class listar_facturas
             Cmd.CommandTimeout = TimeOutCommand
             Cmd.CommandText = Sql
             Reader = Cmd.ExecuteReader
-            Reader.Read()
-            CNumEs.Text = Reader("NumEs")
+            If Reader.Read() Then
+                CNumEs.Text = Reader("NumEs")
+            End If
             Reader.Close()
         Catch
         End Try
@@ -277,8 +279,10 @@ Partial Class listar_facturas
                 End If
             End If
         End If
-        Conn.Close()
+        Finally
+        If Conn IsNot Nothing Then Conn.Close()
         Conn = Nothing
+        End Try
 
     End Sub
 
@@ -324,7 +328,7 @@ Partial Class listar_facturas
 
             For I = 0 To Me.DatosFacturas.Items.Count - 1
                 Dim Celda As TableCell = DatosFacturas.Items(I).Cells(6)
-                Celda.Text = ("<table cellpadding='1' cellspacing='0' class='TablaAngosta'><tr><td><a href='#' onclick='VerReporteFactura(" + CNumEs.Text + ", " + Me.DatosFacturas.Items(I).Cells(1).Text + ", " + Me.DatosFacturas.Items(I).Cells(0).Text + ", " + Request("NumEmpresa") + ")'>RM</a>") + "</td><td>-</td><td><a href='#' onclick='VerReporteFacturaF(" + CNumEs.Text + ", " + Me.DatosFacturas.Items(I).Cells(1).Text + ", " + Me.DatosFacturas.Items(I).Cells(0).Text + ", " + Request("NumEmpresa") + ")'>RF</a>" + "</td>"
+                Celda.Text = ("<table cellpadding='1' cellspacing='0' class='TablaAngosta'><tr><td><a href='#' onclick='VerReporteFactura(" + CNumEs.Text + ", " + Me.DatosFacturas.Items(I).Cells(1).Text + ", " + Me.DatosFacturas.Items(I).Cells(0).Text + ", " + Val(Request("NumEmpresa")).ToString() + ")'>RM</a>") + "</td><td>-</td><td><a href='#' onclick='VerReporteFacturaF(" + CNumEs.Text + ", " + Me.DatosFacturas.Items(I).Cells(1).Text + ", " + Me.DatosFacturas.Items(I).Cells(0).Text + ", " + Val(Request("NumEmpresa")).ToString() + ")'>RF</a>" + "</td>"
                 If Me.DatosFacturas.Items(I).Cells(13).Text.Trim() <> "" And Me.DatosFacturas.Items(I).Cells(13).Text.Trim() <> "&nbsp;" And Me.DatosFacturas.Items(I).Cells(8).Text = "0" Then
                     Dim CarpetaEnFE_PDF As String = CDate(Me.DatosFacturas.Items(I).Cells(17).Text).Year.ToString + CDate(Me.DatosFacturas.Items(I).Cells(17).Text).Month.ToString.PadLeft(2, "0")
                     Celda = DatosFacturas.Items(I).Cells(6)
@@ -363,7 +367,7 @@ Partial Class listar_facturas
                     CType(Me.DatosFacturas.Items(I).FindControl("lblCorreoEnviado"), Label).Text = ("<img src='/privivan/design/SobreRojo.gif' />")
                 End If
                 If Me.DatosFacturas.Items(I).Cells(16).Text.Replace("&nbsp;", " ").Trim() <> "" Then
-                    Me.DatosFacturas.Items(I).Cells(3).Text = (Me.DatosFacturas.Items(I).Cells(3).Text.Trim() + "<br><font color='Red' size='1px'>" + Me.DatosFacturas.Items(I).Cells(16).Text.Trim() + " <a href='/privivan/facturacion/mantenimiento_facturas/listar_facturas.aspx?NumEmpresa=" + Request("NumEmpresa") + "&ReactivarTransaccion=1&NumFactura=" + Me.DatosFacturas.Items(I).Cells(0).Text + "&NumSerie=" + Me.DatosFacturas.Items(I).Cells(1).Text + "'>Reactivar</a></font> ")
+                    Me.DatosFacturas.Items(I).Cells(3).Text = (Me.DatosFacturas.Items(I).Cells(3).Text.Trim() + "<br><font color='Red' size='1px'>" + Me.DatosFacturas.Items(I).Cells(16).Text.Trim() + " <a href='/privivan/facturacion/mantenimiento_facturas/listar_facturas.aspx?NumEmpresa=" + Val(Request("NumEmpresa")).ToString() + "&ReactivarTransaccion=1&NumFactura=" + Me.DatosFacturas.Items(I).Cells(0).Text + "&NumSerie=" + Me.DatosFacturas.Items(I).Cells(1).Text + "'>Reactivar</a></font> ")
                 End If
             Next
         Catch
