@@ -27,7 +27,7 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
         Dim ClsPermiso As New privivan.ClassSelvoto
         Select Case ClsPermiso.Permiso(Application("Conexion"), Session("idenvalidar"), 77)
             Case 0
-                Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Err.Description & "&sql=" & Application("Conexion"))
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Err.Description)
             Case -1
                 Session("mensaje1") = "Usuario no tiene Privilegios"
                 Session("mensaje2") = "Privilegio Denegado: Facturar 1%"
@@ -60,7 +60,7 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
                 Conn.Open()
                 Cmd.Connection = Conn
             Catch
-                Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Err.Description & "&sql=" & conexion)
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Err.Description)
             End Try
 
             Try
@@ -72,6 +72,7 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
                 CNumEs.Text = DR("NumEs")
                 DR.Close()
             Catch
+                Conn.Close()
                 Response.Redirect("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx")
             End Try
 
@@ -103,7 +104,7 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
                 CDescripcionSerie.Text = DR("Descripcion")
                 DR.Close()
             Catch
-                Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Err.Description & "&sql=" & conexion)
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Err.Description)
             End Try
 
             Conn.Close()
@@ -147,7 +148,7 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
             Conn = New SqlConnection(conexion)
             Conn.Open()
         Catch
-            Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Err.Description & "&sql=" & conexion)
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Err.Description)
         End Try
 
         Try
@@ -226,12 +227,12 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
             cmd.Connection = conn
             cmd.Transaction = transaction
         Catch
-            Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Err.Description & "&sql=" & conexion)
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Err.Description)
         End Try
 
         Try
             sql = "Select 	NumSerie, Descripcion, NumFacturaSerie From TSeriesFact " & _
-               "Where NumSerie = " + Session("NumSerie1")
+               "With (UpdLock) Where NumSerie = " + Session("NumSerie1")
             cmd.CommandTimeout = Variables.TimeOutCommand
             cmd.CommandText = sql
             dr = cmd.ExecuteReader
@@ -241,7 +242,10 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
             CDescripcionSerie.Text = dr("Descripcion")
             dr.Close()
         Catch
-            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Err.Description & "&sql=" & conexion)
+            If dr IsNot Nothing Then dr.Close()
+            transaction.Rollback()
+            conn.Close()
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Err.Description)
         End Try
 
         Try
@@ -254,7 +258,10 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
             descripcioniva = dr("Descripcion")
             dr.Close()
         Catch
-            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Err.Description & "&sql=" & conexion)
+            If dr IsNot Nothing Then dr.Close()
+            transaction.Rollback()
+            conn.Close()
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Err.Description)
         End Try
 
         Try
@@ -333,7 +340,10 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
             LFactura.Text = dr("Descripcion") + dr("NuMFacturaSerie").ToString
             dr.Close()
         Catch
-            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Err.Description & "&sql=" & conexion)
+            If dr IsNot Nothing Then dr.Close()
+            transaction.Rollback()
+            conn.Close()
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Err.Description)
         End Try
 
         Try
@@ -375,7 +385,7 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
             Conn = New SqlConnection(conexion)
             Conn.Open()
         Catch
-            Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Err.Description & "&sql=" & conexion)
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Err.Description)
         End Try
         Try
             If NumFactura > 0 Then
@@ -436,7 +446,7 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
             conn.Open()
             cmd.Connection = conn
         Catch
-            Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Err.Description & "&sql=" & conexion)
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Err.Description)
         End Try
 
         Try
@@ -545,6 +555,10 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
                 CNumSerieANT.Text = DatosFacturasPorPagos.Items(iIndex).Cells(1).Text
                 CFechaEmisionANT.Text = DatosFacturasPorPagos.Items(iIndex).Cells(3).Text
                 resultado = RealizarFactura(DatosFacturasPorPagos.Items(iIndex).Cells(7).Text)
+                If resultado = "0" Or resultado = "1" Then
+                    resultado2 = resultado
+                    Exit For
+                End If
                 resultado2 = resultado2 & resultado & vbCrLf
                 Aux = Aux + DatosFacturasPorPagos.Items(iIndex).Cells(2).Text
             End If
