@@ -66,14 +66,16 @@ Partial Class factura_mensual
                 CProducto.DataSource = rstInfo
                 CProducto.DataBind()
             Catch
+                conexion.Close()
+                Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Finally
-                rstInfo.Close()
+                If rstInfo IsNot Nothing Then rstInfo.Close()
             End Try
                 
             ' Asignar Fechas por defecto
-            CFechaInicial.Value = FormatDateTime(DateAdd(DateInterval.Day, 1 - Day(Now()), DateAdd(DateInterval.Month, - 2, Now())), DateFormat.ShortDate)
+            CFechaInicial.Value = FormatDateTime(DateAdd(DateInterval.Month, - 2, DateAdd(DateInterval.Day, 1 - Day(Now()), Now())), DateFormat.ShortDate)
             CHoraInicial.Text = "0000"
-            CFechaFinal.Value = FormatDateTime(DateAdd(DateInterval.Day, 1 - Day(Now()), DateAdd(DateInterval.Month, - 1, Now())), DateFormat.ShortDate)
+            CFechaFinal.Value = FormatDateTime(DateAdd(DateInterval.Month, - 1, DateAdd(DateInterval.Day, 1 - Day(Now()), Now())), DateFormat.ShortDate)
             CHoraFinal.Text = "0000"
         End If
                 
@@ -201,6 +203,7 @@ Partial Class factura_mensual
             LVentasEmpresasTotal.Text = FormatNumber(rstInfo.Item("Ventas Empresas") + rstInfo.Item("Manual Empresas") + rstInfo.Item("Basadas Ticket") - rstInfo.Item("Abonos"), 2)
             LVentasContadoTotal.Text = FormatNumber(rstInfo.Item("Ventas Contado") + rstInfo.Item("Manual Contado"), 2)
         Catch
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         Finally
             conexion.Close()
             conexion = Nothing
@@ -253,6 +256,7 @@ Partial Class factura_mensual
             LFacturadoContado.Text = FormatNumber(rstInfo.Item("Facturas Contado"), 2)
             LFacturadoContado2.Text = LFacturadoContado.Text
         Catch
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         Finally
             conexion.Close()
             conexion = Nothing
@@ -320,6 +324,7 @@ Partial Class factura_mensual
             ' This total is subtracted from sales in the suggested amount.
             LVentasTipoVenta.Text = FormatNumber(Total, 2)
         Catch
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         Finally
             conexion.Close()
             conexion = Nothing
