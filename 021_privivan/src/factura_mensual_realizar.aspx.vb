@@ -133,7 +133,8 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
                     End If
                 End If
             Catch
-                Session.Item("Regresar") = "/privivan/facturacion/factura_tickets/factura_tickets.aspx?Opcion=" & Request("Opcion") & "&NumEmpresa=" & Request("NumEmpresa") & "&NumMov=" & Request("NumMov")
+                MiConexion.Close()
+                Session.Item("Regresar") = Request.RawUrl
                 Response.Redirect("/privivan/facturacion/selecciona_serie.aspx")
             Finally
                 dr.Close()
@@ -164,7 +165,8 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
                 CProductoDescripcion.Text = dr.Item("Descripcion")
                 dr.Close()
             Catch ex As Exception
-
+                MiConexion.Close()
+                Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&ref=No se pudo obtener el precio del producto&error=" + privivan.Codificar.QuitarCambioDeLinea(ex.Message, StrSQL))
             End Try
 
             CIVA.Text = privivan.Facturas.DameIVA(Application.Item("Conexion"), CFechaEmision.Value)
@@ -406,6 +408,8 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
                 MiComando.CommandText = StrSQL
                 MiComando.ExecuteNonQuery()
             Catch
+                MiTransaccion.Rollback()
+                MiConexion.Close()
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=917&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, StrSQL))
             End Try
 
@@ -522,7 +526,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
     Private Sub BtnCambiarSerie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCambiarSerie.Click
         Session.Item("NumSerie1") = ""
         Session.Item("NumSerie2") = ""
-        Session.Item("Regresar") = "/privivan/facturacion/factura_rapida/factura_rapida.aspx?NumEmpresa=" & Request("NumEmpresa")
+        Session.Item("Regresar") = Request.RawUrl
         Response.Redirect("/privivan/facturacion/selecciona_serie.aspx")
     End Sub
 
@@ -698,7 +702,12 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
             Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application.Item("BD") + ", Servidor: " + Application.Item("Servidor") + "&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
-        DatosFactura.DataSource = CreateDataSource()
+        Try
+            DatosFactura.DataSource = CreateDataSource()
+        Catch
+            MiConexion.Close()
+            Throw
+        End Try
 
         If Agrego.Text = "1" Then
             DatosFactura.EditItemIndex = DatosFactura.Items.Count
