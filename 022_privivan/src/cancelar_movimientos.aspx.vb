@@ -59,12 +59,14 @@ Partial Class cancelar_movimientos
         Dim Selvoto As New ClassSelvoto
         Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 107)
             Case 0
+                Conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1
                 Session("mensaje1") = "Usuario no tiene Privilegios"
                 Session("mensaje2") = "Privilegio Denegado: Cancelacion de Movimientos"
                 Session("mensaje3") = "Opcion: Ajuste de Saldo por Facturar"
                 Session("mensaje4") = ""
+                Conn.Close()
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
             Case 1
                 LUsuario.Text = Selvoto.SobreNombre
@@ -74,6 +76,7 @@ Partial Class cancelar_movimientos
                 Session("mensaje2") = "Pongase en Contacto con"
                 Session("mensaje3") = "el Administrador del Sistema"
                 Session("mensaje4") = ""
+                Conn.Close()
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
         End Select
         'Leemos el numero de Estacion
@@ -301,9 +304,10 @@ Partial Class cancelar_movimientos
             CNumKioscoSelvoto.Text = Dr.Item("NumKioscoSelvoto")
         Catch ex As Exception
             CMensaje.Text = "ERROR AL LEER BASE DE DATOS"
+            Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, SqlCmd))
         Finally
-            Dr.Close()
+            If Dr IsNot Nothing Then Dr.Close()
         End Try
         If CCanceladoX.Text = "1" And CInt(CNumPosCarga.Text) = 0 Then
             CMensaje.Text = "Este Movimiento ya fue cancelado anteriormente"
@@ -670,6 +674,7 @@ Partial Class cancelar_movimientos
             cmd.ExecuteNonQuery()
         Catch
             Tran.Rollback()
+            Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sqlcmd2))
         End Try
         If Not TransCancelar Then
@@ -683,6 +688,7 @@ Partial Class cancelar_movimientos
                 Dr.Close()
             Catch ex As Exception
                 Tran.Rollback()
+                Conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sqlcmd2))
             End Try
             If CTipoMov.Text = "0" Or CTipoMov.Text = "1" Or CTipoMov.Text = "2" Or CTipoMov.Text = "3" Or CTipoMov.Text = "11" Or CTipoMov.Text = "12" Then
@@ -698,6 +704,7 @@ Partial Class cancelar_movimientos
                         cmd.ExecuteNonQuery()
                     Catch
                         Tran.Rollback()
+                        Conn.Close()
                         Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sqlcmd2))
                     End Try
                 Else
@@ -709,6 +716,7 @@ Partial Class cancelar_movimientos
                         cmd.ExecuteNonQuery()
                     Catch
                         Tran.Rollback()
+                        Conn.Close()
                         Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sqlcmd2))
                     End Try
                 End If
@@ -738,6 +746,7 @@ Partial Class cancelar_movimientos
                     cmd.ExecuteNonQuery()
                 Catch
                     Tran.Rollback()
+                    Conn.Close()
                     Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sqlcmd2))
                 End Try
             End If
