@@ -52,8 +52,9 @@ Partial Class gasolinera_operacion_cancelarnotas_cancelar_movimientos_masivo
 
     Protected Sub BtnBuscar_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnBuscar.Click
         'Buscar el Movimiento
-        If IsNumeric(CBusquedaMov.Text.Trim) Then
-            BuscaMov(CBusquedaMov.Text)
+        Dim NumMovBuscado As Integer
+        If Integer.TryParse(CBusquedaMov.Text.Trim, NumMovBuscado) Then
+            BuscaMov(NumMovBuscado)
         Else
             lblMensaje.Text = "Capture un Folio Valido"
         End If
@@ -133,7 +134,7 @@ Partial Class gasolinera_operacion_cancelarnotas_cancelar_movimientos_masivo
                         If lblNumMovs.Text <> "" Then
                             lblNumMovs.Text = lblNumMovs.Text & ","
                         End If
-                        lblNumMovs.Text = lblNumMovs.Text & " " & CBusquedaMov.Text
+                        lblNumMovs.Text = lblNumMovs.Text & " " & NumMov.ToString
                         DoDataBindTicketsTransferir()
                         BtnTransferir.Visible = True
                     End If
