@@ -268,6 +268,8 @@ Public Class cancelar_notas
             Vehiculo = CInt(dr.Item("NumVehiculo"))
 
         Catch
+            If dr IsNot Nothing Then dr.Close()
+            Conn.Close()
             Return False
         Finally
             If dr IsNot Nothing Then dr.Close()
@@ -359,6 +361,7 @@ Public Class cancelar_notas
 
         Catch
             Tran.Rollback()
+            Conn.Close()
             Response.Redirect(CType(Application("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Operacion), String))
         End Try
 
