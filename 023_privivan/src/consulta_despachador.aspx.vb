@@ -65,11 +65,13 @@ Partial Public Class consulta_despachador
         '******************************************************************
         Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 25)
             Case 0
+                Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1
                 Session("mensaje1") = "Usuario no tiene Privilegios"
                 Session("mensaje2") = "Privilegio Denegado: Consulta Despachador"
                 Session("mensaje3") = "Opcion: Consultar Despachador"
+                Conexion.Close()
                 Response.Redirect("/privivan/selvoto.asp?mensaje=1")
             ' Only code 1 lets the page continue. The other handled codes redirect to an error or
             ' message page.
@@ -79,6 +81,7 @@ Partial Public Class consulta_despachador
                 Session("mensaje1") = "Usuario Suspendido"
                 Session("mensaje2") = "Pongase en Contacto con"
                 Session("mensaje3") = "el Administrador del Sistema"
+                Conexion.Close()
                 Response.Redirect("/privivan/selvoto.asp?mensaje=1")
         End Select
 
@@ -174,6 +177,7 @@ Partial Public Class consulta_despachador
 
         Catch
 
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=163&ref=" + CNumDespachador.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
 
         End Try
