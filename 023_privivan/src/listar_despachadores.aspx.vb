@@ -256,6 +256,7 @@ Partial Class listar_despachadores
             SobrenombreDespachador = reader.Item("SobreNombre")
             reader.Close()
         Catch
+            CerrarConexion(reader, trans, conn)
             Response.Redirect(Application("PaginaError") & "?back=-1&err=163&ref=" & CNumDespachador.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ConsultaSql))
         End Try
 
@@ -265,6 +266,7 @@ Partial Class listar_despachadores
             comm.CommandText = ConsultaSql
             comm.ExecuteNonQuery()
         Catch
+            CerrarConexion(reader, trans, conn)
             Response.Redirect(Application("PaginaError") & "?back=-2&err=203&ref=" & CNumDespachador.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ConsultaSql))
         End Try
 
@@ -274,6 +276,7 @@ Partial Class listar_despachadores
             comm.CommandText = ConsultaSql
             comm.ExecuteNonQuery()
         Catch
+            CerrarConexion(reader, trans, conn)
             Response.Redirect(Application("PaginaError") & "?back=-2&err=374&ref2=" & CLocalizacion.Value & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ConsultaSql))
         End Try
 
@@ -285,6 +288,7 @@ Partial Class listar_despachadores
             comm.CommandText = ConsultaSql
             comm.ExecuteNonQuery()
         Catch
+            CerrarConexion(reader, trans, conn)
             Response.Redirect(Application("PaginaError") & "?back=-2&err=118&ref=Baja de Despachador: " & NombreDespachador & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ConsultaSql))
         End Try
 
@@ -343,7 +347,7 @@ Partial Class listar_despachadores
             comm.ExecuteNonQuery()
             Mensaje.alert("Operacion Completada con Exito")
         Catch
-            trans.Rollback()
+            CerrarConexion(Nothing, trans, conn)
             Response.Redirect(Application("PaginaError") & "?back=-1&err=" & iErr.ToString & "&ref=" & CNumDespachador.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ConsultaSql))
         End Try
 
@@ -362,6 +366,15 @@ Partial Class listar_despachadores
 
     End Sub
     '- - - - - - - - - - - - - - - - - - -  Fin Sub SuspenderActivar -  - - - - - - - - - - - - - - -- 
+
+    Private Sub CerrarConexion(ByVal reader As SqlDataReader, ByVal trans As SqlTransaction, ByVal conn As SqlConnection)
+        If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        Try
+            If trans IsNot Nothing Then trans.Rollback()
+        Catch
+        End Try
+        If conn IsNot Nothing Then conn.Close()
+    End Sub
 
     '///////////////////////////////////////////////////////////////////////////////////////////
     Private Sub BtnAlta_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnAlta.Click
