@@ -83,6 +83,7 @@ Public Partial Class factura_contado
                 Session("mensaje2") = "Privilegio Denegado: Factura Contado"
                 Session("mensaje3") = "Opcion: Facturacion Contado"
                 Session("mensaje4") = ""
+                ConexionTran.Close()
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
             Case 1
                 Me.LUsuario.Text = ClaseSelvoto.SobreNombre
@@ -92,6 +93,7 @@ Public Partial Class factura_contado
                 Session("mensaje2") = "Pongase en Contacto con"
                 Session("mensaje3") = "el Administrador del Sistema"
                 Session("mensaje4") = ""
+                ConexionTran.Close()
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
         End Select
 
@@ -146,6 +148,7 @@ Public Partial Class factura_contado
             CNumEs.Text = CType(ReadDB("NumEs"), String)
             ReadDB.Close()
         Catch
+            If ReadDB IsNot Nothing Then ReadDB.Close()
         End Try
         'Carga de los Datos para el Area de Facturacion'
         If Not Page.IsPostBack Then
@@ -321,8 +324,8 @@ Public Partial Class factura_contado
             ' The grid shows one row per product, price and IEPS combination, so one product sold
             ' at two prices appears twice.
             Comando = "Set DateFormat dmy " & _
-                "SELECT " & vbTab & " Volumen = SUM(TMovs.Volumen), Descripcion = TProductos.Descripcion, Precio = TMovs.Precio/1." & _
-                      Me.CIVA.Text & ", " & _
+                "SELECT " & vbTab & " Volumen = SUM(TMovs.Volumen), Descripcion = TProductos.Descripcion, Precio = TMovs.Precio/(1 + " & _
+                      Me.CIVA.Text & "/100.0), " & _
                       "Importe = SUM(TMovs.Monto)," & _
                       "PrecioDesglosado = Round(dbo.MontoSinIVAConIEPS(TMovs.Precio, 1, TMovs.IEPS, @FechaEmision), 2), " & _
                       "ImporteDesglosado = Round(dbo.MontoSinIVAConIEPS(Sum(TMovs.Monto), Sum(TMovs.Volumen), TMovs.IEPS, @FechaEmision), 2), " & _
@@ -434,6 +437,9 @@ L0:     ConexionTran.Close()
         ' ImprimirFactura.
         CIVA.Text = Facturas.DameIVA(Application("Conexion"), Me.CFechaEmision.Value)
         If (CType(CIVA.Text, Integer) < 0) Then
+            Transaccion.Rollback()
+            ConexionDB.Close()
+            ConexionTran.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea("No se pudo obtener el valor del IVA"))
         End If
 
@@ -490,6 +496,8 @@ L0:     ConexionTran.Close()
             End While
         Catch
             Transaccion.Rollback()
+            ConexionDB.Close()
+            ConexionTran.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=131&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Comando))
         End Try
 
@@ -516,6 +524,8 @@ L0:     ConexionTran.Close()
             ComandoUpdate.ExecuteNonQuery()
         Catch
             Transaccion.Rollback()
+            ConexionDB.Close()
+            ConexionTran.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=404&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Comando))
         End Try
 
@@ -551,6 +561,8 @@ L0:     ConexionTran.Close()
             ComandoUpdate.ExecuteNonQuery()
         Catch
             Transaccion.Rollback()
+            ConexionDB.Close()
+            ConexionTran.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=120&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Comando))
         End Try
 
@@ -603,8 +615,10 @@ L0:     ConexionTran.Close()
                         'Se obtiene el dato que contiene la carpeta en donde se tendra que buscar los archivos para el PDF y el TXT de facturación electrónica
                         NombreArchivoFacturaElectronica = Right(Resultado, (Resultado.Length - 2))
                     End If
-                    If Left(Resultado, (2)) = "01" Or Left(Resultado, (7)) = "MENSAJE" Then
+                    If Left(Resultado, (2)) = "01" Then
                         NombreArchivoFacturaElectronica = "MENSAJE " & Right(Resultado, (Resultado.Length - 2))
+                    ElseIf Left(Resultado, (7)) = "MENSAJE" Then
+                        NombreArchivoFacturaElectronica = "MENSAJE " & Right(Resultado, (Resultado.Length - 7)).TrimStart()
                     End If
 
                     ' Writes the result to F followed by the series description and ".txt", inside
@@ -624,7 +638,7 @@ L0:     ConexionTran.Close()
         Response.Redirect( _
         "/privivan/facturacion/listar_empresas_factura.aspx?" & _
                    "CarpetaEnFE_PDF=" & CarpetaDeFacturacionElectronica & _
-        "&NombreArchivoFacturaElectronica=" & NombreArchivoFacturaElectronica & _
+        "&NombreArchivoFacturaElectronica=" & Server.UrlEncode(NombreArchivoFacturaElectronica) & _
         "&opcion=1&idenvalidar=" & idenvalidar.Value & _
         "&adaptador=" & adaptador.Value)
     End Sub
@@ -652,6 +666,7 @@ L0:     ConexionTran.Close()
             lblNumCtaPago.Visible = False
             txtNumCtaPago.Visible = False
             txtNumCtaPago.Text = ""
+            lblComentariosMetodoPago.Text = ""
         Else
             lblNumCtaPago.Visible = True
             txtNumCtaPago.Visible = True
