@@ -88,8 +88,10 @@ Partial Public Class modifica_facturas
                 CNumSerie.DataSource = DReader
                 CNumSerie.DataBind()
             Catch
+                Conn.Close()
+                Response.Redirect(Application("PaginaError") + "?back=-1&err=19&ref=" + adaptador.Value.ToString + "&error=" + QuitarCambioDeLinea(Err.Description, Consulta))
             Finally
-                DReader.Close()
+                If DReader IsNot Nothing Then DReader.Close()
             End Try
             Try
                 Consulta = "Select NumSerie, NumFacturaSerie, IVA = (Select IVA From TEstaciones Where NumEs = TSeriesFact.NumEs)  From TSeriesFact " & _
@@ -172,14 +174,15 @@ Partial Public Class modifica_facturas
             Bandera.Value = "1"
             Try
                 If Not System.Text.RegularExpressions.Regex.IsMatch(CIVA.Text, "^[0-9]*$") Then Exit Try
-                Consulta = "Select Cantidad = Volumen, Descripcion, Precio = Precio/1." & CIVA.Text & ", " & _
-                "Monto = Monto/1." & CIVA.Text & " From TArticulosFactura Where NumFactura = " & NumFactura.ToString() & " and NumSerie = " & NumSerie.ToString()
+                Consulta = "Select Cantidad = Volumen, Descripcion, Precio = Precio/(1 + " & CIVA.Text & "/100.0), " & _
+                "Monto = Monto/(1 + " & CIVA.Text & "/100.0) From TArticulosFactura Where NumFactura = " & NumFactura.ToString() & " and NumSerie = " & NumSerie.ToString()
                 Comando.CommandTimeout = TimeOutCommand
                 Comando.CommandText = Consulta
                 DReader = Comando.ExecuteReader     'Relacionando el DataReader al command
                 DatosFactura.DataSource = DReader
                 DatosFactura.DataBind()
             Catch
+                Response.Redirect(Application("PaginaError") + "?back=-1&err=-1" + "&error=" + QuitarCambioDeLinea(Err.Description, Consulta))
             End Try
             Select Case CTipoFactura.Text
                 Case "1" 'Es Factura de Contado
@@ -248,6 +251,7 @@ Partial Public Class modifica_facturas
             Comando.CommandText = Consulta
             Comando.ExecuteNonQuery()
         Catch
+            Deshacer(Transaction, Conn)
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=El No. de Factura Nuevo que quiere asignar ya Existe, por esta razon no puede ser modificado&error=" + QuitarCambioDeLinea(Err.Description, Consulta))
         End Try
         Try
@@ -256,6 +260,7 @@ Partial Public Class modifica_facturas
             Comando.CommandText = Consulta
             Comando.ExecuteNonQuery()
         Catch
+            Deshacer(Transaction, Conn)
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1" + "&error=" + QuitarCambioDeLinea(Err.Description, Consulta))
         End Try
         Try
@@ -264,6 +269,7 @@ Partial Public Class modifica_facturas
             Comando.CommandText = Consulta
             Comando.ExecuteNonQuery()
         Catch
+            Deshacer(Transaction, Conn)
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1" + "&error=" + QuitarCambioDeLinea(Err.Description, Consulta))
         End Try
         Try
@@ -279,6 +285,14 @@ Partial Public Class modifica_facturas
         Bandera.Value = "0"
         Panel.Visible = False
         PanelNo.Visible = False
+    End Sub
+
+    Private Sub Deshacer(ByVal Transaction As System.Data.SqlClient.SqlTransaction, ByVal Conn As System.Data.SqlClient.SqlConnection)
+        Try
+            Transaction.Rollback()
+        Catch
+        End Try
+        Conn.Close()
     End Sub
 
 End Class
