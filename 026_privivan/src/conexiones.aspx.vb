@@ -81,9 +81,8 @@ Public Class conexiones
 
             drd = cmm.ExecuteReader()
 
-            ' The result of Read is not checked. If TExistenciasTanques is empty, reading Fecha
-            ' throws and the catch below redirects to the error page.
-            drd.Read()
+            ' If TExistenciasTanques is empty, Read returns False and the label is left as it is.
+            If drd.Read() Then
 
             LUltimaConexionVeeder.Text = "Fecha Ultima Conexion con Veeder Root: " & FechaHora(drd("Fecha"))
 
@@ -92,6 +91,7 @@ Public Class conexiones
             If DateAdd(DateInterval.Minute, 65, CDate(drd("Fecha"))) < Now Then
                 LUltimaConexionVeeder.ForeColor = Drawing.Color.Red
                 LUltimaConexionVeeder.Font.Size = FontUnit.Large
+            End If
             End If
 
         Catch
