@@ -39,8 +39,8 @@ Public Class subirarchivo2
         Try
 
             Dim lista As Array
-            lista = LCase(Archivo.PostedFile.FileName).Split(".")
-            If lista(UBound(lista)) = "exe" Or lista(UBound(lista)) = "com" Or lista(UBound(lista)) = "bat" Or lista(UBound(lista)) = "sys" Or lista(UBound(lista)) = "dll" Or lista(UBound(lista)) = "inf" Or lista(UBound(lista)) = "ini" Then
+            lista = LCase(System.IO.Path.GetFileName(Archivo.PostedFile.FileName)).TrimEnd(". ".ToCharArray()).Split(".")
+            If Array.IndexOf(New String() {"exe", "com", "bat", "sys", "dll", "inf", "ini", "asp", "aspx", "asa", "asax", "ascx", "ashx", "asmx", "axd", "cer", "cdx", "config", "cshtml", "vbhtml", "master", "rem", "soap", "svc", "shtml", "shtm", "stm", "idc", "htr", "php", "pl", "cgi", "jsp", "cs", "vb", "resx", "licx", "xamlx", "ps1", "vbs"}, CStr(lista(UBound(lista)))) >= 0 Then
                 Label1.Text = "Tipo de Archivo no Permitido"
             Else
                 If Archivo.PostedFile.ContentLength > 1048576 Then
