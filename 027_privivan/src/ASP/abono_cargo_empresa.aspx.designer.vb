@@ -468,6 +468,7 @@ Namespace Global.ASP
             aut20 = False
 
             CONN2 = New SqlClient.SqlConnection(BD)
+            Try
             CONN2.Open()
             cmd2.Connection = CONN2
 
@@ -477,6 +478,7 @@ Namespace Global.ASP
             rs2 = cmd2.ExecuteReader()
 
             While rs2.Read()
+                If rs2.IsDBNull(rs2.GetOrdinal("opcion")) Then Continue While
                 Select Case rs2.Item("opcion")
                     Case "11"
                         aut1 = True
@@ -587,6 +589,10 @@ Namespace Global.ASP
 
             rs2.Close()
             CONN2.Close()
+            Finally
+                If rs2 IsNot Nothing Then rs2.Close()
+                CONN2.Close()
+            End Try
 
             Me.WriteUTF8ResourceString(__w, 16842, 2482, True)
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
