@@ -78,6 +78,7 @@ Partial Public Class empresas_alta_empresa_aspx
         Dim opc131 As Boolean = False
         Dim inventario As Boolean = False
         conexion = New SqlConnection(cadenaConexion)
+        Try
         conexion.Open()
         comando.Connection = conexion
         sql = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusuario=TopcionesAut.numusuario where identificador=@identificador"
@@ -85,7 +86,7 @@ Partial Public Class empresas_alta_empresa_aspx
         comando.Parameters.AddWithValue("@identificador", If(identificador, ""))
         lector = comando.ExecuteReader()
         While lector.Read()
-            Select Case lector("opcion")
+            Select Case lector("opcion").ToString()
                 Case "11"
                     bajaEmpresas = True
                 Case "12"
@@ -194,6 +195,11 @@ Partial Public Class empresas_alta_empresa_aspx
         End If
         lector.Close()
         conexion.Close()
+        Finally
+            If lector IsNot Nothing Then lector.Close()
+            comando.Dispose()
+            conexion.Dispose()
+        End Try
         Me.WriteUTF8ResourceString(__w, 9602, 2482, True)
         __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
         If inventario Then
