@@ -914,6 +914,7 @@ Namespace ASP
             opcion150 = False
 
             conex = New SqlConnection(tempor)
+            Try
             conex.Open()
             cmd.Connection = conex
             query = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusuario=TopcionesAut.numusuario where identificador=@identificador"
@@ -922,7 +923,7 @@ Namespace ASP
             rs = cmd.ExecuteReader()
 
             While rs.Read()
-                Select Case rs("opcion")
+                Select Case rs("opcion").ToString()
                     Case "11"
                         opcion11 = True
                     Case "12"
@@ -1101,6 +1102,10 @@ Namespace ASP
 
             rs.Close()
             conex.Close()
+            Finally
+                If rs IsNot Nothing Then rs.Close()
+                conex.Close()
+            End Try
 
             Me.WriteUTF8ResourceString(__w, 2570, 2127, False)
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
