@@ -112,6 +112,7 @@ Partial Class facturacion_mantenimiento_facturas_Nota_Credito
             adeudo = drConfig.Item("Adeudo")
             drConfig.Close()
         Catch Ex As Exception
+            objConn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=No se Encontro las tablas para Nota de Credito&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Ex.Message))
         End Try
 
@@ -155,9 +156,10 @@ Partial Class facturacion_mantenimiento_facturas_Nota_Credito
 
             Else
                 ' A stamping error on the copied invoice means no credit note is attempted. This
-                ' placeholder only carries the message.
+                ' placeholder carries the message and the error flag.
                 respuestaArchivoNotaCredito = New factFacturas.RespuestaTransaccion
                 respuestaArchivoNotaCredito.Respuesta = "01 NO SE GENERO NOTA DE CREDITO"
+                respuestaArchivoNotaCredito.HuboError = True
             End If
         End If
 
@@ -248,7 +250,7 @@ Redireccionar:
         'Obteniendo la nueva serie de la factura a generar
         Try
 
-            sql = "Select 	NumSerie, Descripcion, NumFacturaSerie From TSeriesFact " & _
+            sql = "Select 	NumSerie, Descripcion, NumFacturaSerie From TSeriesFact WITH (UPDLOCK) " & _
                     "Where NumSerie = @NumSerie1"
 
             cm.Parameters.Clear()
@@ -270,6 +272,7 @@ Redireccionar:
             Session("Regresar") = "/privivan/facturacion/mantenimiento_facturas/Nota_Credito.aspx?NumEmpresa=" & Request("NumEmpresa") & "&NumFactura=" & NumFacturaAnt.ToString & "&NumSerie=" & NumSerieAnt.ToString
             ' Any failure reading the series sends the user to pick one. Session("Regresar")
             ' brings them back to this page with the same invoice.
+            objConn.Close()
             Response.Redirect("/privivan/facturacion/selecciona_serie.aspx?Opcion=154")
         End Try
         'Obteniedo la factura de donde se va a copiar
@@ -349,6 +352,7 @@ Redireccionar:
             cm.ExecuteNonQuery()
 
         Catch
+            objConn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=251&ref=&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
         End Try
 
