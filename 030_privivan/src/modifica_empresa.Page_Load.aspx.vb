@@ -67,6 +67,8 @@ Partial Public Class modifica_empresa
             CadConex = Application("Conexion")
 
             Try
+
+            Try
                 ConexSQL = New SqlConnection(CadConex)
                 ConexSQL.Open()
                 Cmd.Connection = ConexSQL
@@ -423,7 +425,9 @@ Partial Public Class modifica_empresa
             Finally
                 ' The reader must be closed before the department Fill below. The shared
                 ' connection allows only one open reader at a time.
-                ConsRegEmpresa.Close()
+                If ConsRegEmpresa IsNot Nothing Then
+                    ConsRegEmpresa.Close()
+                End If
             End Try
 
 
@@ -500,10 +504,14 @@ Partial Public Class modifica_empresa
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=28&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
             End Try
 
-            ' The connection is closed here only when every step succeeded, since each failure
-            ' above leaves through a redirect first.
-            ConexSQL.Close()
-            ConexSQL = Nothing
+            ' The connection is closed in the Finally below, which also runs when a step
+            ' above leaves through a redirect.
+            Finally
+                If ConexSQL IsNot Nothing Then
+                    ConexSQL.Close()
+                End If
+                ConexSQL = Nothing
+            End Try
 
         End If
     End Sub
