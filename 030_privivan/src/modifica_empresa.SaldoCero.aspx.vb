@@ -26,6 +26,7 @@ Partial Public Class modifica_empresa
 
 
         Try
+        Try
             Conexion = New SqlConnection(StrConn)
             Conexion.Open()
             cmd.Connection = Conexion
@@ -122,6 +123,10 @@ Partial Public Class modifica_empresa
         CRFC.Text = Left(CRFC.Text, Len(CRFC.Text) - Len(CRFC2.Text))
 
         ActualizarEmpresa()
+        Finally
+            If Conexion IsNot Nothing Then Conexion.Close()
+            If Conexion1 IsNot Nothing Then Conexion1.Close()
+        End Try
     End Sub
 
     Private Sub CFax_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CFax.TextChanged
