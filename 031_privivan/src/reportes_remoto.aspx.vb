@@ -1,5 +1,6 @@
 Imports System.Data
 Imports System.Data.SqlClient
+Imports System.Web
 Imports System.Drawing.Color
 Imports System.Web.UI.WebControls
 Imports System.Web.UI.HtmlControls
@@ -86,6 +87,7 @@ Partial Class reportes_remoto
             If Dr("NumVehiculos") = 0 Then TipoReporte.Items(7).Value = "-1"
 
         Catch R As Exception
+            Cnn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=160&ref=" + CNumEmpresa.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, SQL))
             '## Error al tomar los datos de la empresa
         Finally
@@ -434,6 +436,10 @@ Partial Class reportes_remoto
             FechaHasta = CFechaHasta.Value & " " & Left(CHoraHasta.Text, 1) & ":" & Right(CHoraHasta.Text, 2)
         End If
 
+        FechaInicial = HttpUtility.UrlEncode(FechaInicial)
+        FechaFinal = HttpUtility.UrlEncode(FechaFinal)
+        FechaHasta = HttpUtility.UrlEncode(FechaHasta)
+
         If ChkDetallado.Checked = True Then
             Detallado = "1"
         Else
@@ -523,7 +529,7 @@ Partial Class reportes_remoto
                 Link &= "FechaInicial=" & FechaInicial & "&FechaFinal=" & FechaFinal & _
                         "&NumConductor=" & NumConductor & "&NumVehiculo=" & NumVehiculo & "&BitacoraCombinada=" & BitacoraCombinada.ToString
             Case 15
-                Link &= "FechaHasta=" & FechaHasta & "&Siglas=" & CSiglas.Text
+                Link &= "FechaHasta=" & FechaHasta & "&Siglas=" & HttpUtility.UrlEncode(CSiglas.Text)
             Case 16
                 Link &= "FechaInicial=" & FechaInicial & "&FechaFinal=" & FechaFinal & "&NumFormato=" & CNumFormato.SelectedItem.Value & "&TipoMovTexto=" & TipoMovTexto
                 Caracteristicas = ""
@@ -535,7 +541,7 @@ Partial Class reportes_remoto
         End Select
 
         Link &= "&NumEs=" & CNumEs.Text & "&NumEmpresa=" & CNumEmpresa.Text & "&TipoReporte=" & TipoReporte.SelectedItem.Value.ToString
-        Response.Write("<script>window.open('" & Link & "','ReporteRemoto','" & Caracteristicas & "');</script>")
+        Response.Write("<script>window.open('" & HttpUtility.JavaScriptStringEncode(Link) & "','ReporteRemoto','" & Caracteristicas & "');</script>")
 
     End Sub
 
@@ -598,7 +604,7 @@ Partial Class reportes_remoto
                     Case 1
                         If Condicion_reporte1.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte1.DameNombreColumna & "=" & Condicion_reporte1.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte1.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte1.DameValorParametro.ToString)
                             If Condicion_reporte1.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
                                 Session("FechaInicial") = Condicion_reporte1.DameValorParametro.ToString
                             ElseIf Condicion_reporte1.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
@@ -609,7 +615,7 @@ Partial Class reportes_remoto
                     Case 2
                         If Condicion_reporte2.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte2.DameNombreColumna & "=" & Condicion_reporte2.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte2.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte2.DameValorParametro.ToString)
                             If Condicion_reporte2.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
                                 Session("FechaInicial") = Condicion_reporte2.DameValorParametro.ToString
                             ElseIf Condicion_reporte2.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
@@ -620,7 +626,7 @@ Partial Class reportes_remoto
                     Case 3
                         If Condicion_reporte3.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte3.DameNombreColumna & "=" & Condicion_reporte3.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte3.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte3.DameValorParametro.ToString)
                             If Condicion_reporte3.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
                                 Session("FechaInicial") = Condicion_reporte3.DameValorParametro.ToString
                             ElseIf Condicion_reporte3.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
@@ -632,7 +638,7 @@ Partial Class reportes_remoto
                     Case 4
                         If Condicion_reporte4.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte4.DameNombreColumna & "=" & Condicion_reporte4.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte4.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte4.DameValorParametro.ToString)
                             If Condicion_reporte4.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
                                 Session("FechaInicial") = Condicion_reporte4.DameValorParametro.ToString
                             ElseIf Condicion_reporte4.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
@@ -644,7 +650,7 @@ Partial Class reportes_remoto
                     Case 5
                         If Condicion_reporte5.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte5.DameNombreColumna & "=" & Condicion_reporte5.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte5.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte5.DameValorParametro.ToString)
                             If Condicion_reporte5.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
                                 Session("FechaInicial") = Condicion_reporte5.DameValorParametro.ToString
                             ElseIf Condicion_reporte5.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
@@ -656,7 +662,7 @@ Partial Class reportes_remoto
                     Case 6
                         If Condicion_reporte6.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte6.DameNombreColumna & "=" & Condicion_reporte6.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte6.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte6.DameValorParametro.ToString)
                             If Condicion_reporte6.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
                                 Session("FechaInicial") = Condicion_reporte6.DameValorParametro.ToString
                             ElseIf Condicion_reporte6.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
@@ -668,7 +674,7 @@ Partial Class reportes_remoto
                     Case 7
                         If Condicion_reporte7.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte7.DameNombreColumna & "=" & Condicion_reporte7.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte7.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte7.DameValorParametro.ToString)
                             If Condicion_reporte7.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
                                 Session("FechaInicial") = Condicion_reporte7.DameValorParametro.ToString
                             ElseIf Condicion_reporte7.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
@@ -680,7 +686,7 @@ Partial Class reportes_remoto
                     Case 8
                         If Condicion_reporte8.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte8.DameNombreColumna & "=" & Condicion_reporte8.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte8.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte8.DameValorParametro.ToString)
                             If Condicion_reporte8.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
                                 Session("FechaInicial") = Condicion_reporte8.DameValorParametro.ToString
                             ElseIf Condicion_reporte8.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
@@ -692,7 +698,7 @@ Partial Class reportes_remoto
                     Case 9
                         If Condicion_reporte9.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte9.DameNombreColumna & "=" & Condicion_reporte9.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte9.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte9.DameValorParametro.ToString)
                             If Condicion_reporte9.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
                                 Session("FechaInicial") = Condicion_reporte9.DameValorParametro.ToString
                             ElseIf Condicion_reporte9.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
@@ -704,7 +710,7 @@ Partial Class reportes_remoto
                     Case 10
                         If Condicion_reporte10.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte10.DameNombreColumna & "=" & Condicion_reporte10.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte10.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte10.DameValorParametro.ToString)
                             If Condicion_reporte10.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
                                 Session("FechaInicial") = Condicion_reporte10.DameValorParametro.ToString
                             ElseIf Condicion_reporte10.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
@@ -773,7 +779,7 @@ Partial Class reportes_remoto
         End If
         Link = "/privivan/reportes/reportespersonalizados/reporte_personalizado.aspx?NumEmpresa=" & CNumEmpresa.Text & "&NumEs=" & CNumEs.Text & "&TipoReporte=" & TipoReportePersonalizado.SelectedItem.Value.ToString() & "&" & Condiciones
         Caracteristicas = "scrollbars=YES,width=1023,height=690,left=0,top=0"
-        Response.Write("<script>window.open('" & Link & "','ReportePersonalizado','" & Caracteristicas & "');</script>")
+        Response.Write("<script>window.open('" & HttpUtility.JavaScriptStringEncode(Link) & "','ReportePersonalizado','" & Caracteristicas & "');</script>")
 
     End Sub
 
@@ -835,6 +841,8 @@ Partial Class reportes_remoto
             Procedimiento = R("Procedimiento")
             R.Close()
         Catch
+            If Not R Is Nothing Then R.Close()
+            TTipoReporte.Text = ""
         End Try
 
         If Trim(TTipoReporte.Text) = "SQL" Then
@@ -919,6 +927,7 @@ Partial Class reportes_remoto
                     Partes = Nothing
                 Next I
             Catch
+                Cnn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=Verifique el Procedimiento Almacenado: " + Procedimiento + ", ya que no tiene el formato correcto&error=" + Codificar.QuitarCambioDeLinea(Err.Description, SQL))
             End Try
 
