@@ -163,6 +163,9 @@ Public Class FacturacionPeriodicaTests
         Assert.Matches(">XAXX010101000\s*<", c.Html)
         Assert.Matches("id=""DatosFactura_ctl01_LCantidad_0"">" & Regex.Escape(Math.Round(Monto / 20, 2).ToString) & "<(.|\n)*id=""DatosFactura_ctl01_LProducto_0"">PREMIUM<", c.Html)
         Assert.Matches("id=""LTotal"">\$" & Monto.ToString("#,##0.00", Globalization.CultureInfo.InvariantCulture) & "<", c.Html)
+        ' Cambiar la serie regresa a la misma factura.
+        c.Enviar(New Dictionary(Of String, String), "BtnCambiarSerie")
+        Assert.Contains("/factura_mensual/factura_mensual_realizar.aspx?", c.Url)
         Dim Forma = c.Html, Pagina = c.Url
         c.Enviar(New Dictionary(Of String, String), "BtnRealizarFactura")
         Assert.Contains("/facturacion/listar_empresas_factura.aspx?CarpetaEnFE_PDF=", c.Url)

@@ -142,7 +142,10 @@ Public Class ServiciosTests
         Dim r = Deposito("1", Codigo)
         Assert.Equal("OK", Valor(r, "Respuesta"))
         Assert.Equal("1", Valor(r, "NumDesp"))
-        Assert.Contains("YA REGISTRADO", Valor(Deposito("1", Codigo), "Respuesta"))
+        Assert.Equal("false", Valor(r, "HuboError"))
+        r = Deposito("1", Codigo)
+        Assert.Contains("YA REGISTRADO", Valor(r, "Respuesta"))
+        Assert.Equal("true", Valor(r, "HuboError"))
         Assert.Contains("NO EXISTE EL DESPACHADOR", Valor(Deposito("999999", Codigo & "b"), "Respuesta"))
     End Sub
 
