@@ -1100,8 +1100,6 @@ Namespace ASP
                 permitido = False
             End If
 
-            rs.Close()
-            conex.Close()
             Finally
                 If rs IsNot Nothing Then rs.Close()
                 conex.Close()

@@ -968,8 +968,6 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
                 sRep = False
             End If
 
-            strdatareader.Close()
-            strConnection.Close()
             Finally
                 If strdatareader IsNot Nothing Then strdatareader.Close()
                 strConnection.Close()

@@ -688,8 +688,6 @@ Public Class vales_caducar_vales_aspx
         If Not opcion69 And Not opcion95 And opcion12 And Not opcion53 And opcion114 Then
             permitido = False
         End If
-        lector.Close()
-        conexion.Close()
         Finally
             If lector IsNot Nothing Then lector.Close()
             If conexion IsNot Nothing Then conexion.Close()

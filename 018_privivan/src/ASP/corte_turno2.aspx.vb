@@ -863,8 +863,6 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
             permitido = False
         End If
 
-        registro.Close()
-        conexion.Close()
         Finally
             If registro IsNot Nothing Then registro.Close()
             comando.Dispose()

@@ -326,8 +326,6 @@ Namespace Global.ASP
             If Not opcion69 And Not opcion95 And opcion12 And Not opcion53 And opcion114 Then
                 menuHabilitado = False
             End If
-            lector.Close()
-            conexion.Close()
             Finally
                 If lector IsNot Nothing Then lector.Close()
                 conexion.Close()

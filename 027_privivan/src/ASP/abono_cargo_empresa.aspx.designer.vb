@@ -587,8 +587,6 @@ Namespace Global.ASP
             aut48 = True
             If aut20 = False And aut27 = False And aut2 = True And aut21 = False And aut31 = True Then aut48 = False
 
-            rs2.Close()
-            CONN2.Close()
             Finally
                 If rs2 IsNot Nothing Then rs2.Close()
                 CONN2.Close()

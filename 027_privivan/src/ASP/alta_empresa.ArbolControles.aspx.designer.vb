@@ -193,8 +193,6 @@ Partial Public Class empresas_alta_empresa_aspx
         If Not inventario And Not opc95 And modEmpresas And Not opc53 And opc114 Then
             menuCompleto = False
         End If
-        lector.Close()
-        conexion.Close()
         Finally
             If lector IsNot Nothing Then lector.Close()
             comando.Dispose()
