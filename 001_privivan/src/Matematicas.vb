@@ -21,12 +21,9 @@ Public Module Matematicas
     Public Function Aleatorio(Minimo As Integer, Maximo As Integer) As Integer
 
 
-        Dim Rnd As Random = Generador
-
-
         ' Maximo is exclusive.
         SyncLock Generador
-            Return Rnd.Next(Minimo, Maximo)
+            Return Generador.Next(Minimo, Maximo)
         End SyncLock
 
 
