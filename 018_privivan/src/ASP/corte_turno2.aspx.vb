@@ -566,18 +566,6 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
         __ctrl.SetRenderMethodDelegate(New RenderMethod(AddressOf Me.__Render__control1))
     End Sub
 
-    Private Shared Function CodificarTextoScript(ByVal texto As String) As String
-        Dim sb As New System.Text.StringBuilder()
-        For Each c As Char In texto
-            If Char.IsLetterOrDigit(c) OrElse c = " "c Then
-                sb.Append(c)
-            Else
-                sb.Append("\u").Append(AscW(c).ToString("x4"))
-            End If
-        Next
-        Return sb.ToString()
-    End Function
-
     Private Sub __Render__control1(ByVal __w As HtmlTextWriter, ByVal parameterContainer As Control)
         ' Offset and length must match the page's string resource, like every resource write in
         ' this method.
@@ -853,7 +841,7 @@ Partial Public Class gasolinera_administracion_corteturno_corte_turno2_aspx
         ' and it gates the "a Centros" entries under Operacion.
         While registro.Read()
             menuCentros = menuCentros & "aI(""text=" &
-                        CodificarTextoScript(Trim(CStr(registro("Descripcion")))) &
+                        System.Web.HttpUtility.JavaScriptStringEncode(Trim(CStr(registro("Descripcion")))) &
                         ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" &
                         Trim(CStr(registro("NumCentro"))) & ";"");"
             hayCentros = True
