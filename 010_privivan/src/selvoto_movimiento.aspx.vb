@@ -73,17 +73,9 @@ Public Class movimiento
         ' Hidden first so the linked panel of an earlier search does not stay on screen. It
         ' becomes visible again only after a linked row is fully read.
         PanelAsignado.Visible = False
-        ' The text is converted to Integer here, so text that cannot convert is caught at this
-        ' call and shown as not found.
-        Try
-            BuscaMov(CBusquedaMov.Text)
-        Catch ex As InvalidCastException
-            Panel.Visible = False
-            PanelNo.Visible = True
-        Catch ex As OverflowException
-            Panel.Visible = False
-            PanelNo.Visible = True
-        End Try
+        ' The text is converted to Integer inside BuscaMov's Try, so text that cannot convert
+        ' is shown as not found.
+        BuscaMov(CBusquedaMov.Text)
     End Sub
 
     Private Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
@@ -96,22 +88,18 @@ Public Class movimiento
         ' followed by Buscar calls BuscaMov twice. IsNumeric also accepts decimals, which round
         ' when converted to Integer, for example "2.5" becomes 2.
         If IsNumeric(CBusquedaMov.Text) Then
-            Try
-                BuscaMov(CBusquedaMov.Text)
-            Catch ex As OverflowException
-                Panel.Visible = False
-                PanelNo.Visible = True
-            End Try
+            BuscaMov(CBusquedaMov.Text)
         Else
             Return
         End If
     End Sub
 
     ''' <summary>
-    ''' Shows movement NumMov. When it has an invoice number, it also shows the movement whose
-    ''' NumMovFact equals NumMov, using only the first row found.
+    ''' Shows movement NumMov, the number in Busqueda. When it has an invoice number, it also
+    ''' shows the movement whose NumMovFact equals NumMov, using only the first row found.
     ''' </summary>
-    Protected Sub BuscaMov(ByVal NumMov As Integer)
+    Protected Sub BuscaMov(ByVal Busqueda As String)
+        Dim NumMov As Integer
         Dim CnDB1 As SqlConnection
         Dim CmDB1 As SqlCommand = New SqlCommand
         Dim rdDB1 As SqlDataReader
@@ -127,6 +115,7 @@ Public Class movimiento
         End Try
 
         Try
+            NumMov = Busqueda
             Consulta = "Select NumEs, NumPosCarga, Kilometraje=isnull(Kilometraje,0), Precio, IEPS, Descripcion, FechaIni, Fecha, FechaFact, Volumen, Monto, MontoAut, Saldo, Totalizador, FolioCR, NumMovFact, NumFactura, " _
                      & "RazonSocial=(Select RazonSocial From TEmpresas Where NumEmpresa = TMovs.NumEmpresa), " _
                      & "Siglas=(Select Siglas From TEmpresas Where NumEmpresa = TMovs.NumEmpresa), " _
