@@ -36,7 +36,7 @@ CREATE PROCEDURE dbo.TPE_CargarConfiguracion @TipoTransaccion int
 AS
 BEGIN
   SELECT Variable, Valor = ltrim(rtrim(Valor)) FROM TConfiguracion
-  WHERE Variable LIKE 'TPE_' + ltrim(str(@TipoTransaccion)) + '%' ORDER BY Variable
+  WHERE Variable LIKE 'TPE[_]' + ltrim(str(@TipoTransaccion)) + '%' AND Variable NOT LIKE 'TPE[_]' + ltrim(str(@TipoTransaccion)) + '[0-9]%' ORDER BY Variable
 END
 GO
 CREATE PROCEDURE dbo.TPE_TipoTransaccionesPagoElectronico

@@ -120,6 +120,8 @@ Partial Class gasolinera_configuracion_tipotransaccionpagoelectronico_tipo_trans
                 dr.Close()
 
             Catch
+                If dr IsNot Nothing Then dr.Close()
+                cn.Close()
                 Response.Redirect("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx")
             End Try
             ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
@@ -220,6 +222,7 @@ Partial Class gasolinera_configuracion_tipotransaccionpagoelectronico_tipo_trans
 
                     dr.Close()
                 Catch ex As Exception
+                    cn.Close()
                     Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, s))
                 End Try
 
@@ -275,11 +278,12 @@ Partial Class gasolinera_configuracion_tipotransaccionpagoelectronico_tipo_trans
         Try
 
             ' Valor is trimmed in SQL so the grid and its edit box show it without padding. For
-            ' transaction type 12 the pattern is 'TPE_12%'. A new record with type 0 uses
-            ' 'TPE_0%'.
-            s = "Select ID, Variable, Valor = LTrim(RTrim(Valor)) From TConfiguracion Where Variable like @Variable  Order by Variable"
+            ' transaction type 12 the pattern is 'TPE[_]12%', excluding names where another digit
+            ' follows the number. A new record with type 0 uses 'TPE[_]0%'.
+            s = "Select ID, Variable, Valor = LTrim(RTrim(Valor)) From TConfiguracion Where Variable like @Variable and Variable not like @Variable2 Order by Variable"
             da = New SqlDataAdapter(s, cn)
-            da.SelectCommand.Parameters.AddWithValue("@Variable", "TPE_" & CTipoTransaccion.Text.Trim() & "%")
+            da.SelectCommand.Parameters.AddWithValue("@Variable", "TPE[_]" & CTipoTransaccion.Text.Trim() & "%")
+            da.SelectCommand.Parameters.AddWithValue("@Variable2", "TPE[_]" & CTipoTransaccion.Text.Trim() & "[0-9]%")
             ds = New DataSet()
             da.Fill(ds, "TConfiguracion")
             DatosConfiguracion.DataSource = ds.Tables("TConfiguracion").DefaultView()
@@ -391,6 +395,7 @@ Partial Class gasolinera_configuracion_tipotransaccionpagoelectronico_tipo_trans
             cm.CommandText = s
             cm.ExecuteNonQuery()
         Catch
+            cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, s))
         End Try
 
@@ -568,6 +573,8 @@ Partial Class gasolinera_configuracion_tipotransaccionpagoelectronico_tipo_trans
                 TipoTransaccion = dr("TipoTransaccion")
                 dr.Close()
             Catch
+                cn.Close()
+                Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, s))
             End Try
             TipoTransaccion = TipoTransaccion + 1
 
@@ -582,6 +589,7 @@ Partial Class gasolinera_configuracion_tipotransaccionpagoelectronico_tipo_trans
                 cm.CommandText = s
                 cm.ExecuteNonQuery()
             Catch
+                cn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=116&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, s))
             End Try
         Else
@@ -598,6 +606,7 @@ Partial Class gasolinera_configuracion_tipotransaccionpagoelectronico_tipo_trans
                 cm.CommandText = s
                 cm.ExecuteNonQuery()
             Catch
+                cn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=116&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, s))
 
             End Try
