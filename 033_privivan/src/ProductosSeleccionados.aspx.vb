@@ -91,7 +91,7 @@ Partial Public Class listar_productos_pv
         If e.Item.Cells(1).Text > "0" Then
             Response.Write("<script>" & _
                            "if (window.opener.open) { " & _
-                           "   window.opener.forma.CBuscarProducto.value = window.opener.forma.CBuscarProducto.value + '" & Trim(e.Item.Cells(2).Text) & "'; " & _
+                           "   window.opener.forma.CBuscarProducto.value = window.opener.forma.CBuscarProducto.value + '" & System.Web.HttpUtility.JavaScriptStringEncode(Trim(Server.HtmlDecode(e.Item.Cells(2).Text))) & "'; " & _
                            " }" & _
                            "window.close();" & _
                            "</script>")
