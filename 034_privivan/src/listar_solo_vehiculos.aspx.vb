@@ -281,6 +281,7 @@ Partial Class listar_solo_vehiculos
 
         Catch
             Trans.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -291,6 +292,8 @@ Partial Class listar_solo_vehiculos
             Comm.CommandText = Sql
             Comm.ExecuteNonQuery()
         Catch
+            Trans.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=202&ref=" + CNumVehiculo.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -301,6 +304,8 @@ Partial Class listar_solo_vehiculos
             Comm.CommandText = Sql
             Comm.ExecuteNonQuery()
         Catch
+            Trans.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=374&ref2=" + CLocalizacion.Value + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -313,6 +318,8 @@ Partial Class listar_solo_vehiculos
             Comm.CommandText = Sql
             Comm.ExecuteNonQuery()
         Catch
+            Trans.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=118&ref=Baja de Vehiculo: " + CDescripcion.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -361,6 +368,7 @@ Partial Class listar_solo_vehiculos
             Mensaje.alert("Operacion Completada con Exito")
         Catch
             Trans.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=" + CStr(Cuantos) + "&ref=" + CNumVehiculo.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
