@@ -87,6 +87,7 @@ Partial Class gasolinera_configuracion_tipocambio_tipo_cambio
             dr.Close()
 
         Catch
+            conx.Close()
             Response.Redirect("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx")
         End Try
 
@@ -214,6 +215,9 @@ Partial Class gasolinera_configuracion_tipocambio_tipo_cambio
             cmd.CommandText = mySQL
             cmd.ExecuteNonQuery()
         Catch ex As Exception
+            conx.Close()
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & _
+            privivan.Codificar.QuitarCambioDeLinea(ex.Message, mySQL))
         End Try
 
 
@@ -273,6 +277,7 @@ Partial Class gasolinera_configuracion_tipocambio_tipo_cambio
             cmd.CommandText = mySQL
             cmd.ExecuteNonQuery()
         Catch
+            conx.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & _
             privivan.Codificar.QuitarCambioDeLinea(Err.Description, mySQL))
         End Try
@@ -329,6 +334,7 @@ Partial Class gasolinera_configuracion_tipocambio_tipo_cambio
             cmd.CommandText = mySQL
             cmd.ExecuteNonQuery()
         Catch
+            conx.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & _
             privivan.Codificar.QuitarCambioDeLinea(Err.Description, mySQL))
         End Try
