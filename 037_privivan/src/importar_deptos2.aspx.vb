@@ -121,6 +121,7 @@ Public Class importar_deptos2
 
         Dim F2 As System.IO.StreamReader
         F2 = System.IO.File.OpenText(RutaNombre)
+        Try
         F2.BaseStream.Seek(0, SeekOrigin.Begin)
 
         'Leemos los datos generales de la empresa
@@ -230,6 +231,7 @@ Public Class importar_deptos2
                 Renglon = F2.ReadLine()
                 If Renglon <> "" Then
                     'Leemos los datos de los vehiculos
+                    Try
                     Columnas = Split(Renglon, ",")
                     rDatos = tPrecios.NewRow()
                     rDatos(0) = Columnas(0)
@@ -252,6 +254,9 @@ Public Class importar_deptos2
                     rDatos(16) = Columnas(16)
                     rDatos(17) = Columnas(17)
                     tPrecios.Rows.Add(rDatos)
+                    Catch
+                        Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&error=" + Err.Description + "&sql=" + Renglon)
+                    End Try
                 End If
             Loop
             F2.Close()
@@ -260,6 +265,10 @@ Public Class importar_deptos2
             DatosVehiculo.DataSource = dvVehiculos
             DatosVehiculo.DataBind()
         End If
+        Finally
+            F2.Close()
+            System.IO.File.Delete(RutaNombre)
+        End Try
         LConductores.Text = DatosConductor.Items.Count
         LVehiculos.Text = DatosVehiculo.Items.Count
         PanelArchivo.Visible = False
@@ -324,6 +333,7 @@ Public Class importar_deptos2
             End If
             MReader.Close()
         Catch
+            Conexion.Close()
             Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, MSql))
         End Try
 
@@ -382,6 +392,11 @@ Public Class importar_deptos2
     Protected Sub VerificarIdentificadores()
 
     End Sub
+
+    Private Function TextoCelda(ByVal Texto As String) As String
+        If Texto = "&nbsp;" Then Return ""
+        Return Texto
+    End Function
 
     Private Sub BtnAtras_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAtras.Click
         PanelArchivo.Visible = True
@@ -461,6 +476,7 @@ Public Class importar_deptos2
                 mHoja.ExecuteNonQuery()
             Catch
                 mTransac.Rollback()
+                Conexion.Close()
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=101&error=" + Codificar.QuitarCambioDeLinea(Err.Description, MSql))
             End Try
 
@@ -474,6 +490,7 @@ Public Class importar_deptos2
                 MReader.Close()
             Catch
                 mTransac.Rollback()
+                Conexion.Close()
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=1001&error=" + Codificar.QuitarCambioDeLinea(Err.Description, MSql))
             End Try
         End If
@@ -505,6 +522,7 @@ Public Class importar_deptos2
                         mHoja.ExecuteNonQuery()
                     Catch
                         mTransac.Rollback()
+                        Conexion.Close()
                         Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=106&ref=" + DatosConductor.Items(Rows1).Cells(2).Text + "&error=" + Err.Description + "&sql=" + MSql)
                     End Try
                     Try
@@ -515,13 +533,17 @@ Public Class importar_deptos2
                         MdeptoConductor = MReader("ident")
                     Catch
                         mTransac.Rollback()
+                        Conexion.Close()
                         Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=165&error=" + Err.Description + "&sql=" + MSql)
                     Finally
                         MReader.Close()
                     End Try
                 End Try
+            Catch ex As System.Threading.ThreadAbortException
+                Throw
             Catch
                 mTransac.Rollback()
+                Conexion.Close()
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&ref=&error=" + Err.Description + "&sql=" + MSql)
             End Try
 
@@ -564,20 +586,20 @@ Public Class importar_deptos2
                     mHoja.Parameters.AddWithValue("@Identificador", DatosConductor.Items(Rows1).Cells(0).Text)
                     mHoja.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
                     mHoja.Parameters.AddWithValue("@NumDepto", MdeptoConductor)
-                    mHoja.Parameters.AddWithValue("@SobreNombre", DatosConductor.Items(Rows1).Cells(4).Text)
-                    mHoja.Parameters.AddWithValue("@Nombre", DatosConductor.Items(Rows1).Cells(3).Text)
+                    mHoja.Parameters.AddWithValue("@SobreNombre", TextoCelda(DatosConductor.Items(Rows1).Cells(4).Text))
+                    mHoja.Parameters.AddWithValue("@Nombre", TextoCelda(DatosConductor.Items(Rows1).Cells(3).Text))
                     mHoja.Parameters.AddWithValue("@CargaMax", DatosConductor.Items(Rows1).Cells(5).Text)
                     mHoja.Parameters.AddWithValue("@CreditoMax", DatosConductor.Items(Rows1).Cells(6).Text)
                     mHoja.Parameters.AddWithValue("@EstadoOper", DatosConductor.Items(Rows1).Cells(7).Text)
                     mHoja.Parameters.AddWithValue("@CargaMaxPeriodo", DatosConductor.Items(Rows1).Cells(8).Text)
                     mHoja.Parameters.AddWithValue("@TipoPeriodo", DatosConductor.Items(Rows1).Cells(9).Text)
                     mHoja.Parameters.AddWithValue("@SecDespacho", DatosConductor.Items(Rows1).Cells(10).Text)
-                    mHoja.Parameters.AddWithValue("@FechaCaducidad", DatosConductor.Items(Rows1).Cells(11).Text)
+                    mHoja.Parameters.AddWithValue("@FechaCaducidad", IIf(TextoCelda(DatosConductor.Items(Rows1).Cells(11).Text).Trim() = "", DBNull.Value, DatosConductor.Items(Rows1).Cells(11).Text))
                     mHoja.Parameters.AddWithValue("@UnidadDeSaldo", DatosConductor.Items(Rows1).Cells(12).Text)
                     mHoja.Parameters.AddWithValue("@TipoSaldo", DatosConductor.Items(Rows1).Cells(13).Text)
-                    mHoja.Parameters.AddWithValue("@DiasAut", DatosConductor.Items(Rows1).Cells(14).Text)
-                    mHoja.Parameters.AddWithValue("@DiasAutSem", DatosConductor.Items(Rows1).Cells(15).Text)
-                    mHoja.Parameters.AddWithValue("@HorasAut", DatosConductor.Items(Rows1).Cells(16).Text)
+                    mHoja.Parameters.AddWithValue("@DiasAut", TextoCelda(DatosConductor.Items(Rows1).Cells(14).Text))
+                    mHoja.Parameters.AddWithValue("@DiasAutSem", TextoCelda(DatosConductor.Items(Rows1).Cells(15).Text))
+                    mHoja.Parameters.AddWithValue("@HorasAut", TextoCelda(DatosConductor.Items(Rows1).Cells(16).Text))
                     mHoja.CommandTimeout = Variables.TimeOutCommand
                     mHoja.CommandText = MSql
                     mHoja.ExecuteNonQuery()
@@ -660,6 +682,7 @@ Siguiente:
                         mHoja.ExecuteNonQuery()
                     Catch
                         mTransac.Rollback()
+                        Conexion.Close()
                         Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=106&ref=" + DatosVehiculo.Items(Rows2).Cells(2).Text + "&error=" + Err.Description + "&sql=" + MSql)
                     End Try
                     Try
@@ -670,13 +693,17 @@ Siguiente:
                         MdeptoConductor = MReader("ident")
                     Catch
                         mTransac.Rollback()
+                        Conexion.Close()
                         Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=165&error=" + Err.Description + "&sql=" + MSql)
                     Finally
                         MReader.Close()
                     End Try
                 End Try
+            Catch ex As System.Threading.ThreadAbortException
+                Throw
             Catch
                 mTransac.Rollback()
+                Conexion.Close()
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&ref=&error=" + Err.Description + "&sql=" + MSql)
             End Try
             'Insertamos los Identificadores
@@ -717,20 +744,20 @@ Siguiente:
                     mHoja.Parameters.AddWithValue("@Identificador", DatosVehiculo.Items(Rows2).Cells(0).Text)
                     mHoja.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
                     mHoja.Parameters.AddWithValue("@NumDepto", MdeptoConductor)
-                    mHoja.Parameters.AddWithValue("@Placas", DatosVehiculo.Items(Rows2).Cells(4).Text)
-                    mHoja.Parameters.AddWithValue("@Descripcion", DatosVehiculo.Items(Rows2).Cells(3).Text)
+                    mHoja.Parameters.AddWithValue("@Placas", TextoCelda(DatosVehiculo.Items(Rows2).Cells(4).Text))
+                    mHoja.Parameters.AddWithValue("@Descripcion", TextoCelda(DatosVehiculo.Items(Rows2).Cells(3).Text))
                     mHoja.Parameters.AddWithValue("@CargaMax", DatosVehiculo.Items(Rows2).Cells(5).Text)
                     mHoja.Parameters.AddWithValue("@CreditoMax", DatosVehiculo.Items(Rows2).Cells(6).Text)
                     mHoja.Parameters.AddWithValue("@EstadoOper", DatosVehiculo.Items(Rows2).Cells(7).Text)
                     mHoja.Parameters.AddWithValue("@CargaMaxPeriodo", DatosVehiculo.Items(Rows2).Cells(8).Text)
                     mHoja.Parameters.AddWithValue("@TipoPeriodo", DatosVehiculo.Items(Rows2).Cells(9).Text)
                     mHoja.Parameters.AddWithValue("@SecDespacho", DatosVehiculo.Items(Rows2).Cells(10).Text)
-                    mHoja.Parameters.AddWithValue("@FechaCaducidad", DatosVehiculo.Items(Rows2).Cells(11).Text)
+                    mHoja.Parameters.AddWithValue("@FechaCaducidad", IIf(TextoCelda(DatosVehiculo.Items(Rows2).Cells(11).Text).Trim() = "", DBNull.Value, DatosVehiculo.Items(Rows2).Cells(11).Text))
                     mHoja.Parameters.AddWithValue("@UnidadDeSaldo", DatosVehiculo.Items(Rows2).Cells(12).Text)
                     mHoja.Parameters.AddWithValue("@TipoSaldo", DatosVehiculo.Items(Rows2).Cells(13).Text)
-                    mHoja.Parameters.AddWithValue("@DiasAut", DatosVehiculo.Items(Rows2).Cells(14).Text)
-                    mHoja.Parameters.AddWithValue("@DiasAutSem", DatosVehiculo.Items(Rows2).Cells(15).Text)
-                    mHoja.Parameters.AddWithValue("@HorasAut", DatosVehiculo.Items(Rows2).Cells(16).Text)
+                    mHoja.Parameters.AddWithValue("@DiasAut", TextoCelda(DatosVehiculo.Items(Rows2).Cells(14).Text))
+                    mHoja.Parameters.AddWithValue("@DiasAutSem", TextoCelda(DatosVehiculo.Items(Rows2).Cells(15).Text))
+                    mHoja.Parameters.AddWithValue("@HorasAut", TextoCelda(DatosVehiculo.Items(Rows2).Cells(16).Text))
                     mHoja.CommandTimeout = Variables.TimeOutCommand
                     mHoja.CommandText = MSql
                     mHoja.ExecuteNonQuery()
@@ -913,6 +940,7 @@ Siguiente2:
 Salir:
                         MReader.Close()
                     Catch
+                        Conexion.Close()
                         Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, MSql))
                     End Try
                 End While
