@@ -144,6 +144,7 @@ Partial Public Class transferir_a_centro
             CSiglas.Text = DReader("Siglas")
             DReader.Close()
         Catch
+            ConexionABase.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1" + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Cadena))
         End Try
         Try
@@ -338,10 +339,10 @@ Partial Public Class transferir_a_centro
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0" + "&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
+        Dim objFSO, objFile As Object
+        objFSO = Nothing
+        objFile = Nothing
         Try
-            Dim objFSO, objFile As Object
-            objFSO = Nothing
-            objFile = Nothing
 
             ' Obtain an instance of the Scripting Library
             objFSO = New FileSystemObject
@@ -400,7 +401,10 @@ Partial Public Class transferir_a_centro
         Catch
             ' Nothing has been changed yet at this point. The redirect ends the request, so none
             ' of the updates below run.
+            If objFile IsNot Nothing Then objFile.close()
+            If Reader IsNot Nothing Then Reader.Close()
             transa.Rollback()
+            ConexionABase.Close()
 
             Response.Redirect(Application("PaginaError") + "?back=-1&err=1103" + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Cadena))
         End Try
@@ -420,6 +424,7 @@ Partial Public Class transferir_a_centro
 
             Catch
                 transa.Rollback()
+                ConexionABase.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=1102" + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Cadena))
             End Try
         End If
@@ -441,6 +446,7 @@ Partial Public Class transferir_a_centro
 
             Catch
                 transa.Rollback()
+                ConexionABase.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=1102" + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Cadena))
             End Try
 
@@ -458,6 +464,7 @@ Partial Public Class transferir_a_centro
 
             Catch
                 transa.Rollback()
+                ConexionABase.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=400&ref=Movimientos de los Conductores del Departamento&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Cadena))
             End Try
         End If
@@ -477,6 +484,7 @@ Partial Public Class transferir_a_centro
 
         Catch
             transa.Rollback()
+            ConexionABase.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=118&ref=Transferencia de Departamento&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Cadena))
         End Try
 
