@@ -502,6 +502,7 @@ Public Class gasolinera_operacion_ventascombustibles_ventas_manuales_contado_asp
         Opcion129 = False
         Opcion150 = False
         Conexion = New SqlConnection(CadenaConexion)
+        Try
         Conexion.Open()
         Comando.Connection = Conexion
         ' The outer join returns at least one row for an existing user, even one with no granted
@@ -517,7 +518,7 @@ Public Class gasolinera_operacion_ventascombustibles_ventas_manuales_contado_asp
         While Lector.Read()
             ' Option codes are matched as text, one flag per code. Codes with no Case are ignored.
             ' A code that repeats only sets its flag True again.
-            Select Case Lector("opcion")
+            Select Case Convert.ToString(Lector("opcion"))
                 Case "11"
                     Opcion11 = True
                 Case "12"
@@ -701,7 +702,9 @@ Public Class gasolinera_operacion_ventascombustibles_ventas_manuales_contado_asp
         ' The reader from the centers query stays open until here, after AccesoGeneral is
         ' computed.
         Lector.Close()
+        Finally
         Conexion.Close()
+        End Try
         Me.WriteUTF8ResourceString(__w, 1434, 2127, False)
         __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
         If Opcion129 Then
