@@ -113,6 +113,9 @@ Public Class ventas_basadas_tickets_centro
                     CBusqueda.Text = LeerReader("Siglas").ToString.Trim
                     LeerReader.Close()
                 Catch
+                    If LeerReader IsNot Nothing AndAlso Not LeerReader.IsClosed Then
+                        LeerReader.Close()
+                    End If
                 End Try
             End If
 
@@ -253,6 +256,7 @@ Public Class ventas_basadas_tickets_centro
                 End If
             Next
         Catch
+            oConn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consult))
         End Try
 
@@ -268,6 +272,7 @@ Public Class ventas_basadas_tickets_centro
                 CNumDepto.DataSource = Dsp.Tables("TDeptos").DefaultView
                 CNumDepto.DataBind()
             Catch
+                oConn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-2&err=1009&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consult))
             End Try
 
@@ -284,6 +289,7 @@ Public Class ventas_basadas_tickets_centro
                 CNumConductor.DataSource = Dsp.Tables("TConductores").DefaultView
                 CNumConductor.DataBind()
             Catch
+                oConn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consult))
             End Try
 
@@ -300,6 +306,7 @@ Public Class ventas_basadas_tickets_centro
                 CNumVehiculo.DataSource = Dsp.Tables("TVehiculos").DefaultView
                 CNumVehiculo.DataBind()
             Catch
+                oConn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consult))
             End Try
         Else
@@ -436,6 +443,7 @@ Public Class ventas_basadas_tickets_centro
             Dim N As Integer = Trim(LeerReader("NumEs"))
             LeerReader.Close()
         Catch
+            oConn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=19&ref=" + Session("adaptador") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
@@ -462,6 +470,7 @@ Public Class ventas_basadas_tickets_centro
             Comm.ExecuteNonQuery()
         Catch
             Trans.Rollback()
+            oConn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=923&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consult))
         End Try
 
@@ -492,11 +501,12 @@ Public Class ventas_basadas_tickets_centro
                 LeerReader.Close()
             End If
             Trans.Rollback()
+            oConn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=923&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consult))
         End Try
 
         Dim CodigoCentro As String = GeneraCodigoCentro()
-        Resultado = Codificar.StringGetWebPage("http://" & IPCentro & "/centro/centroradec/operacion/ventascombustibles/meter_venta_de_selvoto.aspx?CodigoCentro=" & CodigoCentro & "&Descripcion=" & CDescripcion.Text.Trim().Replace(" ", "%20"), 3000)
+        Resultado = Codificar.StringGetWebPage("http://" & IPCentro & "/centro/centroradec/operacion/ventascombustibles/meter_venta_de_selvoto.aspx?CodigoCentro=" & CodigoCentro & "&Descripcion=" & System.Uri.EscapeDataString(CDescripcion.Text.Trim()), 3000)
 
         If UCase(Resultado) = "OK" Or UCase(Resultado) = "VENTA YA INGRESADA" Then
             Try
