@@ -43,6 +43,8 @@ Partial Class gasolinera_operacion_ventascombustibles_reporte_capturado_tickets
             LUsuario.Text = Dr.Item("SobreNombre")
             Dr.Close()
         Catch Error_Renamed
+            If Dr IsNot Nothing Then Dr.Close()
+            If Conn IsNot Nothing Then Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
@@ -68,6 +70,8 @@ Partial Class gasolinera_operacion_ventascombustibles_reporte_capturado_tickets
             DatosFactura.DataBind()
             Dr.Close()
         Catch
+            If Dr IsNot Nothing Then Dr.Close()
+            If Conn IsNot Nothing Then Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
@@ -85,6 +89,8 @@ Partial Class gasolinera_operacion_ventascombustibles_reporte_capturado_tickets
             LTotal.Text = Dr.Item("MontoTotal").ToString()
             Dr.Close()
         Catch
+            If Dr IsNot Nothing Then Dr.Close()
+            If Conn IsNot Nothing Then Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
         Conn.Close()
