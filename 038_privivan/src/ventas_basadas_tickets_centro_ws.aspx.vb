@@ -112,6 +112,7 @@ Partial Public Class ventas_basadas_tickets_centro_WS
             CIPCentro.Text = drSelvoto.Item("IPClientes").ToString.Trim
             drSelvoto.Close()
         Catch
+            cnnSelvoto.Close()
             Response.Redirect(Application("PaginaError") & "?back=-2&err=-1&error=" & QuitarCambioDeLinea(Err.Description, qrySelvoto))
         End Try
 
@@ -347,6 +348,7 @@ Partial Public Class ventas_basadas_tickets_centro_WS
                 cmmSelvoto.ExecuteNonQuery()
             Catch
                 tranSelvoto.Rollback()
+                cnnSelvoto.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=923&error=" & QuitarCambioDeLinea(Err.Description, qrySelvoto))
             End Try
 
@@ -367,7 +369,7 @@ Partial Public Class ventas_basadas_tickets_centro_WS
                 If ChkImprimir.Checked = True Then Response.Write("<script>window.open('/privivan/comunes/comprobante_cargo_abono.aspx?NumMov=" & CStr(NumMov) & "','ComprobantePC','resizable=no,width=1023,height=690,left=0,top=0');</script>")
                 If ChkTicket.Checked = True Then Response.Write("<script>window.open('/privivan/comunes/comprobante_cargo_abono_ticket.aspx?NumMov=" & CStr(NumMov) & "','ComprobanteTicket','resizable=no,width=1023,height=690,left=0,top=0');</script>")
                 If ChkTicket2.Checked = True Then
-                    qrySelvoto = "Declare @NumImpresora int Select @NumImpresora = NumImpAutoServicio From TEstaciones Where NumEs > 0 Insert Into TImpresionesPend (NumEs, NumMov, NumImpresora, Monto) Values (@NumES, " & CStr(NumMov) & ", @NumImpresora, @Monto)"
+                    qrySelvoto = "Declare @NumImpresora int Select @NumImpresora = NumImpAutoServicio From TEstaciones Where NumEs = @NumES Insert Into TImpresionesPend (NumEs, NumMov, NumImpresora, Monto) Values (@NumES, " & CStr(NumMov) & ", @NumImpresora, @Monto)"
                     cmmSelvoto.Parameters.AddWithValue("@NumES", CNumES.Text)
                     cmmSelvoto.CommandTimeout = TimeOutCommand
                     cmmSelvoto.CommandText = qrySelvoto
@@ -375,6 +377,7 @@ Partial Public Class ventas_basadas_tickets_centro_WS
                 End If
             Catch
                 tranSelvoto.Rollback()
+                cnnSelvoto.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & Session("adaptador") & "&error=" & QuitarCambioDeLinea(Err.Description, ""))
             End Try
 
