@@ -60,6 +60,7 @@ Partial Public Class remoto_comunesremoto_menu_arriba_aspx
             cadenaConexion = Application("Conexion")
             consulta = ""
             conexion = New SqlConnection(cadenaConexion)
+            Try
             conexion.Open()
             comando.Connection = conexion
             ' isnull gives 'Kilometraje' when the column is null, so a matching row always yields
@@ -71,8 +72,10 @@ Partial Public Class remoto_comunesremoto_menu_arriba_aspx
             If lector.Read() Then
                 Session("Kilometraje") = lector("Definible1")
             End If
-            lector.Close()
-            conexion.Close()
+            Finally
+                If lector IsNot Nothing Then lector.Close()
+                conexion.Close()
+            End Try
         End If
         Me.__PageInspector_EndRenderTracing(New Object() {__w})
 
