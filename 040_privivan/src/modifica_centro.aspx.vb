@@ -88,6 +88,7 @@ Public Class modifica_centro
                 CNumEmpresa.DataSource = DS.Tables("TEmpresas").DefaultView
                 CNumEmpresa.DataBind()
             Catch
+                Conn.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=20&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
             End Try
 
@@ -121,6 +122,8 @@ Public Class modifica_centro
 
                 DR.Close()
             Catch
+                If DR IsNot Nothing Then DR.Close()
+                Conn.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & CNumCentro.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
             End Try
 
@@ -245,6 +248,7 @@ Public Class modifica_centro
             Comm.ExecuteNonQuery()
         Catch
             trans.Rollback()
+            Conn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=252&ref=" & CNumCentro.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         End Try
 
@@ -261,6 +265,7 @@ Public Class modifica_centro
             Comm.ExecuteNonQuery()
         Catch
             trans.Rollback()
+            Conn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=118&ref=Modificar Centro Selvoto: " & CDescripcion.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         End Try
 
@@ -272,8 +277,8 @@ Public Class modifica_centro
         Finally
             Conn.Close()
             Conn = Nothing
-            Response.Redirect("/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=113")
         End Try
+        Response.Redirect("/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=113")
     End Sub
 
     Private Sub BtnCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancelar.Click
