@@ -141,6 +141,7 @@ Public Class alta_centro
 
         Catch
             Transaccion.Rollback()
+            objConn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=101&error=" & Codificar.QuitarCambioDeLinea(Err.Description, strSql))
         End Try
 
@@ -161,6 +162,7 @@ Public Class alta_centro
 
         Catch
             Transaccion.Rollback()
+            objConn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=118&ref=Alta de Centro Selvoto: " & CDescripcion.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, strSql))
         End Try
 
@@ -174,12 +176,12 @@ Public Class alta_centro
         Finally
             objConn.Close()
             objConn = Nothing
-
-            Session("mensaje1") = "Alta de Centro Selvoto"
-            Session("mensaje2") = "Descripcion: " & CDescripcion.Text
-            'Manda a la Pagina de Configuración
-            Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
         End Try
+
+        Session("mensaje1") = "Alta de Centro Selvoto"
+        Session("mensaje2") = "Descripcion: " & CDescripcion.Text
+        'Manda a la Pagina de Configuración
+        Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
 
     End Sub
 End Class
