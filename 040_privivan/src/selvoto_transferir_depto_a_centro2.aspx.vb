@@ -93,6 +93,7 @@ Public Class transferir_a_centro2
                 CNumCentro.DataBind()
 
             Catch
+                Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sSql))
             Finally
                 Cnn.Close()
                 Cnn = Nothing
@@ -433,16 +434,17 @@ Public Class transferir_a_centro2
             Cmd.Transaction = TransactionObj
 
         Catch
+            If Not Cnn Is Nothing Then Cnn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
         'Genera el archivo con los datos de la empresa
+        Dim Archivo As Object
+        Archivo = Nothing
         Try
 
             Dim MiArchivo As Object
-            Dim Archivo As Object
             MiArchivo = Nothing
-            Archivo = Nothing
 
             Dim RutaBase As String = System.IO.Path.GetFullPath(Server.MapPath("/privivan/temporales/"))
             If Not RutaBase.EndsWith(System.IO.Path.DirectorySeparatorChar.ToString) Then
@@ -552,7 +554,10 @@ Public Class transferir_a_centro2
             Archivo.close()
 
         Catch
+            If Not Archivo Is Nothing Then Archivo.close()
+            If Not DRsql Is Nothing Then DRsql.Close()
             TransactionObj.Rollback()
+            Cnn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=1103&error=" + _
             Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
@@ -580,6 +585,7 @@ Public Class transferir_a_centro2
                 Cmd.ExecuteNonQuery()
             Catch
                 TransactionObj.Rollback()
+                Cnn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=1102&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
         End If
@@ -605,6 +611,7 @@ Public Class transferir_a_centro2
                 Cmd.ExecuteNonQuery()
             Catch
                 TransactionObj.Rollback()
+                Cnn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=1102&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
 
@@ -624,6 +631,7 @@ Public Class transferir_a_centro2
                 Cmd.ExecuteNonQuery()
             Catch
                 TransactionObj.Rollback()
+                Cnn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=400&ref=Movimientos de los Conductores del Departamento&error=" + _
                     Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
@@ -646,6 +654,7 @@ Public Class transferir_a_centro2
             Cmd.ExecuteNonQuery()
         Catch
             TransactionObj.Rollback()
+            Cnn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=118&ref=Transferencia de Departamento&error=" + _
                 Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
@@ -661,7 +670,7 @@ Public Class transferir_a_centro2
             Cnn.Close()
             Cnn = Nothing
             If ChkConfirmacion.Checked = True Then
-                Response.Write("<script>" & "window.open('/privivan/radecexe/wfm.dll/Archivo?archivo=" & Replace(Server.MapPath(NombreArchivo), "\", "/") & "');</script>")
+                Response.Write("<script>" & "window.open('/privivan/radecexe/wfm.dll/Archivo?archivo=" & System.Web.HttpUtility.JavaScriptStringEncode(Replace(Server.MapPath(NombreArchivo), "\", "/")) & "');</script>")
             End If
         End Try
 
