@@ -102,6 +102,7 @@ Partial Public Class favoritos_configuracion
 
         Catch
 
+            Cn.Close()
             Response.Redirect("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx")
 
         End Try
@@ -243,6 +244,7 @@ Partial Public Class favoritos_configuracion
 
         Catch
 
+            Cn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
 
         End Try
@@ -321,6 +323,7 @@ Partial Public Class favoritos_configuracion
 
         Catch
 
+            Cn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
 
         End Try
@@ -402,6 +405,7 @@ Partial Public Class favoritos_configuracion
 
         Catch
 
+            Cn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
 
         End Try
