@@ -66,7 +66,8 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
             Catch
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&ref=" + Session.Item("adaptador") + "&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, tra_sql))
             Finally
-                DrGas.Close()
+                If DrGas IsNot Nothing Then DrGas.Close()
+                ConnGas.Close()
             End Try
 
 
@@ -185,6 +186,8 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
                 DrGas.Close()
                 pnlEmpresaCentroSelvoto.Visible = True
             Catch
+                If DrGas IsNot Nothing Then DrGas.Close()
+                ConnGas.Close()
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, tra_sql))
             End Try
 
@@ -199,6 +202,8 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
                 lblIpClientes.Text = DrGas.Item("IPClientes")
                 DrGas.Close()
             Catch
+                If DrGas IsNot Nothing Then DrGas.Close()
+                ConnGas.Close()
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, tra_sql))
             End Try
 
@@ -260,6 +265,7 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
                 DatosTicketsExportar.DataBind()
                 DrGas.Close()
             Catch E1 As Exception
+                lblMensaje.Text = E1.Message
             Finally
                 ConnGas.Close()
             End Try
@@ -313,6 +319,7 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
 
         Dim intContador As Integer
         Dim Respuesta As RespuestaWS_Int
+        Try
         For intContador = 0 To DatosTicketsExportar.Items.Count - 1
             With DatosTicketsExportar.Items(intContador)
                 If CType(.FindControl("ChkExportar"), CheckBox).Checked Then
@@ -357,7 +364,9 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
                 End If
             End With
         Next
-        ConnGas.Close()
+        Finally
+            ConnGas.Close()
+        End Try
     End Sub
 
     Protected Sub ddTipoPagoElectronico_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ddTipoPagoElectronico.SelectedIndexChanged
