@@ -161,6 +161,7 @@ Public Class iniciar_turno
                 CNumEs.Text = CStr(Reader("NumEs"))
                 Reader.Close()
             Catch
+                Conn.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=19&ref=" & Session("adaptador") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
 
@@ -282,21 +283,26 @@ Public Class iniciar_turno
         '------------------------------------------ 
         'Revisar si el despachador ya esta asignado a una zona de gasolinera
         '------------------------------------------ 
-        Sql = "Select NumZonaGasolinera From TDespachadores Where NumDesp = @NumDesp"
-        Comm.Parameters.Clear()
-        Comm.Parameters.Add("@NumDesp", SqlDbType.Int).Value = CNumDespachador.Text
-        Comm.CommandTimeout = Variables.TimeOutCommand
-        Comm.CommandText = Sql
-        Reader = Comm.ExecuteReader()
-        Reader.Read()
-        ' A non-zero zone on the attendant means a shift is already assigned. The page stops
-        ' rather than let a second set of zones be taken.
-        If CInt(Reader("NumZonaGasolinera")) > 0 Then
-            Reader.Close()
-            Response.Redirect(Application("PaginaError") & "?back=-2&err=-1&ref=Este Despachador ya esta Asignado a una Zona de Gasolinera")
-        Else
-            Reader.Close()
-        End If
+        Try
+            Sql = "Select NumZonaGasolinera From TDespachadores Where NumDesp = @NumDesp"
+            Comm.Parameters.Clear()
+            Comm.Parameters.Add("@NumDesp", SqlDbType.Int).Value = CNumDespachador.Text
+            Comm.CommandTimeout = Variables.TimeOutCommand
+            Comm.CommandText = Sql
+            Reader = Comm.ExecuteReader()
+            Reader.Read()
+            ' A non-zero zone on the attendant means a shift is already assigned. The page stops
+            ' rather than let a second set of zones be taken.
+            If CInt(Reader("NumZonaGasolinera")) > 0 Then
+                Reader.Close()
+                Response.Redirect(Application("PaginaError") & "?back=-2&err=-1&ref=Este Despachador ya esta Asignado a una Zona de Gasolinera")
+            Else
+                Reader.Close()
+            End If
+        Catch
+            Conn.Close()
+            Throw
+        End Try
 
         ' Each column is its own table. The tables are opened here and closed after the loop, so a
         ' column with no zones still renders an empty table.
@@ -504,6 +510,7 @@ Public Class iniciar_turno
             Comm.ExecuteNonQuery()
         Catch
             trans.Rollback()
+            Conn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Err.Description & "&Sql=" & Sql)
         End Try
 
@@ -522,6 +529,7 @@ Public Class iniciar_turno
             Comm.ExecuteNonQuery()
         Catch
             trans.Rollback()
+            Conn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Err.Description & "&Sql=" & Sql)
         End Try
 
@@ -539,6 +547,7 @@ Public Class iniciar_turno
             Comm.ExecuteNonQuery()
         Catch
             trans.Rollback()
+            Conn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -557,6 +566,7 @@ Public Class iniciar_turno
             Reader.Close()
         Catch
             trans.Rollback()
+            Conn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -571,15 +581,15 @@ Public Class iniciar_turno
         Finally
             Conn.Close()
             Conn = Nothing
-
-            ' The Finally always closes the connection, then sets the confirmation messages and
-            ' redirects to the attendant list.
-            Session("mensaje") = "1"
-            Session("mensaje1") = "Inicio de Turno"
-            Session("mensaje2") = "El Despachador " & LNombre.Text
-            Session("mensaje3") = "a sido enviado a despachar"
-            Response.Redirect("/privivan/gasolinera/administracion/corteturno/listar_despachadores_iniciar_corte.aspx")
         End Try
+
+        ' The Finally always closes the connection; once the commit succeeds, the confirmation
+        ' messages are set and the page redirects to the attendant list.
+        Session("mensaje") = "1"
+        Session("mensaje1") = "Inicio de Turno"
+        Session("mensaje2") = "El Despachador " & LNombre.Text
+        Session("mensaje3") = "a sido enviado a despachar"
+        Response.Redirect("/privivan/gasolinera/administracion/corteturno/listar_despachadores_iniciar_corte.aspx")
     End Sub
 
     '------------------------------------------ 
