@@ -320,6 +320,7 @@ Public Class listar_cortes_turno
             Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
+        Try
         For i = 0 To (DatosDespachadores.Items.Count - 1)
             Try
                 Transaccion = Conexion.BeginTransaction
@@ -361,7 +362,12 @@ Public Class listar_cortes_turno
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SQL))
             End Try
 
-            BuscarMovs(CNumDespachador.Text)
+            Try
+                BuscarMovs(CNumDespachador.Text)
+            Catch
+                Transaccion.Rollback()
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SQL))
+            End Try
 
             Try
                 SQL = "Select Count(*) as Cuantos From TCortesTurnoDetalle Where NumCorteTurno = " & CNumCorteTurno.Text
@@ -397,6 +403,8 @@ Public Class listar_cortes_turno
                 End If
 
             Catch
+                If Not Registro.IsClosed Then Registro.Close()
+                If Not Transaccion.Connection Is Nothing Then Transaccion.Rollback()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SQL))
             End Try
 
@@ -449,8 +457,9 @@ Public Class listar_cortes_turno
             End Try
 siguiente:
         Next
-
-        Conexion.Close()
+        Finally
+            Conexion.Close()
+        End Try
         Conexion = Nothing
 
         Session("mensaje") = "1"
@@ -496,9 +505,10 @@ siguiente:
             DatosVentas.DataSource = Registro
             DatosVentas.DataBind()
         Catch
-
+            Conexion.Close()
+            Throw
         Finally
-            Registro.Close()
+            If Not Registro Is Nothing Then Registro.Close()
         End Try
         Try
             SQL = "Set dateformat dmy " & _
