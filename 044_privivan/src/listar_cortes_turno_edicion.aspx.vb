@@ -130,21 +130,22 @@ Partial Public Class listar_cortes_turno_edicion
             ' to the error page.
             CNumEs.Text = Lector("NumEs")
         Catch
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1" + "&err=19" + "&ref=" + Session("adaptador") + "&error=" + QuitarCambioDeLinea(Err.Description, SQLQuery))
         Finally
-            Lector.Close()
+            If Lector IsNot Nothing Then Lector.Close()
         End Try
 
         Try
             ' DateFormat dmy makes SQL Server read the day-first text from the date boxes. Each
-            ' date is sent as text and joined with a time, so the range runs from 00:00 of the
-            ' first day to 23:59 of the last.
+            ' date is sent as text, so the range runs from 00:00 of the first day to the end of
+            ' the last.
             SQLQuery = "Set DateFormat dmy " & _
                        "Select NumCorteTurno, NumDespachador, FechaIni=Convert(Char(16), FechaIni, 20), Fecha=Convert(Char(16), Fecha, 20), " & _
                        "SobreNombre=(Select SobreNombre From TDespachadores Where NumDesp = TCortesTurno.NumDespachador), " & _
                        "Nombre=(Select Nombre From TDespachadores Where NumDesp = TCortesTurno.NumDespachador) " & _
                        "From TCortesTurno " & _
-                       "Where Fecha Between @FechaInicial + ' 00:00' and @FechaFinal + ' 23:59' " & _
+                       "Where Fecha >= @FechaInicial + ' 00:00' and Fecha < DateAdd(day, 1, @FechaFinal) " & _
                        "Order By Fecha desc, Nombre"
             AdaptadorDatos = New SqlClient.SqlDataAdapter(SQLQuery, Conexion)
             AdaptadorDatos.SelectCommand.Parameters.AddWithValue("@FechaInicial", CFechaInicial.Text)
@@ -202,8 +203,9 @@ Partial Public Class listar_cortes_turno_edicion
     End Sub
 
     Private Sub BtnBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBuscar.Click
-        ' Rebinds with the dates now in the boxes; the session range and page index are not
-        ' updated here.
+        ' Rebinds with the dates now in the boxes from the first grid page; the session range
+        ' and page are not updated here.
+        DatosCortes.CurrentPageIndex = 0
         DoDataBind()
     End Sub
 
