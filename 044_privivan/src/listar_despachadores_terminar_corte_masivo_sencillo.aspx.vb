@@ -75,6 +75,7 @@ Partial Class gasolinera_administracion_corteturno_listar_despachadores_terminar
             Dr.Close()
 
         Catch
+            Conn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=39&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
         ' -------------------------------
@@ -99,6 +100,7 @@ Partial Class gasolinera_administracion_corteturno_listar_despachadores_terminar
             Dr.Close()
 
         Catch
+            Conn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=39&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
         ' --------------------------------
@@ -156,7 +158,8 @@ Partial Class gasolinera_administracion_corteturno_listar_despachadores_terminar
                     Cmd.Parameters.AddWithValue("@NumDesp", ChkDespachadoresSinVentas.Items(i).Value.ToString())
                     Cmd.ExecuteNonQuery()
                 Catch ex As Exception
-
+                    Conn.Close()
+                    Response.Redirect(Application("PaginaError") & "?back=-1&err=39&error=" & privivan.Codificar.QuitarCambioDeLinea(ex.Message, Sql))
                 End Try
             End If
         Next
@@ -174,6 +177,8 @@ Partial Class gasolinera_administracion_corteturno_listar_despachadores_terminar
                     Cmd.Parameters.AddWithValue("@NumDesp", ChkDespachadoresJarreos.Items(i).Value.ToString())
                     Cmd.ExecuteNonQuery()
                 Catch
+                    Conn.Close()
+                    Response.Redirect(Application("PaginaError") & "?back=-1&err=39&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                 End Try
             End If
         Next
