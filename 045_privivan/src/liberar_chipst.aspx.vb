@@ -49,7 +49,14 @@ Partial Class liberar_chipst
     End Sub
 
     'Actualiza los datos cargados para cada pagina (paginando)
-    Protected Sub DoDataBind(ByVal MesesAtras As Integer)
+    Protected Sub DoDataBind(ByVal Meses As String)
+        Dim MesesAtras As Integer
+        Try
+            MesesAtras = Meses
+        Catch
+            Mensaje.alert("NUMERO DE MESES NO VALIDO")
+            Exit Sub
+        End Try
         lblResultados.Text = "Resultados: Identificadores inactivos hasta la fecha " & DateAdd(DateInterval.Month, -MesesAtras, Now).ToShortDateString
 
         Dim dtaAd As SqlDataAdapter
@@ -207,6 +214,7 @@ Partial Class liberar_chipst
         Dim Query As String
         Dim Conexion As SqlConnection = Nothing
         Comando = New SqlCommand
+        Dim Transaccion As SqlTransaction = Nothing
         Dim StConnection As String = Application("Conexion")
         Query = ""
 
@@ -214,6 +222,9 @@ Partial Class liberar_chipst
             Conexion = New SqlConnection(StConnection)
             Conexion.Open()
             Comando.Connection = Conexion
+            'Si algun paso falla, Conexion.Close() deshace la transaccion pendiente
+            Transaccion = Conexion.BeginTransaction()
+            Comando.Transaction = Transaccion
         Catch
             Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
@@ -311,6 +322,7 @@ Partial Class liberar_chipst
         End If
 
         'Informar del proceso terminado y quitar el registro
+        Transaccion.Commit()
         Conexion.Close()
         Mensaje.alert("PROCESO REALIZADO CORRECTAMENTE")
         Dim Indice As Integer = DatosEmpresa.CurrentPageIndex
