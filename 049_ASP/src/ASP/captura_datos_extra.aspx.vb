@@ -179,6 +179,7 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
 
 
         conn = New SqlConnection(cadenaconexion)
+        Try
         conn.Open()
         command.Connection = conn
 
@@ -197,7 +198,7 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
             ' Each joined row carries one option code, and the code is matched as text. A code not
             ' listed here is ignored, and a repeated code only sets the same flag again, so the
             ' order of the rows never matters.
-            Select Case reader("opcion")
+            Select Case reader("opcion").ToString()
 
                 ' panel 1
                 Case "11"
@@ -618,6 +619,9 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
         parameterContainer.Controls(1).RenderControl(__w)
         Me.WriteUTF8ResourceString(__w, 17943, 332, True)
         Me.WriteUTF8ResourceString(__w, 18275, 440, True)
+        Finally
+            conn.Close()
+        End Try
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()>
