@@ -13,7 +13,7 @@ Partial Class gasolinera_operacion_capturadatosextra_captura_datos_extra
         Catch
             ' If the identifier cannot be obtained, the page ends here before the permission
             ' check.
-            Response.Redirect(Application("PaginaError") & "?back=-1&err=1100&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=1100&error=" & privivan.Codificar.QuitarCambioDeLinea(Server.UrlEncode(Err.Description), ""))
         End Try
         Dim clase As New privivan.ClassSelvoto
         ' The result decides what happens next. 0 goes to the error page with the database and
@@ -146,7 +146,10 @@ Partial Class gasolinera_operacion_capturadatosextra_captura_datos_extra
 
 
         Catch ex As Exception
-
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & privivan.Codificar.QuitarCambioDeLinea(Server.UrlEncode(ex.Message), ""))
+        Finally
+            If Not dr Is Nothing Then dr.Close()
+            If Not cnn Is Nothing Then cnn.Close()
         End Try
     End Sub
 
