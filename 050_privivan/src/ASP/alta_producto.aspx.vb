@@ -722,6 +722,7 @@ Namespace Global.ASP
             op69 = False
 
             conn = New SqlConnection(conexion)
+            Try
             conn.Open()
             cmd1.Connection = conn
             ' Because of the left outer join, a user with no rows in TOpcionesAut still returns
@@ -737,6 +738,7 @@ Namespace Global.ASP
             Dim opt As Object
             While rsoption.Read()
                 opt = rsoption("opcion")
+                If IsDBNull(opt) Then Continue While
                 ' opt is an Object, so each comparison is late-bound. An unknown code matches no
                 ' branch and changes nothing. Flags are only ever set to True, so repeated codes
                 ' and the row order make no difference.
@@ -855,8 +857,11 @@ Namespace Global.ASP
                 mostrarclientes_suspendidos = False
             End If
 
-            rsoption.Close()
-            conn.Close()
+            Finally
+                If rsoption IsNot Nothing Then rsoption.Close()
+                conn.Close()
+                cmd1.Dispose()
+            End Try
 
             ' Chunks of the page's string resource are interleaved with the writes below, so the
             ' output order is the document order. Each "}" written afterward closes the menu block
