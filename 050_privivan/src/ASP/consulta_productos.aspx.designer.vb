@@ -925,6 +925,7 @@ Public Class gasolinera_administracion_productos_consulta_productos_aspx
         Dim opcion131 As Boolean = False
         Dim opcion69 As Boolean = False
         conexion = New SqlConnection(cadenaConexion)
+        Try
         conexion.Open()
         comando.Connection = conexion
         sql = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusuario=TopcionesAut.numusuario where identificador=@identificador"
@@ -932,7 +933,7 @@ Public Class gasolinera_administracion_productos_consulta_productos_aspx
         comando.Parameters.AddWithValue("@identificador", If(identificador, ""))
         lector = comando.ExecuteReader()
         While lector.Read()
-            Select Case lector("opcion")
+            Select Case lector("opcion").ToString()
                 Case "11"
                     opcion11 = True
                 Case "12"
@@ -1041,6 +1042,10 @@ Public Class gasolinera_administracion_productos_consulta_productos_aspx
         End If
         lector.Close()
         conexion.Close()
+        Finally
+            If lector IsNot Nothing Then lector.Close()
+            conexion.Close()
+        End Try
         Me.WriteUTF8ResourceString(__w, 7643, 2482, True)
         __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
         If opcion69 Then
