@@ -455,6 +455,7 @@ Namespace Global.ASP
             Dim opcion69 As Boolean = False
 
             cn = New SqlConnection(conexion)
+            Try
             cn.Open()
             cmm.Connection = cn
             sel = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusuario=TopcionesAut.numusuario where identificador=@identificador"
@@ -463,7 +464,7 @@ Namespace Global.ASP
             dr = cmm.ExecuteReader()
 
             Do While dr.Read()
-                Select Case dr.Item("opcion")
+                Select Case If(IsDBNull(dr.Item("opcion")), "", dr.Item("opcion"))
                     Case "11"
                         alta = True
                     Case "12"
@@ -576,8 +577,10 @@ Namespace Global.ASP
 
             If Not opcion69 And Not opcion95 And baja And Not opcion53 And opcion114 Then bandera = False
 
-            dr.Close()
-            cn.Close()
+            Finally
+                If dr IsNot Nothing Then dr.Close()
+                cn.Close()
+            End Try
 
             Me.WriteUTF8ResourceString(__w, 1819, 2482, True)
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
