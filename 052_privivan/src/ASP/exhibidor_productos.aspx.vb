@@ -461,6 +461,7 @@ Namespace Global.ASP
             Dim op131 As Boolean = False
             op69 = False
             conexion = New SqlConnection(cadenaConexion)
+            Try
             conexion.Open()
             comando.Connection = conexion
             ' The session identifier picks the user and is passed as a parameter. The outer join
@@ -472,7 +473,7 @@ Namespace Global.ASP
             ' Each row carries one option code. Codes not listed below are ignored, and a repeated
             ' code just sets the same flag again.
             While lector.Read()
-                Select Case lector("opcion")
+                Select Case Convert.ToString(lector("opcion"))
                     Case "12"
                         op12 = True
                     Case "69"
@@ -507,10 +508,12 @@ Namespace Global.ASP
                         op107 = True
                 End Select
             End While
+            Finally
             ' Reader and connection are closed before any menu output, so no database connection
             ' is held while the rest of the page renders.
-            lector.Close()
+            If lector IsNot Nothing Then lector.Close()
             conexion.Close()
+            End Try
             Me.WriteUTF8ResourceString(__w, 24618, 2017, True)
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
             If op91 Then
