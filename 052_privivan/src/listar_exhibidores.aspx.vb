@@ -56,8 +56,8 @@ Public Class listar_exhibidores
                 Session("mensaje1") = "Usuario no tiene Privilegios"
                 Session("mensaje2") = "Privilegio Denegado: Exhibidores Productos"
                 Session("mensaje3") = "Opcion: Configuracion de estacion"
-                Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
                 Session("mensaje4") = ""
+                Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
 
             Case 1
                 ' The user number kept here is written to the audit log when a stand is deleted.
@@ -215,6 +215,7 @@ Public Class listar_exhibidores
             command.ExecuteNonQuery()
         Catch
             myTrans.Rollback()
+            cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&ref=" + key.ToString + "&error=" + Err.Description + "&Sql=" + Sql)
         End Try
 
@@ -231,6 +232,7 @@ Public Class listar_exhibidores
         Catch
             ' Rolling back here also undoes the delete above.
             myTrans.Rollback()
+            cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&ref=Baja de Exhibidor Productos: " + key.ToString + "&error=" + Err.Description + "&sql=" + Sql)
         End Try
 
