@@ -78,7 +78,7 @@ Partial Public Class exhibidor_productos
             Catch
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Codificar.QuitarCambioDeLinea(Err.Description, strsql))
             Finally
-                objDataReader.Close()
+                If objDataReader IsNot Nothing Then objDataReader.Close()
             End Try
             'Exhibidores
             Try
@@ -94,6 +94,7 @@ Partial Public Class exhibidor_productos
                 CDescripcion.Text = Trim(objDataReader.Item("Descripcion"))
                 CNumEs.SelectedIndex = CNumEs.Items.IndexOf(CNumEs.Items.FindByValue(objDataReader.Item("NumEs")))
             Catch
+                objConnection.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Codificar.QuitarCambioDeLinea(Err.Description, strsql))
             Finally
                 objDataReader.Close()
@@ -113,6 +114,7 @@ Partial Public Class exhibidor_productos
                 ProductosAut.DataSource = objDataReader
                 ProductosAut.DataBind()
             Catch
+                objConnection.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Codificar.QuitarCambioDeLinea(Err.Description, strsql))
             Finally
                 objDataReader.Close()
@@ -163,6 +165,7 @@ Partial Public Class exhibidor_productos
             objCommand.Connection = objConnection
             objCommand.Transaction = objTran
         Catch
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
         Try
@@ -178,9 +181,10 @@ Partial Public Class exhibidor_productos
             objCommand.ExecuteNonQuery()
         Catch
             objTran.Rollback()
+            objConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Codificar.QuitarCambioDeLinea(Err.Description, strsql))
         End Try
-        If CInt(CNumExhibidorProductosAnt.Text) <> CInt(CNumExhibidorProductos.Text) Then
+        If CInt(CNumExhibidorProductosAnt.Text) <> CInt(CNumExhibidorProductos.Text) OrElse CInt(CNumEsAnt.Text) <> CInt(CNumEs.SelectedItem.Value) Then
             Try
                 strsql = "Update TExistenciasProductos Set NumExhibidorProductos = @NumExhibidorProductos,NumEs = @NumEs Where NumExhibidorProductos = @NumExhibidorProductosAnt and NumEs = @NumEsAnt"
                 objCommand.CommandTimeout = TimeOutCommand
@@ -192,6 +196,9 @@ Partial Public Class exhibidor_productos
                 objCommand.Parameters.AddWithValue("@NumEsAnt", CNumEsAnt.Text)
                 objCommand.ExecuteNonQuery()
             Catch
+                objTran.Rollback()
+                objConnection.Close()
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Codificar.QuitarCambioDeLinea(Err.Description, strsql))
             End Try
         End If
         strCadena = ""
@@ -226,6 +233,7 @@ Partial Public Class exhibidor_productos
                         objCommand.ExecuteNonQuery()
                     Catch
                         objTran.Rollback()
+                        objConnection.Close()
                         Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & arrProductSelec.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, strsql))
                     End Try
                 End If
@@ -245,6 +253,7 @@ Partial Public Class exhibidor_productos
                 objCommand.ExecuteNonQuery()
             Catch
                 objTran.Rollback()
+                objConnection.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, strsql))
             End Try
         Else
@@ -265,6 +274,7 @@ Partial Public Class exhibidor_productos
                 objCommand.ExecuteNonQuery()
             Catch
                 objTran.Rollback()
+                objConnection.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & strCadena.ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, strsql))
             End Try
         End If
@@ -280,6 +290,7 @@ Partial Public Class exhibidor_productos
             objCommand.ExecuteNonQuery()
         Catch
             objTran.Rollback()
+            objConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=118&ref=Modificar Exhibidor: " & CNumExhibidorProductos.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, strsql))
         End Try
 
