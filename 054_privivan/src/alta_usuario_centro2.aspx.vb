@@ -63,6 +63,7 @@ Partial Public Class alta_usuario_centro2
             Catch
                 Session("mensaje1") = "Usuario no Encontrado"
                 Session("mensaje2") = "Conecte su Identificador"
+                conn.Close()
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
             End Try
 
@@ -84,6 +85,7 @@ Partial Public Class alta_usuario_centro2
                 CNumCentro.Items.Insert(0, li)
 
             Catch
+                conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=" + CNumUsuario.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sCadenaSQL))
             End Try
 
