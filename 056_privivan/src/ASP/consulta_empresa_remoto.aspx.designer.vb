@@ -2576,15 +2576,20 @@ Namespace Global.ASP
                 Dim strConection As String = CStr(Application("Conexion"))
                 strSQL = ""
                 conexion = New SqlConnection(strConection)
-                conexion.Open()
-                Cmd.Connection = conexion
-                strSQL = "Select Definible1 = isnull(Definible1, 'Kilometraje') from TEmpresas Where NumEmpresa = @NumEmpresa"
-                Cmd.Parameters.AddWithValue("@NumEmpresa", Session("Empresa_Remoto"))
-                Cmd.CommandText = strSQL
-                rsTempo = Cmd.ExecuteReader()
-                If rsTempo.Read() Then
-                    Session("Kilometraje") = rsTempo("Definible1")
-                End If
+                Try
+                    conexion.Open()
+                    Cmd.Connection = conexion
+                    strSQL = "Select Definible1 = isnull(Definible1, 'Kilometraje') from TEmpresas Where NumEmpresa = @NumEmpresa"
+                    Cmd.Parameters.AddWithValue("@NumEmpresa", Session("Empresa_Remoto"))
+                    Cmd.CommandText = strSQL
+                    rsTempo = Cmd.ExecuteReader()
+                    If rsTempo.Read() Then
+                        Session("Kilometraje") = rsTempo("Definible1")
+                    End If
+                Finally
+                    If rsTempo IsNot Nothing Then rsTempo.Close()
+                    conexion.Close()
+                End Try
             End If
             Me.WriteUTF8ResourceString(__w, 1792, 1408, True)
             __w.Write(Session("Kilometraje"))
