@@ -856,9 +856,11 @@ Namespace Global.ASP
             Dim bVerAutoriza As Boolean = False
             Dim bccliente As Boolean = False
             Dim bhistoricodoc As Boolean = False
+            Dim o_Item As String = ""
             ' One connection and one command serve all the queries in turn. The single parameter
             ' stays attached for the later queries, which simply do not use it.
             con = New SqlConnection(strconexion)
+            Try
             con.Open()
             cmd.Connection = con
             ' With the left outer join, a user who has no option rows still returns one row whose
@@ -871,7 +873,7 @@ Namespace Global.ASP
             ' Flags are only ever set to True. Duplicate rows, row order and codes not listed
             ' below have no effect.
             While Dr.Read
-                Select Case Dr("opcion")
+                Select Case Dr("opcion").ToString()
                     Case "11"
                         bCorteCaja = True
                     Case "12"
@@ -1045,7 +1047,6 @@ Namespace Global.ASP
             End While
             Dr.Close()
 
-            Dim o_Item As String = ""
             ' Rows with NumCentro 0 or below, or with Descripcion exactly 'BORRADO.', are left out
             ' of the center links.
             cadena = "Select Descripcion, IPClientes, NumCentro from TCentrosSelvoto Where NumCentro > 0 and Descripcion <> 'BORRADO.'"
@@ -1062,8 +1063,10 @@ Namespace Global.ASP
             If bEstaEquipo = False And bReportesOp = False And bconsultartransacciones = True And bChPrecio = False And bsolcomodato = True Then
                 bConsultarCobros = False
             End If
-            Dr.Close()
-            con.Close()
+            Finally
+                If Dr IsNot Nothing Then Dr.Close()
+                con.Close()
+            End Try
             ' This slice continues the menu script that sets up the main menu. The items written
             ' below are added to that open block.
             Me.WriteUTF8ResourceString(writer, 1711, 2127, False)
