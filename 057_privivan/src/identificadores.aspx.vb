@@ -202,11 +202,11 @@ Partial Public Class identificadores
 
                         NumDespachador = CInt(Dr("NumDesp"))
                         If ModificarDespachador = 0 Then
-                            LNombre.Text = CStr(Dr("Nombre"))
+                            LNombre.Text = HtmlEncode(CStr(Dr("Nombre")))
                         Else
                             LNombre.Text = "<a href='/privivan/despachadores/modifica_despachador.aspx?tipo=3&NumDespachador=" + _
                               NumDespachador.ToString + "&idenvalidar=" + idenvalidar.Value.ToString + "'>" + _
-                            Dr("Nombre") + "</a>"
+                            HtmlEncode(CStr(Dr("Nombre"))) + "</a>"
                         End If
 
                         LSobreNombre.Text = CStr(Dr("SobreNombre"))
@@ -243,11 +243,11 @@ Partial Public Class identificadores
                         NumEmpresa = CType(Dr("NumEmpresa"), Integer)
                         NumConductor = CType(Dr("NumConductor"), Integer)
                         If ModificarCondVehi = 0 Then
-                            LNombre.Text = CStr(Dr("Nombre"))
+                            LNombre.Text = HtmlEncode(CStr(Dr("Nombre")))
                         Else
                             LNombre.Text = "<a href='/privivan/conductores/modifica_conductor.aspx?tipo=3&NumEmpresa=" + _
                           NumEmpresa.ToString + "&NumConductor=" + NumConductor.ToString + "&idenvalidar=" + idenvalidar.Value.ToString + "'>" + _
-                          Dr("Nombre") + "</a>"
+                          HtmlEncode(CStr(Dr("Nombre"))) + "</a>"
                         End If
 
                         LSobreNombre.Text = CStr(Dr("SobreNombre"))
@@ -290,11 +290,11 @@ Partial Public Class identificadores
                         NumEmpresa = CInt(Dr("NumEmpresa"))
                         NumVehiculo = CInt(Dr("NumVehiculo"))
                         If ModificarCondVehi = 0 Then
-                            LNombre.Text = CStr(Dr("Descripcion"))
+                            LNombre.Text = HtmlEncode(CStr(Dr("Descripcion")))
                         Else
                             LNombre.Text = "<a href='/privivan/vehiculos/modifica_vehiculo.aspx?tipo=3&NumEmpresa=" + _
                           NumEmpresa.ToString + "&NumVehiculo=" + NumVehiculo.ToString + "&idenvalidar=" + idenvalidar.Value.ToString + "'>" + _
-                          Dr("Descripcion") + "</a>"
+                          HtmlEncode(CStr(Dr("Descripcion"))) + "</a>"
                         End If
 
                         LSobreNombre.Text = CStr(Dr("Placas"))
@@ -330,11 +330,11 @@ Partial Public Class identificadores
 
                         NumUsuario = CInt(Dr("NumUsuario"))
                         If ModificarUsuarios = 0 Then
-                            LNombre.Text = CStr(Dr("Nombre"))
+                            LNombre.Text = HtmlEncode(CStr(Dr("Nombre")))
                         Else
                             LNombre.Text = "<a href='/privivan/usuarios/modifica_usuario.aspx?tipo=3&NumUsuario=" + _
                               NumUsuario.ToString + "&idenvalidar=" + idenvalidar.Value.ToString + "'>" + _
-                              Dr("Nombre") + "</a>"
+                              HtmlEncode(CStr(Dr("Nombre"))) + "</a>"
                         End If
                         LSobreNombre.Text = CStr(Dr("SobreNombre"))
                         LEstadoOper.Text = Trim(CStr(Dr("EstadoOper")))
@@ -386,7 +386,7 @@ Partial Public Class identificadores
 
                         PanelEmpresa.Visible = True
                         Datos.Text = "Datos del Centro"
-                        chkModificarCentro.Visible = True
+                        chkModificarCentro.Visible = (ModificarCentros <> 0)
                     Catch
                     Finally
                         Dr.Close()
@@ -482,6 +482,7 @@ Partial Public Class identificadores
     End Sub
 
     Private Sub btnModificarPropietario_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnModificarPropietario.Click
+        If ModificarCentros = 0 Then Exit Sub
         Dim Sqlc As SqlCommand
         Dim SMUsuarios As System.Data.SqlClient.SqlConnection = Nothing
         Sqlc = New SqlCommand
