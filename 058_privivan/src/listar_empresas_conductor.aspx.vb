@@ -282,10 +282,10 @@ Partial Class listar_empresas_conductor
             cmd.CommandText = sql
             cmd.Parameters.Add("@Busqueda", SqlDbType.VarChar).Value = Convert.ToString(Session("CBusqueda2"))
             dr = cmd.ExecuteReader()
-            ' Only the first matching row, by Nombre, is used. When nothing matches, reading
-            ' dr("NumEmpresa") throws and the Catch shows the "not found" alert instead of
+            ' Only the first matching row, by Nombre, is used. When nothing matches, the
+            ' "not found" alert is shown instead of
             ' redirecting.
-            dr.Read()
+            If dr.Read() Then
             'Listar
             Select Case Request("opcion")
                 Case 31
@@ -299,8 +299,13 @@ Partial Class listar_empresas_conductor
                 Case 33 'Suspender
                     Response.Redirect("/privivan/conductores/listar_solo_conductores.aspx?opcion=33&idenvalidar=" & Me.idenvalidar.Value.ToString & "&NumEmpresa=" & dr("NumEmpresa").ToString & "&NumConductor=" & dr("NumConductor").ToString)
             End Select
+            Else
+                Mensaje.alert("No se Encontro Ningun Conductor")
+            End If
+        Catch ex As System.Threading.ThreadAbortException
+            Throw
         Catch
-            Mensaje.alert("No se Encontro Ningun Conductor")
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sql))
         Finally
             Conn.Close()
             Conn = Nothing
