@@ -58,6 +58,8 @@ Partial Public Class listar_empresas_vehiculo
                         Session("mensaje2") = "Privilegio Denegado: Suspender/Activar Vehiculo"
                         Session("mensaje3") = "Opcion: Suspender Conductor/Vehiculo"
                         Response.Redirect("/privivan/selvoto.asp?mensaje=1")
+                    Case Else
+                        Response.Redirect("/privivan/selvoto.asp?mensaje=1")
                 End Select
             Case 1
                 ' These set only the title. The same opcion later decides which page a company or
@@ -276,6 +278,8 @@ Partial Public Class listar_empresas_vehiculo
                 Case 33
                     Response.Redirect("/privivan/vehiculos/listar_solo_vehiculos.aspx?opcion=" & "33" & "&idenvalidar=" & idenvalidar.Value.ToString & "&NumEmpresa=" & Dr("NumEmpresa").ToString & "&NumVehiculo=" & Dr("NumVehiculo").ToString)
             End Select
+        Catch ex As SqlException
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(ex.Message, Sql))
         Catch
             Mensaje.alert("No se Encontro Ningun Vehiculo")
         Finally
