@@ -179,6 +179,8 @@ Public Class series_facturas_configuracion
             LRazonSocialES.Text = Lector.Item("RazonSocial")
             Lector.Close()
         Catch
+            If Lector IsNot Nothing Then Lector.Close()
+            If MiConexion IsNot Nothing Then MiConexion.Close()
             Response.Redirect("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx")
         End Try
 
@@ -385,7 +387,8 @@ Public Class series_facturas_configuracion
             MiComando.CommandText = MiSQL
             MiComando.ExecuteNonQuery()
         Catch
-
+            MiConexion.Close()
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=116&error=" & Codificar.QuitarCambioDeLinea(Err.Description, MiSQL))
         End Try
 
         Try
