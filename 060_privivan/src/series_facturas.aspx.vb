@@ -236,10 +236,12 @@ Partial Class series_facturas
             ' The new number comes from the CNumFacturaSerie text box in the row's edit template.
             cm.Parameters.AddWithValue("@NumFacturaSerie", DirectCast(e.Item.FindControl("CNumFacturaSerie"), TextBox).Text)
             cm.Parameters.AddWithValue("@NumSerie", e.Item.Cells(0).Text)
-            ' An error in this update is dropped by the empty Catch, and the log insert below
-            ' still runs.
+            ' An error in this update goes to the error page, and the log insert below does not
+            ' run.
             cm.ExecuteNonQuery()
         Catch
+            cn.Close()
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=118&ref=" & "Actualizacion de Serie: " & e.Item.Cells(2).Text & DirectCast(e.Item.FindControl("CNumFacturaSerie"), TextBox).Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, strsql))
         End Try
         Try
             strsql = "Insert Into TBitacora (NumUsuario, NumSerie, Descripcion) Values (@NumUsuario, @NumSerie, @Descripcion)"
