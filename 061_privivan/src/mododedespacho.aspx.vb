@@ -106,6 +106,7 @@ Partial Public Class mododedespacho
 
                 '=======================================
             Catch ex As Exception
+                Cnn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, SQL))
 
             End Try
@@ -157,6 +158,7 @@ Partial Public Class mododedespacho
             lblMensaje.Text = "SE CAMBIO EL MODO DE DESPACHO A """ + rbModoDespacho.SelectedItem.Text + """"
             '=======================================
         Catch ex As Exception
+            Cnn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, SQL))
 
         End Try
