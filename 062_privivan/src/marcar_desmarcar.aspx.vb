@@ -116,6 +116,7 @@ Partial Class marcar_desmarcar
             Cnx = New SqlConnection(BaseDatos)
             Cnx.Open()
         Catch
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=" & "Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
         Try
@@ -140,6 +141,7 @@ Partial Class marcar_desmarcar
                 End If
             Next
         Catch
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=" + CNumEmpresa.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSql))
         Finally
             Cnx.Close()
             Cnx = Nothing
@@ -204,6 +206,7 @@ Partial Class marcar_desmarcar
             Cnx.Open()
             Cmd.Connection = Cnx
         Catch
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=" & "Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
         Try
             FacsMarcados = BuscaChkFacturados()
@@ -217,6 +220,7 @@ Partial Class marcar_desmarcar
                 Cmd.ExecuteNonQuery()
             End If
         Catch
+            Cnx.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=" + CNumEmpresa.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSql))
         End Try
 
@@ -230,6 +234,7 @@ Partial Class marcar_desmarcar
                 Cmd.ExecuteNonQuery()
             End If
         Catch
+            Cnx.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=" + CNumEmpresa.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSql))
         End Try
 
@@ -272,6 +277,7 @@ Partial Class marcar_desmarcar
             Cnx.Open()
             Cmd.Connection = Cnx
         Catch
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=" & "Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
         Try
@@ -285,6 +291,7 @@ Partial Class marcar_desmarcar
             Cmd.CommandText = strSql
             Cmd.ExecuteNonQuery()
         Catch
+            Cnx.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=" + CNumEmpresa.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSql))
         End Try
 
