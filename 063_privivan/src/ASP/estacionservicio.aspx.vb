@@ -553,7 +553,7 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
         ' accented vowels and ñ, digits, spaces and the characters _ . - #, so for example
         ' "Estación #5 Norte" passes. An empty box passes this check, which is why VRazonSocial
         ' sits beside it.
-        ctrl.ValidationExpression = "([[a-zA-Z_.\-ñÑáéíóúÁÉÍÓÚ#0-9]*\d*\s*)*"
+        ctrl.ValidationExpression = "[[a-zA-Z_.\-ñÑáéíóúÁÉÍÓÚ#0-9\d\s]*"
         Return ctrl
     End Function
 
@@ -588,7 +588,7 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
         ctrl.ErrorMessage = "Error"
         ' Same pattern and rules as RERazonSocial. The 15-character limit comes from
         ' CSiglas.MaxLength.
-        ctrl.ValidationExpression = "([[a-zA-Z_.\-ñÑáéíóúÁÉÍÓÚ#0-9]*\d*\s*)*"
+        ctrl.ValidationExpression = "[[a-zA-Z_.\-ñÑáéíóúÁÉÍÓÚ#0-9\d\s]*"
         Return ctrl
     End Function
 
@@ -623,7 +623,7 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
         ctrl.ControlToValidate = "CDireccion"
         ctrl.ErrorMessage = "Error"
         ' Same pattern as RERazonSocial, here limited by the 50-character MaxLength of CDireccion.
-        ctrl.ValidationExpression = "([[a-zA-Z_.\-ñÑáéíóúÁÉÍÓÚ#0-9]*\d*\s*)*"
+        ctrl.ValidationExpression = "[[a-zA-Z_.\-ñÑáéíóúÁÉÍÓÚ#0-9\d\s]*"
         Return ctrl
     End Function
 
@@ -657,7 +657,7 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
         ctrl.ControlToValidate = "CCiudad"
         ctrl.ErrorMessage = "Error"
         ' Same pattern as RERazonSocial. City names longer than 20 characters cannot be typed.
-        ctrl.ValidationExpression = "([[a-zA-Z_.\-ñÑáéíóúÁÉÍÓÚ#0-9]*\d*\s*)*"
+        ctrl.ValidationExpression = "[[a-zA-Z_.\-ñÑáéíóúÁÉÍÓÚ#0-9\d\s]*"
         Return ctrl
     End Function
 
@@ -692,7 +692,7 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
         ctrl.ControlToValidate = "CColonia"
         ctrl.ErrorMessage = "Error"
         ' Same pattern as RERazonSocial, with up to 40 characters.
-        ctrl.ValidationExpression = "([[a-zA-Z_.\-ñÑáéíóúÁÉÍÓÚ#0-9]*\d*\s*)*"
+        ctrl.ValidationExpression = "[[a-zA-Z_.\-ñÑáéíóúÁÉÍÓÚ#0-9\d\s]*"
         Return ctrl
     End Function
 
@@ -821,7 +821,7 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
         ctrl.ErrorMessage = "Error"
         ' Digits and hyphens in any order. "555-123-4567" passes; "(555) 1234567" fails because of
         ' the parentheses and the space.
-        ctrl.ValidationExpression = "((-)*\d*)*"
+        ctrl.ValidationExpression = "[-\d]*"
         Return ctrl
     End Function
 
@@ -855,7 +855,7 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
         ctrl.ControlToValidate = "CFax"
         ctrl.ErrorMessage = "Error"
         ' Same rule as the telephone field: digits and hyphens only, up to 15 characters.
-        ctrl.ValidationExpression = "((-)*\d*)*"
+        ctrl.ValidationExpression = "[-\d]*"
         Return ctrl
     End Function
 
@@ -927,7 +927,7 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
         ctrl.ControlToValidate = "CClavePemex"
         ctrl.ErrorMessage = "Error"
         ' Digits only, up to the 10 characters MaxLength allows.
-        ctrl.ValidationExpression = "(\d*)*"
+        ctrl.ValidationExpression = "\d*"
         Return ctrl
     End Function
 
@@ -1690,6 +1690,7 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
         ' A new connection is opened on every render, using the connection string stored in
         ' Application("Conexion").
         conexion = New SqlConnection(cadenaConexion)
+        Try
         conexion.Open()
         comando.Connection = conexion
         ' The left outer join keeps the user's row even when the user has no TOpcionesAut entries.
@@ -1708,6 +1709,7 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
             ' a number before comparing when the column value is numeric, so an integer opcion
             ' column still matches. A repeated option only sets the same flag again. Option
             ' numbers not listed here are ignored.
+            If IsDBNull(lector("opcion")) Then Continue While
             Select Case lector("opcion")
                 Case "12"
                     opcion12 = True
@@ -1743,10 +1745,12 @@ Public Class gasolinera_configuracion_estacionservicio_estacionservicio_aspx
                     opcion107 = True
             End Select
         End While
-        ' The reader is closed before the connection, and both are closed before any menu script
-        ' is written. The rest of the output is produced with no database work.
-        lector.Close()
-        conexion.Close()
+        Finally
+            ' The reader is closed before the connection, and both are closed before any menu script
+            ' is written. The rest of the output is produced with no database work.
+            If lector IsNot Nothing Then lector.Close()
+            conexion.Close()
+        End Try
         ' This resource slice (offset 3854, length 2017) opens the menu script. The aI calls below
         ' add entries to the menu that this text sets up, so they must stay between this slice and
         ' the next one.
