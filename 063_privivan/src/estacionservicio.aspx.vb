@@ -57,11 +57,13 @@ Partial Class estacionservicio
         Dim codigoPermisos As Integer = Permisos.Permiso(Application("Conexion"), Session("idenvalidar"), 91)
         If codigoPermisos = 0 Then
             'En caso de haber error se 'retorna a la página de Mensaje de Error'
+            Cnx.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         ElseIf codigoPermisos = -1 Then
             Session("mensaje1") = "Usuario no tiene Privilegios"
             Session("mensaje2") = "Privilegio Denegado: Datos de Estacion de Servicio"
             Session("mensaje3") = "Opcion: " & "Configuracion de Estacion"
+            Cnx.Close()
             Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
         ElseIf codigoPermisos = 1 Then
             'Aquí va el código del Page_Load
@@ -72,6 +74,7 @@ Partial Class estacionservicio
             Session("mensaje1") = "Usuario Suspendido"
             Session("mensaje2") = "Pongase en Contacto con"
             Session("mensaje3") = "el Administrador del Sistema"
+            Cnx.Close()
             Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
         End If
         ' Lists and the station number load only on the first request. On postbacks the controls
@@ -95,6 +98,7 @@ Partial Class estacionservicio
                 ' default.
                 CEstado.Items.Insert(0, " ")
             Catch
+                Cnx.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=20&error=" + Codificar.QuitarCambioDeLinea(Err.Description, com))
             End Try
             Try
@@ -125,6 +129,7 @@ Partial Class estacionservicio
                     CNumEs.Text = Lector.Item("NumEs")
                     ' An existing station plus an unmatched workstation means the workstation must
                     ' be registered first.
+                    Cnx.Close()
                     Response.Redirect("/privivan/gasolinera/configuracion/estaciontrabajo/listar_estaciones_trabajo.aspx")
                 Catch
                     PanelConsulta.Visible = False
@@ -202,6 +207,7 @@ Partial Class estacionservicio
                 LMascaraSubred.Text = Lector.Item("MascaraSubred")
                 LNumImpAutoServicio.Text = Lector.Item("ImpAutoServicio")
             Catch
+                Cnx.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=171&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, com))
             End Try
             ' Edit fields are filled only on the first request, so values typed by the user are
@@ -318,6 +324,7 @@ Partial Class estacionservicio
                 ' Response.Redirect ends the request here, so none of the later steps run after a
                 ' rollback.
                 Trans.Rollback()
+                Cnx.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, com))
             End Try
         End If
@@ -421,6 +428,7 @@ Partial Class estacionservicio
             Comando.ExecuteNonQuery()
         Catch
             Trans.Rollback()
+            Cnx.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, com))
         End Try
         Try
@@ -436,6 +444,7 @@ Partial Class estacionservicio
             Comando.ExecuteNonQuery()
         Catch
             Trans.Rollback()
+            Cnx.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=118&ref=Modificacion de Estacion de Servicio: " + CRazonSocial.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, com))
         End Try
         Try
