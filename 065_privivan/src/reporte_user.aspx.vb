@@ -140,15 +140,20 @@ Public Class reporte_especial
             End Select
             Try
                 If DirectoPDF = "1" Then
-                    Reporte.ExportToDisk(ExportFormatType.PortableDocFormat, Server.MapPath("/privivan/temporales/") + "ReportePersonalizado.pdf")
+                    Dim vArchivoPDF As String = "ReportePersonalizado_" & Guid.NewGuid().ToString("N") & ".pdf"
+                    Reporte.ExportToDisk(ExportFormatType.PortableDocFormat, Server.MapPath("/privivan/temporales/") + vArchivoPDF)
                     Reporte.Close()
                     Reporte = Nothing
-                    lblEjecutar.Text = "<script>location='/privivan/temporales/ReportePersonalizado.pdf';</script>"
+                    lblEjecutar.Text = "<script>location='/privivan/temporales/" & vArchivoPDF & "';</script>"
                 ElseIf DirectoEXCEL = "0" And DirectoTEXTO = "0" Then
                     CrystalReportSource1.Report.FileName = vReporteActivo
 
                     CrystalReportViewer1.DataBind()
                     CrystalReportViewer1.ParameterFieldInfo = Reporte.ParameterFields
+                    ' The viewer reads these parameters when it renders: the report is closed at Unload.
+                    Dim Visto As ReportDocument = Reporte
+                    AddHandler Me.Unload, Sub() Visto.Close()
+                    Reporte = Nothing
                 Else
                     pnlDescargaExcel.Visible = True
                 End If
@@ -162,6 +167,10 @@ Public Class reporte_especial
                 Next
                 lblEjecutar.ForeColor = Drawing.Color.Red
                 lblEjecutar.Font.Bold = True
+            Finally
+                If Reporte IsNot Nothing Then
+                    Reporte.Close()
+                End If
             End Try
         End If
     End Sub
@@ -250,12 +259,13 @@ Public Class reporte_especial
         Try
             Command.CommandTimeout = Variables.TimeOutCommand
             Command.CommandText = Sql
+            Consulta = ""
             Reader = Command.ExecuteReader()
             If Reader.Read() = True Then
                 Consulta = Reader.Item(Campo).ToString
             End If
         Catch ex As Exception
-
+            Throw
         Finally
             Conexion.Close()
             Conexion = Nothing
@@ -286,6 +296,7 @@ Public Class reporte_especial
             End Try
 
             Dim myDatatable As DataTable
+            Try
             For Each myDatatable In myRespuestaWS.DS.Tables
                 Using bulkCopy As New SqlBulkCopy(ConexionSQL)
                     Try
@@ -324,7 +335,7 @@ Public Class reporte_especial
                         CommandSQL.CommandText = Cadena
                         CommandSQL.ExecuteNonQuery()
                     Catch ex As Exception
-
+                        Throw
                     End Try
                     bulkCopy.DestinationTableName = "dbo." & myDatatable.TableName
 
@@ -332,9 +343,15 @@ Public Class reporte_especial
                         bulkCopy.WriteToServer(myDatatable)
                     Catch ex As Exception
                         Dim MensajeProblemas As String = ex.Message
+                        Throw
                     End Try
                 End Using
             Next
+            Finally
+                If ConexionSQL IsNot Nothing Then
+                    ConexionSQL.Close()
+                End If
+            End Try
         End If
         Return myRespuestaWS.Respuesta
     End Function
