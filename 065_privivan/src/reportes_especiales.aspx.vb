@@ -106,16 +106,18 @@ Partial Class reportes_especiales
                 COpcionesEstacion.Text = Trim(mDr.Item("OpcionesEstacion"))
 
             Catch
+                If mDr IsNot Nothing Then mDr.Close()
+                mConn.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=19&ref=" & Session("adaptador") & "&error=" & QuitarCambioDeLinea(Err.Description, mSqlStr))
             Finally
-                mDr.Close()
+                If mDr IsNot Nothing Then mDr.Close()
             End Try
 
             'Carga Lista de Centros de Selvoto
 
             Try
                 ' Centre 0 and rows described as 'BORRADO.' are left out. If the query fails, the
-                ' error is swallowed and the list stays empty.
+                ' connection is closed and the error page is shown.
                 mSqlStr = "Select NumCentro, Descripcion From TCentrosSelvoto Where NumCentro > 0 and Descripcion <> 'BORRADO.'"
                 mCmd.CommandTimeout = TimeOutCommand
                 mCmd.CommandText = mSqlStr
@@ -125,6 +127,8 @@ Partial Class reportes_especiales
                 ddNumCentro.DataBind()
 
             Catch
+                mConn.Close()
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & QuitarCambioDeLinea(Err.Description, mSqlStr))
             Finally
                 mDr.Close()
             End Try
@@ -278,6 +282,8 @@ Partial Class reportes_especiales
             mCmd.ExecuteNonQuery()
 
         Catch ex As Exception
+        Finally
+            mConn.Close()
         End Try
 
     End Sub
