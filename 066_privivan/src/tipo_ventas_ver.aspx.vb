@@ -118,6 +118,8 @@ Public Class tipo_ventas
             LRazonSocialES.Text = DREstacion("RazonSocial")
             DREstacion.Close()
         Catch
+            If Not DREstacion Is Nothing Then DREstacion.Close()
+            Conexion.Close()
             Response.Redirect("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx")
         End Try
 
@@ -220,6 +222,8 @@ Public Class tipo_ventas
             Comando.CommandText = SqlStr
             Comando.ExecuteNonQuery()
         Catch
+            Conexion.Close()
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SqlStr))
         End Try
 
         Try
@@ -268,6 +272,7 @@ Public Class tipo_ventas
             Comando.CommandText = SqlStr
             Comando.ExecuteNonQuery()
         Catch
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=116&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SqlStr))
         End Try 'End del Bloque Try
 
@@ -301,6 +306,7 @@ Public Class tipo_ventas
         Dim DRConsulta As SqlClient.SqlDataReader = Nothing
         Dim Sqlstr As String
         Dim Numero As Integer
+        Dim Transaccion As SqlClient.SqlTransaction = Nothing
 
         Sqlstr = ""
 
@@ -314,8 +320,10 @@ Public Class tipo_ventas
         End Try 'End del Bloque Try
 
         'Obteniendo el Ultimo Tipo de Venta
+        Transaccion = Conexion.BeginTransaction()
+        Comando.Transaction = Transaccion
         Try
-            Sqlstr = "Select TipoVenta = Max(TipoVenta) From TTipoVenta "
+            Sqlstr = "Select TipoVenta = Max(TipoVenta) From TTipoVenta With (UpdLock, HoldLock) "
             Comando.CommandTimeout = Variables.TimeOutCommand
             Comando.CommandText = Sqlstr
             DRConsulta = Comando.ExecuteReader()
@@ -335,7 +343,10 @@ Public Class tipo_ventas
             Comando.CommandTimeout = Variables.TimeOutCommand
             Comando.CommandText = Sqlstr
             Comando.ExecuteNonQuery()
+            Transaccion.Commit()
+            Comando.Transaction = Nothing
         Catch
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=116&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sqlstr))
         End Try 'End del Bloque Try
 
