@@ -347,8 +347,10 @@ Public Class listar_empresas
 
             Reader.Close()
         Catch
+            If Not Reader Is Nothing Then Reader.Close()
             IDTrans.Rollback()
             'Si hubo algun error al seleccionar la empresa
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?err=160&ref=" + CNumEmpresa.Text)
         End Try
 
@@ -363,6 +365,7 @@ Public Class listar_empresas
         Catch
             IDTrans.Rollback()
             'Mostramos mensaje de error
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&" + "error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -377,6 +380,7 @@ Public Class listar_empresas
         Catch
             IDTrans.Rollback()
             'Mostramos mensaje de error
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=118&ref=Baja de Empresa: " + RazonSocial + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -452,6 +456,7 @@ Public Class listar_empresas
         Catch
             IDTrans.Rollback()
             'Mostramos mensaje de error
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=" + EstadoOperSt.ToString + "&ref=" + CNumEmpresa.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
