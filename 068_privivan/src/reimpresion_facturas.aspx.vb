@@ -295,7 +295,7 @@ Public Class reimpresion_facturas
 
         ' Read inside the transaction, so the first new number comes from the series counter
         ' rather than from the value shown when the page loaded.
-        SQL = "Select NumFacturaSerie From TSeriesFact " & _
+        SQL = "Select NumFacturaSerie From TSeriesFact With (UpdLock) " & _
                 "Where NumSerie = @NumSerie"
         Try
             Cmd.Parameters.Clear()
@@ -352,6 +352,7 @@ Public Class reimpresion_facturas
                         FechaPago = FormatDateTime(Dr("Fecha_Pago"), 2) & " " & _
                                         FormatDateTime(Dr("Fecha_Pago"), 4)
                     Catch
+                        FechaPago = ""
 
                     End Try
                     Dr.Close()
@@ -507,13 +508,15 @@ Public Class reimpresion_facturas
         ' AnoMes is the year followed by a two-digit month, taken from the issue date of the last
         ' copied invoice; month 3 becomes "03". It names the folder under /FE-PDF/ that holds the
         ' PDF.
-        Dim AnoMes As String = String.Format("{0}{1}", CDate(FechaEmision).Year.ToString, CDate(FechaEmision).Month.ToString.PadLeft(2, "0"))
+        Dim AnoMes As String = ""
+        If IsDate(FechaEmision) Then AnoMes = String.Format("{0}{1}", CDate(FechaEmision).Year.ToString, CDate(FechaEmision).Month.ToString.PadLeft(2, "0"))
         Dim MensajeProgress As String = ""
         '*******
         ' Impresion de las Facturas
         '******
         For i = 0 To ArreglaFacturas.Count - 1
             Factura = Facturas.ImprimirFactura(ConexionStr, ArreglaFacturas(i).ToString, CNumSerie.Text, CDbl(CIVA.Text), FechaEmision, True, Application("BD_FEC"), False, False)
+            Cadena &= Factura
 
             If i < DatosFacturas.Items.Count Then
                 Cadena &= vbCrLf & vbCrLf
@@ -713,7 +716,8 @@ Public Class reimpresion_facturas
                     "Monto, Cancelada From TFacturas " & _
                     "Where NumSerie = @NumSerie" & _
                     " and NumFactura Between " & _
-                    "@FacturaInicial and @FacturaFinal"
+                    "@FacturaInicial and @FacturaFinal" & _
+                    " Order By NumFactura"
             Cmd.Parameters.AddWithValue("@NumSerie", CSerie.SelectedItem.Value.ToString)
             Cmd.Parameters.AddWithValue("@FacturaInicial", CFacturaInicial.Text)
             Cmd.Parameters.AddWithValue("@FacturaFinal", CFacturaFinal.Text)
