@@ -118,6 +118,7 @@ Namespace Global.ASP
             Dim opcion130 As Boolean = False
             Dim opcion131 As Boolean = False
             Dim opcion69 As Boolean = False
+            Try
             conexion = New SqlConnection(cadenaConexion)
             conexion.Open()
             comando.Connection = conexion
@@ -130,7 +131,7 @@ Namespace Global.ASP
             While lector.Read()
                 ' Codes are compared with the string values below. Unlisted codes are ignored, and
                 ' repeated rows for the same code only set the same flag again.
-                Select Case lector("opcion")
+                Select Case Convert.ToString(lector("opcion"))
                     Case "12"
                         importarEmpresas = True
                     Case "69"
@@ -165,8 +166,10 @@ Namespace Global.ASP
                         ajusteSaldo = True
                 End Select
             End While
-            lector.Close()
-            conexion.Close()
+            Finally
+                If lector IsNot Nothing Then lector.Close()
+                If conexion IsNot Nothing Then conexion.Close()
+            End Try
             ' Each call writes a slice of the page's string resource, given as offset and length.
             ' The slices are consecutive: 21861 + 354 = 22215, and so on up to 27702 + 1102 =
             ' 28804, which the form uses next. Static slices and aI calls are interleaved, so
