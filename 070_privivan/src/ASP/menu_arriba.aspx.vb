@@ -125,6 +125,7 @@ Public Class comunes_menu_arriba_aspx
         Dim centros As String
 
         conexion = New SqlConnection(cadenaConexion)
+        Try
         conexion.Open()
         comando.Connection = conexion
         ' The left outer join still returns a row for a user who has no permission rows, with that
@@ -140,6 +141,7 @@ Public Class comunes_menu_arriba_aspx
         While lector.Read()
             ' The codes are matched as text. Each flag only ever goes from False to True, so row
             ' order does not matter.
+            If Not IsDBNull(lector("opcion")) Then
             Select Case lector("opcion")
                 Case "11"
                     opcion11 = True
@@ -234,6 +236,7 @@ Public Class comunes_menu_arriba_aspx
                 Case "107"
                     opcion107 = True
             End Select
+            End If
         End While
         ' The reader must be closed before the same connection runs the next query. Without that,
         ' ExecuteReader throws because a reader is still open.
@@ -254,6 +257,10 @@ Public Class comunes_menu_arriba_aspx
         End If
         lector.Close()
         conexion.Close()
+        Finally
+            If lector IsNot Nothing Then lector.Close()
+            conexion.Close()
+        End Try
 
         ' Writes a fixed stretch of the page's embedded text. The block it leaves open is closed
         ' by the "}" in the next unconditional write.
