@@ -61,6 +61,7 @@ Partial Public Class comunes_menu_arriba_configuracion_aspx
         Dim opc69 As Boolean = False
 
         conx = New SqlConnection(strconn)
+        Try
         conx.Open()
         com.Connection = conx
         ' The left outer join still returns one row for a user with no granted options, with
@@ -73,7 +74,7 @@ Partial Public Class comunes_menu_arriba_configuracion_aspx
         While dr.Read()
             ' Each row grants at most one option; codes not listed here are ignored, so adding a
             ' menu entry needs a Case here as well as a flag.
-            Select Case dr("opcion")
+            Select Case Convert.ToString(dr("opcion"))
                 Case "12"
                     opc12 = True
                 Case "69"
@@ -110,8 +111,10 @@ Partial Public Class comunes_menu_arriba_configuracion_aspx
         End While
         ' All flags are set before any output, so the order of the rows never changes the order of
         ' the menu.
-        dr.Close()
-        conx.Close()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            conx.Close()
+        End Try
 
         ' This header block and the backup entry are written for every user, whatever options they
         ' hold.
