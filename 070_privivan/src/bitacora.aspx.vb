@@ -53,8 +53,14 @@ Partial Public Class comunes_bitacora
             GResultados.Visible = True
 
             ' The query was a select
+        Catch ex As SqlException
+            ' The server rejected or timed out the query; show its error.
+            GResultados.Visible = False
+            lblErrores.Text = ex.Message
+            lblErrores.ForeColor = Color.Red
         Catch
-            ' If Fill throws, the grid is hidden and the same text is run again as a non-query.
+            ' If something other than a server error is thrown, the grid is hidden and the same
+            ' text is run again as a non-query.
             ' The parameters added earlier are still attached to the command.
             GResultados.Visible = False
 
