@@ -93,7 +93,10 @@ Public Class Migrated_sql
             LErrores.Text = Err.Description
             LErrores.ForeColor = Drawing.Color.Red
         End Try
-        tr.Rollback()
+        Try
+            tr.Rollback()
+        Catch
+        End Try
         c.Close()
         c = Nothing
 
