@@ -122,6 +122,7 @@ Partial Public Class manualmente
 
         Catch
 
+            Cn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=19&ref=" & Session("adaptador") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, StrSql))
 
         End Try
@@ -256,7 +257,9 @@ Partial Public Class manualmente
                     Dr.Close()
 
                 Catch ex As Exception
+                    If Dr IsNot Nothing Then Dr.Close()
                     Tr.Rollback()
+                    Cn.Close()
                     Response.Redirect(Application("PaginaError") & "?back=-1&err=19&ref=" & Session("adaptador") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, StrSql))
 
                 End Try
@@ -288,7 +291,9 @@ Partial Public Class manualmente
                     Dr.Close()
 
                 Catch ex As Exception
+                    If Dr IsNot Nothing Then Dr.Close()
                     Tr.Rollback()
+                    Cn.Close()
                     Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Codificar.QuitarCambioDeLinea(Err.Description, StrSql))
                 End Try
 
@@ -316,6 +321,7 @@ Partial Public Class manualmente
                 Catch ex As Exception
 
                     Tr.Rollback()
+                    Cn.Close()
                     Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, StrSql))
 
                 End Try
@@ -333,6 +339,7 @@ Partial Public Class manualmente
 
                 Catch
                     Tr.Rollback()
+                    Cn.Close()
                     Response.Redirect(Application("PaginaError") & "?back=-1&err=118&ref=Finalizo Venta Manual: " & CType(e.Item.FindControl("Cantidad"), TextBox).Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, StrSql))
 
                 End Try
