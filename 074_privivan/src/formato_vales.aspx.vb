@@ -107,6 +107,8 @@ Public Class formato_vales
             CInicio.Text = Trim(CStr(Reader("Inicio")))
             Reader.Close()
         Catch
+            If Reader IsNot Nothing Then Reader.Close()
+            ConexionLocal.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&error=" + QuitarCambioDeLinea(Err.Description, ConsultaSQL))
         End Try
         Try
@@ -214,6 +216,7 @@ Public Class formato_vales
             ComandoLocal.ExecuteNonQuery()
         Catch
             Transaccion.Rollback()
+            ConexionLocal.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=130&error=" + QuitarCambioDeLinea(Err.Description, ConsultaSQL))
         End Try
 
@@ -255,6 +258,7 @@ Public Class formato_vales
                         ComandoLocal.ExecuteNonQuery()
                     Catch
                         Transaccion.Rollback()
+                        ConexionLocal.Close()
                         Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + QuitarCambioDeLinea(Err.Description, ConsultaSQL))
                     End Try
                 End Try
@@ -280,6 +284,7 @@ Public Class formato_vales
                 ComandoLocal.ExecuteNonQuery()
             Catch
                 Transaccion.Rollback()
+                ConexionLocal.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + QuitarCambioDeLinea(Err.Description, ConsultaSQL))
             End Try
         End If
@@ -297,6 +302,7 @@ Public Class formato_vales
             ComandoLocal.ExecuteNonQuery()
         Catch
             Transaccion.Rollback()
+            ConexionLocal.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=118&ref=Modificacion de Formato de Vale: " + CFormatoVale.Text + "&error=" + QuitarCambioDeLinea(Err.Description, ConsultaSQL))
         End Try
         Try
