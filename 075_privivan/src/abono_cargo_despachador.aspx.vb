@@ -65,12 +65,14 @@ Partial Public Class abono_cargo_despachador
         Dim Info_usuario As New ClassSelvoto
         Select Case Info_usuario.Permiso(Application("Conexion"), Session("idenvalidar"), PRIVILEGIOS.ABONO_CARGO_A_DESPACHADOR)
             Case Variables.Permiso.Denegar        '0
+                Conexion.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
 
             Case Variables.Permiso.NoOtorgado     '-1
                 Session("mensaje1") = "Usuario no tiene Privilegios"
                 Session("mensaje2") = "Privilegio Denegado: Cargo o Abono a Despachador"
                 Session("mensaje3") = "Opcion: Cargo y Abono a Despachador"
+                Conexion.Close()
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
 
             Case Variables.Permiso.Autorizado    '1
@@ -81,6 +83,7 @@ Partial Public Class abono_cargo_despachador
                 Session("mensaje1") = "Usuario Suspendido"
                 Session("mensaje2") = "Pongase en Contacto con"
                 Session("mensaje3") = "el Administrador del Sistema"
+                Conexion.Close()
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
         End Select
 
@@ -108,7 +111,7 @@ Partial Public Class abono_cargo_despachador
         Finally
             Conexion.Close()
             Conexion = Nothing
-            Datos.Close()
+            If Datos IsNot Nothing Then Datos.Close()
         End Try
 
     End Sub
@@ -165,6 +168,9 @@ Partial Public Class abono_cargo_despachador
             Datos.Close()
         Catch
             'Error al leer el NumEs
+            If Datos IsNot Nothing Then Datos.Close()
+            Tran.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=19&ref=" & Session("adaptador") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SQL))
         End Try
 
@@ -194,6 +200,7 @@ Partial Public Class abono_cargo_despachador
             Mensaje.alert(Descripcion)
         Catch
             Tran.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=" & Cod_Operacion.ToString & "&ref=" & CNumDespachador.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SQL))
         End Try
 
@@ -206,7 +213,9 @@ Partial Public Class abono_cargo_despachador
             NumMov = Datos("ident")
             Datos.Close()
         Catch
+            If Datos IsNot Nothing Then Datos.Close()
             Tran.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SQL))
         End Try
 
@@ -222,6 +231,7 @@ Partial Public Class abono_cargo_despachador
                 Comando.ExecuteNonQuery()
             Catch
                 Tran.Rollback()
+                Conexion.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SQL))
             End Try
         End If
@@ -254,7 +264,9 @@ Partial Public Class abono_cargo_despachador
                 NumCorteTurno = Datos("NumCorteTurno")
                 Datos.Close()
             Catch
+                If Datos IsNot Nothing Then Datos.Close()
                 Tran.Rollback()
+                Conexion.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SQL))
             End Try
 
@@ -268,6 +280,7 @@ Partial Public Class abono_cargo_despachador
                 Comando.ExecuteNonQuery()
             Catch
                 Tran.Rollback()
+                Conexion.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, SQL))
             End Try
         End If
