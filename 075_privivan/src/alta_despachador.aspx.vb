@@ -81,6 +81,7 @@ Partial Class alta_despachador
                 CEstadoOper.DataBind()
                 CEstadoOper.SelectedIndex = CEstadoOper.Items.IndexOf(CEstadoOper.Items.FindByText("FUERA TURNO"))
             Catch
+                cnTemp.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=22&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
             End Try
 
@@ -134,6 +135,7 @@ Partial Class alta_despachador
                 ProductosDisp.DataBind()
 
             Catch
+                cnTemp.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=28&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
             End Try
 
@@ -209,6 +211,7 @@ Partial Class alta_despachador
             Qry = CType(rdtemp("Identificador"), String)
             rdtemp.Close()
         Catch
+            cnTemp.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=359&ref=" + CIdentificador.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
         End Try
         rdtemp.Close()
@@ -259,6 +262,7 @@ Partial Class alta_despachador
             cmTemp.ExecuteNonQuery()
         Catch
             TTemp.Rollback()
+            cnTemp.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=104&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
         End Try
 
@@ -271,6 +275,7 @@ Partial Class alta_despachador
             rdtemp.Close()
         Catch
             TTemp.Rollback()
+            cnTemp.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=1005&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
         End Try
 
@@ -285,12 +290,13 @@ Partial Class alta_despachador
             cmTemp.executeNonQuery()
         Catch
             TTemp.Rollback()
+            cnTemp.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=372&ref=" + CIdentificador.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
         End Try
 
         'Insertar los productos Autorizados
+        Dim DatosSplit As Array = Nothing
         Try
-            Dim DatosSplit As Array
 
             DatosSplit = Split(Request("ProductosAut"), ",")
             For I = 0 To DatosSplit.Length - 1
@@ -304,7 +310,8 @@ Partial Class alta_despachador
             Next I
         Catch
             TTemp.Rollback()
-            Response.Redirect(Application("PaginaError") + "?back=-1&err=1190&ref=" + ProductosAut.Items(I).Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
+            cnTemp.Close()
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=1190&ref=" + DatosSplit.GetValue(I).ToString + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
         End Try
 
         Try
@@ -318,6 +325,7 @@ Partial Class alta_despachador
             cmTemp.ExecuteNonQuery()
         Catch
             TTemp.Rollback()
+            cnTemp.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=118&ref=Alta Despachador: " + CNombre.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Qry))
         End Try
 
@@ -329,11 +337,11 @@ Partial Class alta_despachador
         Finally
             cnTemp.Close()
             cnTemp = Nothing
-            Session.Item("mensaje1") = "Alta de Despachador"
-            Session.Item("mensaje2") = "Nombre: " & CNombre.Text
-            Session.Item("mensaje3") = "Nombre Corto: " & CSobreNombre.Text
-            Response.Redirect("/privivan/selvoto.asp?mensaje=1")
         End Try
+        Session.Item("mensaje1") = "Alta de Despachador"
+        Session.Item("mensaje2") = "Nombre: " & CNombre.Text
+        Session.Item("mensaje3") = "Nombre Corto: " & CSobreNombre.Text
+        Response.Redirect("/privivan/selvoto.asp?mensaje=1")
 
     End Sub
 
