@@ -189,6 +189,7 @@ Partial Public Class modifica_despachador
                 End Try
 
             Catch
+                Var_Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=163&ref=" + CNumDespachador.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Var_Instruccion))
             End Try
             '----------------------------------------------------------------------------------------------------------------------------
@@ -203,6 +204,7 @@ Partial Public Class modifica_despachador
                 ProductosAut.DataSource = Var_ds.Tables("Productos").DefaultView
                 ProductosAut.DataBind()
             Catch
+                Var_Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-2&err=170&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Var_Instruccion))
             Finally
                 Var_Reader.Close()
@@ -236,8 +238,10 @@ Partial Public Class modifica_despachador
                 ProductosDisp.DataSource = Var_ds.Tables("TProductos").DefaultView
                 ProductosDisp.DataBind()
             Catch
+                Var_Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=28&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Var_Instruccion))
             End Try
+            Var_Conexion.Close()
             '-----------------------------------------------------------------------------------------------------------
             LSemana2.Text = "Dias Autorizados Semanal"
             LMes2.Text = "Dias Autorizados Mensual"
@@ -299,6 +303,7 @@ Partial Public Class modifica_despachador
             Var_IdentificadorAnt = Var_DR.Item("Identificador")
         Catch
             Var_DR.Close()
+            Var_Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=163&ref=" + CNumDespachador.Text + "&ref2=Probablemente haya sido Borrado&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Var_Instruccion))
         End Try
 
@@ -315,6 +320,7 @@ Partial Public Class modifica_despachador
                 Var_Instruccion = Var_DR.Item("Identificador")
                 Var_DR.Close()
             Catch
+                Var_Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=359&ref=" + CIdentificador.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Var_Instruccion))
             End Try
             '-----------------------------------------------------------------------------------------------------------
@@ -329,6 +335,7 @@ Partial Public Class modifica_despachador
                 Var_ConexionComm.ExecuteNonQuery()
             Catch
                 Var_Transaction.Rollback()
+                Var_Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=372&ref=" + CIdentificador.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Var_Instruccion))
             End Try
             '-------------------------------------------------------------------------------
@@ -344,6 +351,7 @@ Partial Public Class modifica_despachador
                 Var_ConexionComm.ExecuteNonQuery()
             Catch
                 Var_Transaction.Rollback()
+                Var_Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=374&ref=" + CIdentificadorAnt.Value + "&ref2=" + CLocalizacion.Value + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Var_Instruccion))
             End Try
             '-------------------------------------------------------------------------------
@@ -394,6 +402,7 @@ Partial Public Class modifica_despachador
             Var_ConexionComm.ExecuteNonQuery()
         Catch
             Var_Transaction.Rollback()
+            Var_Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=243&ref=" + CNumDespachador.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Var_Instruccion))
         End Try
         'Actualiza la tabla de productos autorizados para las terminales activas
@@ -428,6 +437,7 @@ Partial Public Class modifica_despachador
                         Var_ConexionComm.ExecuteNonQuery()
                     Catch
                         Var_Transaction.Rollback()
+                        Var_Conexion.Close()
                         Response.Redirect(Application("PaginaError") + "?back=-1&err=1190&ref=" + Var_ProductosAut.GetValue(Var_i).ToString + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Var_Instruccion))
                     End Try
                 End If
@@ -448,6 +458,7 @@ Partial Public Class modifica_despachador
                 Var_ConexionComm.ExecuteNonQuery()
             Catch
                 Var_Transaction.Rollback()
+                Var_Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=209&ref=1&ref2=" + CNumDespachador.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Var_Instruccion))
             End Try
         Else
@@ -457,6 +468,7 @@ Partial Public Class modifica_despachador
                 Var_ConexionComm.ExecuteNonQuery()
             Catch
                 Var_Transaction.Rollback()
+                Var_Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=209&ref=" + Var_ProductosAntStr.ToString + "&ref2=" + CNumDespachador.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Var_Instruccion))
             End Try
         End If
@@ -475,6 +487,7 @@ Partial Public Class modifica_despachador
             Var_ConexionComm.ExecuteNonQuery()
         Catch
             Var_Transaction.Rollback()
+            Var_Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=118&ref=Modificar Despachador: " + CNombre.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Var_Instruccion))
         End Try
         '----------------------------------------------------------------------------------
