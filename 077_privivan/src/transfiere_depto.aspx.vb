@@ -104,6 +104,7 @@ Public Class transfiere_depto
                 ' company.
                 EmpresaOrigen.Items.Insert(0, "")
             Catch
+                MiConnection.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=30&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Comando))
             End Try
 
@@ -312,6 +313,7 @@ Public Class transfiere_depto
             ' 60 characters.
             MiComando.Parameters.AddWithValue("@DescripcionBitacora", "Transf Depto: " & Left(EmpresaOrigen.SelectedItem.Text, 22) & ", " & Left(EmpresaDestino.SelectedItem.Text, 22))
         Catch
+            If MiConnection IsNot Nothing Then MiConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
@@ -328,6 +330,7 @@ Public Class transfiere_depto
             MiComando.ExecuteNonQuery()
         Catch
             Transaccion.Rollback()
+            MiConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=401&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Comando))
         End Try
 
@@ -346,6 +349,7 @@ Public Class transfiere_depto
             MiDataReader.Close()
         Catch
             Transaccion.Rollback()
+            MiConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=401&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Comando))
         End Try
 
@@ -361,6 +365,7 @@ Public Class transfiere_depto
             MiComando.ExecuteNonQuery()
         Catch
             Transaccion.Rollback()
+            MiConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=402&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Comando))
         End Try
 
@@ -374,6 +379,7 @@ Public Class transfiere_depto
             MiComando.ExecuteNonQuery()
         Catch
             Transaccion.Rollback()
+            MiConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=403&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Comando))
         End Try
 
@@ -393,6 +399,7 @@ Public Class transfiere_depto
             MiComando.ExecuteNonQuery()
         Catch
             Transaccion.Rollback()
+            MiConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=400&ref=Movimientos de los Conductores del Departamento&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Comando))
         End Try
 
@@ -409,6 +416,7 @@ Public Class transfiere_depto
             MiComando.ExecuteNonQuery()
         Catch
             Transaccion.Rollback()
+            MiConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=400&ref=Movimientos de los Vehiculos del Departamento&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Comando))
         End Try
 
@@ -419,10 +427,10 @@ Public Class transfiere_depto
         Try
             ' This must stay after the two TMovs updates above. They filter on
             ' NumDepto=@DeptoOrigen, and once this runs that filter no longer matches. If the
-            ' origin company has no department, a 'General' one is created to receive the
+            ' origin company has no other department, a 'General' one is created to receive the
             ' movements.
             Comando = "Declare @NumDepto int " & _
-                "Select top 1 @NumDepto = NumDepto From TDeptos Where NumEmpresa = @EmpresaOrigen" & _
+                "Select top 1 @NumDepto = NumDepto From TDeptos Where NumEmpresa = @EmpresaOrigen and NumDepto <> @DeptoOrigen" & _
                 " If @NumDepto is null Begin " & _
                     "Insert Into TDeptos (Descripcion, NumEmpresa) Values ('General', @EmpresaOrigen)" & _
                     " Set @NumDepto = @@IDENTITY " & _
@@ -434,6 +442,7 @@ Public Class transfiere_depto
             MiComando.ExecuteNonQuery()
         Catch
             Transaccion.Rollback()
+            MiConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Comando))
         End Try
 
@@ -451,6 +460,7 @@ Public Class transfiere_depto
 
         Catch
             Transaccion.Rollback()
+            MiConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=118&ref=Transferencia de Departamento&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Comando))
         End Try
 
@@ -463,14 +473,14 @@ Public Class transfiere_depto
         Finally
             MiConnection.Close()
             MiConnection = Nothing
-            ' The texts come from the dropdowns, which still hold the selection posted with the
-            ' button.
-            Session("mensaje1") = "Departamento Transferido"
-            Session("mensaje2") = "Empresa Origen: " & EmpresaOrigen.SelectedItem.Text
-            Session("mensaje3") = "Departamento: " & DeptoOrigen.SelectedItem.Text
-            Session("mensaje4") = "Empresa Destino: " & EmpresaDestino.SelectedItem.Text
-            Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
         End Try
+        ' The texts come from the dropdowns, which still hold the selection posted with the
+        ' button.
+        Session("mensaje1") = "Departamento Transferido"
+        Session("mensaje2") = "Empresa Origen: " & EmpresaOrigen.SelectedItem.Text
+        Session("mensaje3") = "Departamento: " & DeptoOrigen.SelectedItem.Text
+        Session("mensaje4") = "Empresa Destino: " & EmpresaDestino.SelectedItem.Text
+        Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
     End Sub
 
 End Class
