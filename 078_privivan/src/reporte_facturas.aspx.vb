@@ -85,6 +85,7 @@ Public Class reporte_facturas
                 End If
             Case "3"
                 'Clientes principales
+                If (Detallado = "") Then Detallado = "0"
                 Select Case Detallado
                     Case "0"
                         Archivo = "reportesfacturas/Clientes_Principales_Largo.rpt"
