@@ -184,7 +184,7 @@ Public Class gasolinera_configuracion_estaciontrabajo_alta_estacion_trabajo_aspx
 		ctl.ControlToValidate = "CDescripcion"
 		' The validator passes empty input without checking it, so VDescripcion is what makes the
 		' description required. The expression must match the whole value, not just part of it.
-		ctl.ValidationExpression = "([[a-zA-Z_.-ñÑáéíóúÁÉÍÓÚ#0-9]*\d*\s*)*"
+		ctl.ValidationExpression = "[[a-zA-Z_.\-ñÑáéíóúÁÉÍÓÚ#0-9\d\s]*"
 		Return ctl
 	End Function
 
@@ -330,6 +330,7 @@ Public Class gasolinera_configuracion_estaciontrabajo_alta_estacion_trabajo_aspx
 		opcion130 = False
 		opcion131 = False
 		opcion107 = False
+		Try
 		conn = New SqlConnection(ConBd)
 		conn.Open()
 		comm.Connection = conn
@@ -342,7 +343,7 @@ Public Class gasolinera_configuracion_estaciontrabajo_alta_estacion_trabajo_aspx
 		' Each row can only turn one flag on and none are turned off, so row order and duplicate
 		' option rows do not change the result. Option codes not listed are ignored.
 		While rs.Read
-			Select Case rs("opcion")
+			Select Case If(IsDBNull(rs("opcion")), "", rs("opcion"))
 				Case "12"
 					opcion12 = True
 				Case "69"
@@ -377,8 +378,11 @@ Public Class gasolinera_configuracion_estaciontrabajo_alta_estacion_trabajo_aspx
 					opcion107 = True
 			End Select
 		End While
-		rs.Close()
-		conn.Close()
+		Finally
+			If rs IsNot Nothing Then rs.Close()
+			If conn IsNot Nothing Then conn.Close()
+			comm.Dispose()
+		End Try
 		Me.WriteUTF8ResourceString(writer, 21274, 2017, True)
 		writer.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
 		' opcion91 gates both the Configuracion and Facturacion top-level entries and the resource
