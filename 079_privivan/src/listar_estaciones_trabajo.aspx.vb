@@ -118,6 +118,8 @@ Public Class listar_estaciones_trabajo
             LRazonSocialES.Text = Trim(drEstacion.Item("RazonSocial"))
             drEstacion.Close()
         Catch
+            If drEstacion IsNot Nothing Then drEstacion.Close()
+            cn.Close()
             Response.Redirect("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx")
         End Try
 
@@ -177,6 +179,8 @@ Public Class listar_estaciones_trabajo
             ' Filters by this session's own identifier.
             CIdentificador.Text = Session("IDSession")
             Buscar()
+        Catch ex As System.Threading.ThreadAbortException
+            Throw
         Catch
             Response.Redirect(Application("PaginaError") & "?back=-1&err=1100&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
@@ -187,6 +191,7 @@ Public Class listar_estaciones_trabajo
     End Sub
 
     Protected Sub Buscar()
+        DatosEstacionesTrabajo.CurrentPageIndex = 0
         DoDataBind()
     End Sub
 
