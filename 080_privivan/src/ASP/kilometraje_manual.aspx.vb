@@ -853,6 +853,7 @@ Public Class gasolinera_operacion_kilometraje_kilometraje_manual_aspx
             Dim connectionString As String = CStr(Application("Conexion"))
             sql = ""
             conn = New SqlConnection(connectionString)
+            Try
             conn.Open()
             cmd.Connection = conn
             ' When Definible1 is NULL, isnull returns the text 'Kilometraje'. When no row matches,
@@ -865,8 +866,10 @@ Public Class gasolinera_operacion_kilometraje_kilometraje_manual_aspx
             If reader.Read() Then
                 Session("Kilometraje") = reader("Definible1")
             End If
-            reader.Close()
-            conn.Close()
+            Finally
+                If reader IsNot Nothing Then reader.Close()
+                conn.Close()
+            End Try
         End If
         Me.WriteUTF8ResourceString(__w, 16310, 1408, True)
         ' This write depends on the query above having run first in this same method. If
