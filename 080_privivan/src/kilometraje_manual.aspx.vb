@@ -117,6 +117,7 @@ Partial Class kilometraje_manual
             Next
 
         Catch
+            Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sSQL))
         End Try
 
@@ -165,6 +166,9 @@ Partial Class kilometraje_manual
             iNumEstacion = dr("NumEs")
             dr.Close()
         Catch
+            If dr IsNot Nothing Then dr.Close()
+            If Trans.Connection IsNot Nothing Then Trans.Rollback()
+            Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -188,6 +192,8 @@ Partial Class kilometraje_manual
             Cmd.CommandText = Sql
             Cmd.ExecuteNonQuery()
         Catch
+            If Trans.Connection IsNot Nothing Then Trans.Rollback()
+            Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -200,6 +206,9 @@ Partial Class kilometraje_manual
             iIdent = dr("ident")
             dr.Close()
         Catch
+            dr.Close()
+            If Trans.Connection IsNot Nothing Then Trans.Rollback()
+            Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -212,6 +221,8 @@ Partial Class kilometraje_manual
             Cmd.CommandText = Sql
             Cmd.ExecuteNonQuery()
         Catch
+            If Trans.Connection IsNot Nothing Then Trans.Rollback()
+            Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
