@@ -185,6 +185,7 @@ Partial Public Class listar_formatos_reportes
 
     Private Sub DatosFormatos_DeleteCommand(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles DatosFormatos.DeleteCommand
         ' Cell 0 holds NumFormatoReporte. Its text is converted to Integer for the key.
+        CFormato.Text = HttpUtility.HtmlDecode(e.Item.Cells(1).Text)
         EliminarFormatoReporte(e.Item.Cells(0).Text)
     End Sub
 
