@@ -74,6 +74,7 @@ Partial Class nuevo_reporte_SQL
             End Try
 
             Dim MiReader As SqlDataReader = Nothing
+            Try
 #Region "Llenar listado de Centros WS"
             Try
                 MiConsulta = "Select NumCentro, Descripcion From TCentrosSelvoto Where NumCentro > 0 and Descripcion <> 'BORRADO.'"
@@ -156,7 +157,10 @@ Partial Class nuevo_reporte_SQL
                     Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & Codificar.QuitarCambioDeLinea(Err.Description, MiConsulta))
                 End Try
             End If
-            Conexion.Close()
+            Finally
+                If MiReader IsNot Nothing Then MiReader.Close()
+                Conexion.Close()
+            End Try
             Conexion = Nothing
         End If
 
@@ -190,6 +194,7 @@ Partial Class nuevo_reporte_SQL
             Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
+        Try
         Try
             MiConsulta = "if exists (select * from dbo.sysobjects where id = object_id(N'[dbo].[TMovsReportes]') and OBJECTPROPERTY(id, N'IsUserTable') = 1) " & _
                                  " Drop Table [dbo].[TMovsReportes] " & _
@@ -238,6 +243,9 @@ Partial Class nuevo_reporte_SQL
             LResultados.Text = ""
         Catch
             LResultados.Text = Err.Description
+        End Try
+        Finally
+            Conexion.Close()
         End Try
 
 
