@@ -94,6 +94,8 @@ Partial Public Class nuevo_reporte_personalizado3
                 End If
                 DataReader.Close()
             Catch
+                If DataReader IsNot Nothing Then DataReader.Close()
+                DataConn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=164&ref=" + CNumUsuario.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
 
@@ -184,10 +186,12 @@ Partial Public Class nuevo_reporte_personalizado3
                 DataComm.Parameters.AddWithValue("@NumColumnaReporte", DatosColumnas.Items(intX).Cells(0).Text)
                 DataComm.ExecuteNonQuery()
             Catch
+                DataConn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
         Next intX
 
+        DataConn.Close()
         ' The next step receives the same format number.
         Response.Redirect("/privivan" + "/reportes/reportespersonalizados/nuevo_reporte_personalizado5.aspx" & "?NumFormatoReporte=" & CNumFormatoReporte.Text)
 
