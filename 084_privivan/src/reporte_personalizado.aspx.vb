@@ -170,6 +170,7 @@ Public Class reporte_personalizado
 
         Catch
             'Se imprime mensaje en caso de error
+            MyConnection.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-2&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -195,6 +196,7 @@ Public Class reporte_personalizado
 
         Catch
             'Se imprime mensaje en caso de error
+            MyConnection.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-2&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -230,6 +232,7 @@ Public Class reporte_personalizado
                 MyDataReader.Close()
             Catch
                 'Se imprime mensaje en caso de error
+                MyConnection.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-2&err=-2&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
 
@@ -248,6 +251,7 @@ Public Class reporte_personalizado
                 MyCommand.ExecuteNonQuery()
             Catch
                 'Se imprime mensaje en caso de error
+                MyConnection.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-2&err=-3&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
 
@@ -290,6 +294,7 @@ Public Class reporte_personalizado
                     MyCommand.ExecuteNonQuery()
                 Catch
                     'Se imprime mensaje en caso de error
+                    MyConnection.Close()
                     Response.Redirect(Application("PaginaError") + "?back=-2&err=-3&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                 Finally
                     MyDataReader.Close()
@@ -328,6 +333,7 @@ Public Class reporte_personalizado
                                 lblEjecutar.Text = "Parametro Invalido: @" & ParametroSQL(i) & "<br />No pertenece a el reporte " & RPT
                                 lblEjecutar.ForeColor = Color.Red
                                 lblEjecutar.Font.Bold = True
+                                crReportDocument.Close()
                                 GoTo Salir
                             End If
                         Next
@@ -335,12 +341,13 @@ Public Class reporte_personalizado
 
 
                     Try
-                        crReportDocument.ExportToDisk(ExportFormatType.PortableDocFormat, Server.MapPath("/privivan/temporales/") & "ReportePersonalizado.pdf")
+                        Dim NombrePDF As String = "ReportePersonalizado_" & Guid.NewGuid().ToString("N") & ".pdf"
+                        crReportDocument.ExportToDisk(ExportFormatType.PortableDocFormat, Server.MapPath("/privivan/temporales/") & NombrePDF)
 
                         crReportDocument.Close()
                         crReportDocument = Nothing
 
-                        lblEjecutar.Text = "<script>location='/privivan/temporales/ReportePersonalizado.pdf';</script>"
+                        lblEjecutar.Text = "<script>location='/privivan/temporales/" & NombrePDF & "';</script>"
 
                     Catch ex As Exception
 
@@ -353,6 +360,7 @@ Public Class reporte_personalizado
                         Next
                         lblEjecutar.ForeColor = Color.Red
                         lblEjecutar.Font.Bold = True
+                        crReportDocument.Close()
 
                     End Try
 
@@ -360,6 +368,7 @@ Public Class reporte_personalizado
                     lblEjecutar.Text = ex.Message
                     lblEjecutar.ForeColor = Color.Red
                     lblEjecutar.Font.Bold = True
+                    If crReportDocument IsNot Nothing Then crReportDocument.Close()
                 End Try
                 GoTo Salir
             End If
@@ -381,6 +390,7 @@ Public Class reporte_personalizado
                 MyCommand.ExecuteNonQuery()
             Catch
                 'Se imprime mensaje en caso de error
+                MyConnection.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
 
@@ -500,8 +510,9 @@ Salir:
                 Parametros(x).Tipo = SqlDbType.DateTime
             Catch
                 Try
-                    Dim Enteros As Integer = Integer.Parse(Request.Item(Valores(x)))
                     Dim Reales As Double = Double.Parse(Request.Item(Valores(x)))
+                    Dim Enteros As Integer = 0
+                    If Reales = Math.Truncate(Reales) Then Enteros = Integer.Parse(Request.Item(Valores(x)))
                     If Enteros = Reales Then
                         Parametros(x).Valor = Enteros
                         Parametros(x).Tipo = SqlDbType.Int
@@ -572,6 +583,8 @@ Salir:
                         bc.WriteToServer(dt)
                     Catch ex As Exception
                         Dim er As String = ex.Message
+                        MyConnection.Close()
+                        Return er
                     End Try
 
                 End Using
