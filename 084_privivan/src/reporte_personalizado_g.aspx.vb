@@ -68,6 +68,7 @@ Partial Class reportes_reportespersonalizados_reporte_personalizado_g
             dr.Close()
             MyCommand.Parameters.Clear()
         Catch
+            Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-2&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, sSQL))
         End Try
         Conn.Close()
@@ -126,6 +127,7 @@ Partial Class reportes_reportespersonalizados_reporte_personalizado_g
             MyCommand.ExecuteNonQuery()
             MyCommand.Parameters.Clear()
         Catch
+            Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-3&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, sSQL))
         Finally
             dr.Close()
@@ -157,6 +159,7 @@ Partial Class reportes_reportespersonalizados_reporte_personalizado_g
 
             LlenarCR(DS)
         Catch
+            Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-3&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, sSQL))
         Finally
             dr.Close()
@@ -177,6 +180,7 @@ Partial Class reportes_reportespersonalizados_reporte_personalizado_g
         RutaRPT = "Reporte_Personalizado_G.rpt"
 
         MyReport = New ReportDocument
+        Try
         ' The virtual path is fixed, so the application must live under /privivan.
         MyReport.Load(Server.MapPath("/privivan/reportes/reportespersonalizados/" & RutaRPT))
         MyReport.SetDataSource(DS)
@@ -185,7 +189,9 @@ Partial Class reportes_reportespersonalizados_reporte_personalizado_g
         ' file name must stay the same.
         MyReport.ExportToDisk(ExportFormatType.PortableDocFormat, Server.MapPath(Application("FolderFacturas")) & "\Reporte_Personalizado_G.pdf")
 
-        MyReport.Close()
+        Finally
+            MyReport.Close()
+        End Try
         MyReport = Nothing
 
     End Sub
