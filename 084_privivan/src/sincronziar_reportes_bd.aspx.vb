@@ -58,7 +58,7 @@ Partial Class sincronziar_reportes_bd
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
         End Select
 
-        LBD.Text = Request("BD")
+        LBD.Text = Server.HtmlEncode(Request("BD"))
 
         If Not Me.Page.IsPostBack Then
             Call DoDataBind()
@@ -92,12 +92,13 @@ Partial Class sincronziar_reportes_bd
 
         Try
             Dim constructorR As New SqlConnectionStringBuilder(cadenaConexion)
-            constructorR.InitialCatalog = LBD.Text.Trim
+            constructorR.InitialCatalog = Server.HtmlDecode(LBD.Text).Trim
             cadenaConexionR = constructorR.ConnectionString
             cnr = New SqlConnection(cadenaConexionR)
             cnr.Open()
             cmr.Connection = cnr
         Catch
+            cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
@@ -113,6 +114,9 @@ Partial Class sincronziar_reportes_bd
             dr.Close()
             cm.Parameters.Clear()
         Catch
+            If dr IsNot Nothing Then dr.Close()
+            If cn IsNot Nothing Then cn.Close()
+            If cnr IsNot Nothing Then cnr.Close()
             Response.Redirect("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx")
         End Try
 
@@ -124,6 +128,7 @@ Partial Class sincronziar_reportes_bd
             Datosradec.DataSource = dr
             Datosradec.DataBind()
         Catch
+            cnr.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sSQL))
         Finally
             dr.Close()
@@ -141,6 +146,7 @@ Partial Class sincronziar_reportes_bd
                 CrearTabla = 1
             End If
         Catch
+            cnr.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sSQL))
         Finally
             dr.Close()
@@ -153,6 +159,7 @@ Partial Class sincronziar_reportes_bd
                 cmr.ExecuteNonQuery()
                 LInfo.Text = "RECIEN SE ACABA DE CREAR LA TABLA DE LOS REPORTES PERSONALIZADOS"
             Catch
+                cnr.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sSQL))
             End Try
         End If
@@ -205,12 +212,13 @@ Partial Class sincronziar_reportes_bd
 
         Try
             Dim constructorR As New SqlConnectionStringBuilder(System.Configuration.ConfigurationManager.ConnectionStrings("SelvotoSqlServer").ConnectionString.Replace("@USUARIO", UserBD).Replace("@PASSWORD", PassBD).Replace("@SERVIDORSQL", ServidorSQL))
-            constructorR.InitialCatalog = LBD.Text.Trim()
+            constructorR.InitialCatalog = Server.HtmlDecode(LBD.Text).Trim()
             cadenaConexionR = constructorR.ConnectionString
             cnr = New SqlConnection(cadenaConexionR)
             cnr.Open()
             cmr.Connection = cnr
         Catch
+            cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
@@ -286,6 +294,9 @@ Partial Class sincronziar_reportes_bd
                 cmr.Parameters.Clear()
             Next
         Catch
+            If drSP IsNot Nothing Then drSP.Close()
+            If cn IsNot Nothing Then cn.Close()
+            If cnr IsNot Nothing Then cnr.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sSQL))
         End Try
 
