@@ -323,6 +323,8 @@ Partial Public Class reportes_personalizados
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0" + "&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
+        TTipoReporte.Text = ""
+        lblRPT.Text = ""
         Try
             Instruccion = "Select TipoReporte, Procedimiento, RPT, NumCentroWS, UrlWS, CentroUrlWS = (Select 'http://'+LTrim(RTrim(IPClientes))+'/centro/WS/WS_ReportesPersonalizados.asmx' From TCentrosSelvoto Where NumCentro = TFormatosReportes.NumCentroWS) From TFormatosReportes Where NumFormatoReporte = @NumFormatoReporte"
             cm.Parameters.AddWithValue("@NumFormatoReporte", TipoReporte.SelectedItem.Value.ToString)
@@ -352,6 +354,9 @@ Partial Public Class reportes_personalizados
             dr.Close()
         Catch
             'No hay un Web Service.
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            imgWS.Visible = False
+            imgWS.ToolTip = ""
         End Try
 
         ' The RPT icon and the direct-to-PDF option are offered only when the format has an RPT
@@ -582,6 +587,7 @@ Partial Public Class reportes_personalizados
                     Resultado = Nothing
                 Next
             Catch
+                cn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=Verifique el Procedimiento Almacenado: " + Procedimiento + ", ya que no tiene el formato correcto&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Instruccion))
             End Try
         Else
@@ -875,7 +881,7 @@ Partial Public Class reportes_personalizados
                     Case 1
                         If Condicion_reporte1.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte1.DameNombreColumna + "=" + Condicion_reporte1.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte1.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte1.DameValorParametro.ToString)
                             ' A name that contains both FECHA and INICIAL is saved as
                             ' FechaInicial. Otherwise, one that contains FECHA and FINAL is saved
                             ' as FechaFinal. A name with FECHA, INICIAL and FINAL counts only as
@@ -890,7 +896,7 @@ Partial Public Class reportes_personalizados
                     Case 2
                         If Condicion_reporte2.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte2.DameNombreColumna + "=" + Condicion_reporte2.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte2.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte2.DameValorParametro.ToString)
                             If InStr(Condicion_reporte2.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte2.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte2.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte2.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte2.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -900,7 +906,7 @@ Partial Public Class reportes_personalizados
                     Case 3
                         If Condicion_reporte3.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte3.DameNombreColumna + "=" + Condicion_reporte3.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte3.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte3.DameValorParametro.ToString)
                             If InStr(Condicion_reporte3.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte3.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte3.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte3.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte3.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -910,7 +916,7 @@ Partial Public Class reportes_personalizados
                     Case 4
                         If Condicion_reporte4.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte4.DameNombreColumna + "=" + Condicion_reporte4.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte4.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte4.DameValorParametro.ToString)
                             If InStr(Condicion_reporte4.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte4.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte4.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte4.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte4.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -920,7 +926,7 @@ Partial Public Class reportes_personalizados
                     Case 5
                         If Condicion_reporte5.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte5.DameNombreColumna + "=" + Condicion_reporte5.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte5.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte5.DameValorParametro.ToString)
                             If InStr(Condicion_reporte5.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte5.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte5.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte5.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte5.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -930,7 +936,7 @@ Partial Public Class reportes_personalizados
                     Case 6
                         If Condicion_reporte6.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte6.DameNombreColumna + "=" + Condicion_reporte6.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte6.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte6.DameValorParametro.ToString)
                             If InStr(Condicion_reporte6.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte6.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte6.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte6.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte6.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -940,7 +946,7 @@ Partial Public Class reportes_personalizados
                     Case 7
                         If Condicion_reporte7.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte7.DameNombreColumna + "=" + Condicion_reporte7.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte7.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte7.DameValorParametro.ToString)
                             If InStr(Condicion_reporte7.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte7.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte7.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte7.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte7.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -950,7 +956,7 @@ Partial Public Class reportes_personalizados
                     Case 8
                         If Condicion_reporte8.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte8.DameNombreColumna + "=" + Condicion_reporte8.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte8.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte8.DameValorParametro.ToString)
                             If InStr(Condicion_reporte8.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte8.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte8.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte8.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte8.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -960,7 +966,7 @@ Partial Public Class reportes_personalizados
                     Case 9
                         If Condicion_reporte9.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte9.DameNombreColumna + "=" + Condicion_reporte9.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte9.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte9.DameValorParametro.ToString)
                             If InStr(Condicion_reporte9.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte9.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte9.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte9.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte9.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -970,7 +976,7 @@ Partial Public Class reportes_personalizados
                     Case 10
                         If Condicion_reporte10.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte10.DameNombreColumna + "=" + Condicion_reporte10.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte10.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte10.DameValorParametro.ToString)
                             If InStr(Condicion_reporte10.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte10.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte10.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte10.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte10.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -980,7 +986,7 @@ Partial Public Class reportes_personalizados
                     Case 11
                         If Condicion_reporte11.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte11.DameNombreColumna + "=" + Condicion_reporte11.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte11.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte11.DameValorParametro.ToString)
                             If InStr(Condicion_reporte11.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte11.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte11.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte11.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte11.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -990,7 +996,7 @@ Partial Public Class reportes_personalizados
                     Case 12
                         If Condicion_reporte12.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte12.DameNombreColumna + "=" + Condicion_reporte12.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte12.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte12.DameValorParametro.ToString)
                             If InStr(Condicion_reporte12.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte12.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte12.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte12.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte12.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1000,7 +1006,7 @@ Partial Public Class reportes_personalizados
                     Case 13
                         If Condicion_reporte13.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte13.DameNombreColumna + "=" + Condicion_reporte13.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte13.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte13.DameValorParametro.ToString)
                             If InStr(Condicion_reporte13.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte13.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte13.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte13.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte13.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1010,7 +1016,7 @@ Partial Public Class reportes_personalizados
                     Case 14
                         If Condicion_reporte14.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte14.DameNombreColumna + "=" + Condicion_reporte14.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte14.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte14.DameValorParametro.ToString)
                             If InStr(Condicion_reporte14.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte14.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte14.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte14.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte14.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1020,7 +1026,7 @@ Partial Public Class reportes_personalizados
                     Case 15
                         If Condicion_reporte15.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte15.DameNombreColumna + "=" + Condicion_reporte15.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte15.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte15.DameValorParametro.ToString)
                             If InStr(Condicion_reporte15.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte15.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte15.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte15.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte15.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1030,7 +1036,7 @@ Partial Public Class reportes_personalizados
                     Case 16
                         If Condicion_reporte16.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte16.DameNombreColumna + "=" + Condicion_reporte16.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte16.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte16.DameValorParametro.ToString)
                             If InStr(Condicion_reporte16.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte16.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte16.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte16.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte16.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1040,7 +1046,7 @@ Partial Public Class reportes_personalizados
                     Case 17
                         If Condicion_reporte17.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte17.DameNombreColumna + "=" + Condicion_reporte17.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte17.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte17.DameValorParametro.ToString)
                             If InStr(Condicion_reporte17.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte17.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte17.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte17.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte17.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1050,7 +1056,7 @@ Partial Public Class reportes_personalizados
                     Case 18
                         If Condicion_reporte18.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte18.DameNombreColumna + "=" + Condicion_reporte18.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte18.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte18.DameValorParametro.ToString)
                             If InStr(Condicion_reporte18.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte18.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte18.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte18.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte18.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1060,7 +1066,7 @@ Partial Public Class reportes_personalizados
                     Case 19
                         If Condicion_reporte19.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte19.DameNombreColumna + "=" + Condicion_reporte19.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte19.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte19.DameValorParametro.ToString)
                             If InStr(Condicion_reporte19.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte19.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte19.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte19.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte19.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1070,7 +1076,7 @@ Partial Public Class reportes_personalizados
                     Case 20
                         If Condicion_reporte20.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte20.DameNombreColumna + "=" + Condicion_reporte20.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte20.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte20.DameValorParametro.ToString)
                             If InStr(Condicion_reporte20.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte20.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte20.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte20.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte20.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1080,7 +1086,7 @@ Partial Public Class reportes_personalizados
                     Case 21
                         If Condicion_reporte21.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte21.DameNombreColumna + "=" + Condicion_reporte21.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte21.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte21.DameValorParametro.ToString)
                             If InStr(Condicion_reporte21.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte21.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte21.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte21.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte21.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1090,7 +1096,7 @@ Partial Public Class reportes_personalizados
                     Case 22
                         If Condicion_reporte22.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte22.DameNombreColumna + "=" + Condicion_reporte22.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte22.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte22.DameValorParametro.ToString)
                             If InStr(Condicion_reporte22.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte22.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte22.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte22.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte22.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1100,7 +1106,7 @@ Partial Public Class reportes_personalizados
                     Case 23
                         If Condicion_reporte23.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte23.DameNombreColumna + "=" + Condicion_reporte23.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte23.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte23.DameValorParametro.ToString)
                             If InStr(Condicion_reporte23.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte23.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte23.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte23.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte23.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1110,7 +1116,7 @@ Partial Public Class reportes_personalizados
                     Case 24
                         If Condicion_reporte24.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte24.DameNombreColumna + "=" + Condicion_reporte24.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte24.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte24.DameValorParametro.ToString)
                             If InStr(Condicion_reporte24.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte24.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte24.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte24.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte24.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1120,7 +1126,7 @@ Partial Public Class reportes_personalizados
                     Case 25
                         If Condicion_reporte25.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte25.DameNombreColumna + "=" + Condicion_reporte25.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte25.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte25.DameValorParametro.ToString)
                             If InStr(Condicion_reporte25.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte25.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte25.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte25.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte25.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1130,7 +1136,7 @@ Partial Public Class reportes_personalizados
                     Case 26
                         If Condicion_reporte26.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte26.DameNombreColumna + "=" + Condicion_reporte26.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte26.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte26.DameValorParametro.ToString)
                             If InStr(Condicion_reporte26.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte26.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte26.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte26.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte26.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1140,7 +1146,7 @@ Partial Public Class reportes_personalizados
                     Case 27
                         If Condicion_reporte27.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte27.DameNombreColumna + "=" + Condicion_reporte27.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte27.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte27.DameValorParametro.ToString)
                             If InStr(Condicion_reporte27.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte27.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte27.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte27.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte27.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1150,7 +1156,7 @@ Partial Public Class reportes_personalizados
                     Case 28
                         If Condicion_reporte28.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte28.DameNombreColumna + "=" + Condicion_reporte28.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte28.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte28.DameValorParametro.ToString)
                             If InStr(Condicion_reporte28.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte28.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte28.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte28.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte28.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1160,7 +1166,7 @@ Partial Public Class reportes_personalizados
                     Case 29
                         If Condicion_reporte29.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte29.DameNombreColumna + "=" + Condicion_reporte29.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte29.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte29.DameValorParametro.ToString)
                             If InStr(Condicion_reporte29.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte29.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte29.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte29.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte29.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
@@ -1170,7 +1176,7 @@ Partial Public Class reportes_personalizados
                     Case 30
                         If Condicion_reporte30.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte30.DameNombreColumna + "=" + Condicion_reporte30.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte30.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte30.DameValorParametro.ToString)
                             If InStr(Condicion_reporte30.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte30.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
                                 Session("FechaInicial") = Condicion_reporte30.DameValorParametro.ToString
                             ElseIf InStr(Condicion_reporte30.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte30.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then

@@ -46,7 +46,7 @@ Public Class ReportesTests
         n.Enviar(New Dictionary(Of String, String) From {{"Condicion_reporte1$CFecha", Hoy}, {"Condicion_reporte1$CHora", "0000"},
                  {"Condicion_reporte2$CFecha", Hoy}, {"Condicion_reporte2$CHora", "2359"}}, "BtnAceptar")
         Dim Ventana = Regex.Match(n.Html, "window\.open\('([^']+)'").Groups(1).Value
-        Assert.Contains("FECHAINICIAL=" & Hoy, Ventana)
+        Assert.Contains("FECHAINICIAL=" & Net.WebUtility.UrlEncode(Hoy), Ventana, StringComparison.OrdinalIgnoreCase)
         n.Abrir(Regex.Unescape(Ventana).Replace(" ", "%20"))
         Assert.Matches(Sig1 & "</td><td>150", n.Html)
         Assert.Matches(Sig2 & "</td><td>70", n.Html)
