@@ -588,6 +588,7 @@ Namespace Global.ASP
             Dim opcion131 As Boolean = False
             opcion69 = False
             conexion = New SqlConnection(cadenaConexion)
+            Try
             conexion.Open()
             comando.Connection = conexion
             consulta = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusuario=TopcionesAut.numusuario where identificador=@identificador"
@@ -600,7 +601,7 @@ Namespace Global.ASP
             ' same flag again, and codes not listed here are ignored.
             While lector.Read()
                 ' Option codes are compared as strings, so each Case must stay a quoted string.
-                Select Case lector("opcion")
+                Select Case If(Convert.IsDBNull(lector("opcion")), CObj(""), lector("opcion"))
                     Case "12"
                         permisoImportarEmpresas = True
                     Case "69"
@@ -637,8 +638,10 @@ Namespace Global.ASP
             End While
             ' The reader is closed before the connection; the flags are all that is needed past
             ' this point.
-            lector.Close()
-            conexion.Close()
+            Finally
+                If lector IsNot Nothing Then lector.Close()
+                conexion.Close()
+            End Try
             ' The menu is emitted as a series of aI(...) calls between fixed script slices. Each
             ' If block must stay between the same two slices, because the order of the calls sets
             ' the order of the menu items.
