@@ -80,10 +80,12 @@ Public Class alta_kiosco
                 CNumEs.DataSource = Registros
                 CNumEs.DataBind()
             Catch
+                If Registros IsNot Nothing Then Registros.Close()
+                Conexion.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & QuitarCambioDeLinea(Err.Description, SQL))
 
             Finally
-                Registros.Close()
+                If Registros IsNot Nothing Then Registros.Close()
             End Try
             Try
                 SQL = "Select NumSerie, Descripcion=Descripcion+Str(NumFacturaSerie) From TSeriesFact Where (NumEs = " & CNumEs.SelectedItem.Value & " or NumEs = 0)"
@@ -103,6 +105,8 @@ Public Class alta_kiosco
                 CSerie2.DataBind()
 
             Catch
+                Registros.Close()
+                Conexion.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=59&error=" & QuitarCambioDeLinea(Err.Description, SQL))
 
             Finally
@@ -118,6 +122,8 @@ Public Class alta_kiosco
                 CNumImpresora.DataBind()
                 Registros.Close()
             Catch
+                Registros.Close()
+                Conexion.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & QuitarCambioDeLinea(Err.Description, SQL))
 
             End Try
@@ -135,6 +141,8 @@ Public Class alta_kiosco
                 Registros.Close()
 
             Catch
+                Registros.Close()
+                Conexion.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & QuitarCambioDeLinea(Err.Description, SQL))
 
             End Try
@@ -186,6 +194,8 @@ Public Class alta_kiosco
             Comando.Transaction = transaccion
 
         Catch
+            If Conexion IsNot Nothing Then Conexion.Close()
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
         If CIdentificador.Text <> "" Then
@@ -200,6 +210,7 @@ Public Class alta_kiosco
                 SQL = Registros("Identificador")
                 Registros.Close()
                 transaccion.Rollback()
+                Conexion.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=El Codigo de el Identificador ya esta Asignado a un Kiosco Selvoto&error=" & QuitarCambioDeLinea(Err.Description, SQL))
             Catch
                 Registros.Close()
@@ -247,6 +258,7 @@ Public Class alta_kiosco
             Comando.ExecuteNonQuery()
         Catch
             transaccion.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & QuitarCambioDeLinea(Err.Description, SQL))
         End Try
 
@@ -269,6 +281,7 @@ Public Class alta_kiosco
             End If
         Catch
             transaccion.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & QuitarCambioDeLinea(Err.Description, SQL))
         End Try
 
@@ -283,6 +296,7 @@ Public Class alta_kiosco
             Comando.ExecuteNonQuery()
         Catch
             transaccion.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=118&ref=Alta de Posicion de Carga&error=" & QuitarCambioDeLinea(Err.Description, SQL))
         End Try
 
@@ -342,8 +356,27 @@ Public Class alta_kiosco
             CSerie2.DataBind()
             Registros.Close()
         Catch
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=59&error=" & QuitarCambioDeLinea(Err.Description, SQL))
 
+        End Try
+
+        Try
+            SQL = "Select NumPosCarga, Descripcion From TPosCarga Where NumPosCarga > 0 and NumEs = @NumEs and NumKioscoSelvoto = 0"
+            Comando.CommandTimeout = TimeOutCommand
+            Comando.CommandText = SQL
+            Comando.Parameters.Clear()
+            Comando.Parameters.AddWithValue("@NumEs", CNumEs.SelectedItem.Value.ToString)
+            Registros = Comando.ExecuteReader
+            PosicionesDisp.DataValueField = "NumPosCarga"
+            PosicionesDisp.DataTextField = "Descripcion"
+            PosicionesDisp.DataSource = Registros
+            PosicionesDisp.DataBind()
+            Registros.Close()
+        Catch
+            If Registros IsNot Nothing Then Registros.Close()
+            Conexion.Close()
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & QuitarCambioDeLinea(Err.Description, SQL))
         End Try
 
         Try
