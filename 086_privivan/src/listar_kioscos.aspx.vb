@@ -62,6 +62,8 @@ Partial Public Class listar_kioscos
                 ' when no printer matches, and it fails if more than one row matches.
                 Sql = "Select NumKioscoSelvoto, NumEs, Descripcion, FechaMov, Impresora=(Select Descripcion From TImpresoras Where NumImpresora = TKioscosSelvoto.NumImpresora and NumEs = TKioscosSelvoto.NumEs) From TKioscosSelvoto Order by NumKioscoSelvoto"
                 DoDataBind(Sql)
+            Catch ex As System.Threading.ThreadAbortException
+                Throw
             Catch
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
@@ -163,6 +165,7 @@ Partial Public Class listar_kioscos
             ' Response.Redirect ends the request, so after this rollback the log insert and the
             ' commit never run.
             Trans.Rollback()
+            Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=200&ref=" + key.ToString())
         End Try
         Try
@@ -177,6 +180,7 @@ Partial Public Class listar_kioscos
             Cmd.ExecuteNonQuery()
         Catch
             Trans.Rollback()
+            Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=118&ref=Baja de Posicion e Carga&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
         Try
