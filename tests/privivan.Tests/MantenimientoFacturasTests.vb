@@ -211,6 +211,8 @@ Public Class MantenimientoFacturasTests
         Assert.Contains("alert(""Facturas Realizadas"")", c.Html)
         c.Enviar(New Dictionary(Of String, String) From {{"ChkNuevoFolio", "on"}}, "BtnRealizarFacturas")
         Assert.Contains("alert(""Facturas Realizadas"")", c.Html)
+        ' El archivo de impresión de la serie lleva las facturas con folio nuevo, no solo renglones en blanco.
+        Assert.Contains("M.N.", New Navegador().Abrir("/privivan/temporales/FPMF.txt"))
         c.Enviar(New Dictionary(Of String, String), "BtnBuscarFacturas")
         Assert.Contains("Facturas Canceldas : 2", c.Html)
     End Sub
