@@ -1040,8 +1040,6 @@ Public Class gasolinera_administracion_productos_consulta_productos_aspx
         If Not opcion69 And Not opcion95 And opcion12 And Not opcion53 And opcion114 Then
             mostrarMenu = False
         End If
-        lector.Close()
-        conexion.Close()
         Finally
             If lector IsNot Nothing Then lector.Close()
             conexion.Close()

@@ -255,8 +255,6 @@ Public Class comunes_menu_arriba_aspx
         If Not opcion69 And Not opcion95 And opcion12 And Not opcion53 And opcion114 Then
             mostrar = False
         End If
-        lector.Close()
-        conexion.Close()
         Finally
             If lector IsNot Nothing Then lector.Close()
             conexion.Close()
