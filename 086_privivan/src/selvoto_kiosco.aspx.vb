@@ -88,10 +88,11 @@ Partial Class selvoto_kiosco
                 CNumEs.DataSource = DtResultados
                 CNumEs.DataBind()
             Catch
+                conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sqlQuery))
             Finally
                 ' The reader must be closed before the next ExecuteReader on this connection.
-                DtResultados.Close()
+                If DtResultados IsNot Nothing Then DtResultados.Close()
             End Try
             Try
                 ' Series with NumEs = 0 are offered for every station. Str pads the number to 10
@@ -116,6 +117,7 @@ Partial Class selvoto_kiosco
                 CSerie2.DataSource = DtResultados
                 CSerie2.DataBind()
             Catch
+                conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=59&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sqlQuery))
             Finally
                 DtResultados.Close()
@@ -129,6 +131,7 @@ Partial Class selvoto_kiosco
                 CNumImpresora.DataBind()
                 DtResultados.Close()
             Catch
+                conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sqlQuery))
             End Try
             Try
@@ -142,6 +145,7 @@ Partial Class selvoto_kiosco
                 CNumDesp.DataBind()
                 DtResultados.Close()
             Catch
+                conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sqlQuery))
             End Try
             Try
@@ -180,6 +184,7 @@ Partial Class selvoto_kiosco
                     ChkPermitirPV.Checked = True
                 End If
             Catch
+                conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sqlQuery))
             Finally
                 DtResultados.Close()
@@ -196,6 +201,7 @@ Partial Class selvoto_kiosco
                 PosicionesAut.DataSource = DtResultados
                 PosicionesAut.DataBind()
             Catch
+                conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sqlQuery))
             Finally
                 DtResultados.Close()
@@ -240,15 +246,18 @@ Partial Class selvoto_kiosco
             selectCMD.Connection = conn
             selectCMD.Transaction = tran
         Catch
+            If conn IsNot Nothing Then conn.Close()
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
         ' An empty identifier skips the check, so any number of kiosks may have none.
         If Not Me.CIdentificador.Text = "" Then
             Try
-                ' The check leaves out every kiosk whose number equals the original number of the
-                ' one being edited, in any station.
-                sqlQuery = "Select * From TKioscosSelvoto Where Identificador = @Identificador and NumKioscoSelvoto <> @NumKioscoSelvotoAnt"
+                ' The check leaves out only the kiosk being edited, found by its original number
+                ' and station.
+                sqlQuery = "Select * From TKioscosSelvoto Where Identificador = @Identificador and not (NumKioscoSelvoto = @NumKioscoSelvotoAnt and NumEs = @NumEsAnt)"
                 selectCMD.Parameters.AddWithValue("@Identificador", CIdentificador.Text)
                 selectCMD.Parameters.AddWithValue("@NumKioscoSelvotoAnt", CNumKioscoSelvotoAnt.Text)
+                selectCMD.Parameters.AddWithValue("@NumEsAnt", CNumEsAnt.Text)
                 selectCMD.CommandTimeout = Variables.TimeOutCommand
                 selectCMD.CommandText = sqlQuery
                 DtResultados = selectCMD.ExecuteReader()
@@ -263,6 +272,7 @@ Partial Class selvoto_kiosco
                 sqlQuery = DtResultados.Item("Identificador")
                 DtResultados.Close()
                 tran.Rollback()
+                conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=El Codigo de el Identificador ya esta Asignado a un Kiosco Selvoto&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sqlQuery))
 
             Catch
@@ -328,6 +338,7 @@ Partial Class selvoto_kiosco
             selectCMD.ExecuteNonQuery()
         Catch
             tran.Rollback()
+            conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sqlQuery))
         End Try
         Try
@@ -369,6 +380,7 @@ Partial Class selvoto_kiosco
             End If
         Catch
             tran.Rollback()
+            conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sqlQuery))
         End Try
         Try
@@ -383,6 +395,7 @@ Partial Class selvoto_kiosco
             selectCMD.ExecuteNonQuery()
         Catch
             tran.Rollback()
+            conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=118&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sqlQuery))
         End Try
         Try
@@ -439,9 +452,10 @@ Partial Class selvoto_kiosco
             CSerie2.DataSource = DtResultados
             CSerie2.DataBind()
         Catch
+            conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=59&error=" + Codificar.QuitarCambioDeLinea(Err.Description, sqlQuery))
         Finally
-            DtResultados.Close()
+            If DtResultados IsNot Nothing Then DtResultados.Close()
         End Try
         Try
             sqlQuery = "Select NumImpresora, Descripcion From TImpresoras Where NumImpresora > 0 and NumEs = @NumEs"
