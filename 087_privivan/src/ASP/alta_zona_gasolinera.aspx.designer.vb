@@ -462,6 +462,7 @@ Public Class gasolinera_configuracion_zonasgasolinera_alta_zona_gasolinera_aspx
         Dim opcion131 As Boolean = False
         opcion69 = False
         Conexion = New SqlConnection(Conectar)
+        Try
         Conexion.Open()
         Comando.Connection = Conexion
         consulta = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusuario=TopcionesAut.numusuario where identificador=@identificador"
@@ -469,7 +470,7 @@ Public Class gasolinera_configuracion_zonasgasolinera_alta_zona_gasolinera_aspx
         Comando.Parameters.AddWithValue("@identificador", If(idenvalidar, ""))
         valida = Comando.ExecuteReader()
         While valida.Read()
-            Select Case valida("opcion")
+            Select Case Convert.ToString(valida("opcion"))
                 Case "12"
                     opcion12 = True
                 Case "69"
@@ -504,8 +505,10 @@ Public Class gasolinera_configuracion_zonasgasolinera_alta_zona_gasolinera_aspx
                     opcion107 = True
             End Select
         End While
-        valida.Close()
-        Conexion.Close()
+        Finally
+            If valida IsNot Nothing Then valida.Close()
+            Conexion.Close()
+        End Try
         Me.WriteUTF8ResourceString(__w, 24539, 2017, True)
         __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
         If opcion91 Then
