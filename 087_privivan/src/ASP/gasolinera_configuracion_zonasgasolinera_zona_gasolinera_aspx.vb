@@ -471,6 +471,7 @@ Namespace Global.ASP
 
             'comparando el usuario conectado actualmente con los usuarios registrados en la tabla Tusuarios
             'con el fin de verificar que tipo de usuario esta tratando de entrar a la pagina
+            Try
             Conn = New SqlConnection(Conexion)
             Conn.Open()
             cmd.Connection = Conn
@@ -487,7 +488,7 @@ Namespace Global.ASP
             While dr.Read
                 ' Each option code sets exactly one flag. Codes not listed are ignored, and
                 ' repeated rows only set the same flag again.
-                Select Case dr("opcion")
+                Select Case If(IsDBNull(dr("opcion")), "", dr("opcion"))
                     Case "12"
                         opcion12 = True
                     Case "69"
@@ -524,8 +525,10 @@ Namespace Global.ASP
             End While
             ' The reader and connection are closed before any menu text is written, so the
             ' database is not held during rendering.
-            dr.Close()
-            Conn.Close()
+            Finally
+                If dr IsNot Nothing Then dr.Close()
+                If Conn IsNot Nothing Then Conn.Close()
+            End Try
             Me.WriteUTF8ResourceString(__w, 4777, 2017, True)
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
             ' opcion91 gates both the Configuracion entry here and the Facturacion entry
