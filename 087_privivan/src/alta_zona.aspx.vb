@@ -71,9 +71,10 @@ Partial Class alta_zona_gasolinera
                 CNumEs.DataSource = Dr
                 CNumEs.DataBind()
             Catch
+                Cn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             Finally
-                Dr.Close()
+                If Dr IsNot Nothing Then Dr.Close()
             End Try
             Try
                 Sql = "Select NumExhibidorProductos, Descripcion From TExhibidoresProductos Where NumExhibidorProductos not in (Select NumExhibidorProductos From TZonasGasolinera Where NumExhibidorProductos > 1)" & " and NumEs in (0, @NumEs)"
@@ -85,6 +86,7 @@ Partial Class alta_zona_gasolinera
                 CNumExhibidorProductos.DataSource = Dr
                 CNumExhibidorProductos.DataBind()
             Catch
+                Cn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             Finally
                 Dr.Close()
@@ -127,6 +129,8 @@ Partial Class alta_zona_gasolinera
             Cmd.Connection = Cn
             Cmd.Transaction = Trans
         Catch
+            If Cn IsNot Nothing Then Cn.Close()
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=0" + "&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
         'Insertar el registro en la tabla
@@ -142,6 +146,7 @@ Partial Class alta_zona_gasolinera
             Cmd.ExecuteNonQuery()
         Catch
             Trans.Rollback()
+            Cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -164,6 +169,7 @@ Partial Class alta_zona_gasolinera
             End If
         Catch
             Trans.Rollback()
+            Cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -178,6 +184,7 @@ Partial Class alta_zona_gasolinera
             Cmd.ExecuteNonQuery()
         Catch
             Trans.Rollback()
+            Cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=118" + "&ref=Alta Zona de Gasolinera: " + CNumZonaGasolinera.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -211,6 +218,7 @@ Partial Class alta_zona_gasolinera
             Cn.Open()
             Cmd.Connection = Cn
         Catch
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=0" + "&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
         Try
@@ -223,9 +231,10 @@ Partial Class alta_zona_gasolinera
             CNumExhibidorProductos.DataSource = Dr
             CNumExhibidorProductos.DataBind()
         Catch
+            Cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         Finally
-            Dr.Close()
+            If Dr IsNot Nothing Then Dr.Close()
         End Try
 
         Try
