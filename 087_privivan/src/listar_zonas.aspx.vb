@@ -47,8 +47,8 @@ Partial Class listar_zonas
                 Session("mensaje1") = "Usuario no tiene Privilegios"
                 Session("mensaje2") = "Privilegio Denegado: Dispensarios"
                 Session("mensaje3") = "Opcion: Configuracion de estacion"
-                Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
                 Session("mensaje4") = ""
+                Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
             Case 1
                 LUsuario.Text = CSelvoto.SobreNombre
                 ' The user number is read back from this box when the deletion is logged.
@@ -174,6 +174,7 @@ Partial Class listar_zonas
             cmd.ExecuteNonQuery()
         Catch
             tr.Rollback()
+            cn.Close()
             ' Response.Redirect ends the request, so the log insert and the commit are not reached
             ' after a rollback.
             Response.Redirect(Application("PaginaError") & "?back=-2&err=-1&ref=" & key.ToString)
@@ -189,6 +190,7 @@ Partial Class listar_zonas
             cmd.ExecuteNonQuery()
         Catch
             tr.Rollback()
+            cn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-2&err=-1&ref=Baja Zona de Gasolienra: " & key.ToString & "&error=" & Err.Description & "&sql" & Sql)
 
         End Try
