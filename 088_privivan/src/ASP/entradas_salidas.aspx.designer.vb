@@ -742,6 +742,7 @@ Public Class gasolinera_administracion_productos_entradas_salidas_aspx
         inventario = False
 
         cn = New SqlConnection(Conexion)
+        Try
         cn.Open()
         cm.Connection = cn
         Sql = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusuario=TopcionesAut.numusuario where identificador=@identificador"
@@ -750,7 +751,7 @@ Public Class gasolinera_administracion_productos_entradas_salidas_aspx
         Rs = cm.ExecuteReader()
         Dim Opcion As Object
         While Rs.Read
-            Opcion = Rs("opcion")
+            Opcion = If(IsDBNull(Rs("opcion")), "", Rs("opcion"))
             Select Case Opcion
                 Case "11" : bajas = True
                 Case "12" : altas = True
@@ -816,7 +817,9 @@ Public Class gasolinera_administracion_productos_entradas_salidas_aspx
         End If
         Rs.Close()
 
+        Finally
         cn.Close()
+        End Try
         Me.WriteUTF8ResourceString(__w, 35461, 2482, True)
         __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
         If inventario Then
