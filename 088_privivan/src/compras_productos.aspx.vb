@@ -90,6 +90,8 @@ Public Class compras_productos
                 Registros.Close()
 
             Catch
+                If Registros IsNot Nothing Then Registros.Close()
+                If Conexion IsNot Nothing Then Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1" + "&err=-1" + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
             End Try
 
@@ -134,6 +136,8 @@ Public Class compras_productos
             Comando.Connection = Conexion
             Comando.Transaction = Transaccion
         Catch
+            If Conexion IsNot Nothing Then Conexion.Close()
+            Response.Redirect(Application("PaginaError") + "?err=-1" + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
         Dim NumCorte As Integer
@@ -152,13 +156,14 @@ Public Class compras_productos
             NumCorte = 0
             Fecha = ""
         Finally
-            Registros.Close()
+            If Registros IsNot Nothing Then Registros.Close()
         End Try
 
         Dim i As Integer
         Dim CantidadEntrada As Double
         Dim Producto As Integer
 
+        Try
         For i = 0 To Me.DatosProductos.Items.Count - 1
             CantidadEntrada = CDbl(CType(Me.DatosProductos.Items(i).FindControl("CCantidad"), TextBox).Text)
             Producto = CInt(Me.DatosProductos.Items(i).Cells(0).Text)
@@ -177,6 +182,11 @@ Public Class compras_productos
                 Comando.ExecuteNonQuery()
             End If
         Next i
+        Catch
+            Transaccion.Rollback()
+            Conexion.Close()
+            Response.Redirect(Application("PaginaError") + "?err=-1" + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
+        End Try
 
         Try
             Transaccion.Commit()
