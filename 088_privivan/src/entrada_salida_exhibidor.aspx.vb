@@ -99,6 +99,7 @@ Public Partial Class entrada_salida_exhibidor2
                 LZonaGasolinera.Text = dbread("ZonaGasolinera") & ""
                 LNumEs.Text = dbread("NumEs")
             Catch
+                dbconn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, dbsql))
             Finally
                 dbread.Close()
@@ -120,6 +121,7 @@ Public Partial Class entrada_salida_exhibidor2
                 CProducto.DataSource = dbread
                 CProducto.DataBind()
             Catch
+                dbconn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, dbsql))
             Finally
                 dbread.Close()
@@ -136,6 +138,7 @@ Public Partial Class entrada_salida_exhibidor2
                 LProducto.Text = CProducto.SelectedItem.Text
                 LDisponiblesAlmacen.Text = dbread("Disponibles")
             Catch
+                dbconn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, dbsql))
             Finally
                 dbread.Close()
@@ -186,11 +189,12 @@ Public Partial Class entrada_salida_exhibidor2
             dbcmd.Connection = dbconn
             dbcmd.Transaction = dbtrans
         Catch
-
+            If dbconn IsNot Nothing Then dbconn.Close()
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
         Try
-            dbsql = "Select Disponibles From TProductos Where Producto = @Producto"
+            dbsql = "Select Disponibles From TProductos WITH (UPDLOCK) Where Producto = @Producto"
             dbcmd.Parameters.Clear()
             dbcmd.Parameters.AddWithValue("@Producto", CProducto.SelectedItem.Value.ToString)
             dbcmd.CommandTimeout = Variables.TimeOutCommand
@@ -201,11 +205,12 @@ Public Partial Class entrada_salida_exhibidor2
             dbread.Close()
         Catch
             dbtrans.Rollback()
+            dbconn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1" & "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, dbsql))
         End Try
 
         Try
-            dbsql = "Select Existencia From TExistenciasProductos Where NumExhibidorProductos = @NumExhibidorProductos and NumEs = @NumEs and Producto = @Producto"
+            dbsql = "Select Existencia From TExistenciasProductos WITH (UPDLOCK) Where NumExhibidorProductos = @NumExhibidorProductos and NumEs = @NumEs and Producto = @Producto"
             dbcmd.Parameters.Clear()
             dbcmd.Parameters.AddWithValue("@NumExhibidorProductos", CNumExhibidorProductos.Text)
             dbcmd.Parameters.AddWithValue("@NumEs", CNumEs.Text)
@@ -218,10 +223,19 @@ Public Partial Class entrada_salida_exhibidor2
             dbread.Close()
         Catch
             dbtrans.Rollback()
+            dbconn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=" & "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, dbsql))
         End Try
 
         Tipo = RadioTipoMov.SelectedItem.Value.ToString
+        Dim Cantidad As Double
+        If Not Page.IsValid OrElse Not Double.TryParse(CCantidad.Text, Cantidad) OrElse Cantidad < 0 _
+            OrElse (Tipo = "1" AndAlso Cantidad > DisponiblesAlmacen) OrElse (Tipo = "2" AndAlso Cantidad > DisponiblesExhibidor) Then
+            dbtrans.Rollback()
+            dbconn.Close()
+            VCantidad.IsValid = False
+            Exit Sub
+        End If
         Select Case Tipo
             Case "1"
                 NuevosDisponiblesExhibidor = DisponiblesExhibidor + CCantidad.Text
@@ -252,6 +266,7 @@ Public Partial Class entrada_salida_exhibidor2
             dbcmd.ExecuteNonQuery()
         Catch
             dbtrans.Rollback()
+            dbconn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1" & "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, dbsql))
         End Try
 
@@ -264,6 +279,7 @@ Public Partial Class entrada_salida_exhibidor2
             dbcmd.ExecuteNonQuery()
         Catch
             dbtrans.Rollback()
+            dbconn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1" & "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, dbsql))
         End Try
 
@@ -278,6 +294,7 @@ Public Partial Class entrada_salida_exhibidor2
             dbcmd.ExecuteNonQuery()
         Catch
             dbtrans.Rollback()
+            dbconn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1" & "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, dbsql))
         End Try
 
@@ -331,6 +348,7 @@ Public Partial Class entrada_salida_exhibidor2
             LProducto.Text = CProducto.SelectedItem.Text
             LDisponiblesAlmacen.Text = dbread("Disponibles")
         Catch
+            dbconn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, dbsql))
         Finally
             dbread.Close()
