@@ -92,6 +92,7 @@ Partial Class entradas_salidas
                 LDisponibles.Text = Trim(CStr(RdSql("Disponibles")))
                 RdSql.Close()
             Catch
+                Cnn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=171&ref=Producto: " + CProducto.Text + "&ref2=Probablemente haya sido Borrado&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sqlst))
             End Try
 
@@ -107,6 +108,7 @@ Partial Class entradas_salidas
                 CNumEs.Text = CStr(RdSql("NumEs"))
                 RdSql.Close()
             Catch
+                Cnn.Close()
                 Response.Redirect("/privivan/gasolinera/configuracion/estaciontrabajo/alta_estacion_trabajo.aspx")
             End Try
 
@@ -161,7 +163,7 @@ Partial Class entradas_salidas
 
         'Obteniendo Informacion del Producto
         Try
-            Sqlst = "Select Disponibles From TProductos Where Producto = @Producto"
+            Sqlst = "Select Disponibles From TProductos WITH (UPDLOCK) Where Producto = @Producto"
             Cmd.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             Cmd.CommandText = Sqlst
             Cmd.Parameters.Clear()
@@ -172,11 +174,19 @@ Partial Class entradas_salidas
             Rdsql.Close()
         Catch
             Tr.Rollback()
+            Cnn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sqlst))
         End Try
 
         'Calculando
         Dim RBTipoMov As String = RadioTipoMov.SelectedItem.Value.ToString
+        Dim Cantidad As Double
+        If Not Double.TryParse(CCantidad.Text, Cantidad) OrElse (RBTipoMov = "2" AndAlso Cantidad > InventarioActual) Then
+            Tr.Rollback()
+            Cnn.Close()
+            VCantidad.IsValid = False
+            Exit Sub
+        End If
         Select Case RBTipoMov
             Case "1"    'Entradas
 
@@ -204,6 +214,7 @@ Partial Class entradas_salidas
             Cmd.ExecuteNonQuery()
         Catch
             Tr.Rollback()
+            Cnn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sqlst))
         End Try
 
@@ -217,6 +228,7 @@ Partial Class entradas_salidas
             Cmd.ExecuteNonQuery()
         Catch
             Tr.Rollback()
+            Cnn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sqlst))
         End Try
 
@@ -228,8 +240,8 @@ Partial Class entradas_salidas
         Finally
             Cnn.Close()
             Cnn = Nothing
-            Response.Redirect("/privivan/gasolinera/administracion/productos/listar_productos.aspx?idenvalidar=" & idenvalidar.Value)
         End Try
+        Response.Redirect("/privivan/gasolinera/administracion/productos/listar_productos.aspx?idenvalidar=" & idenvalidar.Value)
 
     End Sub
 
