@@ -81,6 +81,8 @@ Public Class manejo_productos
                 CFormatoVales.DataBind()
                 MySqlDataReader.Close()
             Catch
+                If MySqlDataReader IsNot Nothing Then MySqlDataReader.Close()
+                sqlCn.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=No se pudo Leer la Tabla de los Formatos de los Vales&error=" & Codificar.QuitarCambioDeLinea(Err.Description, st))
             End Try
 
@@ -264,6 +266,7 @@ Public Class manejo_productos
                         sqlC.ExecuteNonQuery()
                     Catch
                         sqlTra.Rollback()
+                        sqlCn.Close()
                         Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
                     End Try
                 Case "3"
@@ -274,6 +277,7 @@ Public Class manejo_productos
                         sqlC.ExecuteNonQuery()
                     Catch
                         sqlTra.Rollback()
+                        sqlCn.Close()
                         Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
                     End Try
             End Select
@@ -319,6 +323,7 @@ Public Class manejo_productos
             sqlC.ExecuteNonQuery()
         Catch
             sqlTra.Rollback()
+            sqlCn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=251&ref=" & CDescripcion.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
         End Try
 
@@ -333,6 +338,7 @@ Public Class manejo_productos
             sqlC.ExecuteNonQuery()
         Catch
             sqlTra.Rollback()
+            sqlCn.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=118&ref=Modificar Producto: " & CDescripcion.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
         End Try
 
@@ -344,8 +350,8 @@ Public Class manejo_productos
         Finally
             sqlCn.Close()
             sqlCn = Nothing
-            Response.Redirect("/privivan/gasolinera/administracion/productos/listar_productos.aspx?idenvalidar=" & idenvalidar.Value)
         End Try
+        Response.Redirect("/privivan/gasolinera/administracion/productos/listar_productos.aspx?idenvalidar=" & idenvalidar.Value)
     End Sub
 
     Private Function EsExtensionDeImagen(ByVal nombre As String) As Boolean
@@ -394,6 +400,7 @@ Public Class manejo_productos
                 sqlC.ExecuteNonQuery()
             Catch
                 sqlTra.Rollback()
+                sqlCn.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-2&err=210&ref=" & LDescripcion.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, st))
             End Try
 
@@ -406,6 +413,7 @@ Public Class manejo_productos
                 sqlC.ExecuteNonQuery()
             Catch
                 sqlTra.Rollback()
+                sqlCn.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-2&err=118&ref=Eliminar Producto: " & LDescripcion.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, st))
             End Try
 
