@@ -79,7 +79,7 @@ Partial Public Class reporte_productos
             ' The query text is passed along with the error description for the error page.
             Response.Redirect(Application("PaginaError") + "?back=-1&err=19&ref=" + Session("adaptador") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, query))
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             cnn.Close()
             cnn = Nothing
         End Try
