@@ -1629,6 +1629,7 @@ Public Class gasolinera_operacion_reimpresion_tickets_reimpresion_tickets_aspx
         ' One connection and one command serve all five queries; only CommandText changes between
         ' them.
         cn = New SqlConnection(cadenaConexion)
+        Try
         cn.Open()
         cmd.Connection = cn
         ' The left outer join keeps the user's row even when that user has no authorized option;
@@ -1644,7 +1645,7 @@ Public Class gasolinera_operacion_reimpresion_tickets_reimpresion_tickets_aspx
         ' codes without a Case are skipped. When no user matches, no rows come back and every flag
         ' stays False. Every menu entry that depends on a flag is then left out.
         While lector.Read()
-            Select Case lector("opcion")
+            Select Case Convert.ToString(lector("opcion"))
                 Case "11"
                     permiso11 = True
                 Case "12"
@@ -1838,7 +1839,9 @@ Public Class gasolinera_operacion_reimpresion_tickets_reimpresion_tickets_aspx
         lector.Close()
         ' All database reads finish and the connection is closed before any permission-dependent
         ' menu script is written.
+        Finally
         cn.Close()
+        End Try
 
         Me.WriteUTF8ResourceString(__w, 5181, 2127, False)
         __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
