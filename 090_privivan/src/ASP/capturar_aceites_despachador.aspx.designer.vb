@@ -1618,6 +1618,7 @@ Namespace Global.ASP
             Op129 = False
             Op150 = False
 
+            Try
             cn = New SqlConnection(cnNet)
             cn.Open()
             cm.Connection = cn
@@ -1630,7 +1631,7 @@ Namespace Global.ASP
 
             Dim opc As Object
             While rd.Read()
-                opc = rd("opcion")
+                opc = If(IsDBNull(rd("opcion")), "", rd("opcion"))
                 If opc = "11" Then
                     Op11 = True
                 ElseIf opc = "12" Then
@@ -1806,6 +1807,10 @@ Namespace Global.ASP
 
             rd.Close()
             cn.Close()
+            Finally
+                If rd IsNot Nothing Then rd.Close()
+                If cn IsNot Nothing Then cn.Close()
+            End Try
 
             Me.WriteUTF8ResourceString(writer, 3299, 2127, False)
             writer.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
