@@ -108,7 +108,10 @@ Public Class listar_despachadores_iniciar_corte
                     Conn = Nothing
                     Response.Redirect("listar_despachadores_iniciar_corte_masivo.aspx")
                 End If
+            Catch ex As System.Threading.ThreadAbortException
+                Throw
             Catch
+                Response.Redirect(Application("PaginaError") + "?back=-1&err=0&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             Finally
                 If Conn IsNot Nothing Then Conn.Close()
                 Conn = Nothing
