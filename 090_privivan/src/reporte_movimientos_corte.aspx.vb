@@ -80,6 +80,8 @@ Public Class gasolinera_administracion_corteturno_reporte_movimientos_corte
             Reader.Close()
 
         Catch
+            If Reader IsNot Nothing Then Reader.Close()
+            Cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         End Try
 
@@ -100,6 +102,8 @@ Public Class gasolinera_administracion_corteturno_reporte_movimientos_corte
             LVentasEmpresas.Text = FormatCurrency(Reader("VentaEmpresas"), 2)
             Reader.Close()
         Catch ex As Exception
+            If Reader IsNot Nothing Then Reader.Close()
+            Cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         End Try
 
@@ -119,6 +123,8 @@ Public Class gasolinera_administracion_corteturno_reporte_movimientos_corte
             LVentasBasadasTicket.Text = FormatCurrency(Reader("VentasBasadasTicket"), 2)
             Reader.Close()
         Catch ex As Exception
+            If Reader IsNot Nothing Then Reader.Close()
+            Cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         End Try
 
@@ -165,6 +171,8 @@ Public Class gasolinera_administracion_corteturno_reporte_movimientos_corte
             Reader.Close()
 
         Catch
+            If Reader IsNot Nothing Then Reader.Close()
+            Cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
