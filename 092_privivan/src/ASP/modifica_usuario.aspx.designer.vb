@@ -696,6 +696,7 @@ Namespace Global.ASP
             Dim opcion69 As Boolean = False
 
             cn4 = New SqlConnection(conn1)
+            Try
             cn4.Open()
             cm4.Connection = cn4
 
@@ -706,7 +707,7 @@ Namespace Global.ASP
             cr4 = cm4.ExecuteReader
 
             While cr4.Read
-                Select Case cr4.Item("opcion")
+                Select Case Convert.ToString(cr4.Item("opcion"))
                     Case "11"
                         opcion11 = True
                     Case "12"
@@ -822,6 +823,10 @@ Namespace Global.ASP
             End If
             cr4.Close()
             cn4.Close()
+            Finally
+                If cr4 IsNot Nothing Then cr4.Close()
+                cn4.Close()
+            End Try
 
             'fin del script para validar opciones
             Me.WriteUTF8ResourceString(__w, 34965, 2482, True)
