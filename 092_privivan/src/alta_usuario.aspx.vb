@@ -73,6 +73,7 @@ Partial Class alta_usuario
                 CEstadoOper.DataBind()
                 CEstadoOper.SelectedIndex = CEstadoOper.Items.IndexOf(CEstadoOper.Items.FindByText("ACTIVO"))
             Catch
+                Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=22&error=" + QuitarCambioDeLinea(Err.Description, Sql))
             End Try
 
@@ -99,7 +100,7 @@ Partial Class alta_usuario
             Catch
                 Response.Redirect(Application("PaginaError") + "?back=-2&err=172&ref=Usuario que esta Asigando Opciones: " + CNumUsuarioMaster.Text + "&error=" + QuitarCambioDeLinea(Err.Description, Sql))
             Finally
-                DR.Close()
+                If DR IsNot Nothing Then DR.Close()
                 '-- Close connection.
                 Conexion.Close()
                 Conexion = Nothing
@@ -200,6 +201,7 @@ Partial Class alta_usuario
             Sql = DR.Item("Identificador")
             DR.Close()
         Catch
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=359&ref=" + CIdentificador.Text + "&error=" + QuitarCambioDeLinea(Err.Description, Sql))
         End Try
         DR.Close()
@@ -223,6 +225,7 @@ Partial Class alta_usuario
             Coman.ExecuteNonQuery()
         Catch
             tt.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=105&error=" + QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -236,6 +239,7 @@ Partial Class alta_usuario
             DR.Close()
         Catch
             tt.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=1004&error=" + QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -248,6 +252,7 @@ Partial Class alta_usuario
             Coman.ExecuteNonQuery()
         Catch
             tt.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=373&ref=" + CIdentificador.Text + "&error=" + QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -263,6 +268,7 @@ Partial Class alta_usuario
                 Coman.ExecuteNonQuery()
             Catch
                 tt.Rollback()
+                Conexion.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=11900&ref=" + temp.GetValue(indice).ToString + "&error=" + QuitarCambioDeLinea(Err.Description, Sql))
             End Try
         Next
@@ -277,6 +283,7 @@ Partial Class alta_usuario
             Coman.ExecuteNonQuery()
         Catch
             tt.Rollback()
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=118&ref=Alta de Usuario: " + CNombre.Text + "&error=" + QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -288,12 +295,12 @@ Partial Class alta_usuario
         Finally
             Conexion.Close()
             Conexion = Nothing
-
-            Session("mensaje1") = "Alta de Usuario"
-            Session("mensaje2") = "Nombre: " & CNombre.Text
-            Session("mensaje3") = "Nombre Corto: " & CSobreNombre.Text
-            Response.Redirect("/privivan/selvoto.asp?mensaje=1")
         End Try
+
+        Session("mensaje1") = "Alta de Usuario"
+        Session("mensaje2") = "Nombre: " & CNombre.Text
+        Session("mensaje3") = "Nombre Corto: " & CSobreNombre.Text
+        Response.Redirect("/privivan/selvoto.asp?mensaje=1")
     End Sub
 
     Private Sub BtnLeer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLeer.Click
