@@ -85,11 +85,13 @@ Public Class consulta_usuario
         ' render. The others redirect, which ends the response.
         Select Case Permiso.Permiso(Application("Conexion"), Session("idenvalidar"), 44)
             Case 0
+                Conx.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1
                 Session("mensaje1") = "Usuario no tiene Privilegios"
                 Session("mensaje2") = "Privilegio Denegado: Consulta Usuario"
                 Session("mensaje3") = "Opcion: Consultar Usuario"
+                Conx.Close()
                 Response.Redirect("/privivan/selvoto.asp" + "?mensaje=1")
             Case 1
                 LUsuario.Text = Permiso.SobreNombre
@@ -97,6 +99,7 @@ Public Class consulta_usuario
                 Session("mensaje1") = "Usuario Suspendido"
                 Session("mensaje2") = "Pongase en Contacto con"
                 Session("mensaje3") = "el Administrador del Sistema"
+                Conx.Close()
                 Response.Redirect("/privivan/selvoto.asp" + "?mensaje=1")
         End Select
 
@@ -146,6 +149,10 @@ Public Class consulta_usuario
             Reader.Close()
 
         Catch
+            If Not Reader Is Nothing Then
+                Reader.Close()
+            End If
+            Conx.Close()
 
             Response.Redirect(Application("PaginaError") + "?back=-1&err=164&ref=" + CNumUsuario.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, instruccion))
 
