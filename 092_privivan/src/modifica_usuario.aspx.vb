@@ -110,6 +110,7 @@ Public Class modifica_usuario
                 conn.Open()
                 cm.Connection = conn
             Catch
+                If conn IsNot Nothing Then conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             End Try
 
@@ -123,6 +124,7 @@ Public Class modifica_usuario
                 Me.CEstadoOper.DataSource = ds.Tables("TTEstadoOper").DefaultView
                 Me.CEstadoOper.DataBind()
             Catch
+                conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=22&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
             End Try
 
@@ -174,6 +176,7 @@ Public Class modifica_usuario
 
                 dr.Close()
             Catch
+                conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=164&ref=" + CNumUsuario.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
             End Try
 
@@ -201,6 +204,7 @@ Public Class modifica_usuario
                 End While
 
             Catch
+                conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-2&err=172&ref=Opciones Autorizadas del Usuario Modificado&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
             Finally
                 dr.Close()
@@ -378,6 +382,7 @@ Public Class modifica_usuario
             cm.Connection = conn
             cm.Transaction = tra
         Catch
+            If conn IsNot Nothing Then conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
@@ -394,7 +399,8 @@ Public Class modifica_usuario
             IdentificadorAnt = dr("Identificador") 'Se guardan en la variable el identificador anterior
 
         Catch
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
+            conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=164&ref=" + CNumUsuario.Text + "&ref2=Probablemente haya sido Borrado&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
         End Try
 
@@ -414,6 +420,7 @@ Public Class modifica_usuario
                 dr.Close()
 
             Catch
+                conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=359&ref=" + Me.CIdentificador.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
             End Try
 
@@ -423,6 +430,7 @@ Public Class modifica_usuario
                 cm.ExecuteNonQuery()
             Catch
                 tra.Rollback()
+                conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=373&ref=" + Me.CIdentificador.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
             End Try
             '********************************************************************************************
@@ -434,6 +442,7 @@ Public Class modifica_usuario
                 cm.ExecuteNonQuery()
             Catch
                 tra.Rollback()
+                conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=374&ref=" + Me.CIdentificadorAnt.Value + "&ref2=" + Me.CLocalizacion.Value + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
             End Try
         End If
@@ -470,6 +479,7 @@ Public Class modifica_usuario
             cm.ExecuteNonQuery()
         Catch
             tra.Rollback()
+            conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=244&ref=" + Me.CNumUsuario.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
         End Try
 
@@ -509,6 +519,7 @@ Public Class modifica_usuario
                         cm.ExecuteNonQuery()
                     Catch
                         tra.Rollback()
+                        conn.Close()
                         Response.Redirect(Application("PaginaError") + "?back=-1&err=11900&ref=" + OpcionesNuevas.GetValue(lRenglon).ToString + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
                     End Try
                 End If
@@ -527,6 +538,7 @@ Public Class modifica_usuario
                 cm.ExecuteNonQuery()
             Catch
                 tra.Rollback()
+                conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=211&ref=11&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
             End Try
         Else
@@ -536,6 +548,7 @@ Public Class modifica_usuario
                 cm.ExecuteNonQuery()
             Catch
                 tra.Rollback()
+                conn.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=211&ref=" + cadena1.ToString + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
             End Try
         End If
@@ -559,6 +572,7 @@ Public Class modifica_usuario
             cm.ExecuteNonQuery()
         Catch
             tra.Rollback()
+            conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=118&ref=Modificar Usuario: " + CNombre.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
         End Try
         '*****************************************
