@@ -63,6 +63,7 @@ Partial Public Class factura_rapida
         Dim Objeto As New ClassSelvoto
         Select Case Objeto.Permiso(CType(Application("Conexion"), String), Session("idenvalidar"), 79)
             Case 0
+                CBD.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + _
                                   ", Servidor: " + Application("Servidor") + "&error=" + QuitarCambioDeLinea(Err.Description, ""))
             Case -1
@@ -70,6 +71,7 @@ Partial Public Class factura_rapida
                 Session("mensaje2") = "Privilegio Denegado: Factura Rapida"
                 Session("mensaje3") = "Opcion: Facturacion Rapida"
                 Session("mensaje4") = ""
+                CBD.Close()
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
             Case 1 'Sigue Normalmente
                 LUsuario.Text = Objeto.SobreNombre
@@ -79,6 +81,7 @@ Partial Public Class factura_rapida
                 Session("mensaje2") = "Pongase en Contacto con"
                 Session("mensaje3") = "el Administrador del Sistema"
                 Session("mensaje4") = ""
+                CBD.Close()
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
         End Select
 
@@ -162,8 +165,10 @@ Partial Public Class factura_rapida
                     CTiposProductos.Text = "99"
                 End If
             Catch
+                CBD.Close()
+                Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + QuitarCambioDeLinea(Err.Description, sSql))
             Finally
-                Rs.Close()
+                If Rs IsNot Nothing Then Rs.Close()
             End Try
 
             Try
@@ -248,7 +253,7 @@ Partial Public Class factura_rapida
                 End If
                 CambioSerie()
             Catch
-                Session("Regresar") = "/privivan/facturacion/factura_tickets/factura_tickets.aspx?Opcion=" & Request("Opcion") & "&NumEmpresa=" & Request("NumEmpresa") & "&NumMov=" & Request("NumMov")
+                Session("Regresar") = "/privivan/facturacion/factura_rapida/factura_rapida.aspx?NumEmpresa=" & Request("NumEmpresa")
                 Response.Redirect("/privivan/facturacion/selecciona_serie.aspx")
             Finally
                 Rs.Close()
@@ -270,6 +275,8 @@ Partial Public Class factura_rapida
                 CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CCodigo"), TextBox).Attributes.Add("onkeyup", "BuscaCodigo(this.value)")
             Catch
                 'No se pudieron cargar los DatosFactura
+                CBD.Close()
+                Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + QuitarCambioDeLinea(Err.Description, sSql))
             End Try
 
             Try
@@ -484,11 +491,15 @@ Partial Public Class factura_rapida
             If FactCredito.Text = "0" Then
                 'Pedir la Opcion para que esta persona pueda hacer estas Facturas de Credito 
                 Mensaje.alert("Usuario no tiene la Opcion Autorizada: Facturacion Credito")
+                tran.Rollback()
+                CBD.Close()
                 Exit Sub
             End If
             'Verificar que la Empresa es de Credito
             If TipoEmpresa <> 2 Then
                 Mensaje.alert("No puedes hacer una Factura de Credito si la Empresa no es de Credito")
+                tran.Rollback()
+                CBD.Close()
                 Exit Sub
             End If
             'Verificar que cuando se pudo realizar la venta haya sido a Credito
@@ -506,6 +517,8 @@ Partial Public Class factura_rapida
                 CNumDepto.Visible = True
                 LNumDepto.Visible = True
                 Mensaje.alert("¿La Empresa es de Credito, desea cargar estas ventas a la cuenta de la Empresa, Seleccione un Departamento para Continuar?")
+                tran.Rollback()
+                CBD.Close()
                 Exit Sub
             End If
         End If
@@ -632,6 +645,8 @@ Partial Public Class factura_rapida
                 Cmd.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
                 Cmd.ExecuteNonQuery()
             Catch
+                tran.Rollback()
+                CBD.Close()
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=917&error=" + QuitarCambioDeLinea(Err.Description, sSql))
             End Try
 
@@ -846,8 +861,8 @@ Partial Public Class factura_rapida
                 CTotal.Text = CDbl(CTotal.Text) + CDbl(DatosFactura.Items(RowY).Cells(7).Text)
                 CMonto.Text = CTotal.Text
             Else
-                NotIn.Text = Replace(NotIn.Text, "'" & CType(DatosFactura.Items(RowY).FindControl("LProducto"), Label).Text & "',", "")
-                NotIn.Text = Replace(NotIn.Text, ",'" & CType(DatosFactura.Items(RowY).FindControl("LProducto"), Label).Text & "'", "")
+                NotIn.Text = Replace(NotIn.Text, "'" & Replace(CType(DatosFactura.Items(RowY).FindControl("LProducto"), Label).Text, "'", "''") & "',", "")
+                NotIn.Text = Replace(NotIn.Text, ",'" & Replace(CType(DatosFactura.Items(RowY).FindControl("LProducto"), Label).Text, "'", "''") & "'", "")
 
             End If
         Next
@@ -918,7 +933,7 @@ Partial Public Class factura_rapida
             If NotIn.Text <> "" Then
                 NotIn.Text = NotIn.Text & ","
             End If
-            NotIn.Text = NotIn.Text & "'" & CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CProducto"), DropDownList).SelectedItem.Text & "'"
+            NotIn.Text = NotIn.Text & "'" & Replace(CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CProducto"), DropDownList).SelectedItem.Text, "'", "''") & "'"
 
 
             'solo si el Producto tiene IEPS se le calcula a Cada Producto
