@@ -131,6 +131,8 @@ Partial Public Class detalles_cortes
             Icommand.Parameters.AddWithValue("@NumDetalleCorteTurno", e.Item.Cells(0).Text)
             Icommand.ExecuteNonQuery()
         Catch
+            Conn.Close()
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
         Try
             Sql = "Insert Into TBitacora (NumUsuario, Descripcion) Values (@NumUsuario, @Descripcion)"
@@ -176,6 +178,7 @@ Partial Public Class detalles_cortes
             Icommand.CommandText = Sql
             Icommand.ExecuteNonQuery()
         Catch
+            Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=116&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
         Try
@@ -218,6 +221,7 @@ Partial Public Class detalles_cortes
             Icommand.Parameters.AddWithValue("@Descripcion", CDescripcion.Text)
             Icommand.ExecuteNonQuery()
         Catch
+            Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=116&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
         End Try
         Try
