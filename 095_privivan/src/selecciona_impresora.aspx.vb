@@ -78,7 +78,10 @@ Partial Class selecciona_impresora
             CRazonSocialES.Text = Trim(rc("RazonSocial"))
             rc.Close()
         Catch
-            Response.Redirect(Application("PaginaError") + "?back=-1&err=19&ref=" + Session("adaptador") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, cadena))
+            Dim destino As String = Application("PaginaError") + "?back=-1&err=19&ref=" + Session("adaptador") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, cadena)
+            If rc IsNot Nothing Then rc.Close()
+            If myConnection IsNot Nothing Then myConnection.Close()
+            Response.Redirect(destino)
         End Try
 
         Try
