@@ -102,6 +102,14 @@ Public Class ProductosTests
         n.Abrir(Productos & "entrada_salida_exhibidor.aspx")
         n.Enviar(Campos("CProducto", p.ToString, "CNumExhibidorOrigen", a.ToString, "CNumExhibidorDestino", b.ToString, "CCantidad", "2", "CDescripcion", "T"), "BtnAceptar")
         Assert.Contains("Vitrina " & a & ": 3\nVitrina " & b & ": 2", n.Html)
+        ' Dos salidas de 10 desde páginas abiertas con 13 en almacén: la segunda ya no cabe y no se guarda.
+        Dim m = Navegador.Administrador()
+        n.Abrir(Productos & "entradas_salidas.aspx?Producto=" & p)
+        m.Abrir(Productos & "entradas_salidas.aspx?Producto=" & p)
+        m.Enviar(Campos("CCantidad", "10", "RadioTipoMov", "2", "CDescripcion", "Merma"), "BtnGuardar")
+        n.Enviar(Campos("CCantidad", "10", "RadioTipoMov", "2", "CDescripcion", "Merma"), "BtnGuardar")
+        n.Abrir(Productos & "entradas_salidas.aspx?Producto=" & p)
+        Assert.Equal("3.0000", Texto(n, "LDisponibles"))
     End Sub
 
     <Fact>
