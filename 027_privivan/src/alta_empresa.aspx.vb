@@ -530,12 +530,12 @@ Partial Public Class alta_empresa
             ' Liberamos los objetos Connection
             myConnection.Close()
             myConnection = Nothing
-            Session("mensaje1") = "Alta de Empresa"
-            Session("mensaje2") = "Razon Social: " & CRazonSocial.Text
-            Session("mensaje3") = "Siglas: " & CSiglas.Text
-            Session("mensaje4") = "RFC: " & CRFC.Text
-            Response.Redirect("/privivan/selvoto.asp?mensaje=1")
         End Try
+        Session("mensaje1") = "Alta de Empresa"
+        Session("mensaje2") = "Razon Social: " & CRazonSocial.Text
+        Session("mensaje3") = "Siglas: " & CSiglas.Text
+        Session("mensaje4") = "RFC: " & CRFC.Text
+        Response.Redirect("/privivan/selvoto.asp?mensaje=1")
 
     End Sub
 

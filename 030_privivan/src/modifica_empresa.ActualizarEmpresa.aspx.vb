@@ -367,8 +367,8 @@ Partial Public Class modifica_empresa
             Finally
                 Conn.Close()
                 Conn = Nothing
-                Response.Redirect("/privivan/empresas/listar_empresas.aspx?opcion=12&idenvalidar=" & Me.idenvalidar.Value)
             End Try
+            Response.Redirect("/privivan/empresas/listar_empresas.aspx?opcion=12&idenvalidar=" & Me.idenvalidar.Value)
         End If
     End Sub
 

@@ -199,8 +199,8 @@ Partial Public Class alta_producto
         Finally
             laConexion.Close()
             laConexion = Nothing
-            Response.Redirect("/privivan/gasolinera/administracion/productos/listar_productos.aspx?idenvalidar=" & idenvalidar.Value)
         End Try
+        Response.Redirect("/privivan/gasolinera/administracion/productos/listar_productos.aspx?idenvalidar=" & idenvalidar.Value)
 
     End Sub
 

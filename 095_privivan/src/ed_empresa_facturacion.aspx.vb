@@ -434,9 +434,9 @@ Partial Class ed_empresa_facturacion
         Finally
             cn.Close()
             cn = Nothing
-            'Regresa a la Página Principal
-            Response.Redirect("/privivan/facturacion/listar_empresas_factura.aspx?opcion=" & Request("opcion") & "&idenvalidar=" & Me.idenvalidar.Value)
         End Try
+        'Regresa a la Página Principal
+        Response.Redirect("/privivan/facturacion/listar_empresas_factura.aspx?opcion=" & Request("opcion") & "&idenvalidar=" & Me.idenvalidar.Value)
 
     End Sub
 
