@@ -257,7 +257,7 @@ Public Class CentrosTests
         Assert.Contains("Vehiculos", n.Html)
     End Sub
 
-    ' El departamento Foraneo de FLOTRA (db/215_centros.sql: un conductor y dos vehículos con chip) sale en un
+    ' El departamento Foraneo de FLOTRA (db/15_centros.sql: un conductor y dos vehículos con chip) sale en un
     ' archivo para un centro; la estación libera sus chips (liberar_chipst) y el archivo se importa en la empresa
     ' que ya existe: los vehículos vuelven con su descripción, placas y chip.
     <Fact>

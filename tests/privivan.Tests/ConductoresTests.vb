@@ -3,7 +3,7 @@ Imports Xunit
 
 ' Conductores de las empresas de crédito: alta, listas, baja, suspensión, consulta, modificación, presupuesto y
 ' modificación masiva, por HTTP contra el programa en marcha. Cada prueba da de alta su empresa y sus conductores
-' con sus propios identificadores libres (db/220_conductores.sql) y los da de baja al terminar (quedan libres).
+' con sus propios identificadores libres (db/20_conductores.sql) y los da de baja al terminar (quedan libres).
 Public Class ConductoresTests
 
     Private Shared Function Siglas() As String

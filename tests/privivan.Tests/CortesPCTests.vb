@@ -4,7 +4,7 @@ Imports Xunit
 
 ' Posiciones de carga y cortes de turno por posición de carga, por HTTP contra el programa en marcha. Datos de
 ' db/: el despachador DESP1 (1), las posiciones 1 y 2 del dispensario 1 y el producto ACEITE (10); los
-' despachadores de estas pruebas usan los identificadores libres 40000000000000 2x (db/207_despachadores.sql).
+' despachadores de estas pruebas usan los identificadores libres 40000000000000 2x (db/05_despachadores.sql).
 Public Class CortesPCTests
 
     Private Const Corte As String = "/privivan/gasolinera/administracion/corteturno/"

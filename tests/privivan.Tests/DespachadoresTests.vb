@@ -2,7 +2,7 @@ Imports System.Text.RegularExpressions
 Imports Xunit
 
 ' Despachadores: alta, lista y sus acciones, modificación, consulta, cargo y abono, por HTTP contra el
-' programa en marcha. Cada prueba usa sus propios identificadores libres (db/207_despachadores.sql) y da de
+' programa en marcha. Cada prueba usa sus propios identificadores libres (db/05_despachadores.sql) y da de
 ' baja a sus despachadores al terminar, así que no depende de las otras.
 Public Class DespachadoresTests
 

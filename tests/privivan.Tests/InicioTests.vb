@@ -70,7 +70,7 @@ Public Class InicioTests
             "reportes/reportespersonalizados/sincronziar_reportes_bd reportes/texto/formatos_texto/modifica_formato " &
             "facturacion/series/series_facturas_configuracion vales/formatos/formatos")
         Revisar(n, n.Abrir("/privivan/comunes/menu_arriba_configuracion.aspx"), "comunes/bitacora vales/formatos/formatos")
-        ' La empresa del portal de db/216_remoto.sql entra con su RFC y su código; la entrada de kilometraje lleva su nombre.
+        ' La empresa del portal de db/16_remoto.sql entra con su RFC y su código; la entrada de kilometraje lleva su nombre.
         n = New Navegador
         n.Abrir("/privivan/remoto/selvoto_remoto.aspx?nada=0&Bandera=1")
         n.Enviar(New Dictionary(Of String, String) From {{"CRFC", "TRE160101AB1"}, {"CCodAccesoRem", "R16CLAVE"}})

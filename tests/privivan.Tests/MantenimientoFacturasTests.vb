@@ -2,7 +2,7 @@ Imports System.Text.RegularExpressions
 Imports Xunit
 
 ' Mantenimiento de facturas: lista, consulta, pagos, cancelación y reimpresión, por HTTP contra el programa en
-' marcha. Las facturas son las de prueba de db/210_facturas_mantenimiento.sql (serie PMF, folios 1 a 20 de
+' marcha. Las facturas son las de prueba de db/09_facturas_mantenimiento.sql (serie PMF, folios 1 a 20 de
 ' la empresa de crédito PMFCRE, 21 a 30 de la de contado PMFCON, $1,000.00 cada una); cada prueba usa folios
 ' suyos.
 Public Class MantenimientoFacturasTests

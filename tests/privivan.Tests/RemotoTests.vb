@@ -1,6 +1,6 @@
 Imports Xunit
 
-' Portal remoto de las empresas (remoto/): la empresa 1600 de db/216_remoto.sql entra con su RFC y su código de
+' Portal remoto de las empresas (remoto/): la empresa 1600 de db/16_remoto.sql entra con su RFC y su código de
 ' acceso remoto, ve sus datos, entra a un departamento con el código de éste y cambia el presupuesto de
 ' un vehículo, por HTTP contra el programa en marcha.
 Public Class RemotoTests

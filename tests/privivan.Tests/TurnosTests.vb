@@ -2,7 +2,7 @@ Imports System.Text.RegularExpressions
 Imports Xunit
 
 ' Turnos de los despachadores: inicio y corte de turno, por HTTP contra el programa en marcha. Cada prueba da
-' de alta sus propios despachadores con identificadores libres (db/207_despachadores.sql).
+' de alta sus propios despachadores con identificadores libres (db/05_despachadores.sql).
 Public Class TurnosTests
 
     Private Const Corte As String = "/privivan/gasolinera/administracion/corteturno/"

@@ -1,7 +1,7 @@
 Imports Xunit
 
 ' Usuarios, estaciones de trabajo y páginas de administración, por HTTP contra el programa en marcha.
-' Las tarjetas 3000000000000001 … 07 están libres en existencia (db/214_usuarios.sql); cada prueba usa las suyas.
+' Las tarjetas 3000000000000001 … 07 están libres en existencia (db/14_usuarios.sql); cada prueba usa las suyas.
 Public Class UsuariosTests
 
     Private Shared Function Campos(ParamArray c() As String) As Dictionary(Of String, String)

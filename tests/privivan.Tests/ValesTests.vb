@@ -2,7 +2,7 @@ Imports System.Text.RegularExpressions
 Imports Xunit
 
 ' Vales: crear, imprimir, consultar, cambiar de estado y caducar, por HTTP contra el programa en marcha.
-' El producto de vale 11 ('VALE 100', formato 1) es el de db/211_vales.sql.
+' El producto de vale 11 ('VALE 100', formato 1) es el de db/11_vales.sql.
 Public Class ValesTests
 
     ' Crea Cantidad vales del producto 10 desde el siguiente número que propone la página y devuelve el primero.

@@ -4,7 +4,7 @@ Imports Xunit
 
 ' Vehículos, conductores, identificadores y departamentos de las empresas de crédito, por HTTP contra el
 ' programa en marcha. Las empresas FLOVEH y FLODES, con sus vehículos y conductores, vienen de
-' db/206_empresas.sql (no hay página de alta de vehículos ni de conductores).
+' db/04_empresas.sql (no hay página de alta de vehículos ni de conductores).
 Public Class VehiculosTests
 
     ' El destino del postback (p. ej. DatosVehiculo$ctl03$ctl00) del botón del renglón de la tabla que lleva el texto.

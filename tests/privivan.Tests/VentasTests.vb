@@ -91,7 +91,7 @@ Public Class VentasTests
         Assert.DoesNotContain(">FLOVEH<", n.Abrir("/privivan/gasolinera/configuracion/identificadores/liberar_chipst.aspx"))
     End Sub
 
-    ' La empresa 1600 del portal (db/216_remoto.sql) entra con su RFC y su código y, desde kilometraje_remoto
+    ' La empresa 1600 del portal (db/16_remoto.sql) entra con su RFC y su código y, desde kilometraje_remoto
     ' (LinkManual), captura el odómetro de su vehículo R16-001: el movimiento 14 y la venta 1601 lo llevan.
     <Fact>
     Public Sub CapturaManualDeKilometraje()

@@ -56,7 +56,7 @@ IF NOT EXISTS (SELECT * FROM TPosCarga WHERE NumEs = 1 AND NumPosCarga = 2)
   INSERT INTO TPosCarga (NumEs, NumPosCarga, Descripcion, EstadoActual, EstadoPC, Producto, DescripcionProducto, Precio, FechaMov)
   VALUES (1, 2, 'POSICION 2', 1, 1, 1, 'MAGNA', 20, getdate())
 -- Their hose sells MAGNA (Producto1), as the cut by fuel position reads their products; they are the two
--- sides of dispenser 1 (db/207_despachadores.sql), as despachadoresenPC lists them.
+-- sides of dispenser 1 (db/05_despachadores.sql), as despachadoresenPC lists them.
 UPDATE TPosCarga SET Producto1 = Producto, NumDispensario = 1, NumLadoDisp = NumPosCarga WHERE NumEs = 1 AND Producto1 = 0
 GO
 IF NOT EXISTS (SELECT * FROM TDespachadores WHERE NumDesp > 0)
@@ -192,7 +192,7 @@ BEGIN
     UPDATE TMovs SET Kilometraje = @Kilometraje WHERE NumMov = @NumMov
 END
 GO
--- Both positions print on the station's ticket printer 1 (seeded in db/213_configuracion.sql), where
+-- Both positions print on the station's ticket printer 1 (seeded in db/13_configuracion.sql), where
 -- reimpresion_tickets queues a reprint (TImpresionesPend, which the print agent reads).
 UPDATE TPosCarga SET NumImpresora = 1 WHERE NumEs = 1 AND NumPosCarga IN (1, 2) AND NumImpresora = 0
 GO

@@ -219,7 +219,7 @@ BEGIN
   UPDATE TCortesTurnoPC SET CorteCerrado = 1, FechaEdicion = isnull(FechaEdicion, getdate()) WHERE NumCorteTurno = @NumCorteTurno
 END
 GO
--- El dispensario de las posiciones de carga 1 y 2 de db/208_ventas.sql (despachadoresenPC).
+-- El dispensario de las posiciones de carga 1 y 2 de db/06_ventas.sql (despachadoresenPC).
 INSERT INTO TDispensarios (NumDispensario, NumEs, Descripcion) VALUES (1, 1, 'DISPENSARIO 1')
 GO
 -- Identificadores libres para los despachadores de las pruebas de cortes por posición de carga (CortesPCTests).

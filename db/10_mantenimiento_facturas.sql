@@ -1,6 +1,6 @@
 -- privivan: stored procedures of invoice maintenance: payments to invoices and to the account,
 -- their cancellation, and the cancellation of invoices by type. Saldo of TEmpresas is the money in the
--- company's favour (206_empresas.sql): a sale lowers it, a payment raises it. Movement types, as the code
+-- company's favour (04_empresas.sql): a sale lowers it, a payment raises it. Movement types, as the code
 -- reads them (abonos 0, 7, 11; cargos 1, 8, 12): 7 payment to an invoice, 8 cancelled payment to an invoice,
 -- 11 payment to the account, 12 cancelled payment to the account, 10 cancellation of an invoice.
 
