@@ -836,9 +836,9 @@ Namespace ASP
             Dim conex As SqlConnection = Nothing
             Dim cmd As New SqlCommand()
             Dim rs As SqlDataReader = Nothing
-            Dim tempor As String = CStr(Application("Conexion"))
+            Dim cadenaConexion As String = CStr(Application("Conexion"))
             Dim query As String
-            Dim cortecademo As String
+            Dim cortesPC As String
             Dim menu_centros As String
             Dim opcion11, opcion12, opcion13, opcion14, opcion15 As Boolean
             Dim opcion31, opcion32, opcion93, opcion33, opcion34 As Boolean
@@ -854,7 +854,7 @@ Namespace ASP
             Dim ModoDeDespacho, centros, permitido As Boolean
 
             query = ""
-            cortecademo = ""
+            cortesPC = ""
             opcion11 = False
             opcion12 = False
             opcion13 = False
@@ -913,7 +913,7 @@ Namespace ASP
             opcion129 = False
             opcion150 = False
 
-            conex = New SqlConnection(tempor)
+            conex = New SqlConnection(cadenaConexion)
             Try
             conex.Open()
             cmd.Connection = conex
@@ -1042,11 +1042,11 @@ Namespace ASP
             rs = cmd.ExecuteReader()
             While rs.Read()
                 If rs("Opcion") = "1" Then
-                    cortecademo = "1"
+                    cortesPC = "1"
                     'Guardamos en la sessio
                     Session("cortesPC") = "1"
                 Else
-                    cortecademo = "0"
+                    cortesPC = "0"
                     Session("cortesPC") = "0"
                 End If
             End While
@@ -1141,10 +1141,10 @@ Namespace ASP
             If opcion23 Then
                 Me.WriteUTF8ResourceString(__w, 5081, 350, True)
             End If
-            If opcion53 And cortecademo = "0" Then
+            If opcion53 And cortesPC = "0" Then
                 Me.WriteUTF8ResourceString(__w, 5431, 340, True)
             End If
-            If opcion53 And cortecademo = "1" Then
+            If opcion53 And cortesPC = "1" Then
                 Me.WriteUTF8ResourceString(__w, 5771, 680, True)
             End If
             If opcion101 Then

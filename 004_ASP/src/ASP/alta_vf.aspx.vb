@@ -606,8 +606,8 @@ Namespace ASP
             parser.AddParsedSubObject(BuildControlAdaptador())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf))
             parser.AddParsedSubObject(BuildControlOpcion())
-            ' The first resource slice runs from offset 0 with length 1003. The slice at 628
-            ' starts where it ends.
+            ' The first resource slice runs from offset 0 with length 1003. The next slice, at offset
+            ' 1003, starts where it ends.
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 1003, True))
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & StrDup(3, vbTab) & "<table class=""TablaPrincipal"" align=""center"">" & vbCrLf & StrDup(4, vbTab) & "<tr>" & vbCrLf & StrDup(5, vbTab) & "<td align=""middle"">"))
             parser.AddParsedSubObject(BuildControlTitulo())

@@ -501,7 +501,7 @@ Partial Public Class gasolinera_configuracion_vf_listar_vf_aspx
         parser.AddParsedSubObject(New LiteralControl(vbCrLf))
         ctlOpcion = Me.__BuildControlopcion()
         parser.AddParsedSubObject(ctlOpcion)
-        ' The two numbers are an offset and a length into the string resource registered at 780.
+        ' The two numbers are an offset and a length into the page's string resource.
         ' They must match that resource exactly, or a wrong slice of markup is emitted. The same
         ' rule applies to every WriteUTF8ResourceString and CreateResourceBasedLiteralControl
         ' call.
@@ -579,7 +579,7 @@ Partial Public Class gasolinera_configuracion_vf_listar_vf_aspx
         'Abrimos la conexion y preparamos el menu segun las opciones del usuario
         '**************************************************************
         Dim idenValidarSesion As String = CStr(Session("idenvalidar"))
-        ' The menu depends on Session("idenvalidar"). When it is missing, the If at 681 passes an
+        ' The menu depends on Session("idenvalidar"). When it is missing, the If() below passes an
         ' empty string, because a parameter whose value is Nothing counts as not supplied and the
         ' command would fail. If no user matches, no rows come back, every flag stays False, and
         ' only the unconditional entries are shown.
@@ -598,14 +598,14 @@ Partial Public Class gasolinera_configuracion_vf_listar_vf_aspx
         Dim consultas As Boolean = False
         Dim configuracion As Boolean = False
         Dim corte As Boolean = False
-        Dim usera As Boolean = False
-        Dim userb As Boolean = False
-        Dim userc As Boolean = False
-        Dim userm As Boolean = False
+        Dim opcion57 As Boolean = False
+        Dim opcion59 As Boolean = False
+        Dim opcion61 As Boolean = False
+        Dim reportes As Boolean = False
         Dim vales As Boolean = False
         Dim valesc As Boolean = False
         Dim valesdc As Boolean = False
-        Dim nocambie As Boolean = False
+        Dim opcion69 As Boolean = False
 
         ConexionV = New SqlConnection(Conexion) 'se utiliza la conexion general
         Try
@@ -627,7 +627,7 @@ Partial Public Class gasolinera_configuracion_vf_listar_vf_aspx
                 Case "12"
                     altas = True
                 Case "69"
-                    nocambie = True
+                    opcion69 = True
                 Case "95"
                     transferir = True
                 Case "91"
@@ -641,13 +641,13 @@ Partial Public Class gasolinera_configuracion_vf_listar_vf_aspx
                 Case "114"
                     consultas = True
                 Case "57"
-                    usera = True
+                    opcion57 = True
                 Case "59"
-                    userb = True
+                    opcion59 = True
                 Case "61"
-                    userc = True
+                    opcion61 = True
                 Case "63"
-                    userm = True
+                    reportes = True
                 Case "137"
                     vales = True
                 Case "130"
@@ -672,7 +672,7 @@ Partial Public Class gasolinera_configuracion_vf_listar_vf_aspx
         If configuracion Then
             __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)
         End If
-        If userm Then
+        If reportes Then
             __w.Write(vbCrLf & "aI(""showmenu=Reportes;text=Reportes;"");" & vbCrLf)
         End If
         ' This entry is written for every user, with no permission check.

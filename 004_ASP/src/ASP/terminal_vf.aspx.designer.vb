@@ -705,21 +705,21 @@ Namespace ASP
 
         Private Sub __Render__control1(ByVal __w As HtmlTextWriter, ByVal parameterContainer As Control)
             Me.WriteUTF8ResourceString(__w, 18611, 431, True)
-            Dim RazonesOpc, MenuDepto, MenuVales As Boolean
+            Dim Opcion130, MenuDepto, MenuVales As Boolean
             Dim cmd As SqlCommand
             Dim cn As SqlConnection
-            Dim MenuCentros, ConsultaCentros As Boolean
+            Dim MenuConfiguracion, ConsultaCentros As Boolean
             Dim rousuario As String
             Dim ModificarCentros, ImportarEmp, BajaCentros As Boolean
             Dim identvalidar As String = CStr(Session("idenvalidar"))
             cn = Nothing
             cmd = New SqlCommand()
-            Dim ComercialOpc, MantenimientoOpc, AjusteSaldoOpc As Boolean
+            Dim Opcion61, Opcion69, AjusteSaldoOpc As Boolean
             Dim dr As SqlDataReader = Nothing
-            Dim NoConecEstacion, NoConecAutoriz, MenuReportes As Boolean
-            Dim roprog As String
+            Dim Opcion57, Opcion59, MenuReportes As Boolean
+            Dim Consulta As String
             Dim cnnstring As String = CStr(Application("Conexion"))
-            roprog = ""
+            Consulta = ""
             rousuario = ""
             ImportarEmp = False
             Dim CierreVentas As Boolean
@@ -729,22 +729,22 @@ Namespace ASP
             CierreVentas = False
             ModificarCentros = False
             ConsultaCentros = False
-            MenuCentros = False
+            MenuConfiguracion = False
             AjusteSaldoOpc = False
-            NoConecEstacion = False
-            NoConecAutoriz = False
-            ComercialOpc = False
+            Opcion57 = False
+            Opcion59 = False
+            Opcion61 = False
             MenuReportes = False
             MenuVales = False
-            RazonesOpc = False
-            Dim ConsultasOpc As Boolean = False
-            MantenimientoOpc = False
+            Opcion130 = False
+            Dim Opcion131 As Boolean = False
+            Opcion69 = False
             cn = New SqlConnection(cnnstring)
             Try
             cn.Open()
             cmd.Connection = cn
-            roprog = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusuario=TopcionesAut.numusuario where identificador=@identificador"
-            cmd.CommandText = roprog
+            Consulta = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusuario=TopcionesAut.numusuario where identificador=@identificador"
+            cmd.CommandText = Consulta
             cmd.Parameters.AddWithValue("@identificador", If(identvalidar, String.Empty))
             dr = cmd.ExecuteReader()
             While dr.Read()
@@ -752,11 +752,11 @@ Namespace ASP
                     Case "12"
                         ImportarEmp = True
                     Case "69"
-                        MantenimientoOpc = True
+                        Opcion69 = True
                     Case "95"
                         TransferirDepto = True
                     Case "91"
-                        MenuCentros = True
+                        MenuConfiguracion = True
                     Case "111"
                         BajaCentros = True
                     Case "112"
@@ -766,19 +766,19 @@ Namespace ASP
                     Case "114"
                         ConsultaCentros = True
                     Case "57"
-                        NoConecEstacion = True
+                        Opcion57 = True
                     Case "59"
-                        NoConecAutoriz = True
+                        Opcion59 = True
                     Case "61"
-                        ComercialOpc = True
+                        Opcion61 = True
                     Case "63"
                         MenuReportes = True
                     Case "137"
                         MenuVales = True
                     Case "130"
-                        RazonesOpc = True
+                        Opcion130 = True
                     Case "131"
-                        ConsultasOpc = True
+                        Opcion131 = True
                     Case "107"
                         AjusteSaldoOpc = True
                 End Select
@@ -789,14 +789,14 @@ Namespace ASP
             End Try
             Me.WriteUTF8ResourceString(__w, 19042, 2017, True)
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">")
-            If MenuCentros Then
+            If MenuConfiguracion Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;"");" & vbCrLf)
             End If
             If MenuReportes Then
                 __w.Write(vbCrLf & "aI(""showmenu=Reportes;text=Reportes;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "aI(""showmenu=Centros Selvoto;text=Centros Selvoto;"");" & vbCrLf)
-            If MenuCentros Then
+            If MenuConfiguracion Then
                 __w.Write(vbCrLf & "aI(""showmenu=Facturacion;text=Facturacion;"");" & vbCrLf)
             End If
             If MenuVales Then
@@ -828,7 +828,7 @@ Namespace ASP
             If CierreVentas Then
                 Me.WriteUTF8ResourceString(__w, 23641, 567, True)
             End If
-            If MenuCentros Then
+            If MenuConfiguracion Then
                 Me.WriteUTF8ResourceString(__w, 24208, 321, True)
             End If
             If AjusteSaldoOpc Then

@@ -411,61 +411,61 @@ Namespace Global.ASP
             Dim menu As String
             Dim BD As String = CStr(Application("Conexion"))
 
-            Dim aut1, aut2, aut3, aut4, aut5, aut6, aut7, aut8, aut9, aut10 As Boolean
-            Dim aut11, aut12, aut13, aut14, aut15, aut16, aut17, aut18, aut19 As Boolean
-            Dim aut20, aut21, aut22, aut23, aut24, aut25, aut27 As Boolean
-            Dim aut28, aut29, aut30, aut31, aut32, aut33, aut34, aut35, aut36 As Boolean
-            Dim aut37, aut38, aut39, aut40, aut41, aut42, aut43, aut44 As Boolean
-            Dim aut45, aut46, aut47, aut48 As Boolean
+            Dim opcion11, opcion12, opcion13, opcion14, opcion15, opcion31, opcion32, opcion93, opcion33, opcion34 As Boolean
+            Dim opcion21, opcion22, opcion23, opcion24, opcion25, opcion41, opcion42, opcion43, opcion44 As Boolean
+            Dim opcion69, opcion53, opcion91, opcion101, opcion65, opcion67, opcion95 As Boolean
+            Dim opcion111, opcion112, opcion113, opcion114, opcion57, opcion59, opcion61, opcion63, opcion73 As Boolean
+            Dim opcion75, opcion77, opcion79, opcion81, opcion83, opcion85, opcion87, opcion89 As Boolean
+            Dim opcion130, opcion131, opcion107, mostrar As Boolean
 
             SQL = ""
-            aut1 = False
-            aut2 = False
-            aut3 = False
-            aut4 = False
-            aut5 = False
-            aut6 = False
-            aut7 = False
-            aut8 = False
-            aut9 = False
-            aut10 = False
-            aut11 = False
-            aut12 = False
-            aut13 = False
-            aut14 = False
-            aut15 = False
-            aut16 = False
-            aut17 = False
-            aut18 = False
-            aut19 = False
-            aut27 = False
-            aut21 = False
-            aut48 = False
-            aut28 = False
-            aut29 = False
-            aut30 = False
-            aut31 = False
-            aut22 = False
-            aut23 = False
-            aut24 = False
-            aut25 = False
-            aut47 = False
-            aut32 = False
-            aut33 = False
-            aut34 = False
-            aut35 = False
-            aut36 = False
-            aut37 = False
-            aut38 = False
-            aut39 = False
-            aut40 = False
-            aut41 = False
-            aut42 = False
-            aut43 = False
-            aut44 = False
-            aut45 = False
-            aut46 = False
-            aut20 = False
+            opcion11 = False
+            opcion12 = False
+            opcion13 = False
+            opcion14 = False
+            opcion15 = False
+            opcion31 = False
+            opcion32 = False
+            opcion93 = False
+            opcion33 = False
+            opcion34 = False
+            opcion21 = False
+            opcion22 = False
+            opcion23 = False
+            opcion24 = False
+            opcion25 = False
+            opcion41 = False
+            opcion42 = False
+            opcion43 = False
+            opcion44 = False
+            opcion95 = False
+            opcion53 = False
+            mostrar = False
+            opcion111 = False
+            opcion112 = False
+            opcion113 = False
+            opcion114 = False
+            opcion91 = False
+            opcion101 = False
+            opcion65 = False
+            opcion67 = False
+            opcion107 = False
+            opcion57 = False
+            opcion59 = False
+            opcion61 = False
+            opcion63 = False
+            opcion73 = False
+            opcion75 = False
+            opcion77 = False
+            opcion79 = False
+            opcion81 = False
+            opcion83 = False
+            opcion85 = False
+            opcion87 = False
+            opcion89 = False
+            opcion130 = False
+            opcion131 = False
+            opcion69 = False
 
             CONN2 = New SqlClient.SqlConnection(BD)
             Try
@@ -481,97 +481,97 @@ Namespace Global.ASP
                 If rs2.IsDBNull(rs2.GetOrdinal("opcion")) Then Continue While
                 Select Case rs2.Item("opcion")
                     Case "11"
-                        aut1 = True
+                        opcion11 = True
                     Case "12"
-                        aut2 = True
+                        opcion12 = True
                     Case "13"
-                        aut3 = True
+                        opcion13 = True
                     Case "14"
-                        aut4 = True
+                        opcion14 = True
                     Case "15"
-                        aut5 = True
+                        opcion15 = True
                     Case "31"
-                        aut6 = True
+                        opcion31 = True
                     Case "32"
-                        aut7 = True
+                        opcion32 = True
                     Case "93"
-                        aut8 = True
+                        opcion93 = True
                     Case "33"
-                        aut9 = True
+                        opcion33 = True
                     Case "34"
-                        aut10 = True
+                        opcion34 = True
                     Case "21"
-                        aut11 = True
+                        opcion21 = True
                     Case "22"
-                        aut12 = True
+                        opcion22 = True
                     Case "23"
-                        aut13 = True
+                        opcion23 = True
                     Case "24"
-                        aut14 = True
+                        opcion24 = True
                     Case "25"
-                        aut15 = True
+                        opcion25 = True
                     Case "41"
-                        aut16 = True
+                        opcion41 = True
                     Case "42"
-                        aut17 = True
+                        opcion42 = True
                     Case "43"
-                        aut18 = True
+                        opcion43 = True
                     Case "44"
-                        aut19 = True
+                        opcion44 = True
                     Case "69"
-                        aut20 = True
+                        opcion69 = True
                     Case "95"
-                        aut27 = True
+                        opcion95 = True
                     Case "53"
-                        aut21 = True
+                        opcion53 = True
                     Case "91"
-                        aut22 = True
+                        opcion91 = True
                     Case "101"
-                        aut23 = True
+                        opcion101 = True
                     Case "65"
-                        aut24 = True
+                        opcion65 = True
                     Case "67"
-                        aut25 = True
+                        opcion67 = True
                     Case "111"
-                        aut28 = True
+                        opcion111 = True
                     Case "112"
-                        aut29 = True
+                        opcion112 = True
                     Case "113"
-                        aut30 = True
+                        opcion113 = True
                     Case "114"
-                        aut31 = True
+                        opcion114 = True
                     Case "57"
-                        aut32 = True
+                        opcion57 = True
                     Case "59"
-                        aut33 = True
+                        opcion59 = True
                     Case "61"
-                        aut34 = True
+                        opcion61 = True
                     Case "63"
-                        aut35 = True
+                        opcion63 = True
                     Case "73"
-                        aut36 = True
+                        opcion73 = True
                     Case "75"
-                        aut37 = True
+                        opcion75 = True
                     Case "77"
-                        aut38 = True
+                        opcion77 = True
                     Case "79"
-                        aut39 = True
+                        opcion79 = True
                     Case "81"
-                        aut40 = True
+                        opcion81 = True
                     Case "83"
-                        aut41 = True
+                        opcion83 = True
                     Case "85"
-                        aut42 = True
+                        opcion85 = True
                     Case "87"
-                        aut43 = True
+                        opcion87 = True
                     Case "89"
-                        aut44 = True
+                        opcion89 = True
                     Case "130"
-                        aut45 = True
+                        opcion130 = True
                     Case "131"
-                        aut46 = True
+                        opcion131 = True
                     Case "107"
-                        aut47 = True
+                        opcion107 = True
                 End Select
             End While
             rs2.Close()
@@ -584,8 +584,8 @@ Namespace Global.ASP
             While rs2.Read()
                 menu = menu & "," & Chr(34) & Trim(rs2.Item("Descripcion")) & Chr(34) & "," & Chr(34) & "http://" & Trim(rs2.Item("IPClientes")) & "/centro/remotogas/" & Chr(34) & ",,,1"
             End While
-            aut48 = True
-            If aut20 = False And aut27 = False And aut2 = True And aut21 = False And aut31 = True Then aut48 = False
+            mostrar = True
+            If opcion69 = False And opcion95 = False And opcion12 = True And opcion53 = False And opcion114 = True Then mostrar = False
 
             Finally
                 If rs2 IsNot Nothing Then rs2.Close()
@@ -594,103 +594,103 @@ Namespace Global.ASP
 
             Me.WriteUTF8ResourceString(__w, 16842, 2482, True)
             __w.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
-            If aut20 Then
+            If opcion69 Then
                 __w.Write(vbCrLf & "aI(""showmenu=Inventario;text=Inventario;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "aI(""showmenu=Modulos;text=Modulos;"");" & vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Empresas"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If aut2 Then
+            If opcion12 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/empresas/alta_empresa.aspx;"");" & vbCrLf)
             End If
-            If aut1 Then
+            If opcion11 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/empresas/listar_empresas.aspx?opcion=11;"");" & vbCrLf)
             End If
-            If aut5 Then
+            If opcion15 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/empresas/listar_empresas.aspx?opcion=15;"");" & vbCrLf)
             End If
-            If aut2 Then
+            If opcion12 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/empresas/listar_empresas.aspx?opcion=12;"");" & vbCrLf)
             End If
-            If aut4 Then
+            If opcion14 Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/empresas/listar_empresas.aspx?opcion=14;"");" & vbCrLf)
             End If
 
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Conductores"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If aut7 Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/conductores/listar_alta_conductor.aspx;"");" & vbCrLf)
             End If
-            If aut6 Then
+            If opcion31 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=31;"");" & vbCrLf)
             End If
-            If aut10 Then
+            If opcion34 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=34;"");" & vbCrLf)
             End If
-            If aut7 Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=32;"");" & vbCrLf)
             End If
-            If aut8 Then
+            If opcion93 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Presupuesto.gif;text=Presupuesto;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=93;"");" & vbCrLf)
             End If
-            If aut9 Then
+            If opcion33 Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=33;"");" & vbCrLf)
             End If
-            If aut7 Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""text=Modificacion Masiva;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=32&M=1;"");" & vbCrLf)
             End If
 
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Vehiculos"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If aut7 Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/vehiculos/listar_alta_vehiculo.aspx;"");" & vbCrLf)
             End If
-            If aut6 Then
+            If opcion31 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=31;"");" & vbCrLf)
             End If
-            If aut10 Then
+            If opcion34 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=34;"");" & vbCrLf)
             End If
-            If aut7 Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=32;"");" & vbCrLf)
             End If
-            If aut8 Then
+            If opcion93 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Presupuesto.gif;text=Presupuesto;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=93;"");" & vbCrLf)
             End If
-            If aut9 Then
+            If opcion33 Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=33;"");" & vbCrLf)
             End If
-            If aut7 Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""text=Modificacion Masiva;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=32&M=1;"");" & vbCrLf)
             End If
 
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Despachadores"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If aut12 Then
+            If opcion22 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/despachadores/alta_despachador.aspx;"");" & vbCrLf)
             End If
-            If aut11 Then
+            If opcion21 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/despachadores/listar_despachadores.aspx?opcion=21;"");" & vbCrLf)
             End If
-            If aut15 Then
+            If opcion25 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/despachadores/listar_despachadores.aspx?opcion=25;"");" & vbCrLf)
             End If
-            If aut12 Then
+            If opcion22 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/despachadores/listar_despachadores.aspx?opcion=22;"");" & vbCrLf)
             End If
-            If aut14 Then
+            If opcion24 Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/despachadores/listar_despachadores.aspx?opcion=24;"");" & vbCrLf)
             End If
 
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Usuarios"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If aut17 Then
+            If opcion42 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/usuarios/alta_usuario.aspx;"");" & vbCrLf)
             End If
-            If aut16 Then
+            If opcion41 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/usuarios/listar_usuarios.aspx?opcion=41;"");" & vbCrLf)
             End If
-            If aut19 Then
+            If opcion44 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/usuarios/listar_usuarios.aspx?opcion=44;"");" & vbCrLf)
             End If
-            If aut17 Then
+            If opcion42 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/usuarios/listar_usuarios.aspx?opcion=42;"");" & vbCrLf)
             End If
-            If aut18 Then
+            If opcion43 Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/usuarios/listar_usuarios.aspx?opcion=43;"");" & vbCrLf)
             End If
 

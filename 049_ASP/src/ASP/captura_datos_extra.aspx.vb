@@ -136,7 +136,7 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
         Dim P53 As Boolean = False
         Dim P91 As Boolean = False
         Dim P101 As Boolean = False
-        Dim pmtp As Boolean = False
+        Dim permitido As Boolean = False
         Dim P139 As Boolean = False
         Dim P65 As Boolean = False
         Dim P67 As Boolean = False
@@ -173,7 +173,7 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
         Dim P127 As Boolean = False
         Dim P129 As Boolean = False
         Dim P150 As Boolean = False
-        Dim P80 As Boolean = False
+        Dim P107 As Boolean = False
 
         Dim blnCentros As Boolean = False
 
@@ -338,10 +338,8 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
                 Case "150"
                     P150 = True
 
-                ' Option code 107 is what sets P80. No code "80" is read here, so a user who only
-                ' has option 80 gets no P80 entry.
                 Case "107"
-                    P80 = True
+                    P107 = True
 
             End Select
 
@@ -439,9 +437,9 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
             ' At least one centre row turns on the two "a Centros" entries under P13.
             blnCentros = True
         End While
-        pmtp = True
+        permitido = True
         If (P69 = False And P95 = False And P12 = True And P53 = False And P114 = True) Then
-            pmtp = False
+            permitido = False
         End If
         reader.Close()
         '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
@@ -490,7 +488,7 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
         If P85 Then
             __w.Write(vbCrLf & "aI(""text=Canc. de Pagos a la Cuenta;url=/privivan/gasolinera/operacion/pagocuenta/canc_pagos_cuenta.aspx;"");" & vbCrLf)
         End If
-        If P80 Then
+        If P107 Then
             Me.WriteUTF8ResourceString(__w, 13134, 384, True)
         End If
         If P23 Then

@@ -406,24 +406,24 @@ Namespace Global.ASP
             Dim dr As SqlDataReader = Nothing
             Dim conexion As String = CStr(Application("Conexion"))
             Dim sel As String = ""
-            Dim alta As Boolean = False
-            Dim baja As Boolean = False
-            Dim modificacion As Boolean = False
-            Dim ActivarDesempresa As Boolean = False
-            Dim consultaempresa As Boolean = False
-            Dim altavehiculo As Boolean = False
-            Dim bajavehiculo As Boolean = False
-            Dim presupuestosvehiculo As Boolean = False
-            Dim susactvehiculo As Boolean = False
-            Dim consultavehiculo As Boolean = False
-            Dim archivos_virus As Boolean = False
-            Dim archivos_virus2 As Boolean = False
-            Dim ActivarDestarjetahabiencia As Boolean = False
-            Dim mensajes As Boolean = False
-            Dim archivos_virus5 As Boolean = False
-            Dim Clientes As Boolean = False
-            Dim modificanvehiculo As Boolean = False
-            Dim Empresas_recuperables As Boolean = False
+            Dim opcion11 As Boolean = False
+            Dim opcion12 As Boolean = False
+            Dim opcion13 As Boolean = False
+            Dim opcion14 As Boolean = False
+            Dim opcion15 As Boolean = False
+            Dim opcion31 As Boolean = False
+            Dim opcion32 As Boolean = False
+            Dim opcion93 As Boolean = False
+            Dim opcion33 As Boolean = False
+            Dim opcion34 As Boolean = False
+            Dim opcion21 As Boolean = False
+            Dim opcion22 As Boolean = False
+            Dim opcion23 As Boolean = False
+            Dim opcion24 As Boolean = False
+            Dim opcion25 As Boolean = False
+            Dim opcion41 As Boolean = False
+            Dim opcion42 As Boolean = False
+            Dim opcion43 As Boolean = False
             Dim opcion44 As Boolean = False
             Dim opcion95 As Boolean = False
             Dim opcion53 As Boolean = False
@@ -450,8 +450,8 @@ Namespace Global.ASP
             Dim opcion85 As Boolean = False
             Dim opcion87 As Boolean = False
             Dim opcion89 As Boolean = False
-            Dim inventario As Boolean = False
-            Dim archivos_virus3 As Boolean = False
+            Dim opcion130 As Boolean = False
+            Dim opcion131 As Boolean = False
             Dim opcion69 As Boolean = False
 
             cn = New SqlConnection(conexion)
@@ -466,43 +466,43 @@ Namespace Global.ASP
             Do While dr.Read()
                 Select Case If(IsDBNull(dr.Item("opcion")), "", dr.Item("opcion"))
                     Case "11"
-                        alta = True
+                        opcion11 = True
                     Case "12"
-                        baja = True
+                        opcion12 = True
                     Case "13"
-                        modificacion = True
+                        opcion13 = True
                     Case "14"
-                        ActivarDesempresa = True
+                        opcion14 = True
                     Case "15"
-                        consultaempresa = True
+                        opcion15 = True
                     Case "31"
-                        altavehiculo = True
+                        opcion31 = True
                     Case "32"
-                        bajavehiculo = True
+                        opcion32 = True
                     Case "93"
-                        presupuestosvehiculo = True
+                        opcion93 = True
                     Case "33"
-                        susactvehiculo = True
+                        opcion33 = True
                     Case "34"
-                        consultavehiculo = True
+                        opcion34 = True
                     Case "21"
-                        archivos_virus = True
+                        opcion21 = True
                     Case "22"
-                        archivos_virus2 = True
+                        opcion22 = True
                     Case "23"
-                        ActivarDestarjetahabiencia = True
+                        opcion23 = True
                     Case "24"
-                        mensajes = True
+                        opcion24 = True
                     Case "25"
-                        archivos_virus5 = True
+                        opcion25 = True
 
                         'Usuarios
                     Case "41"
-                        Clientes = True
+                        opcion41 = True
                     Case "42"
-                        modificanvehiculo = True
+                        opcion42 = True
                     Case "43"
-                        Empresas_recuperables = True
+                        opcion43 = True
                     Case "44"
                         opcion44 = True
                     Case "69"
@@ -556,9 +556,9 @@ Namespace Global.ASP
 
                         'inventario
                     Case "130"
-                        inventario = True
+                        opcion130 = True
                     Case "131"
-                        archivos_virus3 = True
+                        opcion131 = True
                     Case "107"
                         opcion107 = True
                 End Select
@@ -575,7 +575,7 @@ Namespace Global.ASP
             Loop
             bandera = True
 
-            If Not opcion69 And Not opcion95 And baja And Not opcion53 And opcion114 Then bandera = False
+            If Not opcion69 And Not opcion95 And opcion12 And Not opcion53 And opcion114 Then bandera = False
 
             Finally
                 If dr IsNot Nothing Then dr.Close()
@@ -588,95 +588,95 @@ Namespace Global.ASP
                 __w.Write(vbCrLf & "aI(""showmenu=Inventario;text=Inventario;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "aI(""showmenu=Modulos;text=Modulos;"");" & vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Empresas"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If baja Then
+            If opcion12 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/empresas/alta_empresa.aspx;"");" & vbCrLf)
             End If
-            If alta Then
+            If opcion11 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/empresas/listar_empresas.aspx?opcion=11;"");" & vbCrLf)
             End If
-            If consultaempresa Then
+            If opcion15 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/empresas/listar_empresas.aspx?opcion=15;"");" & vbCrLf)
             End If
-            If baja Then
+            If opcion12 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/empresas/listar_empresas.aspx?opcion=12;"");" & vbCrLf)
             End If
-            If ActivarDesempresa Then
+            If opcion14 Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/empresas/listar_empresas.aspx?opcion=14;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Conductores"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If bajavehiculo Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/conductores/listar_alta_conductor.aspx;"");" & vbCrLf)
             End If
-            If altavehiculo Then
+            If opcion31 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=31;"");" & vbCrLf)
             End If
-            If consultavehiculo Then
+            If opcion34 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=34;"");" & vbCrLf)
             End If
-            If bajavehiculo Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=32;"");" & vbCrLf)
             End If
-            If presupuestosvehiculo Then
+            If opcion93 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Presupuesto.gif;text=Presupuesto;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=93;"");" & vbCrLf)
             End If
-            If susactvehiculo Then
+            If opcion33 Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=33;"");" & vbCrLf)
             End If
-            If bajavehiculo Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""text=Modificacion Masiva;url=/privivan/conductores/listar_empresas_conductor.aspx?opcion=32&M=1;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Vehiculos"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If bajavehiculo Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/vehiculos/listar_alta_vehiculo.aspx;"");" & vbCrLf)
             End If
-            If altavehiculo Then
+            If opcion31 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=31;"");" & vbCrLf)
             End If
-            If consultavehiculo Then
+            If opcion34 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=34;"");" & vbCrLf)
             End If
-            If bajavehiculo Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=32;"");" & vbCrLf)
             End If
-            If presupuestosvehiculo Then
+            If opcion93 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Presupuesto.gif;text=Presupuesto;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=93;"");" & vbCrLf)
             End If
-            If susactvehiculo Then
+            If opcion33 Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=33;"");" & vbCrLf)
             End If
-            If bajavehiculo Then
+            If opcion32 Then
                 __w.Write(vbCrLf & "aI(""text=Modificacion Masiva;url=/privivan/vehiculos/listar_empresas_vehiculo.aspx?opcion=32&M=1;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Despachadores"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If archivos_virus2 Then
+            If opcion22 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/despachadores/alta_despachador.aspx;"");" & vbCrLf)
             End If
-            If archivos_virus Then
+            If opcion21 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/despachadores/listar_despachadores.aspx?opcion=21;"");" & vbCrLf)
             End If
-            If archivos_virus5 Then
+            If opcion25 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/despachadores/listar_despachadores.aspx?opcion=25;"");" & vbCrLf)
             End If
-            If archivos_virus2 Then
+            If opcion22 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/despachadores/listar_despachadores.aspx?opcion=22;"");" & vbCrLf)
             End If
-            If mensajes Then
+            If opcion24 Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/despachadores/listar_despachadores.aspx?opcion=24;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Usuarios"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If modificanvehiculo Then
+            If opcion42 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/usuarios/alta_usuario.aspx;"");" & vbCrLf)
             End If
-            If Clientes Then
+            If opcion41 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/usuarios/listar_usuarios.aspx?opcion=41;"");" & vbCrLf)
             End If
             If opcion44 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/usuarios/listar_usuarios.aspx?opcion=44;"");" & vbCrLf)
             End If
-            If modificanvehiculo Then
+            If opcion42 Then
                 __w.Write(vbCrLf & "aI(""image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/usuarios/listar_usuarios.aspx?opcion=42;"");" & vbCrLf)
             End If
-            If Empresas_recuperables Then
+            If opcion43 Then
                 __w.Write(vbCrLf & "aI(""text=Susp/Activar;url=/privivan/usuarios/listar_usuarios.aspx?opcion=43;"");" & vbCrLf)
             End If
             __w.Write(vbCrLf & "}</script>")

@@ -675,7 +675,7 @@ Public Class gasolinera_administracion_productos_entradas_salidas_aspx
 
     Private Sub __Render__control1(ByVal __w As HtmlTextWriter, ByVal parameterContainer As Control)
         Me.WriteUTF8ResourceString(__w, 35030, 431, True)
-        Dim permiso130, detalles, permiso87, permiso67, permiso81, permiso85, adddesp, asigna_produc As Boolean
+        Dim permiso130, permitido, permiso87, permiso67, permiso81, permiso85, adddesp, asigna_produc As Boolean
         Dim cm As SqlCommand
         Dim cn As SqlConnection
         Dim permiso91, permiso114, consulta, consultaCond, detallesdesp, permiso89, usu_detalles, permiso53, permiso113, altas, altasCond, altasdes, altas_usuario, permiso111, bajasCond, bajasdes, bajas, bajas_usuario, permiso73, permiso77, permiso75, permiso79, permiso65 As Boolean
@@ -714,7 +714,7 @@ Public Class gasolinera_administracion_productos_entradas_salidas_aspx
         usu_detalles = False
         permiso95 = False
         permiso53 = False
-        detalles = False
+        permitido = False
         permiso111 = False
         permiso112 = False
         permiso113 = False
@@ -811,9 +811,9 @@ Public Class gasolinera_administracion_productos_entradas_salidas_aspx
         While Rs.Read()
             cadena = cadena & "," & Chr(34) & Trim(Rs("Descripcion")) & Chr(34) & "," & Chr(34) & "http://" & Trim(Rs("IPClientes")) & "/centro/remotogas/" & Chr(34) & ",,,1"
         End While
-        detalles = True
+        permitido = True
         If Not inventario And Not permiso95 And altas And Not permiso53 And permiso114 Then
-            detalles = False
+            permitido = False
         End If
         Rs.Close()
 

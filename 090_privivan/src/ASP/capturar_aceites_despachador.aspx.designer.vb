@@ -1556,7 +1556,7 @@ Namespace Global.ASP
             Dim centrosLista As String
 
             Dim Op11, Op12, Op13, Op14, Op15, Op31, Op32, Op93, Op33, Op34, Op21, Op22, Op23, Op24, Op25 As Boolean
-            Dim Op41, Op42, Op43, Op44, Op95, Op53, ModoDespacho, Op103, Op111, Op112, Op113, Op114, Op91, Op101 As Boolean
+            Dim Op41, Op42, Op43, Op44, Op95, Op53, ModoDespacho, permitido, Op111, Op112, Op113, Op114, Op91, Op101 As Boolean
             Dim Op139, Op65, Op67, Op107, Op57, Op59, Op61, Op63, Op73, Op75, Op77, Op79, Op99, Op133 As Boolean
             Dim Op81, Op83, Op85, Op87, Op89, Op130, Op131, Op135, Op137, Op69, HayCentros, Op127, Op129, Op150 As Boolean
 
@@ -1582,7 +1582,7 @@ Namespace Global.ASP
             Op95 = False
             Op53 = False
             ModoDespacho = False
-            Op103 = False
+            permitido = False
             Op111 = False
             Op112 = False
             Op113 = False
@@ -1800,9 +1800,9 @@ Namespace Global.ASP
                 HayCentros = True
             End While
 
-            Op103 = True
+            permitido = True
             If Not Op69 And Not Op95 And Op12 And Not Op53 And Op114 Then
-                Op103 = False
+                permitido = False
             End If
 
             rd.Close()

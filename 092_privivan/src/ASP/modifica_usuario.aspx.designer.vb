@@ -668,7 +668,7 @@ Namespace Global.ASP
             Dim opcion44 As Boolean = False
             Dim opcion95 As Boolean = False
             Dim opcion53 As Boolean = False
-            Dim T1Completa As Boolean = False
+            Dim permitido As Boolean = False
             Dim opcion111 As Boolean = False
             Dim opcion112 As Boolean = False
             Dim opcion113 As Boolean = False
@@ -816,10 +816,10 @@ Namespace Global.ASP
                 & """,""" & "http://" & Trim(cr4.Item("IPClientes")) & "/centro/remotogas/"",,,1"
             End While
 
-            T1Completa = True
+            permitido = True
 
             If Not opcion69 And Not opcion95 And opcion12 And Not opcion53 And opcion114 Then
-                T1Completa = False
+                permitido = False
             End If
             cr4.Close()
             cn4.Close()
