@@ -69,371 +69,320 @@ namespace ASP {
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.Label __BuildControlTitulo() {
             System.Web.UI.WebControls.Label __ctrl;
-            System.Web.UI.WebControls.Label __parser;
-            __parser = new System.Web.UI.WebControls.Label();
-            Titulo = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "Titulo";
-            System.Web.UI.IParserAccessor __parserAccessor = ((System.Web.UI.IParserAccessor)(__parser));
-            __parserAccessor.AddParsedSubObject(new System.Web.UI.LiteralControl("Presupuesto Disponible a Vehiculos"));
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.Label();
+            Titulo = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "Titulo";
+            System.Web.UI.IParserAccessor __parser = ((System.Web.UI.IParserAccessor)(__ctrl));
+            __parser.AddParsedSubObject(new System.Web.UI.LiteralControl("Presupuesto Disponible a Vehiculos"));
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.TextBox __BuildControlCNumEmpresa() {
             System.Web.UI.WebControls.TextBox __ctrl;
-            System.Web.UI.WebControls.TextBox __parser;
-            __parser = new System.Web.UI.WebControls.TextBox();
-            CNumEmpresa = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "CNumEmpresa";
+            __ctrl = new System.Web.UI.WebControls.TextBox();
+            CNumEmpresa = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "CNumEmpresa";
             // The hidden text boxes are not rendered, but their Text still persists in view state.
             // That makes them carry the company, vehicle, balance type and department numbers
             // between postbacks.
-            __parser.Visible = false;
-            __parser.Columns = 1;
-            __ctrl = __parser;
+            __ctrl.Visible = false;
+            __ctrl.Columns = 1;
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.TextBox __BuildControlCNumVehiculo() {
             System.Web.UI.WebControls.TextBox __ctrl;
-            System.Web.UI.WebControls.TextBox __parser;
-            __parser = new System.Web.UI.WebControls.TextBox();
-            CNumVehiculo = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "CNumVehiculo";
-            __parser.Visible = false;
-            __parser.Columns = 1;
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.TextBox();
+            CNumVehiculo = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "CNumVehiculo";
+            __ctrl.Visible = false;
+            __ctrl.Columns = 1;
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.TextBox __BuildControlCTipoSaldo() {
             System.Web.UI.WebControls.TextBox __ctrl;
-            System.Web.UI.WebControls.TextBox __parser;
-            __parser = new System.Web.UI.WebControls.TextBox();
-            CTipoSaldo = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "CTipoSaldo";
-            __parser.Columns = 1;
-            __parser.Visible = false;
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.TextBox();
+            CTipoSaldo = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "CTipoSaldo";
+            __ctrl.Columns = 1;
+            __ctrl.Visible = false;
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.TextBox __BuildControlCNumDepto() {
             System.Web.UI.WebControls.TextBox __ctrl;
-            System.Web.UI.WebControls.TextBox __parser;
-            __parser = new System.Web.UI.WebControls.TextBox();
-            CNumDepto = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "CNumDepto";
-            __parser.Columns = 1;
-            __parser.Visible = false;
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.TextBox();
+            CNumDepto = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "CNumDepto";
+            __ctrl.Columns = 1;
+            __ctrl.Visible = false;
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.Label __BuildControlLUsuario() {
             System.Web.UI.WebControls.Label __ctrl;
-            System.Web.UI.WebControls.Label __parser;
-            __parser = new System.Web.UI.WebControls.Label();
-            LUsuario = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "LUsuario";
-            __parser.CssClass = "Labels";
-            System.Web.UI.IParserAccessor __parserAccessor = ((System.Web.UI.IParserAccessor)(__parser));
-            __parserAccessor.AddParsedSubObject(new System.Web.UI.LiteralControl("REMOTO"));
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.Label();
+            LUsuario = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "LUsuario";
+            __ctrl.CssClass = "Labels";
+            System.Web.UI.IParserAccessor __parser = ((System.Web.UI.IParserAccessor)(__ctrl));
+            __parser.AddParsedSubObject(new System.Web.UI.LiteralControl("REMOTO"));
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.Label __BuildControlLIdentificador() {
             System.Web.UI.WebControls.Label __ctrl;
-            System.Web.UI.WebControls.Label __parser;
-            __parser = new System.Web.UI.WebControls.Label();
-            LIdentificador = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "LIdentificador";
-            __parser.Font.Bold = true;
+            __ctrl = new System.Web.UI.WebControls.Label();
+            LIdentificador = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "LIdentificador";
+            __ctrl.Font.Bold = true;
             // View state is off for most value labels, so their text must be set again on every
             // request, postbacks included. LPlacas and LCreditoMax keep it and carry their last
             // value across a postback.
-            __parser.EnableViewState = false;
-            __ctrl = __parser;
+            __ctrl.EnableViewState = false;
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.Label __BuildControlLEstadoOper() {
             System.Web.UI.WebControls.Label __ctrl;
-            System.Web.UI.WebControls.Label __parser;
-            __parser = new System.Web.UI.WebControls.Label();
-            LEstadoOper = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "LEstadoOper";
-            __parser.Font.Bold = true;
-            __parser.EnableViewState = false;
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.Label();
+            LEstadoOper = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "LEstadoOper";
+            __ctrl.Font.Bold = true;
+            __ctrl.EnableViewState = false;
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.Label __BuildControlLDescripcion() {
             System.Web.UI.WebControls.Label __ctrl;
-            System.Web.UI.WebControls.Label __parser;
-            __parser = new System.Web.UI.WebControls.Label();
-            LDescripcion = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "LDescripcion";
-            __parser.Font.Bold = true;
-            __parser.EnableViewState = false;
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.Label();
+            LDescripcion = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "LDescripcion";
+            __ctrl.Font.Bold = true;
+            __ctrl.EnableViewState = false;
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.Label __BuildControlLTipoSaldo() {
             System.Web.UI.WebControls.Label __ctrl;
-            System.Web.UI.WebControls.Label __parser;
-            __parser = new System.Web.UI.WebControls.Label();
-            LTipoSaldo = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "LTipoSaldo";
-            __parser.Font.Bold = true;
-            __parser.EnableViewState = false;
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.Label();
+            LTipoSaldo = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "LTipoSaldo";
+            __ctrl.Font.Bold = true;
+            __ctrl.EnableViewState = false;
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.Label __BuildControlLPlacas() {
             System.Web.UI.WebControls.Label __ctrl;
-            System.Web.UI.WebControls.Label __parser;
-            __parser = new System.Web.UI.WebControls.Label();
-            LPlacas = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "LPlacas";
-            __parser.Font.Bold = true;
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.Label();
+            LPlacas = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "LPlacas";
+            __ctrl.Font.Bold = true;
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.Label __BuildControlLPresupuesto() {
             System.Web.UI.WebControls.Label __ctrl;
-            System.Web.UI.WebControls.Label __parser;
-            __parser = new System.Web.UI.WebControls.Label();
-            LPresupuesto = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "LPresupuesto";
-            __parser.Font.Bold = true;
-            __parser.EnableViewState = false;
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.Label();
+            LPresupuesto = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "LPresupuesto";
+            __ctrl.Font.Bold = true;
+            __ctrl.EnableViewState = false;
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.Label __BuildControlNoAplica() {
             System.Web.UI.WebControls.Label __ctrl;
-            System.Web.UI.WebControls.Label __parser;
-            __parser = new System.Web.UI.WebControls.Label();
-            NoAplica = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "NoAplica";
+            __ctrl = new System.Web.UI.WebControls.Label();
+            NoAplica = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "NoAplica";
             // Hidden by default; it shares the budget cell with LPresupuesto and only shows when
             // made visible.
-            __parser.Visible = false;
-            __parser.Font.Bold = true;
-            __parser.ForeColor = System.Drawing.Color.Red;
-            __parser.EnableViewState = false;
-            System.Web.UI.IParserAccessor __parserAccessor = ((System.Web.UI.IParserAccessor)(__parser));
-            __parserAccessor.AddParsedSubObject(new System.Web.UI.LiteralControl("No Aplica"));
-            __ctrl = __parser;
+            __ctrl.Visible = false;
+            __ctrl.Font.Bold = true;
+            __ctrl.ForeColor = System.Drawing.Color.Red;
+            __ctrl.EnableViewState = false;
+            System.Web.UI.IParserAccessor __parser = ((System.Web.UI.IParserAccessor)(__ctrl));
+            __parser.AddParsedSubObject(new System.Web.UI.LiteralControl("No Aplica"));
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.Label __BuildControlLDepto() {
             System.Web.UI.WebControls.Label __ctrl;
-            System.Web.UI.WebControls.Label __parser;
-            __parser = new System.Web.UI.WebControls.Label();
-            LDepto = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "LDepto";
-            __parser.Font.Bold = true;
-            __parser.EnableViewState = false;
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.Label();
+            LDepto = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "LDepto";
+            __ctrl.Font.Bold = true;
+            __ctrl.EnableViewState = false;
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.Label __BuildControlLCreditoMax() {
             System.Web.UI.WebControls.Label __ctrl;
-            System.Web.UI.WebControls.Label __parser;
-            __parser = new System.Web.UI.WebControls.Label();
-            LCreditoMax = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "LCreditoMax";
-            __parser.Font.Bold = true;
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.Label();
+            LCreditoMax = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "LCreditoMax";
+            __ctrl.Font.Bold = true;
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.Label __BuildControlLDisponible1() {
             System.Web.UI.WebControls.Label __ctrl;
-            System.Web.UI.WebControls.Label __parser;
-            __parser = new System.Web.UI.WebControls.Label();
-            LDisponible1 = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "LDisponible1";
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.Label();
+            LDisponible1 = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "LDisponible1";
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.Label __BuildControlLDisponible2() {
             System.Web.UI.WebControls.Label __ctrl;
-            System.Web.UI.WebControls.Label __parser;
-            __parser = new System.Web.UI.WebControls.Label();
-            LDisponible2 = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "LDisponible2";
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.Label();
+            LDisponible2 = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "LDisponible2";
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.TextBox __BuildControlCPresupuestoManual() {
             System.Web.UI.WebControls.TextBox __ctrl;
-            System.Web.UI.WebControls.TextBox __parser;
-            __parser = new System.Web.UI.WebControls.TextBox();
-            CPresupuestoManual = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "CPresupuestoManual";
-            ((System.Web.UI.IAttributeAccessor)(__parser)).SetAttribute("style", "TEXT-ALIGN: right");
-            __parser.Columns = 8;
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.TextBox();
+            CPresupuestoManual = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "CPresupuestoManual";
+            ((System.Web.UI.IAttributeAccessor)(__ctrl)).SetAttribute("style", "TEXT-ALIGN: right");
+            __ctrl.Columns = 8;
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.TextBox __BuildControlLUnidadDeSaldo() {
             System.Web.UI.WebControls.TextBox __ctrl;
-            System.Web.UI.WebControls.TextBox __parser;
-            __parser = new System.Web.UI.WebControls.TextBox();
-            LUnidadDeSaldo = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "LUnidadDeSaldo";
-            __parser.Columns = 1;
+            __ctrl = new System.Web.UI.WebControls.TextBox();
+            LUnidadDeSaldo = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "LUnidadDeSaldo";
+            __ctrl.Columns = 1;
             // Read-only box for the unit text. The unit list beside it is filled elsewhere.
-            __parser.ReadOnly = true;
-            __ctrl = __parser;
+            __ctrl.ReadOnly = true;
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.DropDownList __BuildControlCUnidadDeSaldo() {
             System.Web.UI.WebControls.DropDownList __ctrl;
-            System.Web.UI.WebControls.DropDownList __parser;
-            __parser = new System.Web.UI.WebControls.DropDownList();
-            CUnidadDeSaldo = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "CUnidadDeSaldo";
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.DropDownList();
+            CUnidadDeSaldo = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "CUnidadDeSaldo";
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.RequiredFieldValidator __BuildControlVCreditoMax() {
             System.Web.UI.WebControls.RequiredFieldValidator __ctrl;
-            System.Web.UI.WebControls.RequiredFieldValidator __parser;
-            __parser = new System.Web.UI.WebControls.RequiredFieldValidator();
-            VCreditoMax = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "VCreditoMax";
-            __parser.ControlToValidate = "CPresupuestoManual";
-            __parser.ErrorMessage = "*";
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.RequiredFieldValidator();
+            VCreditoMax = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "VCreditoMax";
+            __ctrl.ControlToValidate = "CPresupuestoManual";
+            __ctrl.ErrorMessage = "*";
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.RangeValidator __BuildControlRECreditoMax() {
             System.Web.UI.WebControls.RangeValidator __ctrl;
-            System.Web.UI.WebControls.RangeValidator __parser;
-            __parser = new System.Web.UI.WebControls.RangeValidator();
-            RECreditoMax = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "RECreditoMax";
-            __parser.ControlToValidate = "CPresupuestoManual";
+            __ctrl = new System.Web.UI.WebControls.RangeValidator();
+            RECreditoMax = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "RECreditoMax";
+            __ctrl.ControlToValidate = "CPresupuestoManual";
             // This ErrorMessage is the text shown when the range check fails.
-            __parser.ErrorMessage = "5600.99";
-            __parser.Type = System.Web.UI.WebControls.ValidationDataType.Double;
+            __ctrl.ErrorMessage = "5600.99";
+            __ctrl.Type = System.Web.UI.WebControls.ValidationDataType.Double;
             // The range is the SQL money range, -922337203685477.5807 to 922337203685477.5807,
             // checked as Double. A value outside it fails on the client before the amount is
             // posted. The "*" required check above rejects an empty box.
-            __parser.MaximumValue = "922337203685477.5807";
-            __parser.MinimumValue = "-922337203685477.5807";
-            __ctrl = __parser;
+            __ctrl.MaximumValue = "922337203685477.5807";
+            __ctrl.MinimumValue = "-922337203685477.5807";
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.CheckBox __BuildControlChkImprimir() {
             System.Web.UI.WebControls.CheckBox __ctrl;
-            System.Web.UI.WebControls.CheckBox __parser;
-            __parser = new System.Web.UI.WebControls.CheckBox();
-            ChkImprimir = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "ChkImprimir";
-            __parser.Text = "Imprimir Comprobante";
+            __ctrl = new System.Web.UI.WebControls.CheckBox();
+            ChkImprimir = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "ChkImprimir";
+            __ctrl.Text = "Imprimir Comprobante";
             // The receipt option starts checked, so the receipt prints unless the user clears it.
-            __parser.Checked = true;
-            __ctrl = __parser;
+            __ctrl.Checked = true;
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.Button __BuildControlBtnAceptar() {
             System.Web.UI.WebControls.Button __ctrl;
-            System.Web.UI.WebControls.Button __parser;
-            __parser = new System.Web.UI.WebControls.Button();
-            BtnAceptar = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "BtnAceptar";
-            __parser.Text = "Aceptar";
-            __parser.Width = new System.Web.UI.WebControls.Unit(70, System.Web.UI.WebControls.UnitType.Pixel);
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.Button();
+            BtnAceptar = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "BtnAceptar";
+            __ctrl.Text = "Aceptar";
+            __ctrl.Width = new System.Web.UI.WebControls.Unit(70, System.Web.UI.WebControls.UnitType.Pixel);
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.WebControls.Button __BuildControlBtnCancelar() {
             System.Web.UI.WebControls.Button __ctrl;
-            System.Web.UI.WebControls.Button __parser;
-            __parser = new System.Web.UI.WebControls.Button();
-            BtnCancelar = __parser;
-            __parser.ApplyStyleSheetSkin(this);
-            __parser.ID = "BtnCancelar";
-            __parser.Text = "Cancelar";
-            __parser.Width = new System.Web.UI.WebControls.Unit(70, System.Web.UI.WebControls.UnitType.Pixel);
-            __ctrl = __parser;
+            __ctrl = new System.Web.UI.WebControls.Button();
+            BtnCancelar = __ctrl;
+            __ctrl.ApplyStyleSheetSkin(this);
+            __ctrl.ID = "BtnCancelar";
+            __ctrl.Text = "Cancelar";
+            __ctrl.Width = new System.Web.UI.WebControls.Unit(70, System.Web.UI.WebControls.UnitType.Pixel);
             return __ctrl;
         }
         
         [System.Diagnostics.DebuggerNonUserCodeAttribute()]
         private System.Web.UI.HtmlControls.HtmlForm __BuildControlforma() {
             System.Web.UI.HtmlControls.HtmlForm __ctrl;
-            System.Web.UI.HtmlControls.HtmlForm __parser;
             System.Web.UI.WebControls.Label __ctrl1;
             System.Web.UI.WebControls.TextBox __ctrl2;
             System.Web.UI.WebControls.TextBox __ctrl3;
@@ -459,64 +408,63 @@ namespace ASP {
             System.Web.UI.WebControls.CheckBox __ctrl23;
             System.Web.UI.WebControls.Button __ctrl24;
             System.Web.UI.WebControls.Button __ctrl25;
-            __parser = new System.Web.UI.HtmlControls.HtmlForm();
-            forma = __parser;
-            __parser.ID = "forma";
-            __parser.Name = "forma";
-            ((System.Web.UI.IAttributeAccessor)(__parser)).SetAttribute("onsubmit", "subm();");
+            __ctrl = new System.Web.UI.HtmlControls.HtmlForm();
+            forma = __ctrl;
+            __ctrl.ID = "forma";
+            __ctrl.Name = "forma";
+            ((System.Web.UI.IAttributeAccessor)(__ctrl)).SetAttribute("onsubmit", "subm();");
             __ctrl1 = this.__BuildControlTitulo();
-            System.Web.UI.IParserAccessor __parserAccessor = ((System.Web.UI.IParserAccessor)(__parser));
-            __parserAccessor.AddParsedSubObject(__ctrl1);
+            System.Web.UI.IParserAccessor __parser = ((System.Web.UI.IParserAccessor)(__ctrl));
+            __parser.AddParsedSubObject(__ctrl1);
             __ctrl2 = this.__BuildControlCNumEmpresa();
-            __parserAccessor.AddParsedSubObject(__ctrl2);
+            __parser.AddParsedSubObject(__ctrl2);
             __ctrl3 = this.__BuildControlCNumVehiculo();
-            __parserAccessor.AddParsedSubObject(__ctrl3);
+            __parser.AddParsedSubObject(__ctrl3);
             __ctrl4 = this.__BuildControlCTipoSaldo();
-            __parserAccessor.AddParsedSubObject(__ctrl4);
+            __parser.AddParsedSubObject(__ctrl4);
             __ctrl5 = this.__BuildControlCNumDepto();
-            __parserAccessor.AddParsedSubObject(__ctrl5);
+            __parser.AddParsedSubObject(__ctrl5);
             __ctrl6 = this.__BuildControlLUsuario();
-            __parserAccessor.AddParsedSubObject(__ctrl6);
+            __parser.AddParsedSubObject(__ctrl6);
             __ctrl7 = this.__BuildControlLIdentificador();
-            __parserAccessor.AddParsedSubObject(__ctrl7);
+            __parser.AddParsedSubObject(__ctrl7);
             __ctrl8 = this.__BuildControlLEstadoOper();
-            __parserAccessor.AddParsedSubObject(__ctrl8);
+            __parser.AddParsedSubObject(__ctrl8);
             __ctrl9 = this.__BuildControlLDescripcion();
-            __parserAccessor.AddParsedSubObject(__ctrl9);
+            __parser.AddParsedSubObject(__ctrl9);
             __ctrl10 = this.__BuildControlLTipoSaldo();
-            __parserAccessor.AddParsedSubObject(__ctrl10);
+            __parser.AddParsedSubObject(__ctrl10);
             __ctrl11 = this.__BuildControlLPlacas();
-            __parserAccessor.AddParsedSubObject(__ctrl11);
+            __parser.AddParsedSubObject(__ctrl11);
             __ctrl12 = this.__BuildControlLPresupuesto();
-            __parserAccessor.AddParsedSubObject(__ctrl12);
+            __parser.AddParsedSubObject(__ctrl12);
             __ctrl13 = this.__BuildControlNoAplica();
-            __parserAccessor.AddParsedSubObject(__ctrl13);
+            __parser.AddParsedSubObject(__ctrl13);
             __ctrl14 = this.__BuildControlLDepto();
-            __parserAccessor.AddParsedSubObject(__ctrl14);
+            __parser.AddParsedSubObject(__ctrl14);
             __ctrl15 = this.__BuildControlLCreditoMax();
-            __parserAccessor.AddParsedSubObject(__ctrl15);
+            __parser.AddParsedSubObject(__ctrl15);
             __ctrl16 = this.__BuildControlLDisponible1();
-            __parserAccessor.AddParsedSubObject(__ctrl16);
+            __parser.AddParsedSubObject(__ctrl16);
             __ctrl17 = this.__BuildControlLDisponible2();
-            __parserAccessor.AddParsedSubObject(__ctrl17);
+            __parser.AddParsedSubObject(__ctrl17);
             __ctrl18 = this.__BuildControlCPresupuestoManual();
-            __parserAccessor.AddParsedSubObject(__ctrl18);
+            __parser.AddParsedSubObject(__ctrl18);
             __ctrl19 = this.__BuildControlLUnidadDeSaldo();
-            __parserAccessor.AddParsedSubObject(__ctrl19);
+            __parser.AddParsedSubObject(__ctrl19);
             __ctrl20 = this.__BuildControlCUnidadDeSaldo();
-            __parserAccessor.AddParsedSubObject(__ctrl20);
+            __parser.AddParsedSubObject(__ctrl20);
             __ctrl21 = this.__BuildControlVCreditoMax();
-            __parserAccessor.AddParsedSubObject(__ctrl21);
+            __parser.AddParsedSubObject(__ctrl21);
             __ctrl22 = this.__BuildControlRECreditoMax();
-            __parserAccessor.AddParsedSubObject(__ctrl22);
+            __parser.AddParsedSubObject(__ctrl22);
             __ctrl23 = this.__BuildControlChkImprimir();
-            __parserAccessor.AddParsedSubObject(__ctrl23);
+            __parser.AddParsedSubObject(__ctrl23);
             __ctrl24 = this.__BuildControlBtnAceptar();
-            __parserAccessor.AddParsedSubObject(__ctrl24);
+            __parser.AddParsedSubObject(__ctrl24);
             __ctrl25 = this.__BuildControlBtnCancelar();
-            __parserAccessor.AddParsedSubObject(__ctrl25);
-            __ctrl = __parser;
-            __parser.SetRenderMethodDelegate(new System.Web.UI.RenderMethod(this.__Renderforma));
+            __parser.AddParsedSubObject(__ctrl25);
+            __ctrl.SetRenderMethodDelegate(new System.Web.UI.RenderMethod(this.__Renderforma));
             return __ctrl;
         }
         
@@ -647,8 +595,8 @@ namespace ASP {
             this.InitializeCulture();
             System.Web.UI.HtmlControls.HtmlForm __ctrl1;
             __ctrl1 = this.__BuildControlforma();
-            System.Web.UI.IParserAccessor __parserAccessor = ((System.Web.UI.IParserAccessor)(__ctrl));
-            __parserAccessor.AddParsedSubObject(__ctrl1);
+            System.Web.UI.IParserAccessor __parser = ((System.Web.UI.IParserAccessor)(__ctrl));
+            __parser.AddParsedSubObject(__ctrl1);
             __ctrl.SetRenderMethodDelegate(new System.Web.UI.RenderMethod(this.__Render__control1));
         }
         

@@ -45,80 +45,67 @@ Public Class facturacion_mantenimiento_facturas_reimpresion_factura_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlidenvalidar() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim hidden As HtmlInputHidden = New HtmlInputHidden()
         idenvalidar = hidden
         CType(hidden, IAttributeAccessor).SetAttribute("type", "hidden")
         hidden.ID = "idenvalidar"
         hidden.Name = "idenvalidar"
-        result = hidden
-        Return result
+        Return hidden
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlidenvalidar2() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim hidden As HtmlInputHidden = New HtmlInputHidden()
         idenvalidar2 = hidden
         CType(hidden, IAttributeAccessor).SetAttribute("type", "hidden")
         hidden.ID = "idenvalidar2"
         hidden.Name = "idenvalidar2"
-        result = hidden
-        Return result
+        Return hidden
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControladaptador() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim hidden As HtmlInputHidden = New HtmlInputHidden()
         adaptador = hidden
         CType(hidden, IAttributeAccessor).SetAttribute("type", "hidden")
         hidden.ID = "adaptador"
         hidden.Name = "adaptador"
-        result = hidden
-        Return result
+        Return hidden
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlopcion() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim hidden As HtmlInputHidden = New HtmlInputHidden()
         opcion = hidden
         CType(hidden, IAttributeAccessor).SetAttribute("type", "hidden")
         hidden.ID = "opcion"
         hidden.Name = "opcion"
-        result = hidden
-        Return result
+        Return hidden
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlCDescripcionSerie() As TextBox
-        Dim result As TextBox
         Dim box As TextBox = New TextBox()
         CDescripcionSerie = box
         box.ApplyStyleSheetSkin(Me)
         box.ID = "CDescripcionSerie"
         box.Columns = 1
         box.Visible = False
-        result = box
-        Return result
+        Return box
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControldebug() As TextBox
-        Dim result As TextBox
         Dim box As TextBox = New TextBox()
         debug = box
         box.ApplyStyleSheetSkin(Me)
         box.ID = "debug"
         box.TextMode = TextBoxMode.MultiLine
-        result = box
-        Return result
+        Return box
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlforma() As HtmlForm
-        Dim result As HtmlForm
         Dim form As HtmlForm = New HtmlForm()
         forma = form
         form.ID = "forma"
@@ -145,8 +132,7 @@ Public Class facturacion_mantenimiento_facturas_reimpresion_factura_aspx
         boxDebug = __BuildControldebug()
         parser.AddParsedSubObject(boxDebug)
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbTab & vbTab))
-        result = form
-        Return result
+        Return form
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>

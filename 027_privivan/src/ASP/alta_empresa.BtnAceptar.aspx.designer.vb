@@ -10,7 +10,6 @@ Partial Public Class empresas_alta_empresa_aspx
 
     <Global.System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlH124() As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox
-        Dim result As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox
         Dim ctrl As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox = New Global.System.Web.UI.HtmlControls.HtmlInputCheckBox()
         H124 = ctrl
         CType(ctrl, Global.System.Web.UI.IAttributeAccessor).SetAttribute("type", "checkbox")
@@ -19,20 +18,17 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Name = "H124"
         ctrl.ID = "H124"
         ctrl.Checked = True
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <Global.System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlBtnAceptar() As Global.System.Web.UI.WebControls.Button
-        Dim result As Global.System.Web.UI.WebControls.Button
         Dim ctrl As Global.System.Web.UI.WebControls.Button = New Global.System.Web.UI.WebControls.Button()
         BtnAceptar = ctrl
         ctrl.ApplyStyleSheetSkin(CType(Me, Global.System.Web.UI.Page))
         ctrl.ID = "BtnAceptar"
         ctrl.Text = "Aceptar"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 End Class
 End Namespace

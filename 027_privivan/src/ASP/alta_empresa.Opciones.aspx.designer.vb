@@ -9,7 +9,6 @@ Partial Public Class empresas_alta_empresa_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlM119() As System.Web.UI.HtmlControls.HtmlInputCheckBox
-        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
         M119 = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
@@ -17,13 +16,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Value = "3"
         ctrl.Name = "M119"
         ctrl.ID = "M119"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlM120() As System.Web.UI.HtmlControls.HtmlInputCheckBox
-        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
         M120 = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
@@ -31,13 +28,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Value = "3"
         ctrl.Name = "M120"
         ctrl.ID = "M120"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlM121() As System.Web.UI.HtmlControls.HtmlInputCheckBox
-        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
         M121 = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
@@ -45,13 +40,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Value = "3"
         ctrl.Name = "M121"
         ctrl.ID = "M121"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlM122() As System.Web.UI.HtmlControls.HtmlInputCheckBox
-        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
         M122 = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
@@ -59,13 +52,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Value = "3"
         ctrl.Name = "M122"
         ctrl.ID = "M122"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlM123() As System.Web.UI.HtmlControls.HtmlInputCheckBox
-        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
         M123 = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
@@ -73,13 +64,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Value = "3"
         ctrl.Name = "M123"
         ctrl.ID = "M123"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlM124() As System.Web.UI.HtmlControls.HtmlInputCheckBox
-        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
         M124 = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
@@ -87,13 +76,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Value = "3"
         ctrl.Name = "M124"
         ctrl.ID = "M124"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlM125() As System.Web.UI.HtmlControls.HtmlInputCheckBox
-        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
         M125 = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
@@ -101,13 +88,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Value = "3"
         ctrl.Name = "M125"
         ctrl.ID = "M125"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlM126() As System.Web.UI.HtmlControls.HtmlInputCheckBox
-        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
         M126 = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
@@ -115,13 +100,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Value = "3"
         ctrl.Name = "M126"
         ctrl.ID = "M126"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlM127() As System.Web.UI.HtmlControls.HtmlInputCheckBox
-        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
         M127 = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
@@ -129,13 +112,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Value = "3"
         ctrl.Name = "M127"
         ctrl.ID = "M127"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlM128() As System.Web.UI.HtmlControls.HtmlInputCheckBox
-        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
         M128 = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
@@ -143,13 +124,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Value = "3"
         ctrl.Name = "M128"
         ctrl.ID = "M128"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlM129() As System.Web.UI.HtmlControls.HtmlInputCheckBox
-        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
         M129 = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
@@ -157,13 +136,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Value = "3"
         ctrl.Name = "M129"
         ctrl.ID = "M129"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlM130() As System.Web.UI.HtmlControls.HtmlInputCheckBox
-        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
         M130 = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
@@ -171,13 +148,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Value = "3"
         ctrl.Name = "M130"
         ctrl.ID = "M130"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlM131() As System.Web.UI.HtmlControls.HtmlInputCheckBox
-        Dim result As System.Web.UI.HtmlControls.HtmlInputCheckBox
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputCheckBox()
         M131 = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "Verificar(3)")
@@ -185,37 +160,31 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Value = "3"
         ctrl.Name = "M131"
         ctrl.ID = "M131"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlDeptos() As System.Web.UI.HtmlControls.HtmlSelect
-        Dim result As System.Web.UI.HtmlControls.HtmlSelect
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlSelect()
         Deptos = ctrl
         ctrl.ID = "Deptos"
         ctrl.Multiple = True
         ctrl.Size = 6
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlIDBandasMagneticas() As System.Web.UI.HtmlControls.HtmlSelect
-        Dim result As System.Web.UI.HtmlControls.HtmlSelect
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlSelect()
         IDBandasMagneticas = ctrl
         ctrl.ID = "IDBandasMagneticas"
         ctrl.Multiple = True
         ctrl.Size = 6
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCDefinible1() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         CDefinible1 = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -223,26 +192,22 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.ID = "CDefinible1"
         ctrl.Columns = 20
         ctrl.MaxLength = 50
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCTipoPago() As System.Web.UI.WebControls.DropDownList
-        Dim result As System.Web.UI.WebControls.DropDownList
         Dim ctrl As New System.Web.UI.WebControls.DropDownList()
         CTipoPago = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "CTipoPago"
         ctrl.DataTextField = "Descripcion"
         ctrl.DataValueField = "TipoPago"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCDefinible2() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         CDefinible2 = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -250,26 +215,22 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.ID = "CDefinible2"
         ctrl.Columns = 20
         ctrl.MaxLength = 50
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControltxtNumCtaPago() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         txtNumCtaPago = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "txtNumCtaPago"
         ctrl.Columns = 10
         ctrl.MaxLength = 4
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlRegularExpressionValidator2() As System.Web.UI.WebControls.RegularExpressionValidator
-        Dim result As System.Web.UI.WebControls.RegularExpressionValidator
         Dim ctrl As New System.Web.UI.WebControls.RegularExpressionValidator()
         RegularExpressionValidator2 = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -278,13 +239,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Display = System.Web.UI.WebControls.ValidatorDisplay.Dynamic
         ctrl.ErrorMessage = "*"
         ctrl.ValidationExpression = "[A-Za-z0-9&amp;]{4}"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCDefinible3() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         CDefinible3 = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -292,13 +251,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.ID = "CDefinible3"
         ctrl.Columns = 20
         ctrl.MaxLength = 50
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCOpcion1() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         COpcion1 = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -306,13 +263,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Columns = 2
         ctrl.MaxLength = 1
         ctrl.Text = "0"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCOpcion3() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         COpcion3 = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -320,13 +275,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Columns = 2
         ctrl.MaxLength = 1
         ctrl.Text = "0"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCOpcion5() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         COpcion5 = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -334,13 +287,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Columns = 2
         ctrl.MaxLength = 1
         ctrl.Text = "0"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCOpcion7() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         COpcion7 = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -348,13 +299,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Columns = 2
         ctrl.MaxLength = 1
         ctrl.Text = "0"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCOpcion10() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         COpcion10 = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -362,13 +311,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Columns = 2
         ctrl.MaxLength = 1
         ctrl.Text = "0"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCOpcion2() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         COpcion2 = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -376,13 +323,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Columns = 2
         ctrl.MaxLength = 1
         ctrl.Text = "0"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCOpcion4() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         COpcion4 = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -390,13 +335,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Columns = 2
         ctrl.MaxLength = 1
         ctrl.Text = "0"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCOpcion6() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         COpcion6 = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -404,13 +347,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Columns = 2
         ctrl.MaxLength = 1
         ctrl.Text = "0"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCOpcion8() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         COpcion8 = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -418,13 +359,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Columns = 2
         ctrl.MaxLength = 1
         ctrl.Text = "0"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCOpcion9() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         COpcion9 = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -432,35 +371,29 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Columns = 2
         ctrl.MaxLength = 1
         ctrl.Text = "0"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCSecDespCond() As System.Web.UI.WebControls.DropDownList
-        Dim result As System.Web.UI.WebControls.DropDownList
         Dim ctrl As New System.Web.UI.WebControls.DropDownList()
         CSecDespCond = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "CSecDespCond"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCTipoPeriodo() As System.Web.UI.WebControls.DropDownList
-        Dim result As System.Web.UI.WebControls.DropDownList
         Dim ctrl As New System.Web.UI.WebControls.DropDownList()
         CTipoPeriodo = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "CTipoPeriodo"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCCargaMaxPeriodo() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         CCargaMaxPeriodo = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -469,37 +402,31 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Columns = 8
         ctrl.MaxLength = 10
         ctrl.Text = "100"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlRCargaMaxPeriodo() As System.Web.UI.WebControls.RequiredFieldValidator
-        Dim result As System.Web.UI.WebControls.RequiredFieldValidator
         Dim ctrl As New System.Web.UI.WebControls.RequiredFieldValidator()
         RCargaMaxPeriodo = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "RCargaMaxPeriodo"
         ctrl.ControlToValidate = "CCargaMaxPeriodo"
         ctrl.ErrorMessage = "*"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCUnidadDeSaldo() As System.Web.UI.WebControls.DropDownList
-        Dim result As System.Web.UI.WebControls.DropDownList
         Dim ctrl As New System.Web.UI.WebControls.DropDownList()
         CUnidadDeSaldo = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "CUnidadDeSaldo"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlVCargaMaxPeriodo() As System.Web.UI.WebControls.RangeValidator
-        Dim result As System.Web.UI.WebControls.RangeValidator
         Dim ctrl As New System.Web.UI.WebControls.RangeValidator()
         VCargaMaxPeriodo = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -509,35 +436,29 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Type = System.Web.UI.WebControls.ValidationDataType.Double
         ctrl.MinimumValue = "0"
         ctrl.MaximumValue = "922337203685477.5807"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCSecDespVehi() As System.Web.UI.WebControls.DropDownList
-        Dim result As System.Web.UI.WebControls.DropDownList
         Dim ctrl As New System.Web.UI.WebControls.DropDownList()
         CSecDespVehi = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "CSecDespVehi"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCTipoSaldo() As System.Web.UI.WebControls.DropDownList
-        Dim result As System.Web.UI.WebControls.DropDownList
         Dim ctrl As New System.Web.UI.WebControls.DropDownList()
         CTipoSaldo = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "CTipoSaldo"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCFechaCaducidad() As System.Web.UI.HtmlControls.HtmlInputText
-        Dim result As System.Web.UI.HtmlControls.HtmlInputText
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputText()
         CFechaCaducidad = ctrl
         ctrl.ID = "CFechaCaducidad"
@@ -545,26 +466,22 @@ Partial Public Class empresas_alta_empresa_aspx
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("onclick", "displayCalendar(this);")
         ctrl.Size = 10
         ctrl.Name = "CFechaCaducidad"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlRFechaCaducidad() As System.Web.UI.WebControls.RequiredFieldValidator
-        Dim result As System.Web.UI.WebControls.RequiredFieldValidator
         Dim ctrl As New System.Web.UI.WebControls.RequiredFieldValidator()
         RFechaCaducidad = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "RFechaCaducidad"
         ctrl.ControlToValidate = "CFechaCaducidad"
         ctrl.ErrorMessage = "*"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlVFechaCaducidad() As System.Web.UI.WebControls.CompareValidator
-        Dim result As System.Web.UI.WebControls.CompareValidator
         Dim ctrl As New System.Web.UI.WebControls.CompareValidator()
         VFechaCaducidad = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -574,13 +491,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Type = System.Web.UI.WebControls.ValidationDataType.Date
         ctrl.ValueToCompare = "01-01-2003"
         ctrl.Operator = System.Web.UI.WebControls.ValidationCompareOperator.GreaterThan
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCCargaMaxpVenta() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         CCargaMaxpVenta = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -589,26 +504,22 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Columns = 8
         ctrl.MaxLength = 10
         ctrl.Text = "100"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlRCargaMaxpVenta() As System.Web.UI.WebControls.RequiredFieldValidator
-        Dim result As System.Web.UI.WebControls.RequiredFieldValidator
         Dim ctrl As New System.Web.UI.WebControls.RequiredFieldValidator()
         RCargaMaxpVenta = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "RCargaMaxpVenta"
         ctrl.ControlToValidate = "CCargaMaxpVenta"
         ctrl.ErrorMessage = "*"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCUnidadSald() As System.Web.UI.WebControls.TextBox
-        Dim result As System.Web.UI.WebControls.TextBox
         Dim ctrl As New System.Web.UI.WebControls.TextBox()
         CUnidadSald = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -616,13 +527,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.Columns = 5
         ctrl.ReadOnly = True
         ctrl.Text = "Litros"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlVCargaMaxpVenta() As System.Web.UI.WebControls.RangeValidator
-        Dim result As System.Web.UI.WebControls.RangeValidator
         Dim ctrl As New System.Web.UI.WebControls.RangeValidator()
         VCargaMaxpVenta = ctrl
         ctrl.ApplyStyleSheetSkin(Me)
@@ -632,13 +541,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.MaximumValue = "922337203685477.5807"
         ctrl.MinimumValue = "0"
         ctrl.Type = System.Web.UI.WebControls.ValidationDataType.Double
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCOpcion1Cond() As System.Web.UI.HtmlControls.HtmlInputText
-        Dim result As System.Web.UI.HtmlControls.HtmlInputText
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputText()
         COpcion1Cond = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "text")
@@ -648,13 +555,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.ID = "COpcion1Cond"
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("readonly", "readonly")
         ctrl.Disabled = True
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCOpcion3Cond() As System.Web.UI.HtmlControls.HtmlInputText
-        Dim result As System.Web.UI.HtmlControls.HtmlInputText
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputText()
         COpcion3Cond = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "text")
@@ -662,13 +567,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.MaxLength = 1
         ctrl.Size = 1
         ctrl.ID = "COpcion3Cond"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCOpcion5Cond() As System.Web.UI.HtmlControls.HtmlInputText
-        Dim result As System.Web.UI.HtmlControls.HtmlInputText
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputText()
         COpcion5Cond = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "text")
@@ -676,13 +579,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.MaxLength = 1
         ctrl.Size = 1
         ctrl.ID = "COpcion5Cond"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCOpcion7Cond() As System.Web.UI.HtmlControls.HtmlInputText
-        Dim result As System.Web.UI.HtmlControls.HtmlInputText
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputText()
         COpcion7Cond = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "text")
@@ -690,13 +591,11 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.MaxLength = 1
         ctrl.Size = 1
         ctrl.ID = "COpcion7Cond"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControlCOpcion9Cond() As System.Web.UI.HtmlControls.HtmlInputText
-        Dim result As System.Web.UI.HtmlControls.HtmlInputText
         Dim ctrl As New System.Web.UI.HtmlControls.HtmlInputText()
         COpcion9Cond = ctrl
         DirectCast(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "text")
@@ -704,8 +603,7 @@ Partial Public Class empresas_alta_empresa_aspx
         ctrl.MaxLength = 1
         ctrl.Size = 1
         ctrl.ID = "COpcion9Cond"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
 End Class

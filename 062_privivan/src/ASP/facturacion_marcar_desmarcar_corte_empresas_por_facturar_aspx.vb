@@ -23,7 +23,7 @@ Namespace Global.ASP
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function BuildHeaderLiteral() As System.Web.UI.LiteralControl
-            Dim literal As New System.Web.UI.LiteralControl(vbCrLf &
+            Return New System.Web.UI.LiteralControl(vbCrLf &
                 "<!DOCTYPE HTML PUBLIC ""-//W3C//DTD HTML 4.0 Transitional//EN"">" & vbCrLf &
                 "<html>" & vbCrLf &
                 "  <head>" & vbCrLf &
@@ -36,13 +36,11 @@ Namespace Global.ASP
                 "  <body>" & vbCrLf &
                 vbCrLf &
                 "    ")
-            Return literal
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function BuildFormLiteral() As System.Web.UI.LiteralControl
-            Dim literal As New System.Web.UI.LiteralControl(vbCrLf & vbCrLf & "    ")
-            Return literal
+            Return New System.Web.UI.LiteralControl(vbCrLf & vbCrLf & "    ")
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
@@ -60,8 +58,7 @@ Namespace Global.ASP
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function BuildFooterLiteral() As System.Web.UI.LiteralControl
-            Dim literal As New System.Web.UI.LiteralControl(vbCrLf & vbCrLf & "  </body>" & vbCrLf & "</html>" & vbCrLf)
-            Return literal
+            Return New System.Web.UI.LiteralControl(vbCrLf & vbCrLf & "  </body>" & vbCrLf & "</html>" & vbCrLf)
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>

@@ -16,7 +16,7 @@ Public Class reportes_facturas_reporte_facturas_aspx
     End Property
 
     Private Function BuildHeaderLiteral() As System.Web.UI.LiteralControl
-        Dim literal As New System.Web.UI.LiteralControl(vbCrLf &
+        Return New System.Web.UI.LiteralControl(vbCrLf &
             "<!DOCTYPE HTML PUBLIC ""-//W3C//DTD HTML 4.0 Transitional//EN"">" & vbCrLf &
             "<html>" & vbCrLf &
             vbTab & "<head>" & vbCrLf &
@@ -31,7 +31,6 @@ Public Class reportes_facturas_reporte_facturas_aspx
             vbTab & "</head>" & vbCrLf &
             vbTab & "<body onload=""subm()"">" & vbCrLf &
             vbTab & vbTab)
-        Return literal
     End Function
 
     Private Function BuildFormStartLiteral() As System.Web.UI.LiteralControl
