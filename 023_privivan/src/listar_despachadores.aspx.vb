@@ -51,7 +51,7 @@ Partial Class listar_despachadores
                         Session("mensaje2") = "Privilegio Denegado: Suspender/Activar Despachador"
                         Session("mensaje3") = "Opcion: Suspender Despachador"
                         Response.Redirect("/privivan/selvoto.asp?mensaje=1")
-                    Case 23
+                    Case PRIVILEGIOS.ABONO_CARGO_A_DESPACHADOR
                         Session("mensaje2") = "Privilegio Denegado: Cargo/Abono Despachador"
                         Session("mensaje3") = "Opcion: Cargo y Abono a Despachador"
                         Response.Redirect("/privivan/selvoto.asp?mensaje=1")
@@ -77,7 +77,7 @@ Partial Class listar_despachadores
                     Case 24
                         Me.Titulo.Text = "Suspender o Activar Despachadores"
                         hdnAccion.Value = "SUSPENDERACTIVAR"
-                    Case 23
+                    Case PRIVILEGIOS.ABONO_CARGO_A_DESPACHADOR
                         Me.Titulo.Text = "Cargo o Abono a Despachadores"
                 End Select
 
@@ -181,7 +181,7 @@ Partial Class listar_despachadores
                     CNumDespachador.Text = e.Item.Cells(0).Text
                     CNombre.Text = e.Item.Cells(3).Text
                     Call SuspenderActivar()
-                Case 23
+                Case PRIVILEGIOS.ABONO_CARGO_A_DESPACHADOR
                     Response.Redirect("/privivan/despachadores/abono_cargo_despachador.aspx?NumDespachador=" & e.Item.Cells(0).Text & "&idenvalidar=" & Me.idenvalidar.Value.ToString)
             End Select
         End If

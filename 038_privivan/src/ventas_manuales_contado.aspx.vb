@@ -35,7 +35,7 @@ Partial Public Class ventas_manuales_contado
         End Try
         Dim mPermisos As New ClassSelvoto
 
-        Select Case mPermisos.Permiso(Application("Conexion"), Session("idenvalidar"), 23)
+        Select Case mPermisos.Permiso(Application("Conexion"), Session("idenvalidar"), PRIVILEGIOS.ABONO_CARGO_A_DESPACHADOR)
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + _
                                     ", Servidor: " + Application("Servidor") + "&error=" + _
@@ -188,7 +188,7 @@ Partial Public Class ventas_manuales_contado
             mCmd.CommandTimeout = Variables.TimeOutCommand
             mCmd.CommandText = mstrSQL
             mCmd.Parameters.Clear()
-            mCmd.Parameters.AddWithValue("@Producto", mProducto.ToString)
+            mCmd.Parameters.AddWithValue("@Producto", mProducto)
             myReader = mCmd.ExecuteReader()
             myReader.Read()
 

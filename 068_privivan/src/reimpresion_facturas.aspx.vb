@@ -330,8 +330,8 @@ Public Class reimpresion_facturas
                     ' invoice copied so far in this request.
                     Dr.Read()
                     NumEmpresa = CInt(Dr("NumEmpresa"))
-                    FechaEmision = FormatDateTime(Dr("Fecha_Emision"), 2) & " " & _
-                                    FormatDateTime(Dr("Fecha_Emision"), 4)
+                    FechaEmision = FormatDateTime(Dr("Fecha_Emision"), DateFormat.ShortDate) & " " & _
+                                    FormatDateTime(Dr("Fecha_Emision"), DateFormat.ShortTime)
                     Concepto = Dr("Concepto")
                     NumUsuario = Dr("NumUsuario")
                     MontoFactura = CDbl(Dr("Monto"))
@@ -349,8 +349,8 @@ Public Class reimpresion_facturas
                         NumFacturaSustituta = ""
                     End Try
                     Try
-                        FechaPago = FormatDateTime(Dr("Fecha_Pago"), 2) & " " & _
-                                        FormatDateTime(Dr("Fecha_Pago"), 4)
+                        FechaPago = FormatDateTime(Dr("Fecha_Pago"), DateFormat.ShortDate) & " " & _
+                                        FormatDateTime(Dr("Fecha_Pago"), DateFormat.ShortTime)
                     Catch
                         FechaPago = ""
 

@@ -24,7 +24,7 @@ Partial Public Class abono_cargo_despachador
         Try
             'Obtiene la cadena que identifica al usuario como tal en esta base de datos y se almacena en sesión
             Session("CadenaLID") = Identificador.ObtenerCadenaLID(Request.ServerVariables("REMOTE_ADDR"))
-            Session("idenvalidar") = Identificador.ObtenerIdentificador(Application("Conexion"), Session("IDSession"), Session("idenvalidar"), Request("idenvalidar2"), Variables.Estado.SinCambiar)
+            Session("idenvalidar") = Identificador.ObtenerIdentificador(Application("Conexion"), Session("IDSession"), Session("idenvalidar"), Request("idenvalidar2"), TipoIdentificador.DeUsoUnico)
             idenvalidar.Value = Session("idenvalidar")
 
         Catch
