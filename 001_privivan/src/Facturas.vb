@@ -536,7 +536,7 @@ Public Module Facturas
         Dim hcn As SqlConnection
         Dim qm As New SqlCommand
         Dim Q As String = ""
-        Dim Variable As Array = Nothing
+        Dim CodigosInicio As Array = Nothing
         Dim NFV, n1, n2, k, m, s, v1, v2, c, I As Integer
         Dim qd As SqlDataReader
         Dim TamVale As Integer
@@ -578,9 +578,9 @@ Public Module Facturas
             c = dr("c")
             Try
                 ' Inicio holds comma-separated character codes; for example, "65,66" becomes "AB".
-                ' If the column is null, Variable stays Nothing, UBound throws below, and the
+                ' If the column is null, CodigosInicio stays Nothing, UBound throws below, and the
                 ' catch skips the initialization text.
-                Variable = Split(dr("Inicio"), ",")
+                CodigosInicio = Split(dr("Inicio"), ",")
             Catch
             End Try
             dr.Close()
@@ -592,8 +592,8 @@ Public Module Facturas
 
         'Mandamos cod de inicializacion
         Try
-            For I = 0 To UBound(Variable)
-                Cadena = Cadena & Chr(Variable(I))
+            For I = 0 To UBound(CodigosInicio)
+                Cadena = Cadena & Chr(CodigosInicio(I))
             Next
         Catch
         End Try

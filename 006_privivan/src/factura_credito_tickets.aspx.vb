@@ -598,8 +598,8 @@ Partial Class factura_credito_tickets
 
             If Not ChkComentarios.Checked Then
                 Selecciona = "Insert Into TArticulosFactura (NumFactura, NumSerie, Volumen, Descripcion, Precio, Monto, IEPS, TotalIEPS, TotalIVA) " & _
-                             "Values (@NumFactura, @NumSerie," & Volumen.ToString & ",@Descripcion," & Precio.ToString & "," & Monto.ToString & ", " & IEPS & ", " & TotalIEPS & ", " & Tiva & ")"
-                Comentarios = Comentarios & FormatNumber(Volumen).ToString & " Litros de " & Trim(Descrip) & " (" & FormatCurrency(Precio) & ") "
+                             "Values (@NumFactura, @NumSerie," & Volumen & ",@Descripcion," & Precio & "," & Monto & ", " & IEPS & ", " & TotalIEPS & ", " & Tiva & ")"
+                Comentarios = Comentarios & FormatNumber(Volumen) & " Litros de " & Trim(Descrip) & " (" & FormatCurrency(Precio) & ") "
                 Try
                     Cmd.Parameters.Clear()
                     Cmd.Parameters.AddWithValue("@NumFactura", CNumFactura.Text)
@@ -935,10 +935,10 @@ Partial Class factura_credito_tickets
                 DR = Cmd.ExecuteReader
                 Dim NumEmp As String,
                     Factura As String,
-                    Cuantos1 As Integer = 0,
-                    Cuantos2 As Integer = 0,
-                    Cuantos3 As Integer = 0,
-                    Cuantos4 As Integer = 0,
+                    CuantosPorFacturar As Integer = 0,
+                    CuantosFacturados As Integer = 0,
+                    CuantosNoEncontrados As Integer = 0,
+                    CuantosOtraEmpresa As Integer = 0,
                     Leyenda As String
 
                 While DR.Read
@@ -946,22 +946,22 @@ Partial Class factura_credito_tickets
                     If NumEmp = Trim(CNumEmpresa.Text) Then
                         Factura = Trim(DR("NumFactura"))
                         If Factura = "0" Then
-                            Cuantos1 += DR("Cuantos")
+                            CuantosPorFacturar += DR("Cuantos")
                         Else
-                            Cuantos2 += DR("Cuantos")
+                            CuantosFacturados += DR("Cuantos")
                         End If
                     Else
-                        Cuantos4 += DR("Cuantos")
+                        CuantosOtraEmpresa += DR("Cuantos")
                     End If
                 End While
                 Leyenda = "Resumen de Ventas Encontradas\n\n"
                 A = Split(CFoliosCentro.Text, ",")
-                Cuantos3 = (A.Length - Cuantos1 - Cuantos2 - Cuantos4).ToString
+                CuantosNoEncontrados = A.Length - CuantosPorFacturar - CuantosFacturados - CuantosOtraEmpresa
                 Leyenda = Leyenda &
-                             "Ventas para Facturar: " & Cuantos1.ToString &
-                             "\nVentas Facturadas: " & Cuantos2.ToString &
-                             "\nVentas de Otras Empresas: " & Cuantos4.ToString &
-                             "\nVentas no Encontradas: " & Cuantos3.ToString
+                             "Ventas para Facturar: " & CuantosPorFacturar.ToString &
+                             "\nVentas Facturadas: " & CuantosFacturados.ToString &
+                             "\nVentas de Otras Empresas: " & CuantosOtraEmpresa.ToString &
+                             "\nVentas no Encontradas: " & CuantosNoEncontrados.ToString
                 Mensaje.alert(Leyenda)
             Catch
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
@@ -1027,7 +1027,7 @@ Partial Class factura_credito_tickets
     End Sub
 
     Protected Sub CambioTipoPago()
-        Dim tipoPago As String = CTipoPago.SelectedItem.Text.ToString.Trim.ToUpper
+        Dim tipoPago As String = CTipoPago.SelectedItem.Text.Trim.ToUpper
 
         If tipoPago = "EFECTIVO" Then
             lblNumCtaPago.Visible = False

@@ -311,7 +311,7 @@ Partial Class formato_factura
                     Elementos &= ","
                 End If
                 Elementos &= "@E" & ValoresElementos.Count.ToString
-                ValoresElementos.Add(Me.DatosElementosFact.Items(I).Cells(0).Text.ToString)
+                ValoresElementos.Add(Me.DatosElementosFact.Items(I).Cells(0).Text)
             End If
         Next
         ' The delete runs only when at least one row is unchecked, since an empty "in ()" list is
@@ -378,7 +378,7 @@ Partial Class formato_factura
         If IsNumeric(FolioNumFactura) And IsNumeric(FolioNumSerie) Then
             Dim Resultado As String
             Dim filen As String
-            Resultado = ImprimirFactura(cadcon, FolioNumFactura.ToString, FolioNumSerie.ToString, CDbl(Me.CIVA.Text), Now, False, Application("BD_FEC"), False, False)
+            Resultado = ImprimirFactura(cadcon, FolioNumFactura, FolioNumSerie, CDbl(Me.CIVA.Text), Now, False, Application("BD_FEC"), False, False)
             'Regresar Resultado
             Try
                 Select Case Resultado
@@ -397,10 +397,10 @@ Partial Class formato_factura
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=911&error=" + QuitarCambioDeLinea(Err.Description, sentenciaSQL))   '911 Error en la Operacion
             End Try
             'Fin de Regresar Resultado
-            Dim f0 As Array = Split(Resultado, ":")
-            If f0(0) = "Error" Then
+            Dim PartesResultado As Array = Split(Resultado, ":")
+            If PartesResultado(0) = "Error" Then
                 'Se está empalmando alguna cadena
-                Mensaje.alert("ERROR, se esta empalmando una o varias cadenas de texto. Error en: " + f0(1))
+                Mensaje.alert("ERROR, se esta empalmando una o varias cadenas de texto. Error en: " + PartesResultado(1))
             Else
                 ' The page returns to the list only when the preview result carries no overlap
                 ' error.

@@ -65,8 +65,8 @@ Partial Public Class movimientos_visual
             DoDataBind(Sql)
             fc_1211920461.Value = Fechas.FormatoFecha(Now(), "ymd")
             fc_1211920532.Value = Fechas.FormatoFecha(Now(), "ymd")
-            CHoraInicial.Text = Fechas.Horas(Now()).ToString & Fechas.Minutos(Now()).ToString
-            CHoraFinal.Text = Fechas.Horas(Now()).ToString & Fechas.Minutos(Now()).ToString
+            CHoraInicial.Text = Fechas.Horas(Now()) & Fechas.Minutos(Now())
+            CHoraFinal.Text = Fechas.Horas(Now()) & Fechas.Minutos(Now())
 
             'Registro de variables de Conexion----------------------------------------------------------------
             Dim ConnJMovs As SqlClient.SqlConnection = Nothing
@@ -413,7 +413,7 @@ Partial Public Class movimientos_visual
         Dim Sql As String = ""
         Dim respuesta As String
 
-        Dim Fechaa As String = ""
+        Dim Fecha As String = ""
         Dim Descripcion As String = ""
         Dim Monto As Double
         Dim Despachadora As String = ""
@@ -440,7 +440,7 @@ Partial Public Class movimientos_visual
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
 
-            Fechaa = CType(JMovs("Fecha"), String)
+            Fecha = CType(JMovs("Fecha"), String)
             Descripcion = CType(JMovs("Descripcion"), String)
             Monto = CType(JMovs("Monto"), Double)
             Despachadora = CType(JMovs("Despachador"), String)
@@ -453,7 +453,7 @@ Partial Public Class movimientos_visual
         respuesta = "<font face='Eras Demi ITC'><table bgcolor='#e9ebaa' border='1' cellspacing='0'" & _
                     " width='749' height='144' name='T" & i.ToString & "' id='T" & i.ToString & "' style='display:none'" & _
                     " style='LEFT: 1px; POSITION: absolute; TOP: 50px'>" & _
-                    " <tr><td><table width='100%'><tr><td rowspan='2' width='80' valign='center' align='middle'><img src='/privivan/design/iconosmovs/Correccion.gif'><br /></td><td align='middle' colspan='2'><strong>Abono a Despachador</strong></td></tr><tr><td><table><tr><td>Despachador</td><td>" & Despachadora & "</td></tr><tr><td>Descripcion</td><td>" & Descripcion & "</td></tr><tr><td>Fecha</td><td>" & Fechas.FechaHora(Fechaa) & "</td></tr><tr><td>Usuario</td><td>" & Usuario & "</td></tr><tr><td>Monto</td><td>" & FormatCurrency(Monto) & "</td></tr></table></td></tr></table></td></tr></table></font>"
+                    " <tr><td><table width='100%'><tr><td rowspan='2' width='80' valign='center' align='middle'><img src='/privivan/design/iconosmovs/Correccion.gif'><br /></td><td align='middle' colspan='2'><strong>Abono a Despachador</strong></td></tr><tr><td><table><tr><td>Despachador</td><td>" & Despachadora & "</td></tr><tr><td>Descripcion</td><td>" & Descripcion & "</td></tr><tr><td>Fecha</td><td>" & Fechas.FechaHora(Fecha) & "</td></tr><tr><td>Usuario</td><td>" & Usuario & "</td></tr><tr><td>Monto</td><td>" & FormatCurrency(Monto) & "</td></tr></table></td></tr></table></td></tr></table></font>"
 
         CerrarLectura(JMovs, ConnJMovs)
         DameAbonoDesp = respuesta
@@ -470,7 +470,7 @@ Partial Public Class movimientos_visual
         Dim Sql As String = ""
         Dim respuesta As String
 
-        Dim Fechaa As String = ""
+        Dim Fecha As String = ""
         Dim Descripcion As String = ""
         Dim Monto As Double
         Dim Despachadora As String = ""
@@ -496,7 +496,7 @@ Partial Public Class movimientos_visual
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
             JMovs.Read()
-            Fechaa = CType(JMovs("Fecha"), String)
+            Fecha = CType(JMovs("Fecha"), String)
             Descripcion = CType(JMovs("Descripcion"), String)
             Monto = CType(JMovs("Monto"), Double)
             Despachadora = CType(JMovs("Despachador"), String)
@@ -509,7 +509,7 @@ Partial Public Class movimientos_visual
         respuesta = "<font face='Eras Demi ITC'><table bgcolor='#e9ebaa' border='1' cellspacing='0'" & _
                     " width='749' height='144' name='T" & i.ToString & "' id='T" & i.ToString & "' style='display:none'" & _
                     " style='LEFT: 1px; POSITION: absolute; TOP: 50px'>" & _
-                    " <tr><td><table width='100%'><tr><td rowspan='2' width='80' valign='center' align='middle'><img src='/privivan/design/iconosmovs/Correccion.gif'><br /></td><td align='middle' colspan='2'><strong>Cargo</strong></td></tr><tr><td><table><tr><td>Despachador</td><td>" & Despachadora & "</td></tr><tr><td>Descripcion</td><td>" & Descripcion & "</td></tr><tr><td>Fecha</td><td>" & Fechas.FechaHora(Fechaa) & "</td></tr><tr><td>Usuario</td><td>" & Usuario & "</td></tr><tr><td>Monto</td><td>" & FormatCurrency(Monto) & "</td></tr></table></td></tr></table></td></tr></table></font>"
+                    " <tr><td><table width='100%'><tr><td rowspan='2' width='80' valign='center' align='middle'><img src='/privivan/design/iconosmovs/Correccion.gif'><br /></td><td align='middle' colspan='2'><strong>Cargo</strong></td></tr><tr><td><table><tr><td>Despachador</td><td>" & Despachadora & "</td></tr><tr><td>Descripcion</td><td>" & Descripcion & "</td></tr><tr><td>Fecha</td><td>" & Fechas.FechaHora(Fecha) & "</td></tr><tr><td>Usuario</td><td>" & Usuario & "</td></tr><tr><td>Monto</td><td>" & FormatCurrency(Monto) & "</td></tr></table></td></tr></table></td></tr></table></font>"
 
         CerrarLectura(JMovs, ConnJMovs)
         DameCargoDesp = respuesta

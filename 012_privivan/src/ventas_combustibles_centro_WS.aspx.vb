@@ -297,10 +297,10 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
         Dim Fecha As Date = CDate(CFecha.Value & " " & Left(CHora.Text, 2) & ":" & Right(CHora.Text, 2))
         Dim Descripcion As String = CDescripcion.Text
         Dim Monto As Decimal = CMonto.Text
-        Dim Producto As String = LCodigoProducto.Text.ToString()
+        Dim Producto As String = LCodigoProducto.Text
         Dim Precio As Decimal = LPrecio.Text
         Dim Volumen As Decimal
-        Dim FolioFiscal As Int32
+        Dim FolioCR As Int32
         If CProducto.SelectedItem.Value = 1 Or CProducto.SelectedItem.Value = 2 Or CProducto.SelectedItem.Value = 3 Then
             Volumen = (Monto / Precio)
         Else
@@ -317,13 +317,13 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
         RespuestaWS = WSImportacion.ImportarVenta(NumEs, 0, Empresa, NumDepto, NumConductor, NumVehiculo, IdSesion, Fecha, Descripcion, Producto, Volumen, Precio, Monto, Hora, Verificacion)
 
         If RespuestaWS.NumError = 0 Then
-            FolioFiscal = RespuestaWS.Int
+            FolioCR = RespuestaWS.Int
         Else
             LUltimoMovimiento.Text = RespuestaWS.Respuesta
-            FolioFiscal = -1
+            FolioCR = -1
         End If
 
-        Return FolioFiscal
+        Return FolioCR
     End Function
 
 #End Region
@@ -343,8 +343,8 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
         NumVehiculo.Text = CNumVehiculo.SelectedItem.Value
         Dim Fecha As String
 
-        Dim FolioFiscal As Int32 = IngresarVentaWS()
-        If FolioFiscal > 0 Then
+        Dim FolioCR As Int32 = IngresarVentaWS()
+        If FolioCR > 0 Then
             ' Inicio_Proceso: Dar de Alta en la BD
             Dim Producto As String
             Dim ClaveCadena As String
@@ -366,7 +366,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
             End Try
             Fecha = CFecha.Value & " " & Left(CHora.Text, 2) & ":" & Right(CHora.Text, 2)
             Dim Monto As Decimal = CMonto.Text
-            Producto = LCodigoProducto.Text.ToString()
+            Producto = LCodigoProducto.Text
             Dim Volumen As Decimal
             If CProducto.SelectedItem.Value = 1 Or CProducto.SelectedItem.Value = 2 Or CProducto.SelectedItem.Value = 3 Then 'cuando son productos que se ceden en selvoto a terceros ejem.. Sistema de Credito
                 Volumen = (Monto / LPrecio.Text)
@@ -407,7 +407,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
                 NumMov = Trim(SQLdr("ident"))
                 SQLdr.Close()
 
-                sSQL = "Update TMovs Set FolioCR = " & FolioFiscal.ToString() & ", Precio = @Precio, Volumen = @Volumen Where NumMov = " & NumMov.ToString()
+                sSQL = "Update TMovs Set FolioCR = " & FolioCR.ToString() & ", Precio = @Precio, Volumen = @Volumen Where NumMov = " & NumMov.ToString()
                 SQLCmd.CommandTimeout = Variables.TimeOutCommand
                 SQLCmd.CommandText = sSQL
                 SQLCmd.Parameters.AddWithValue("@Precio", LPrecio.Text)
@@ -451,7 +451,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
 
             DoDataBind()
 
-            Session("UltimoMovimiento") = "Venta Manual: " & LRazonSocial.Text & ", Monto:" & CMonto.Text & ", Numero de Movimiento:" & NumMov.ToString() & ", FolioCR:" & FolioFiscal.ToString()
+            Session("UltimoMovimiento") = "Venta Manual: " & LRazonSocial.Text & ", Monto:" & CMonto.Text & ", Numero de Movimiento:" & NumMov.ToString() & ", FolioCR:" & FolioCR.ToString()
             LUltimoMovimiento.Text = Session("UltimoMovimiento")
 
             Session("FechaFacturacion") = CFecha.Value
@@ -514,7 +514,7 @@ Partial Class gasolinera_operacion_ventascombustibles_ventas_combustibles_centro
                 BtnAceptar.Enabled = True
                 CProductoSelvoto.Text = objSQLdr("Producto")
                 If System.Math.Round(CDbl(objSQLdr("PrecioFact")), 2) <> System.Math.Round(CDbl(PrecioSelvoto), 2) Then
-                    lblMensaje.Text = "EL PRECIO EN SELVOTO ES " & FormatCurrency(objSQLdr("PrecioFact"), 2).ToString() & ", EL PRECIO EN CENTRO SELVOTO ES " & FormatCurrency(PrecioSelvoto, 2) & "<B> ¿DESEA CONTINUAR?</B>"
+                    lblMensaje.Text = "EL PRECIO EN SELVOTO ES " & FormatCurrency(objSQLdr("PrecioFact"), 2) & ", EL PRECIO EN CENTRO SELVOTO ES " & FormatCurrency(PrecioSelvoto, 2) & "<B> ¿DESEA CONTINUAR?</B>"
                 End If
             Else
                 BtnAceptar.Enabled = False

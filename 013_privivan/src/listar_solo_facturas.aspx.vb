@@ -329,7 +329,7 @@ Partial Class listar_solo_facturas1
         Dim dsFacturas As DataSet
         Dim j As Integer
         Dim CadFecha As String
-        Dim Letra As String
+        Dim Factura As String
 
 
         Try
@@ -406,8 +406,8 @@ Partial Class listar_solo_facturas1
 
             Next
 
-            Letra = CType(DatosFacturas.Items(i).FindControl("lblFactura"), Label).Text
-            CType(DatosFacturas.Items(i).FindControl("COpcion"), DropDownList).Attributes("onchange") = "combo(this," & DatosFacturas.Items(i).Cells(0).Text & "," & DatosFacturas.Items(i).Cells(1).Text & "," & DatosFacturas.Items(i).Cells(10).Text & ",2" & ",'" & Letra & "'," & DatosFacturas.Items(i).Cells(11).Text & "," & DatosFacturas.CurrentPageIndex.ToString & "," + CNumEs.Text + " );"
+            Factura = CType(DatosFacturas.Items(i).FindControl("lblFactura"), Label).Text
+            CType(DatosFacturas.Items(i).FindControl("COpcion"), DropDownList).Attributes("onchange") = "combo(this," & DatosFacturas.Items(i).Cells(0).Text & "," & DatosFacturas.Items(i).Cells(1).Text & "," & DatosFacturas.Items(i).Cells(10).Text & ",2" & ",'" & Factura & "'," & DatosFacturas.Items(i).Cells(11).Text & "," & DatosFacturas.CurrentPageIndex.ToString & "," + CNumEs.Text + " );"
             Select Case DatosFacturas.Items(i).Cells(10).Text
                 Case "0", "3", "5", "7"
                     Try

@@ -27,7 +27,7 @@ Public Class reimpresion_factura
     ''' cancellation and the printing, so those two steps happen outside it.
     ''' </summary>
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim ClassSelvoto As ClassSelvoto
+        Dim Selvoto As ClassSelvoto
 
         Dim NumEstacion As Integer
         Dim Fecha As String
@@ -109,11 +109,11 @@ Public Class reimpresion_factura
         End Try
 
 
-        ClassSelvoto = New ClassSelvoto
+        Selvoto = New ClassSelvoto
 
         ' Permission 83 is the reprint privilege. Only result 1 sets NumUsuario; any value not
         ' listed leaves it at 0 and the page goes on.
-        Select Case ClassSelvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 83)
+        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 83)
             Case 0
                 SqlTrans.Rollback()
                 Cnx.Close()
@@ -127,7 +127,7 @@ Public Class reimpresion_factura
                 Cnx.Close()
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
             Case 1
-                NumUsuario = ClassSelvoto.NumUsuario
+                NumUsuario = Selvoto.NumUsuario
             Case 2
                 Session("mensaje1") = "Usuario Suspendido"
                 Session("mensaje2") = "Pongase en Contacto con"

@@ -326,12 +326,12 @@ namespace privivan {
                 controlFacturacionElectronica.Cambiar(false);
                 BtnAceptar.Attributes.Add("onclick", "javascript:this.value='ESPERE.....';this.style.backgroundColor='red';");
                 Session["RealizandoFactura"] = "NO";
-                SqlDataAdapter ComandoDBA = null;
+                SqlDataAdapter AdaptadorDatos = null;
                 DataSet Datos = new DataSet();
                 try {
                     sqlBusca = "Select * From TTPago";
-                    ComandoDBA = new SqlDataAdapter(sqlBusca, Conexion);
-                    ComandoDBA.Fill(Datos, "TTPago");
+                    AdaptadorDatos = new SqlDataAdapter(sqlBusca, Conexion);
+                    AdaptadorDatos.Fill(Datos, "TTPago");
                     CTipoPago.DataTextField = "Descripcion";
                     CTipoPago.DataValueField = "TipoPago";
                     CTipoPago.DataSource = Datos.Tables["TTPago"].DefaultView;
@@ -342,8 +342,8 @@ namespace privivan {
                 }
                 try {
                     sqlBusca = "Select Producto = Str(Producto)+'#'+ClavePemex+'#'+Str(PrecioFact, 10, 2)+'#'+Str(IEPSFact, 10, 4), Descripcion From TProductos Where Producto > 0 and Tipo = 1 Order By Producto";
-                    ComandoDBA.SelectCommand.CommandText = sqlBusca;
-                    ComandoDBA.Fill(Datos, "TProductos");
+                    AdaptadorDatos.SelectCommand.CommandText = sqlBusca;
+                    AdaptadorDatos.Fill(Datos, "TProductos");
                     CProducto.DataTextField = "Descripcion";
                     CProducto.DataValueField = "Producto";
                     CProducto.DataSource = Datos.Tables["TProductos"].DefaultView;
@@ -440,15 +440,15 @@ namespace privivan {
             string CarpetaEnFE_PDF, NombreArchivoPDF;
 
             string sql, Base_Datos;
-            SqlTransaction scope = null;
+            SqlTransaction Transaccion = null;
             sql = "";
             Base_Datos = System.Convert.ToString(Application["Conexion"]);
             try {
                 Conexion = new SqlConnection(Base_Datos);
                 Conexion.Open();
-                scope = Conexion.BeginTransaction();
+                Transaccion = Conexion.BeginTransaction();
                 Comando.Connection = Conexion;
-                Comando.Transaction = scope;
+                Comando.Transaction = Transaccion;
             }
             catch (Exception ex) {
                 Response.Redirect(Application["PaginaError"] + "?back=-1&err=0&ref=Base Datos: " + Application["BD"] + ", Servidor: " + Application["Servidor"] + "&error=" + Codificar.QuitarCambioDeLinea(ex.Message, ""));
@@ -463,7 +463,7 @@ namespace privivan {
                 Comando.ExecuteNonQuery();
             }
             catch (Exception ex) {
-                scope.Rollback();
+                Transaccion.Rollback();
                 Response.Redirect(Application["PaginaError"] + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(ex.Message, sql));
             }
             // Lee el folio vigente de la serie y lo bloquea hasta el fin de la transaccion
@@ -475,7 +475,7 @@ namespace privivan {
                 CNumFactura.Text = Comando.ExecuteScalar().ToString();
             }
             catch (Exception ex) {
-                scope.Rollback();
+                Transaccion.Rollback();
                 Response.Redirect(Application["PaginaError"] + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(ex.Message, sql));
             }
             CIVA.Text = Facturas.DameIVA(System.Convert.ToString(Application["Conexion"]), System.Convert.ToDateTime(CFechaEmision.Value)).ToString();
@@ -483,9 +483,9 @@ namespace privivan {
                 Response.Redirect(Application["PaginaError"] + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea("No se pudo obtener el valor del IVA", ""));
             }
             if (CProducto.Visible) {
-                var Ventas = Strings.Split(CProducto.SelectedItem.Value.ToString(), "#", -1, Microsoft.VisualBasic.CompareMethod.Binary);
-                double Precio = System.Convert.ToDouble(Ventas[2]);
-                double IEPS = System.Convert.ToDouble(Ventas[3]);
+                var DatosProducto = Strings.Split(CProducto.SelectedItem.Value.ToString(), "#", -1, Microsoft.VisualBasic.CompareMethod.Binary);
+                double Precio = System.Convert.ToDouble(DatosProducto[2]);
+                double IEPS = System.Convert.ToDouble(DatosProducto[3]);
                 double Volumen = Conversions.ToDouble(CMonto.Text) / Precio;
                 string Producto = CProducto.SelectedItem.Text;
                 double CalculoIEPS = Volumen * IEPS;
@@ -519,7 +519,7 @@ namespace privivan {
                     Comando.ExecuteNonQuery();
                 }
                 catch (Exception ex) {
-                    scope.Rollback();
+                    Transaccion.Rollback();
                     Response.Redirect(Application["PaginaError"] + "?back=-1&err=131&error=" + Codificar.QuitarCambioDeLinea(ex.Message, sql));
                 }
             }
@@ -542,15 +542,15 @@ namespace privivan {
                     Comando.ExecuteNonQuery();
                 }
                 catch (Exception ex) {
-                    scope.Rollback();
+                    Transaccion.Rollback();
                     Response.Redirect(Application["PaginaError"] + "?back=-1&err=120&error=" + Codificar.QuitarCambioDeLinea(ex.Message, sql));
                 }
             }
             try {
-                scope.Commit();
+                Transaccion.Commit();
             }
             catch (Exception ex) {
-                scope.Rollback();
+                Transaccion.Rollback();
                 Response.Redirect(Application["PaginaError"] + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(ex.Message, sql));
             }
             finally {
@@ -632,7 +632,7 @@ namespace privivan {
             SqlDataReader Registro;
             string sql, Base_Datos;
 
-            string TipoPago = CTipoPago.SelectedItem.Text.ToString().Trim().ToUpper();
+            string TipoPago = CTipoPago.SelectedItem.Text.Trim().ToUpper();
             if (TipoPago == "EFECTIVO") {
                 lblNumCtaPago.Visible = false; txtNumCtaPago.Visible = false;
                 txtNumCtaPago.Text = "";

@@ -24,7 +24,7 @@ Partial Class reporte_empresa
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim TipoReporte, NumEs, NumFormato, TamLetra, LineasPagina, Longitud As Integer
         Dim SaldoInicial, SaldoFinal, Abonos, Cargos As Double
-        Dim Mensaje As String = ""
+        Dim ArchivoReporte As String = ""
         Dim DeptosAut As String
         Dim TotalAbonos, TotalCargos, Ventas, Saldo, Consumos As Double
         Dim VarI As Integer
@@ -73,9 +73,9 @@ Partial Class reporte_empresa
                         Ventas = SaldosVentas("TVentas", "")
                         Consumos = Cargos + Ventas
                         Saldo = Abonos - Consumos
-                        Mensaje = "reportesempresas/edocuenta.rpt"
+                        ArchivoReporte = "reportesempresas/edocuenta.rpt"
                     Case "2" 'Contado
-                        Mensaje = "reportesempresas/edocuenta_ctdo.rpt"
+                        ArchivoReporte = "reportesempresas/edocuenta_ctdo.rpt"
                 End Select
 
             Case 14 ' Estado de Cuenta Flotilla
@@ -87,7 +87,7 @@ Partial Class reporte_empresa
                 Ventas = SaldosVentas("TVentas", "")
                 Consumos = Cargos + Ventas
                 Saldo = Abonos - Consumos
-                Mensaje = "reportesempresas/repmov_flotilla.rpt"
+                ArchivoReporte = "reportesempresas/repmov_flotilla.rpt"
 
             Case 16 ' Estado de Cuenta Flotilla Auxiliar
                 'Obtener los Saldos de las Ventas
@@ -98,7 +98,7 @@ Partial Class reporte_empresa
                 Ventas = SaldosVentas("TVentas", "")
                 Consumos = Cargos + Ventas
                 Saldo = Abonos - Consumos
-                Mensaje = "reportesempresas/repmov_flotilla_aux.rpt"
+                ArchivoReporte = "reportesempresas/repmov_flotilla_aux.rpt"
 
             Case 15 ' Estado de cuenta
                 'Obtener los Saldos de las Ventas
@@ -109,7 +109,7 @@ Partial Class reporte_empresa
                 Ventas = SaldosVentas("TVentas", "")
                 Consumos = Cargos + Ventas
                 Saldo = Abonos - Consumos
-                Mensaje = "reportesempresas/edocuentaESS.rpt"
+                ArchivoReporte = "reportesempresas/edocuentaESS.rpt"
 
 
             Case 1 'Movimientos
@@ -125,43 +125,43 @@ Partial Class reporte_empresa
                         Ventas = SaldosVentas("TVentas", "")
                         Consumos = Cargos + Ventas
                         Saldo = Abonos - Consumos
-                        Mensaje = "reportesempresas/repmov"
+                        ArchivoReporte = "reportesempresas/repmov"
                     Case "2" 'Contado
-                        Mensaje = "reportesempresas/repmov_ctdo"
+                        ArchivoReporte = "reportesempresas/repmov_ctdo"
                 End Select
 
                 Select Case Detallado
                     Case 1
-                        Mensaje = Mensaje & ".rpt"
+                        ArchivoReporte = ArchivoReporte & ".rpt"
                     Case 0
-                        Mensaje = Mensaje & "_res.rpt"
+                        ArchivoReporte = ArchivoReporte & "_res.rpt"
                 End Select
 
             Case 2 'Movimientos Por Consumo
                 Select Case Detallado
                     Case 1
-                        Mensaje = "reportesempresas/repmov_con.rpt"
+                        ArchivoReporte = "reportesempresas/repmov_con.rpt"
                     Case 0
-                        Mensaje = "reportesempresas/repmov_con_res.rpt"
+                        ArchivoReporte = "reportesempresas/repmov_con_res.rpt"
                 End Select
 
             Case 3 'Movimientos Por Vehiculo
                 Select Case enGrafico
                     Case 1
-                        Mensaje = "reportesempresas/rep_grafico_ventas.rpt"
+                        ArchivoReporte = "reportesempresas/rep_grafico_ventas.rpt"
                     Case 0
-                        Mensaje = "reportesempresas/repmov_veh.rpt"
+                        ArchivoReporte = "reportesempresas/repmov_veh.rpt"
                 End Select
 
             Case 11 'Rendimiento Por Vehiculo
-                Mensaje = "reportesempresas/rendimientovehiculos.rpt"
+                ArchivoReporte = "reportesempresas/rendimientovehiculos.rpt"
 
             Case 4 'Movimientos Por Departamento
                 Select Case Detallado
                     Case 1
-                        Mensaje = "reportesempresas/repmov_depto.rpt"
+                        ArchivoReporte = "reportesempresas/repmov_depto.rpt"
                     Case 0
-                        Mensaje = "reportesempresas/repmov_depto_res.rpt"
+                        ArchivoReporte = "reportesempresas/repmov_depto_res.rpt"
                 End Select
 
             Case 5 'Cargos
@@ -171,45 +171,45 @@ Partial Class reporte_empresa
                 Saldo = Abonos - Cargos
                 Select Case Detallado
                     Case 1
-                        Mensaje = "reportesempresas/repcargo.rpt"
+                        ArchivoReporte = "reportesempresas/repcargo.rpt"
                     Case 0
-                        Mensaje = "reportesempresas/repcargo_res.rpt"
+                        ArchivoReporte = "reportesempresas/repcargo_res.rpt"
                 End Select
 
             Case 6 'Ventas Por Consumo
                 Select Case Detallado
                     Case 1
-                        Mensaje = "reportesempresas/repventas_con.rpt"
+                        ArchivoReporte = "reportesempresas/repventas_con.rpt"
                     Case 0
-                        Mensaje = "reportesempresas/repventas_con_res.rpt"
+                        ArchivoReporte = "reportesempresas/repventas_con_res.rpt"
                 End Select
 
             Case 7 'Ventas Por Vehiculo
                 Select Case enGrafico
                     Case 1
-                        Mensaje = "reportesempresas/rep_grafico_ventas_vehiculo.rpt"
+                        ArchivoReporte = "reportesempresas/rep_grafico_ventas_vehiculo.rpt"
                     Case 0
-                        Mensaje = "reportesempresas/repventas_veh.rpt"
+                        ArchivoReporte = "reportesempresas/repventas_veh.rpt"
                 End Select
 
             Case 12 'Rendimiento Por Vehiculo
-                Mensaje = "reportesempresas/rendimientovehiculos.rpt"
+                ArchivoReporte = "reportesempresas/rendimientovehiculos.rpt"
 
             Case 8 'Facturas
                 Select Case Agrupado
                     Case 1
-                        Mensaje = "reportesempresas/repventas_fact_cond.rpt"
+                        ArchivoReporte = "reportesempresas/repventas_fact_cond.rpt"
                     Case 2
-                        Mensaje = "reportesempresas/repventas_fact_vehi.rpt"
+                        ArchivoReporte = "reportesempresas/repventas_fact_vehi.rpt"
                     Case 3
-                        Mensaje = "reportesempresas/repventas_fact_depto.rpt"
+                        ArchivoReporte = "reportesempresas/repventas_fact_depto.rpt"
                 End Select
                 Longitud = Detallado
 
             Case 9 'Analiticos
 
                 SaldosVentas("Procedimiento", "Set DateFormat dmy Exec dbo.ReporteCredito  '" & TextoSQL(Siglas) & "', '" & TextoSQL(Siglas) & "', '" & TextoSQL(FechaHasta) & "'")
-                Mensaje = "reportesempresas/analitico.rpt"
+                ArchivoReporte = "reportesempresas/analitico.rpt"
 
             Case 10
 
@@ -378,14 +378,14 @@ Partial Class reporte_empresa
 
             Case 17
                 SaldosVentas("Procedimiento", "Set Dateformat dmy Exec dbo.BitacoraCombinada '" & TextoSQL(FechaInicial) & "', '" & TextoSQL(FechaFinal) & "', " & NumEmpresa & ", " & BitacoraCombinada)
-                Mensaje = "reportesempresas/bitacora.rpt"
+                ArchivoReporte = "reportesempresas/bitacora.rpt"
 
             Case 18
                 Select Case Detallado
                     Case 1
-                        Mensaje = "reportesempresas/rep_facturas_remoto.rpt"
+                        ArchivoReporte = "reportesempresas/rep_facturas_remoto.rpt"
                     Case 0
-                        Mensaje = "reportesempresas/rep_facturas_remoto_res.rpt"
+                        ArchivoReporte = "reportesempresas/rep_facturas_remoto_res.rpt"
                 End Select
 
         End Select
@@ -570,7 +570,7 @@ Partial Class reporte_empresa
 
             End Select
 
-            CrystalReportSource1.Report.FileName = Mensaje
+            CrystalReportSource1.Report.FileName = ArchivoReporte
             CrystalReportViewer1.DataBind()
             CrystalReportViewer1.ParameterFieldInfo = Parametros
 

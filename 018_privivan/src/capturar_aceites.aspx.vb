@@ -146,7 +146,7 @@ Partial Class capturar_aceites
 
     Protected Sub CerrarCorte()
         Dim CnSqL As SqlClient.SqlConnection = Nothing
-        Dim rs As New SqlClient.SqlCommand
+        Dim Comando As New SqlClient.SqlCommand
         Dim dr As SqlDataReader = Nothing
         Dim sqlstr As String = ""
         Dim ConnSqlTexto As String = Application.Item("Conexion")
@@ -155,18 +155,18 @@ Partial Class capturar_aceites
         Try
             CnSqL = New SqlClient.SqlConnection(ConnSqlTexto)
             CnSqL.Open()
-            rs.Connection = CnSqL
+            Comando.Connection = CnSqL
         Catch
             Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application.Item("BD") + ", Servidor: " + Application.Item("Servidor") + "&error=" + QuitarCambioDeLinea(Err.Description))
         End Try
 
         Try
             sqlstr = "Exec dbo.sp_CT_Cerrar @NumCorteTurno, @NumUsuario"
-            rs.Parameters.AddWithValue("@NumCorteTurno", CNumCorteTurno.Text)
-            rs.Parameters.AddWithValue("@NumUsuario", CNumUsuario.Text)
-            rs.CommandTimeout = TimeOutCommand
-            rs.CommandText = sqlstr
-            rs.ExecuteNonQuery()
+            Comando.Parameters.AddWithValue("@NumCorteTurno", CNumCorteTurno.Text)
+            Comando.Parameters.AddWithValue("@NumUsuario", CNumUsuario.Text)
+            Comando.CommandTimeout = TimeOutCommand
+            Comando.CommandText = sqlstr
+            Comando.ExecuteNonQuery()
         Catch
             CnSqL.Close()
             Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&ref=&error=" + QuitarCambioDeLinea(Err.Description, sqlstr))
@@ -180,9 +180,9 @@ Partial Class capturar_aceites
 
         Try
             sqlstr = "Insert Into TBitacora (NumUsuario, Descripcion) Values (@NumUsuario, 'Cierre de Corte de Turno: ' + @NumCorteTurno)"
-            rs.CommandTimeout = TimeOutCommand
-            rs.CommandText = sqlstr
-            rs.ExecuteNonQuery()
+            Comando.CommandTimeout = TimeOutCommand
+            Comando.CommandText = sqlstr
+            Comando.ExecuteNonQuery()
         Catch
             CnSqL.Close()
             Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&ref=&error=" + QuitarCambioDeLinea(Err.Description, sqlstr))

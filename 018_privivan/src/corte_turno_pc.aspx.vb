@@ -148,7 +148,7 @@ Public Class corte_turno_pc
     Protected Function DoDataBindPosCargas(ByVal PosC As String, ByVal ImportaEstadoActual As Boolean) As Boolean
         Dim Cmd As SqlCommand : Dim Cn As SqlConnection = Nothing : Cmd = New SqlCommand
         Dim DR As SqlDataReader = Nothing : Dim Sql As String = "" : Dim Cadena As String = Application("Conexion")
-        Dim ZonaColumna As Integer = 1 : Dim ProcesoActivo As Boolean = False : Dim Mensaje As String = ""
+        Dim ZonaColumna As Integer = 1 : Dim ProcesoActivo As Boolean = False : Dim LetraPantalla As String = ""
 
         Try
             Cn = New SqlConnection(Cadena) : Cn.Open() : Cmd.Connection = Cn
@@ -161,9 +161,9 @@ Public Class corte_turno_pc
             Sql = "Select TipoPantalla From TUsuarios Where NumUsuario = " & CNumUsuario.Text
             Cmd.CommandTimeout = Variables.TimeOutCommand : Cmd.CommandText = Sql : DR = Cmd.ExecuteReader() : DR.Read()
             If DR("TipoPantalla") = 1 Then
-                Mensaje = "A"
+                LetraPantalla = "A"
             ElseIf DR("TipoPantalla") = 2 Then
-                Mensaje = "B"
+                LetraPantalla = "B"
             End If
             DR.Close()
         Catch ex As Exception
@@ -181,7 +181,7 @@ Public Class corte_turno_pc
 
         Try
             If Not PosC = "TODAS" Then PosC = " and NumPosCarga in (" & ValoresNumericos(PosC) & ") " Else PosC = ""
-            Sql = "Select *, EA = " & EstadoActual & "  From TPosCarga Where NumEs = " & ValoresNumericos(CNumEs.Text) & PosC & " and Descripcion like '%" & Mensaje & "%'  Order By NumPosCarga"
+            Sql = "Select *, EA = " & EstadoActual & "  From TPosCarga Where NumEs = " & ValoresNumericos(CNumEs.Text) & PosC & " and Descripcion like '%" & LetraPantalla & "%'  Order By NumPosCarga"
 
             Cmd.CommandTimeout = Variables.TimeOutCommand : Cmd.CommandText = Sql : DR = Cmd.ExecuteReader()
             Dim Salida As String : Dim i As Integer
@@ -365,7 +365,7 @@ Public Class corte_turno_pc
                 Sql = "Select NumEs, NumPosCarga, NumDispensario, FechaCorte, TProductos.Producto as Producto, TProductos.Descripcion as DescProd " & _
                                       " into dbo.TPosCargaASP From TPosCarga, TProductos Where NumPosCarga in (" & ValoresNumericos(PosCargas.Value.ToString) & ")" & _
                                       " and (Producto1 = TProductos.Producto or Producto2 = TProductos.Producto or Producto3 = TProductos.Producto)" & _
-                                      " and NumEs = " & ValoresNumericos(CNumEs.Text.ToString) & " and TProductos.Producto > 0"
+                                      " and NumEs = " & ValoresNumericos(CNumEs.Text) & " and TProductos.Producto > 0"
                 Cmd.CommandTimeout = Variables.TimeOutCommand : Cmd.CommandText = Sql : Cmd.ExecuteNonQuery()
             Catch
                 T.Rollback() : Cn.Close()

@@ -69,12 +69,12 @@ Partial Class listar_facturas
         Dim Cmd As New SqlClient.SqlCommand
         Dim Reader As SqlClient.SqlDataReader = Nothing
 
-        Dim Ambiente As String = CStr(Application.Item("Conexion"))
+        Dim CadenaConexion As String = CStr(Application.Item("Conexion"))
 
         Try
         Dim Item As New ListItem
         Try
-            Conn = New SqlClient.SqlConnection(Ambiente)
+            Conn = New SqlClient.SqlConnection(CadenaConexion)
             Conn.Open()
             Cmd.Connection = Conn
             Cmd.Parameters.AddWithValue("@Adaptador", CStr(Session("adaptador")) & "")
@@ -256,7 +256,7 @@ Partial Class listar_facturas
                     ''ESTE RECIBE EL RESULTADO DE EJECUTAR LA TRANSACCION
                     If Left(Respuesta, 2) = "OK" Then
                         Dim RTransFact As factFacturas.RespuestaTransaccion
-                        RTransFact = Facturacion.EsperarRespuesta(NumTransaccion, Now, Ambiente)
+                        RTransFact = Facturacion.EsperarRespuesta(NumTransaccion, Now, CadenaConexion)
                         If Not RTransFact.HuboError Then 'AQUI RESULTADO FINAL DE LA TRANSACCION (LA RESPUESTA COMPLETA PROVENIENTE DEL WEB SERVICE) (DESEMPAQUETAR PARA DETERMINAR EL RESULTADO REAL DE LA TRANSACCION)
                             Dim CarpetaEnFE_PDF As String = RTransFact.FechaFactura.Year.ToString + RTransFact.FechaFactura.Month.ToString.PadLeft(2, "0")
 
@@ -298,13 +298,13 @@ Partial Class listar_facturas
 
         Dim Adap As SqlClient.SqlDataAdapter = Nothing
 
-        Dim Ambiente As String = CStr(Application.Item("Conexion"))
+        Dim CadenaConexion As String = CStr(Application.Item("Conexion"))
         Dim I As Integer
 
         Dim Item As New ListItem
 
         Try
-            Conn = New SqlClient.SqlConnection(Ambiente)
+            Conn = New SqlClient.SqlConnection(CadenaConexion)
             Conn.Open()
         Catch ex As Exception
             Response.Redirect(CStr(Application.Item("PaginaError") & "?back=-1&err=0&ref=Base Datos: ") & CStr(Application.Item("BD")) & ", Servidor: " & CStr(Application.Item("Servidor")) & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
@@ -387,12 +387,12 @@ Partial Class listar_facturas
                 CType(Me.DatosFacturas.Items(I).FindControl("COpcion"), DropDownList).Items.Add(Me.Combo.Items(J))
             Next
 
-            Dim Identificador As String
+            Dim Factura As String
 
 
-            Identificador = CType(Me.DatosFacturas.Items(I).FindControl("lblFactura"), Label).Text
+            Factura = CType(Me.DatosFacturas.Items(I).FindControl("lblFactura"), Label).Text
 
-            CType(Me.DatosFacturas.Items(I).FindControl("COpcion"), DropDownList).Attributes("onchange") = "combo(this," & Me.DatosFacturas.Items(I).Cells(0).Text & "," & Me.DatosFacturas.Items(I).Cells(1).Text & "," & Me.DatosFacturas.Items(I).Cells(9).Text & ",1,'" & Identificador & "'," & Me.CNumEmpresa.Text & "," & DatosFacturas.CurrentPageIndex.ToString() & "," & Me.CNumEs.Text & ", " & Me.DatosFacturas.Items(I).Cells(10).Text & ");"
+            CType(Me.DatosFacturas.Items(I).FindControl("COpcion"), DropDownList).Attributes("onchange") = "combo(this," & Me.DatosFacturas.Items(I).Cells(0).Text & "," & Me.DatosFacturas.Items(I).Cells(1).Text & "," & Me.DatosFacturas.Items(I).Cells(9).Text & ",1,'" & Factura & "'," & Me.CNumEmpresa.Text & "," & DatosFacturas.CurrentPageIndex.ToString() & "," & Me.CNumEs.Text & ", " & Me.DatosFacturas.Items(I).Cells(10).Text & ");"
 
             Select Case Me.DatosFacturas.Items(I).Cells(9).Text
                 Case "0", "3"

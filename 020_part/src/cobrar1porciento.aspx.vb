@@ -490,11 +490,11 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
         Dim resultado As String
         If e.Item.Cells(0).Text > "0" Then
 
-            Dim sCarpeta As String = ""
+            Dim ArchivoFac As String = ""
             Dim str As String = ""
-            Dim Archivo As String
+            Dim CarpetaEnFE_PDF As String
 
-            Archivo = String.Format("{0}{1}", CDate(CFechaEmision.Value).Year.ToString, CDate(CFechaEmision.Value).Month.ToString.PadLeft(2, "0"c))
+            CarpetaEnFE_PDF = String.Format("{0}{1}", CDate(CFechaEmision.Value).Year.ToString, CDate(CFechaEmision.Value).Month.ToString.PadLeft(2, "0"c))
             CNumFacturaANT.Text = e.Item.Cells(0).Text
             CNumSerieANT.Text = e.Item.Cells(1).Text
             CFechaEmisionANT.Text = e.Item.Cells(3).Text
@@ -506,7 +506,7 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
                     Case "1"
                         Response.Redirect(Application("PaginaError") & "?back=-1&err=911&ref=en el select case&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
                     Case Else
-                        sCarpeta = Server.MapPath(Application("FolderFacturas") & "F" & Trim(CDescripcionSerie.Text) & ".txt")
+                        ArchivoFac = Server.MapPath(Application("FolderFacturas") & "F" & Trim(CDescripcionSerie.Text) & ".txt")
 
                         If Left(resultado, 2) = "00" Then
                             str = Right(resultado, resultado.Length - 2)
@@ -514,7 +514,7 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
                         If Left(resultado, 2) = "01" Or Left(resultado, 7) = "MENSAJE" Then
                             str = "MENSAJE " & Right(resultado, resultado.Length - 2)
                         End If
-                        privivan.Facturas.GenerarArchivoFactura(sCarpeta, Trim(CDescripcionSerie.Text), resultado, Request.ServerVariables("REMOTE_ADDR"))
+                        privivan.Facturas.GenerarArchivoFactura(ArchivoFac, Trim(CDescripcionSerie.Text), resultado, Request.ServerVariables("REMOTE_ADDR"))
                 End Select
             Catch
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=911&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
@@ -527,7 +527,7 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
                     lblEjecutar.Text = "<script>window.open('/privivan/comunes/mensajes.asp?mensaje1=Error del WS&Mensaje2=" & str & "','Mensaje','scrollbars=yes,resizable=no,width=350,height=290,left=150,top=150;');</script>"
                 Else
                     lblEjecutar.Text = "<script>" & _
-                                "window.open('" & "/FE-PDF/" + Archivo + "/" + str.Trim & "','FacturaElectronica','" & Session("VentanaFE") & "');" & _
+                                "window.open('" & "/FE-PDF/" + CarpetaEnFE_PDF + "/" + str.Trim & "','FacturaElectronica','" & Session("VentanaFE") & "');" & _
                                 "</script>"
                 End If
             Else
@@ -547,7 +547,7 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
         Dim resultado As String = ""
         Dim resultado2 As String = ""
         Dim Aux As String = ""
-        Dim sCarpeta As String
+        Dim ArchivoFac As String
 
         For iIndex As Integer = 0 To DatosFacturasPorPagos.Items.Count - 1
             If CType(DatosFacturasPorPagos.Items(iIndex).FindControl("ChkPagar"), CheckBox).Checked Then
@@ -570,8 +570,8 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
                 Case "1"
                     Response.Redirect(Application("PaginaError") & "?back=-1&err=911&ref=en el select case&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
                 Case Else
-                    sCarpeta = Server.MapPath(Application("FolderFacturas") & "F" & Trim(CDescripcionSerie.Text) & ".txt")
-                    privivan.Facturas.GenerarArchivoFactura(sCarpeta, Trim(CDescripcionSerie.Text), resultado2, Request.ServerVariables("REMOTE_ADDR"))
+                    ArchivoFac = Server.MapPath(Application("FolderFacturas") & "F" & Trim(CDescripcionSerie.Text) & ".txt")
+                    privivan.Facturas.GenerarArchivoFactura(ArchivoFac, Trim(CDescripcionSerie.Text), resultado2, Request.ServerVariables("REMOTE_ADDR"))
             End Select
         Catch
             Response.Redirect(Application("PaginaError") & "?back=-1&err=911&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))

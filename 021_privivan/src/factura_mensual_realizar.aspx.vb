@@ -556,36 +556,36 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
 
         Dim descpr As String = ""
         Dim PrecioFacturacionalPublico As Double
-        Dim cantidadlts As Double
+        Dim ImporteConIVA As Double
         Dim IEPS As Double
         Dim TotalIEPS As Double
         Dim TotalIVA As Double
-        Dim NumTipo As Integer
+        Dim NumProducto As Integer
         Dim TipoProducto As Integer = 1 'Los Tipos de Productos son siempre 1
         Dim PrecioReal As Double
 
         PrecioFacturacionalPublico = CDbl(CPrecioFact.Text)
         PrecioReal = CDbl(CPrecioFact.Text)
-        NumTipo = CInt(CProducto.Text)
+        NumProducto = CInt(CProducto.Text)
         IEPS = CDbl(CIEPSFact.Text)
         Cantidad = CDbl(FormatNumber(CDbl(CCantidad.Text) / PrecioFacturacionalPublico, 2)) 'Obtiene la cantidad de Litros que se despachan
-        cantidadlts = CDbl(CCantidad.Text)
+        ImporteConIVA = CDbl(CCantidad.Text)
         descpr = CProductoDescripcion.Text
-        CTotal.Text = CDbl(CTotal.Text) + cantidadlts
+        CTotal.Text = CDbl(CTotal.Text) + ImporteConIVA
 
         If IEPS > 0 Then 'Si el producto tiene IEPS separa los total sin IEPS
             TotalIEPS = Cantidad * IEPS
         End If
         PrecioFacturacionalPublico = ((PrecioFacturacionalPublico - IEPS) / (1 + CDbl(CIVA.Text) / 100)) + IEPS
-        TotalIVA = ((cantidadlts - TotalIEPS) / (1 + CDbl(CIVA.Text) / 100)) * (CDbl(CIVA.Text) / 100)
+        TotalIVA = ((ImporteConIVA - TotalIEPS) / (1 + CDbl(CIVA.Text) / 100)) * (CDbl(CIVA.Text) / 100)
         'Columnas a utilizar como campos:
         dr(0) = Cantidad
         dr(1) = descpr
         dr(2) = FormatCurrency(PrecioFacturacionalPublico, 4) 'Precio sin iva y sin IEPS
-        dr(3) = FormatCurrency(((cantidadlts - TotalIEPS) / (1 + CDbl(CIVA.Text) / 100)) + TotalIEPS) 'Precio sin IVA
-        dr(4) = NumTipo
+        dr(3) = FormatCurrency(((ImporteConIVA - TotalIEPS) / (1 + CDbl(CIVA.Text) / 100)) + TotalIEPS) 'Precio sin IVA
+        dr(4) = NumProducto
         dr(5) = TipoProducto
-        dr(6) = cantidadlts ' Importe con IVA
+        dr(6) = ImporteConIVA ' Importe con IVA
         dr(7) = IEPS
         dr(8) = TotalIEPS 'IEPS Total
         dr(9) = TotalIVA 'IVA
@@ -612,8 +612,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
         dt.Rows.Add(dr)
 
         'Regrasamos la DataTable con el objeto de DataView
-        Dim dv As New DataView(dt)
-        Return dv
+        Return New DataView(dt)
 
     End Function
     Function CreateDataSourceIVA() As ICollection
@@ -671,8 +670,7 @@ Partial Class facturacion_factura_mensual_factura_mensual_realizar
         dt.Rows.Add(dr)
 
         'Regrasamos la DataTable con el objeto de DataView
-        Dim dv As New DataView(dt)
-        Return dv
+        Return New DataView(dt)
 
     End Function
 

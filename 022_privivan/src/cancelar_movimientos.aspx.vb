@@ -154,7 +154,7 @@ Partial Class cancelar_movimientos
     ' Recibe la instrucción SQL  que determina los datos a cargar
     Protected Sub DoDataBind(ByVal Sql As String)
         Dim Conn As SqlConnection = Nothing
-        Dim Dr As SqlDataAdapter
+        Dim Da As SqlDataAdapter
         Dim Ds As DataSet
         Dim i As Integer
         Dim Str As String
@@ -167,9 +167,9 @@ Partial Class cancelar_movimientos
         End Try
 
         Try
-            Dr = New SqlDataAdapter(Sql, Conn)
+            Da = New SqlDataAdapter(Sql, Conn)
             Ds = New DataSet
-            Dr.Fill(Ds, "TMovs")
+            Da.Fill(Ds, "TMovs")
             DatosTickets.DataSource = Ds.Tables("TMovs").DefaultView
             DatosTickets.DataBind()
         Catch
@@ -379,11 +379,11 @@ Partial Class cancelar_movimientos
                 If CInt(CNumPosCarga.Text) > 0 Then
                     If CDbl(CCanceladoX.Text) = 1 Then
                         SqlCmd = "Select 	Nombre1=RazonSocial, Saldo, SaldoAnt1 = (Saldo-(" + Replace(Replace(LMonto1.Text, "$", ""), ",", "") + ")), " + _
-                            "Nombre2=(Select RazonSocial From TEmpresas Where NumEmpresa = (Select NumEmpresa From TMovs Where NumMovFact = " + NumMov.ToString + ")) , " + _
-                            " NumEmpresa2=(Select NumEmpresa From TEmpresas Where NumEmpresa = (Select NumEmpresa From TMovs Where NumMovFact = " + NumMov.ToString + ")) , " + _
-                            " Saldo2=(Select Saldo From TEmpresas Where NumEmpresa = (Select NumEmpresa From TMovs Where NumMovFact = " + NumMov.ToString + ")) , " + _
+                            "Nombre2=(Select RazonSocial From TEmpresas Where NumEmpresa = (Select NumEmpresa From TMovs Where NumMovFact = " + NumMov + ")) , " + _
+                            " NumEmpresa2=(Select NumEmpresa From TEmpresas Where NumEmpresa = (Select NumEmpresa From TMovs Where NumMovFact = " + NumMov + ")) , " + _
+                            " Saldo2=(Select Saldo From TEmpresas Where NumEmpresa = (Select NumEmpresa From TMovs Where NumMovFact = " + NumMov + ")) , " + _
                             "SaldoAnt2=(Select (Saldo+(" + Replace(Replace(LMonto1.Text, "$", ""), ",", "") + ")) From TEmpresas Where NumEmpresa = " + _
-                            "(Select NumEmpresa From TMovs Where NumMovFact = " + NumMov.ToString + ")) " + _
+                            "(Select NumEmpresa From TMovs Where NumMovFact = " + NumMov + ")) " + _
                             "From TEmpresas Where NumEmpresa = " + CNumEmpresa.Text
                     Else
                         If BanderaEmpresa.Text = "0" Then
@@ -535,7 +535,7 @@ Partial Class cancelar_movimientos
                     Dim Url As String
                     Dim Resp As String
                     Url = "http://" & CIPClientes.Text.Trim & "/centro/verificar_centro.aspx?NumCentro=" & CNumCentro.Text.Trim
-                    Resp = Codificar.StringGetWebPage(Url, "3000")
+                    Resp = Codificar.StringGetWebPage(Url, 3000)
                     If UCase(Resp) = "OK" Then
                         LConn1.Text = "Conn OK"
                         LConn1.ForeColor = Drawing.Color.Green
@@ -809,7 +809,7 @@ Partial Class cancelar_movimientos
     ' Recibe la instrucción SQL  que determina los datos a cargar
     Protected Sub DoDataBindEmpresas(ByVal Sql As String)
         Dim Conn As SqlConnection = Nothing
-        Dim Dr As SqlDataAdapter
+        Dim Da As SqlDataAdapter
         Dim Ds As DataSet
         Dim Str As String
 
@@ -822,9 +822,9 @@ Partial Class cancelar_movimientos
         End Try
 
         Try
-            Dr = New SqlDataAdapter(Sql, Conn)
+            Da = New SqlDataAdapter(Sql, Conn)
             Ds = New DataSet
-            Dr.Fill(Ds, "TEmpresas")
+            Da.Fill(Ds, "TEmpresas")
             DatosEmpresa.DataSource = Ds.Tables("TEmpresas").DefaultView
             DatosEmpresa.DataBind()
             Dim i As Integer

@@ -14,8 +14,8 @@ Partial Class gasolinera_operacion_cancelarnotas_cancelar_movimientos_masivo
         End Try
 
         'Verificar Permisos
-        Dim Ut As New privivan.ClassSelvoto
-        Select Case Ut.Permiso(Application("Conexion"), Session("idenvalidar"), 107)
+        Dim Selvoto As New privivan.ClassSelvoto
+        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 107)
             Case 0
                 'Error de Base de datos
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
@@ -28,8 +28,8 @@ Partial Class gasolinera_operacion_cancelarnotas_cancelar_movimientos_masivo
                 Response.Redirect("/privivan/selvoto_operacion.aspx?mensaje=1")
             ' Only this case fills CNumUsuario, which BtnTransferir sends as @NumUsuario.
             Case 1
-                LUsuario.Text = Ut.SobreNombre
-                CNumUsuario.Text = Ut.NumUsuario
+                LUsuario.Text = Selvoto.SobreNombre
+                CNumUsuario.Text = Selvoto.NumUsuario
             Case 2
                 'Usuario esta suspendido
                 Session("mensaje1") = "Usuario Suspendido"
@@ -159,7 +159,7 @@ Partial Class gasolinera_operacion_cancelarnotas_cancelar_movimientos_masivo
 
     Protected Sub DoDataBindTicketsTransferir()
         Dim DbConn As SqlConnection = Nothing
-        Dim DbCmd As SqlDataAdapter = Nothing
+        Dim DbAdapter As SqlDataAdapter = Nothing
         Dim DS As DataSet
         Dim Sql As String
         Dim Cadena As String = Application("Conexion")
@@ -178,9 +178,9 @@ Partial Class gasolinera_operacion_cancelarnotas_cancelar_movimientos_masivo
                   "Producto=(Select Descripcion From TProductos Where Producto = TMovs.Producto), " & _
                   "Despachador=(Select SobreNombre From TDespachadores Where NumDesp = TMovs.NumDespachador) " & _
                   "From TMovs Where NumMov in (" & lblNumMovs.Text & ") Order By Fecha"
-            DbCmd = New SqlDataAdapter(Sql, DbConn)
+            DbAdapter = New SqlDataAdapter(Sql, DbConn)
             DS = New DataSet()
-            DbCmd.Fill(DS, "TMovs")
+            DbAdapter.Fill(DS, "TMovs")
             DatosTicketsFacturar.DataSource = DS.Tables("TMovs").DefaultView
             DatosTicketsFacturar.DataBind()
         Catch
@@ -241,7 +241,7 @@ Partial Class gasolinera_operacion_cancelarnotas_cancelar_movimientos_masivo
                     Cmd.Parameters.AddWithValue("@NumEmpresaDestino", CNumEmpresaDestino.Text)
                     Cmd.Parameters.AddWithValue("@NumDeptoDestino", CNumDeptoDestino.Text)
                     Cmd.Parameters.AddWithValue("@NumUsuario", CNumUsuario.Text)
-                    Cmd.Parameters.AddWithValue("@Fecha", privivan.Fechas.FechaHora(Fecha.ToString))
+                    Cmd.Parameters.AddWithValue("@Fecha", privivan.Fechas.FechaHora(Fecha))
                     Cmd.Parameters.AddWithValue("@Monto", Monto)
                     Cmd.Parameters.AddWithValue("@NumPosCarga", NumPosCarga)
                     Cmd.Parameters.AddWithValue("@NumEs", DatosTicketsFacturar.Items(i).Cells(8).Text)
@@ -324,7 +324,7 @@ Partial Class gasolinera_operacion_cancelarnotas_cancelar_movimientos_masivo
 
     Protected Sub DoDataBindEmpresas(ByVal Sql As String)
         Dim DbConn As SqlConnection = Nothing
-        Dim DbCmd As SqlDataAdapter = Nothing
+        Dim DbAdapter As SqlDataAdapter = Nothing
         Dim DS As DataSet
         Dim Cadena As String = Application("Conexion")
         Try
@@ -336,11 +336,11 @@ Partial Class gasolinera_operacion_cancelarnotas_cancelar_movimientos_masivo
 
         '-----------------------------------------------------
         Try
-            DbCmd = New SqlDataAdapter(Sql, DbConn)
-            DbCmd.SelectCommand.Parameters.AddWithValue("@Busqueda", Convert.ToString(Session("CBusqueda")))
+            DbAdapter = New SqlDataAdapter(Sql, DbConn)
+            DbAdapter.SelectCommand.Parameters.AddWithValue("@Busqueda", Convert.ToString(Session("CBusqueda")))
             DS = New DataSet()
 
-            DbCmd.Fill(DS, "TEmpresas")
+            DbAdapter.Fill(DS, "TEmpresas")
             DatosEmpresa.DataSource = DS.Tables("TEmpresas").DefaultView
             DatosEmpresa.DataBind()
             Dim i As Integer

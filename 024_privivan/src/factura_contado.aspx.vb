@@ -45,7 +45,6 @@ Public Partial Class factura_contado
         'Obtiene los Parámetros para realizar la conexión a la Base de Datos 
         Dim strConn As String
         Dim ClaseSelvoto As ClassSelvoto
-        Dim TipoAccion As Integer
         'Inicialización de Variables
         CmdPetici = New SqlCommand
         strConn = Application("Conexion")
@@ -72,10 +71,9 @@ Public Partial Class factura_contado
         'Validacion de Permisos del Usuario
         ClaseSelvoto = New ClassSelvoto
         'Validacion de Permisos de Alta
-        TipoAccion = 73
         ' Permiso returns 0 for an error, -1 for no privilege, 1 for allowed and 2 for a suspended
         ' user. Any other value falls through without a redirect.
-        Select Case ClaseSelvoto.Permiso(Application("Conexion"), Session("idenvalidar"), TipoAccion)
+        Select Case ClaseSelvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 73)
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=" + "Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description))
             Case -1
@@ -392,7 +390,7 @@ L0:     ConexionTran.Close()
     ''' </summary>
     Private Sub RealizarFactura()
         'Declaración de Variables 
-        Dim ComandoInsert As SqlCommand
+        Dim ComandoSelect As SqlCommand
         Dim ComandoUpdate As SqlCommand
         Dim ConexionTran As SqlConnection = Nothing ' Representa la conexión con la BD
         Dim ConexionDB As SqlConnection = Nothing
@@ -406,7 +404,7 @@ L0:     ConexionTran.Close()
         'Inicialización de Variables
         Dim EnviarCorreo As Boolean = False
         DataReader = Nothing
-        ComandoInsert = New SqlCommand
+        ComandoSelect = New SqlCommand
         ComandoUpdate = New SqlCommand
         Comando = ""
         MontoFactura = 0
@@ -422,7 +420,7 @@ L0:     ConexionTran.Close()
             ' through ConexionTran while the reader is still open.
             ConexionDB = New SqlConnection(strConn)
             ConexionDB.Open()
-            ComandoInsert.Connection = ConexionDB
+            ComandoSelect.Connection = ConexionDB
 
             ConexionTran = New SqlConnection(strConn)
             ConexionTran.Open()
@@ -463,13 +461,13 @@ L0:     ConexionTran.Close()
                         "TMovs.NumEs > 0 AND " & _
                         "TMovs.Fecha Between @FechaInicial AND @FechaFinal " & _
                 "GROUP BY TProductos.Producto, TMovs.Precio, TMovs.IEPS, TProductos.Descripcion, TMovs.IEPS"
-            ComandoInsert.CommandTimeout = Variables.TimeOutCommand
-            ComandoInsert.CommandText = Comando
-            ComandoInsert.Parameters.AddWithValue("@FechaEmision", Me.CFechaEmision.Value.ToString)
-            ComandoInsert.Parameters.AddWithValue("@NumEmpresa", CDec(Me.CNumEmpresa.Text))
-            ComandoInsert.Parameters.AddWithValue("@FechaInicial", Me.CFechaInicial.Value & " " & Left(Me.CHoraInicial.Text, 2) & ":" & Right(Me.CHoraInicial.Text, 2))
-            ComandoInsert.Parameters.AddWithValue("@FechaFinal", Me.CFechaFinal.Value & " " & Left(Me.CHoraFinal.Text, 2) & ":" & Right(Me.CHoraFinal.Text, 2))
-            DataReader = ComandoInsert.ExecuteReader
+            ComandoSelect.CommandTimeout = Variables.TimeOutCommand
+            ComandoSelect.CommandText = Comando
+            ComandoSelect.Parameters.AddWithValue("@FechaEmision", Me.CFechaEmision.Value.ToString)
+            ComandoSelect.Parameters.AddWithValue("@NumEmpresa", CDec(Me.CNumEmpresa.Text))
+            ComandoSelect.Parameters.AddWithValue("@FechaInicial", Me.CFechaInicial.Value & " " & Left(Me.CHoraInicial.Text, 2) & ":" & Right(Me.CHoraInicial.Text, 2))
+            ComandoSelect.Parameters.AddWithValue("@FechaFinal", Me.CFechaFinal.Value & " " & Left(Me.CHoraFinal.Text, 2) & ":" & Right(Me.CHoraFinal.Text, 2))
+            DataReader = ComandoSelect.ExecuteReader
             ' One TArticulosFactura row is inserted per product, price and IEPS group.
             ' MontoFactura adds up Importe, which includes VAT. If the period has no movements, no
             ' lines are inserted and MontoFactura stays 0.
@@ -661,7 +659,7 @@ L0:     ConexionTran.Close()
     ''' against.
     ''' </summary>
     Protected Sub CambioTipoPago()
-        Dim MetodoPago As String = CTipoPago.SelectedItem.Text.ToString.Trim().ToUpper()
+        Dim MetodoPago As String = CTipoPago.SelectedItem.Text.Trim().ToUpper()
         If MetodoPago = "EFECTIVO" Then
             lblNumCtaPago.Visible = False
             txtNumCtaPago.Visible = False

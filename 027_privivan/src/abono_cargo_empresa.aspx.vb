@@ -32,7 +32,7 @@ Partial Class abono_cargo_empresa
 
     Private Sub Llenar_datos()
         Dim command As SqlClient.SqlCommand
-        Dim destino As SqlClient.SqlConnection = Nothing
+        Dim Conexion As SqlClient.SqlConnection = Nothing
         Dim Consulta As String = ""
         Dim CadenaConn As String = Application("Conexion")
         Dim Dr As SqlClient.SqlDataReader = Nothing
@@ -40,9 +40,9 @@ Partial Class abono_cargo_empresa
         command = New SqlClient.SqlCommand
 
         Try
-            destino = New SqlClient.SqlConnection(CadenaConn)
-            destino.Open()
-            command.Connection = destino
+            Conexion = New SqlClient.SqlConnection(CadenaConn)
+            Conexion.Open()
+            command.Connection = Conexion
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
@@ -63,8 +63,8 @@ Partial Class abono_cargo_empresa
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=160&ref=" + NumEmpresa.ToString + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         Finally
-            destino.Close()
-            destino = Nothing
+            Conexion.Close()
+            Conexion = Nothing
             If Dr IsNot Nothing Then Dr.Close()
         End Try
     End Sub
@@ -104,7 +104,7 @@ Partial Class abono_cargo_empresa
         Dim selvoto As ClassSelvoto = VerificarPermiso()
 
         Dim command As SqlClient.SqlCommand
-        Dim destino As SqlClient.SqlConnection = Nothing
+        Dim Conexion As SqlClient.SqlConnection = Nothing
         Dim Consulta As String = ""
         Dim CadenaConn As String = Application("Conexion")
         Dim Dr As SqlClient.SqlDataReader = Nothing
@@ -114,10 +114,10 @@ Partial Class abono_cargo_empresa
         command = New SqlClient.SqlCommand
 
         Try
-            destino = New SqlClient.SqlConnection(CadenaConn)
-            destino.Open()
-            trans = destino.BeginTransaction
-            command.Connection = destino
+            Conexion = New SqlClient.SqlConnection(CadenaConn)
+            Conexion.Open()
+            trans = Conexion.BeginTransaction
+            command.Connection = Conexion
             command.Transaction = trans
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
@@ -179,8 +179,8 @@ Partial Class abono_cargo_empresa
             Response.Redirect(Application("PaginaError") + "?back=-1&err=" + CodigoError.ToString + "&ref=" + Me.CNumEmpresa.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         Finally
             If trans.Connection IsNot Nothing Then trans.Commit()
-            destino.Close()
-            destino = Nothing
+            Conexion.Close()
+            Conexion = Nothing
         End Try
         Me.CMonto.Text = ""
         Me.CDescripcion.Text = ""

@@ -34,9 +34,9 @@ Partial Public Class modifica_empresa
         Dim i As Integer
 
         'COpcion1 COpcion1Cond COpcion1Vehi
-        Dim cadOperadoras As String
-        Dim cadOperadorasCond As String
-        Dim cadOperadorasVehi As String
+        Dim cadOpciones As String
+        Dim cadOpcionesCond As String
+        Dim cadOpcionesVehi As String
 
         Dim ArrProdsAut As Array
         Dim ListaProductos As String
@@ -44,9 +44,9 @@ Partial Public Class modifica_empresa
         Dim Datos As String
 
         Conexion = Application("Conexion")
-        cadOperadoras = COpcion1.Text & COpcion2.Text & COpcion3.Text & COpcion4.Text & COpcion5.Text & COpcion6.Text & COpcion7.Text & COpcion8.Text & COpcion9.Text & COpcion10.Text
-        cadOperadorasCond = COpcion1Cond.Value & COpcion2Cond.Value & COpcion3Cond.Value & COpcion4Cond.Value & COpcion5Cond.Value & COpcion6Cond.Value & COpcion7Cond.Value & COpcion8Cond.Value & COpcion9Cond.Value & COpcion10Cond.Value
-        cadOperadorasVehi = COpcion1Vehi.Value & COpcion2Vehi.Value & COpcion3Vehi.Value & COpcion4Vehi.Value & COpcion5Vehi.Value & COpcion6Vehi.Value & COpcion7Vehi.Value & COpcion8Vehi.Value & COpcion9Vehi.Value & COpcion10Vehi.Value
+        cadOpciones = COpcion1.Text & COpcion2.Text & COpcion3.Text & COpcion4.Text & COpcion5.Text & COpcion6.Text & COpcion7.Text & COpcion8.Text & COpcion9.Text & COpcion10.Text
+        cadOpcionesCond = COpcion1Cond.Value & COpcion2Cond.Value & COpcion3Cond.Value & COpcion4Cond.Value & COpcion5Cond.Value & COpcion6Cond.Value & COpcion7Cond.Value & COpcion8Cond.Value & COpcion9Cond.Value & COpcion10Cond.Value
+        cadOpcionesVehi = COpcion1Vehi.Value & COpcion2Vehi.Value & COpcion3Vehi.Value & COpcion4Vehi.Value & COpcion5Vehi.Value & COpcion6Vehi.Value & COpcion7Vehi.Value & COpcion8Vehi.Value & COpcion9Vehi.Value & COpcion10Vehi.Value
 
         If VarDiasFacturacionMensual.Value = "0000000000000000000000000000000" And VarDiasFacturacionSemanal.Value = "0000000" Then
             Exit Sub
@@ -152,9 +152,9 @@ Partial Public Class modifica_empresa
             Cmd.Parameters.AddWithValue("@Definible1", CDefinible1.Text.Trim)
             Cmd.Parameters.AddWithValue("@Definible2", CDefinible2.Text.Trim)
             Cmd.Parameters.AddWithValue("@Definible3", CDefinible3.Text.Trim)
-            Cmd.Parameters.AddWithValue("@Opciones", cadOperadoras)
-            Cmd.Parameters.AddWithValue("@OpcionesCond", cadOperadorasCond)
-            Cmd.Parameters.AddWithValue("@OpcionesVehi", cadOperadorasVehi)
+            Cmd.Parameters.AddWithValue("@Opciones", cadOpciones)
+            Cmd.Parameters.AddWithValue("@OpcionesCond", cadOpcionesCond)
+            Cmd.Parameters.AddWithValue("@OpcionesVehi", cadOpcionesVehi)
             Cmd.Parameters.AddWithValue("@DiasCreditoFact", CDiasCreditoFact.Text.Trim())
             Cmd.Parameters.AddWithValue("@NumFactVencidas", CNumFactVencidas.Text.Trim)
             Cmd.Parameters.AddWithValue("@PermitirVentasCtd", PuedeVenderCTD.ToString())
@@ -183,7 +183,7 @@ Partial Public Class modifica_empresa
                 Cmd.CommandTimeout = TimeOutCommand
                 Cmd.Parameters.Clear()
                 Cmd.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
-                Cmd.CommandText = "Delete TDeptos Where NumDepto Not In (" & CadenaDeptos.ToString & ") and NumEmpresa = @NumEmpresa and (Select Count(*) From TMovs Where NumEmpresa = TDeptos.NumEmpresa and NumDepto = TDeptos.NumDepto) = 0 "
+                Cmd.CommandText = "Delete TDeptos Where NumDepto Not In (" & CadenaDeptos & ") and NumEmpresa = @NumEmpresa and (Select Count(*) From TMovs Where NumEmpresa = TDeptos.NumEmpresa and NumDepto = TDeptos.NumDepto) = 0 "
                 Cmd.ExecuteNonQuery()
                 For i = 0 To ArrDeptos.Values.Length - 1
                     If ArrDeptos.Values.GetValue(i) = -1 Then
@@ -229,7 +229,7 @@ Partial Public Class modifica_empresa
                 Cmd.CommandTimeout = TimeOutCommand
                 Cmd.Parameters.Clear()
                 Cmd.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
-                Cmd.CommandText = "Delete TIDBandaMagnetica Where NumIDBandaMagnetica Not In (" & CadenaBandas.ToString & ") and NumEmpresa = @NumEmpresa"
+                Cmd.CommandText = "Delete TIDBandaMagnetica Where NumIDBandaMagnetica Not In (" & CadenaBandas & ") and NumEmpresa = @NumEmpresa"
                 Cmd.ExecuteNonQuery()
                 For i = 0 To ArrBandas.Values.Length - 1
                     If ArrBandas.Values.GetValue(i) = -1 Then
@@ -339,7 +339,7 @@ Partial Public Class modifica_empresa
                     Cmd.ExecuteNonQuery()
                 Catch
                     Transaccion.Rollback()
-                    Response.Redirect(Application("PaginaError") & "?back=-1&err=206&ref=" & CadenaDeptos.ToString & "&ref2=" & CNumEmpresa.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
+                    Response.Redirect(Application("PaginaError") & "?back=-1&err=206&ref=" & CadenaDeptos & "&ref2=" & CNumEmpresa.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                 End Try
             End If
             Rs.Close()

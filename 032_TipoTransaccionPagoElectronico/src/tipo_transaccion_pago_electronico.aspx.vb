@@ -19,8 +19,8 @@ Partial Public Class gasolinera_configuracion_tipotransaccionpagoelectronico_tip
             Response.Redirect(Application("PaginaError") + "?back=-1&err=1100&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
-        Dim ClassR As New privivan.ClassSelvoto
-        Select Case ClassR.Permiso(Application("Conexion"), Session("idenvalidar"), 91)
+        Dim Selvoto As New privivan.ClassSelvoto
+        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 91)
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1
@@ -30,7 +30,7 @@ Partial Public Class gasolinera_configuracion_tipotransaccionpagoelectronico_tip
                 Session("mensaje4") = ""
                 Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
             Case 1
-                LUsuario.Text = ClassR.SobreNombre
+                LUsuario.Text = Selvoto.SobreNombre
             Case 2
                 Session("mensaje1") = "Usuario Suspendido"
                 Session("mensaje2") = "Pongase en Contacto con"

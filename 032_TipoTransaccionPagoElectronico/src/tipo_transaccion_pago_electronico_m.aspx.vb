@@ -22,7 +22,7 @@ Partial Class gasolinera_configuracion_tipotransaccionpagoelectronico_tipo_trans
     Protected Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
 
-        Dim ClassR As privivan.ClassSelvoto
+        Dim Selvoto As privivan.ClassSelvoto
 
         'VALIDAR SESION SELVOTO
         Try
@@ -48,11 +48,11 @@ Partial Class gasolinera_configuracion_tipotransaccionpagoelectronico_tipo_trans
 
 
         'TRAER LOS PRIVILEGIOS DEL USUARIO
-        ClassR = New privivan.ClassSelvoto
+        Selvoto = New privivan.ClassSelvoto
 
         ' Only the listed results are handled. Result 1 is the only one that fills the user
         ' fields. Any other value matches no case, and the page keeps loading.
-        Select Case ClassR.Permiso(Application("Conexion"), Session("idenvalidar"), 91)
+        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 91)
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1
@@ -63,10 +63,10 @@ Partial Class gasolinera_configuracion_tipotransaccionpagoelectronico_tipo_trans
 
                 Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
             Case 1
-                LUsuario.Text = ClassR.SobreNombre
+                LUsuario.Text = Selvoto.SobreNombre
                 ' CNumUsuario is refilled on every request, before any button or grid event runs.
                 ' All audit inserts on this page take the user number from it.
-                CNumUsuario.Text = ClassR.NumUsuario
+                CNumUsuario.Text = Selvoto.NumUsuario
             Case 2
                 Session("mensaje1") = "Usuario Suspendido"
                 Session("mensaje2") = "Pongase en Contacto con"

@@ -85,9 +85,9 @@ Public Class importar_deptos2
         Catch
             Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=1100&error=" + Err.Description)
         End Try
-        Dim M1 As New ClassSelvoto
+        Dim Selvoto As New ClassSelvoto
         '//////SEGURIDAD
-        Select Case M1.Permiso(Application.Item("Conexion"), Session("idenvalidar"), 95)
+        Select Case Selvoto.Permiso(Application.Item("Conexion"), Session("idenvalidar"), 95)
             Case 0
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application.Item("BD") + ", Servidor: " + Application.Item("Servidor") + "&error=" + Err.Description + "&sql=")
             Case -1
@@ -96,7 +96,7 @@ Public Class importar_deptos2
                 Session("mensaje3") = "Opcion: Transferir Departamentos"
                 Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
             Case 1
-                LUsuario.Text = M1.SobreNombre
+                LUsuario.Text = Selvoto.SobreNombre
             Case 2
                 Session("mensaje1") = "Usuario Suspendido"
                 Session("mensaje2") = "Pongase en Contacto con"
@@ -109,7 +109,7 @@ Public Class importar_deptos2
         Dim Columnas() As String
         Dim Renglon As String = ""
         Dim rDatos As DataRow
-        Dim tPrecios As New DataTable
+        Dim tDatos As New DataTable
         CIdentificadores.Text = "0"
         'Se graba el archivo en el servidor
         Dim RutaNombre As String = Server.MapPath("/privivan/temporales") + "\" + System.Guid.NewGuid().ToString("N") + ".txt"
@@ -131,7 +131,7 @@ Public Class importar_deptos2
                 Columnas = Split(Renglon, ":")
                 If Renglon <> "Conductores" Then
                     'Capturamos los valores de los datos generales
-                    Select Case Columnas(0).ToString
+                    Select Case Columnas(0)
                         Case "RAZONSOCIAL"
                             LRazonSocial.Text = Columnas(1)
                         Case "SIGLAS"
@@ -172,33 +172,33 @@ Public Class importar_deptos2
                 End If
             Loop
             'Leemos los datos de los conductores
-            tPrecios.Columns.Add(New DataColumn("Identificador", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("Firma", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("Departamento", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("Nombre", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("SobreNombre", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("CargaMax", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("CreditoMax", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("EstadoOper", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("CargaMaxPeriodo", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("TipoPeriodo", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("SecDespacho", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("FechaCaducidad", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("UnidadDeSaldo", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("TipoSaldo", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("DiasAut", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("DiasAutSem", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("HorasAut", GetType(String)))
-            tPrecios.Columns.Add(New DataColumn("ProductosAutorizados", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("Identificador", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("Firma", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("Departamento", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("Nombre", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("SobreNombre", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("CargaMax", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("CreditoMax", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("EstadoOper", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("CargaMaxPeriodo", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("TipoPeriodo", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("SecDespacho", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("FechaCaducidad", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("UnidadDeSaldo", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("TipoSaldo", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("DiasAut", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("DiasAutSem", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("HorasAut", GetType(String)))
+            tDatos.Columns.Add(New DataColumn("ProductosAutorizados", GetType(String)))
             Do While F2.Peek > -1 And Renglon <> "Vehiculos"
                 Renglon = F2.ReadLine()
                 If Renglon <> "Vehiculos" Then
                     Try
                         If Len(Renglon) > 1 And Renglon <> "Conductores" Then
                             Columnas = Split(Renglon, ",")
-                            rDatos = tPrecios.NewRow()
+                            rDatos = tDatos.NewRow()
                             rDatos(0) = Columnas(0)
-                            CIdentificadores.Text += "," + Columnas(0).ToString
+                            CIdentificadores.Text += "," + Columnas(0)
                             rDatos(1) = Columnas(1)
                             rDatos(2) = Columnas(2)
                             rDatos(3) = Columnas(3)
@@ -216,26 +216,26 @@ Public Class importar_deptos2
                             rDatos(15) = Columnas(15)
                             rDatos(16) = Columnas(16)
                             rDatos(17) = Columnas(17)
-                            tPrecios.Rows.Add(rDatos)
+                            tDatos.Rows.Add(rDatos)
                         End If
                     Catch
                         Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&error=" + Err.Description + "&sql=" + Renglon)
                     End Try
                 End If
             Loop
-            Dim dvVehiculos As New DataView(tPrecios)
-            DatosConductor.DataSource = dvVehiculos
+            Dim dvDatos As New DataView(tDatos)
+            DatosConductor.DataSource = dvDatos
             DatosConductor.DataBind()
-            tPrecios.Clear()
+            tDatos.Clear()
             Do While F2.Peek > -1
                 Renglon = F2.ReadLine()
                 If Renglon <> "" Then
                     'Leemos los datos de los vehiculos
                     Try
                     Columnas = Split(Renglon, ",")
-                    rDatos = tPrecios.NewRow()
+                    rDatos = tDatos.NewRow()
                     rDatos(0) = Columnas(0)
-                    CIdentificadores.Text += "," + Columnas(0).ToString
+                    CIdentificadores.Text += "," + Columnas(0)
                     rDatos(1) = Columnas(1)
                     rDatos(2) = Columnas(2)
                     rDatos(3) = Columnas(3)
@@ -253,7 +253,7 @@ Public Class importar_deptos2
                     rDatos(15) = Columnas(15)
                     rDatos(16) = Columnas(16)
                     rDatos(17) = Columnas(17)
-                    tPrecios.Rows.Add(rDatos)
+                    tDatos.Rows.Add(rDatos)
                     Catch
                         Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&error=" + Err.Description + "&sql=" + Renglon)
                     End Try
@@ -261,8 +261,8 @@ Public Class importar_deptos2
             Loop
             F2.Close()
             System.IO.File.Delete(RutaNombre)
-            dvVehiculos = New DataView(tPrecios)
-            DatosVehiculo.DataSource = dvVehiculos
+            dvDatos = New DataView(tDatos)
+            DatosVehiculo.DataSource = dvDatos
             DatosVehiculo.DataBind()
         End If
         Finally
@@ -281,14 +281,14 @@ Public Class importar_deptos2
         LDuplicado.Text = ""
         '//////BASE DE DATOS
         Dim Conexion As SqlConnection = Nothing
-        Dim mHoja As New SqlCommand
+        Dim mComando As New SqlCommand
         Dim MReader As SqlDataReader = Nothing
         Dim MSql As String = ""
         Dim ConexionS As String = Application.Item("Conexion")
         Try
             Conexion = New SqlConnection(ConexionS)
             Conexion.Open()
-            mHoja.Connection = Conexion
+            mComando.Connection = Conexion
         Catch
             Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application.Item("BD") + ", Servidor: " + Application.Item("Servidor") + "&error=" + Err.Description + "&sql=")
         End Try
@@ -299,13 +299,13 @@ Public Class importar_deptos2
                         "Select NumEmpresa From TEmpresas Where RazonSocial=@RazonSocial)," &
                         " Siglas=(Select NumEmpresa From TEmpresas Where Siglas=@Siglas)," & _
                         "RFC=(Select NumEmpresa From TEmpresas Where RFC=@RFC) "
-            mHoja.Parameters.Clear()
-            mHoja.Parameters.AddWithValue("@RazonSocial", LRazonSocial.Text.Trim)
-            mHoja.Parameters.AddWithValue("@Siglas", LSiglas.Text.Trim)
-            mHoja.Parameters.AddWithValue("@RFC", LRFC.Text.Trim)
-            mHoja.CommandTimeout = Variables.TimeOutCommand
-            mHoja.CommandText = MSql
-            MReader = mHoja.ExecuteReader
+            mComando.Parameters.Clear()
+            mComando.Parameters.AddWithValue("@RazonSocial", LRazonSocial.Text.Trim)
+            mComando.Parameters.AddWithValue("@Siglas", LSiglas.Text.Trim)
+            mComando.Parameters.AddWithValue("@RFC", LRFC.Text.Trim)
+            mComando.CommandTimeout = Variables.TimeOutCommand
+            mComando.CommandText = MSql
+            MReader = mComando.ExecuteReader
             MReader.Read()
             If IsNumeric(MReader("RazonSocial")) Then
                 LDuplicado.Text += "Razon Social ya Existe<br />"
@@ -340,11 +340,11 @@ Public Class importar_deptos2
         'Estado
         Try
             MSql = "Select top 1 Estado From TEstados Where Descripcion like '%' + @Descripcion + '%'"
-            mHoja.Parameters.Clear()
-            mHoja.Parameters.AddWithValue("@Descripcion", LEstado.Text)
-            mHoja.CommandTimeout = Variables.TimeOutCommand
-            mHoja.CommandText = MSql
-            Mreader = mHoja.ExecuteReader
+            mComando.Parameters.Clear()
+            mComando.Parameters.AddWithValue("@Descripcion", LEstado.Text)
+            mComando.CommandTimeout = Variables.TimeOutCommand
+            mComando.CommandText = MSql
+            Mreader = mComando.ExecuteReader
             Mreader.Read()
             CEstado.Text = MReader("Estado")
             Mreader.Close()
@@ -356,11 +356,11 @@ Public Class importar_deptos2
         'Tipo Empresa
         Try
             MSql = "Select top 1 TipoEmpresa From TTipoEmpresa Where Descripcion like '%' + @Descripcion + '%'"
-            mHoja.Parameters.Clear()
-            mHoja.Parameters.AddWithValue("@Descripcion", LTipoEmpresa.Text)
-            mHoja.CommandTimeout = Variables.TimeOutCommand
-            mHoja.CommandText = MSql
-            Mreader = mHoja.ExecuteReader
+            mComando.Parameters.Clear()
+            mComando.Parameters.AddWithValue("@Descripcion", LTipoEmpresa.Text)
+            mComando.CommandTimeout = Variables.TimeOutCommand
+            mComando.CommandText = MSql
+            Mreader = mComando.ExecuteReader
             Mreader.Read()
             CTipoEmpresa.Text = MReader("TipoEmpresa")
             Mreader.Close()
@@ -372,11 +372,11 @@ Public Class importar_deptos2
         'Estado de Oper
         Try
             MSql = "Select top 1 EstadoOperEmpresas From TTEstadoOperEmpresas Where Descripcion like '%' + @Descripcion + '%'"
-            mHoja.Parameters.Clear()
-            mHoja.Parameters.AddWithValue("@Descripcion", LEstadoOper.Text)
-            mHoja.CommandTimeout = Variables.TimeOutCommand
-            mHoja.CommandText = MSql
-            Mreader = mHoja.ExecuteReader
+            mComando.Parameters.Clear()
+            mComando.Parameters.AddWithValue("@Descripcion", LEstadoOper.Text)
+            mComando.CommandTimeout = Variables.TimeOutCommand
+            mComando.CommandText = MSql
+            Mreader = mComando.ExecuteReader
             Mreader.Read()
             CEstadoOper.Text = MReader("EstadoOperEmpresas")
             Mreader.Close()
@@ -412,34 +412,34 @@ Public Class importar_deptos2
 
     Private Sub BtnFinalizar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnFinalizar.Click
         Dim Conexion As SqlConnection = Nothing
-        Dim mHoja As New SqlCommand
+        Dim mComando As New SqlCommand
         Dim MReader As SqlDataReader = Nothing
         Dim MSql As String = ""
         Dim ConexionS As String = Application.Item("Conexion")
-        Dim conteo As Boolean = True
+        Dim InsertarEmpresa As Boolean = True
         Dim mTransac As SqlTransaction = Nothing
 
         Try
             Conexion = New SqlConnection(ConexionS)
             Conexion.Open()
             mTransac = Conexion.BeginTransaction
-            mHoja.Connection = Conexion
-            mHoja.Transaction = mTransac
+            mComando.Connection = Conexion
+            mComando.Transaction = mTransac
         Catch
             Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application.Item("BD") + ", Servidor: " + Application.Item("Servidor") + "&error=" + Err.Description + "&sql=")
         End Try
 
         If RadioAccionRealizar.SelectedIndex = -1 Then
-            conteo = True
+            InsertarEmpresa = True
         Else
             If RadioAccionRealizar.SelectedItem.Value = "1" Then 'Concatenar los nombres duplicados
-                conteo = True
+                InsertarEmpresa = True
             Else
-                conteo = False
+                InsertarEmpresa = False
             End If
         End If
         'Insertamos los datos generales de la empresa
-        If conteo Then
+        If InsertarEmpresa Then
             Try
                 MSql = "Set DateFormat dmy Insert Into TEmpresas " & _
                 "(RazonSocial,Siglas,Direccion,Colonia,Estado,Ciudad,CodigoPostal," & _
@@ -452,28 +452,28 @@ Public Class importar_deptos2
                 "0,0,@CodAccesoRem, '1111111', '111111111111111111111111', " & _
                 "@DiasCreditoFact,@CURP, @NumFactVencidas, " & _
                 "@NumeroCuenta)"
-                mHoja.Parameters.Clear()
-                mHoja.Parameters.AddWithValue("@RazonSocial", LRazonSocial.Text)
-                mHoja.Parameters.AddWithValue("@Siglas", LSiglas.Text)
-                mHoja.Parameters.AddWithValue("@Direccion", LDireccion.Text)
-                mHoja.Parameters.AddWithValue("@Colonia", LColonia.Text)
-                mHoja.Parameters.AddWithValue("@Estado", CEstado.Text)
-                mHoja.Parameters.AddWithValue("@Ciudad", LCiudad.Text)
-                mHoja.Parameters.AddWithValue("@CodigoPostal", LCodigoPostal.Text)
-                mHoja.Parameters.AddWithValue("@Telefono", LTelefono.Text)
-                mHoja.Parameters.AddWithValue("@Fax", LFax.Text & " ")
-                mHoja.Parameters.AddWithValue("@RFC", LRFC.Text)
-                mHoja.Parameters.AddWithValue("@CreditoMaximo", LCreditoMaximo.Text)
-                mHoja.Parameters.AddWithValue("@TipoEmpresa", CTipoEmpresa.Text)
-                mHoja.Parameters.AddWithValue("@EstadoOper", CEstadoOper.Text)
-                mHoja.Parameters.AddWithValue("@CodAccesoRem", LCodAccesoRem.Text)
-                mHoja.Parameters.AddWithValue("@DiasCreditoFact", LDiasCreditoFact.Text)
-                mHoja.Parameters.AddWithValue("@CURP", LCURP.Text)
-                mHoja.Parameters.AddWithValue("@NumFactVencidas", LNumFactVencidas.Text)
-                mHoja.Parameters.AddWithValue("@NumeroCuenta", LNumeroCuenta.Text)
-                mHoja.CommandTimeout = Variables.TimeOutCommand
-                mHoja.CommandText = MSql
-                mHoja.ExecuteNonQuery()
+                mComando.Parameters.Clear()
+                mComando.Parameters.AddWithValue("@RazonSocial", LRazonSocial.Text)
+                mComando.Parameters.AddWithValue("@Siglas", LSiglas.Text)
+                mComando.Parameters.AddWithValue("@Direccion", LDireccion.Text)
+                mComando.Parameters.AddWithValue("@Colonia", LColonia.Text)
+                mComando.Parameters.AddWithValue("@Estado", CEstado.Text)
+                mComando.Parameters.AddWithValue("@Ciudad", LCiudad.Text)
+                mComando.Parameters.AddWithValue("@CodigoPostal", LCodigoPostal.Text)
+                mComando.Parameters.AddWithValue("@Telefono", LTelefono.Text)
+                mComando.Parameters.AddWithValue("@Fax", LFax.Text & " ")
+                mComando.Parameters.AddWithValue("@RFC", LRFC.Text)
+                mComando.Parameters.AddWithValue("@CreditoMaximo", LCreditoMaximo.Text)
+                mComando.Parameters.AddWithValue("@TipoEmpresa", CTipoEmpresa.Text)
+                mComando.Parameters.AddWithValue("@EstadoOper", CEstadoOper.Text)
+                mComando.Parameters.AddWithValue("@CodAccesoRem", LCodAccesoRem.Text)
+                mComando.Parameters.AddWithValue("@DiasCreditoFact", LDiasCreditoFact.Text)
+                mComando.Parameters.AddWithValue("@CURP", LCURP.Text)
+                mComando.Parameters.AddWithValue("@NumFactVencidas", LNumFactVencidas.Text)
+                mComando.Parameters.AddWithValue("@NumeroCuenta", LNumeroCuenta.Text)
+                mComando.CommandTimeout = Variables.TimeOutCommand
+                mComando.CommandText = MSql
+                mComando.ExecuteNonQuery()
             Catch
                 mTransac.Rollback()
                 Conexion.Close()
@@ -482,9 +482,9 @@ Public Class importar_deptos2
 
             'Capturamos el numero de la empresa
             Try
-                mHoja.CommandTimeout = Variables.TimeOutCommand
-                mHoja.CommandText = "Select @@IDENTITY as ident"
-                MReader = mHoja.ExecuteReader
+                mComando.CommandTimeout = Variables.TimeOutCommand
+                mComando.CommandText = "Select @@IDENTITY as ident"
+                MReader = mComando.ExecuteReader
                 MReader.Read()
                 CNumEmpresa.Text = MReader("ident")
                 MReader.Close()
@@ -500,12 +500,12 @@ Public Class importar_deptos2
             'Obtenemos el depto
             Try
                 MSql = "Select Top 1 NumDepto From TDeptos Where NumEmpresa = @NumEmpresa and Descripcion = @Descripcion"
-                mHoja.Parameters.Clear()
-                mHoja.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
-                mHoja.Parameters.AddWithValue("@Descripcion", DatosConductor.Items(Rows1).Cells(2).Text)
-                mHoja.CommandTimeout = Variables.TimeOutCommand
-                mHoja.CommandText = MSql
-                MReader = mHoja.ExecuteReader
+                mComando.Parameters.Clear()
+                mComando.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
+                mComando.Parameters.AddWithValue("@Descripcion", DatosConductor.Items(Rows1).Cells(2).Text)
+                mComando.CommandTimeout = Variables.TimeOutCommand
+                mComando.CommandText = MSql
+                MReader = mComando.ExecuteReader
                 MReader.Read()
                 Try
                     MdeptoConductor = MReader("NumDepto")
@@ -514,21 +514,21 @@ Public Class importar_deptos2
                     MReader.Close()
                     Try
                         MSql = "Insert Into TDeptos (Descripcion, NumEmpresa) Values (@Descripcion, @NumEmpresa)"
-                        mHoja.Parameters.Clear()
-                        mHoja.Parameters.AddWithValue("@Descripcion", DatosConductor.Items(Rows1).Cells(2).Text)
-                        mHoja.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
-                        mHoja.CommandTimeout = Variables.TimeOutCommand
-                        mHoja.CommandText = MSql
-                        mHoja.ExecuteNonQuery()
+                        mComando.Parameters.Clear()
+                        mComando.Parameters.AddWithValue("@Descripcion", DatosConductor.Items(Rows1).Cells(2).Text)
+                        mComando.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
+                        mComando.CommandTimeout = Variables.TimeOutCommand
+                        mComando.CommandText = MSql
+                        mComando.ExecuteNonQuery()
                     Catch
                         mTransac.Rollback()
                         Conexion.Close()
                         Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=106&ref=" + DatosConductor.Items(Rows1).Cells(2).Text + "&error=" + Err.Description + "&sql=" + MSql)
                     End Try
                     Try
-                        mHoja.CommandTimeout = Variables.TimeOutCommand
-                        mHoja.CommandText = "Select @@IDENTITY as ident"
-                        MReader = mHoja.ExecuteReader
+                        mComando.CommandTimeout = Variables.TimeOutCommand
+                        mComando.CommandText = "Select @@IDENTITY as ident"
+                        MReader = mComando.ExecuteReader
                         MReader.Read()
                         MdeptoConductor = MReader("ident")
                     Catch
@@ -550,12 +550,12 @@ Public Class importar_deptos2
             'Insertamos los Identificadores
             Try
                 MSql = "Insert Into TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) Values (@Identificador, 0, 0, 0, @Firma)"
-                mHoja.Parameters.Clear()
-                mHoja.Parameters.AddWithValue("@Identificador", DatosConductor.Items(Rows1).Cells(0).Text)
-                mHoja.Parameters.AddWithValue("@Firma", DatosConductor.Items(Rows1).Cells(1).Text)
-                mHoja.CommandTimeout = Variables.TimeOutCommand
-                mHoja.CommandText = MSql
-                mHoja.ExecuteNonQuery()
+                mComando.Parameters.Clear()
+                mComando.Parameters.AddWithValue("@Identificador", DatosConductor.Items(Rows1).Cells(0).Text)
+                mComando.Parameters.AddWithValue("@Firma", DatosConductor.Items(Rows1).Cells(1).Text)
+                mComando.CommandTimeout = Variables.TimeOutCommand
+                mComando.CommandText = MSql
+                mComando.ExecuteNonQuery()
             Catch
                 CResultadosIden.Items.Add("Identificador ya Existe: " & DatosConductor.Items(Rows1).Cells(0).Text)
             End Try
@@ -563,11 +563,11 @@ Public Class importar_deptos2
             'Localizamos el Identificador
             Try
                 MSql = "Select * From TIdentificadores Where TLocalizacionId in (0, 1) and Identificador = @Identificador"
-                mHoja.Parameters.Clear()
-                mHoja.Parameters.AddWithValue("@Identificador", DatosConductor.Items(Rows1).Cells(0).Text)
-                mHoja.CommandTimeout = Variables.TimeOutCommand
-                mHoja.CommandText = MSql
-                MReader = mHoja.ExecuteReader
+                mComando.Parameters.Clear()
+                mComando.Parameters.AddWithValue("@Identificador", DatosConductor.Items(Rows1).Cells(0).Text)
+                mComando.CommandTimeout = Variables.TimeOutCommand
+                mComando.CommandText = MSql
+                MReader = mComando.ExecuteReader
                 MReader.Read()
                 MSql = MReader("Identificador")
                 MReader.Close()
@@ -582,27 +582,27 @@ Public Class importar_deptos2
                             "@FechaCaducidad, @UnidadDeSaldo, " + _
                             "@TipoSaldo, @DiasAut, " + _
                             "@DiasAutSem, @HorasAut)"
-                    mHoja.Parameters.Clear()
-                    mHoja.Parameters.AddWithValue("@Identificador", DatosConductor.Items(Rows1).Cells(0).Text)
-                    mHoja.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
-                    mHoja.Parameters.AddWithValue("@NumDepto", MdeptoConductor)
-                    mHoja.Parameters.AddWithValue("@SobreNombre", TextoCelda(DatosConductor.Items(Rows1).Cells(4).Text))
-                    mHoja.Parameters.AddWithValue("@Nombre", TextoCelda(DatosConductor.Items(Rows1).Cells(3).Text))
-                    mHoja.Parameters.AddWithValue("@CargaMax", DatosConductor.Items(Rows1).Cells(5).Text)
-                    mHoja.Parameters.AddWithValue("@CreditoMax", DatosConductor.Items(Rows1).Cells(6).Text)
-                    mHoja.Parameters.AddWithValue("@EstadoOper", DatosConductor.Items(Rows1).Cells(7).Text)
-                    mHoja.Parameters.AddWithValue("@CargaMaxPeriodo", DatosConductor.Items(Rows1).Cells(8).Text)
-                    mHoja.Parameters.AddWithValue("@TipoPeriodo", DatosConductor.Items(Rows1).Cells(9).Text)
-                    mHoja.Parameters.AddWithValue("@SecDespacho", DatosConductor.Items(Rows1).Cells(10).Text)
-                    mHoja.Parameters.AddWithValue("@FechaCaducidad", IIf(TextoCelda(DatosConductor.Items(Rows1).Cells(11).Text).Trim() = "", DBNull.Value, DatosConductor.Items(Rows1).Cells(11).Text))
-                    mHoja.Parameters.AddWithValue("@UnidadDeSaldo", DatosConductor.Items(Rows1).Cells(12).Text)
-                    mHoja.Parameters.AddWithValue("@TipoSaldo", DatosConductor.Items(Rows1).Cells(13).Text)
-                    mHoja.Parameters.AddWithValue("@DiasAut", TextoCelda(DatosConductor.Items(Rows1).Cells(14).Text))
-                    mHoja.Parameters.AddWithValue("@DiasAutSem", TextoCelda(DatosConductor.Items(Rows1).Cells(15).Text))
-                    mHoja.Parameters.AddWithValue("@HorasAut", TextoCelda(DatosConductor.Items(Rows1).Cells(16).Text))
-                    mHoja.CommandTimeout = Variables.TimeOutCommand
-                    mHoja.CommandText = MSql
-                    mHoja.ExecuteNonQuery()
+                    mComando.Parameters.Clear()
+                    mComando.Parameters.AddWithValue("@Identificador", DatosConductor.Items(Rows1).Cells(0).Text)
+                    mComando.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
+                    mComando.Parameters.AddWithValue("@NumDepto", MdeptoConductor)
+                    mComando.Parameters.AddWithValue("@SobreNombre", TextoCelda(DatosConductor.Items(Rows1).Cells(4).Text))
+                    mComando.Parameters.AddWithValue("@Nombre", TextoCelda(DatosConductor.Items(Rows1).Cells(3).Text))
+                    mComando.Parameters.AddWithValue("@CargaMax", DatosConductor.Items(Rows1).Cells(5).Text)
+                    mComando.Parameters.AddWithValue("@CreditoMax", DatosConductor.Items(Rows1).Cells(6).Text)
+                    mComando.Parameters.AddWithValue("@EstadoOper", DatosConductor.Items(Rows1).Cells(7).Text)
+                    mComando.Parameters.AddWithValue("@CargaMaxPeriodo", DatosConductor.Items(Rows1).Cells(8).Text)
+                    mComando.Parameters.AddWithValue("@TipoPeriodo", DatosConductor.Items(Rows1).Cells(9).Text)
+                    mComando.Parameters.AddWithValue("@SecDespacho", DatosConductor.Items(Rows1).Cells(10).Text)
+                    mComando.Parameters.AddWithValue("@FechaCaducidad", IIf(TextoCelda(DatosConductor.Items(Rows1).Cells(11).Text).Trim() = "", DBNull.Value, DatosConductor.Items(Rows1).Cells(11).Text))
+                    mComando.Parameters.AddWithValue("@UnidadDeSaldo", DatosConductor.Items(Rows1).Cells(12).Text)
+                    mComando.Parameters.AddWithValue("@TipoSaldo", DatosConductor.Items(Rows1).Cells(13).Text)
+                    mComando.Parameters.AddWithValue("@DiasAut", TextoCelda(DatosConductor.Items(Rows1).Cells(14).Text))
+                    mComando.Parameters.AddWithValue("@DiasAutSem", TextoCelda(DatosConductor.Items(Rows1).Cells(15).Text))
+                    mComando.Parameters.AddWithValue("@HorasAut", TextoCelda(DatosConductor.Items(Rows1).Cells(16).Text))
+                    mComando.CommandTimeout = Variables.TimeOutCommand
+                    mComando.CommandText = MSql
+                    mComando.ExecuteNonQuery()
                 Catch
                     CResultadosCond.Items.Add("No se pudo Importar el Conductor: " + DatosConductor.Items(Rows1).Cells(3).Text + ", error al tratar de Insertarlo" & Err.Description)
                     GoTo Siguiente
@@ -610,9 +610,9 @@ Public Class importar_deptos2
                 'Capturamos el numero del Conductor
                 Dim CNumProp As Integer
                 Try
-                    mHoja.CommandTimeout = Variables.TimeOutCommand
-                    mHoja.CommandText = "Select @@IDENTITY as ident"
-                    MReader = mHoja.ExecuteReader
+                    mComando.CommandTimeout = Variables.TimeOutCommand
+                    mComando.CommandText = "Select @@IDENTITY as ident"
+                    MReader = mComando.ExecuteReader
                     MReader.Read()
                     CNumProp = MReader("ident")
                 Catch
@@ -622,12 +622,12 @@ Public Class importar_deptos2
                 'Asignamos el Identificador al Conductor
                 Try
                     MSql = "Update TIdentificadores Set TLocalizacionId = 5 , NumProp = @NumProp Where Identificador = @Identificador and  Identificador <> '0000000000000000'"
-                    mHoja.Parameters.Clear()
-                    mHoja.Parameters.AddWithValue("@NumProp", CNumProp)
-                    mHoja.Parameters.AddWithValue("@Identificador", DatosConductor.Items(Rows1).Cells(0).Text)
-                    mHoja.CommandTimeout = Variables.TimeOutCommand
-                    mHoja.CommandText = MSql
-                    mHoja.ExecuteNonQuery()
+                    mComando.Parameters.Clear()
+                    mComando.Parameters.AddWithValue("@NumProp", CNumProp)
+                    mComando.Parameters.AddWithValue("@Identificador", DatosConductor.Items(Rows1).Cells(0).Text)
+                    mComando.CommandTimeout = Variables.TimeOutCommand
+                    mComando.CommandText = MSql
+                    mComando.ExecuteNonQuery()
                 Catch
                     CResultadosIden.Items.Add("No se pudo Asignar el Identificador al Conductor " + DatosConductor.Items(Rows1).Cells(3).Text)
                 End Try
@@ -638,12 +638,12 @@ Public Class importar_deptos2
                     Try
                         MSql = "Insert Into TProductosAut (TipoRegistro, NumRegistro, Producto) " & _
                         "Values ('c', @NumRegistro, @Producto)"
-                        mHoja.Parameters.Clear()
-                        mHoja.Parameters.AddWithValue("@NumRegistro", CNumProp)
-                        mHoja.Parameters.AddWithValue("@Producto", Tipos(TipoP))
-                        mHoja.CommandTimeout = Variables.TimeOutCommand
-                        mHoja.CommandText = MSql
-                        mHoja.ExecuteNonQuery()
+                        mComando.Parameters.Clear()
+                        mComando.Parameters.AddWithValue("@NumRegistro", CNumProp)
+                        mComando.Parameters.AddWithValue("@Producto", Tipos(TipoP))
+                        mComando.CommandTimeout = Variables.TimeOutCommand
+                        mComando.CommandText = MSql
+                        mComando.ExecuteNonQuery()
                     Catch
                     End Try
                 Next
@@ -656,41 +656,41 @@ Siguiente:
         Next
         'Insertamos los Vehiculos
         For Rows2 As Integer = 0 To DatosVehiculo.Items.Count - 1
-            Dim MdeptoConductor As Integer
+            Dim MdeptoVehiculo As Integer
             'Obtenemos el depto
             Try
                 MSql = "Select Top 1 NumDepto From TDeptos Where NumEmpresa = @NumEmpresa and Descripcion = @Descripcion"
-                mHoja.Parameters.Clear()
-                mHoja.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
-                mHoja.Parameters.AddWithValue("@Descripcion", DatosVehiculo.Items(Rows2).Cells(2).Text)
-                mHoja.CommandTimeout = Variables.TimeOutCommand
-                mHoja.CommandText = MSql
-                MReader = mHoja.ExecuteReader
+                mComando.Parameters.Clear()
+                mComando.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
+                mComando.Parameters.AddWithValue("@Descripcion", DatosVehiculo.Items(Rows2).Cells(2).Text)
+                mComando.CommandTimeout = Variables.TimeOutCommand
+                mComando.CommandText = MSql
+                MReader = mComando.ExecuteReader
                 MReader.Read()
                 Try
-                    MdeptoConductor = MReader("NumDepto")
+                    MdeptoVehiculo = MReader("NumDepto")
                     MReader.Close()
                 Catch
                     MReader.Close()
                     Try
                         MSql = "Insert Into TDeptos (Descripcion, NumEmpresa) Values (@Descripcion, @NumEmpresa)"
-                        mHoja.Parameters.Clear()
-                        mHoja.Parameters.AddWithValue("@Descripcion", DatosVehiculo.Items(Rows2).Cells(2).Text)
-                        mHoja.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
-                        mHoja.CommandTimeout = Variables.TimeOutCommand
-                        mHoja.CommandText = MSql
-                        mHoja.ExecuteNonQuery()
+                        mComando.Parameters.Clear()
+                        mComando.Parameters.AddWithValue("@Descripcion", DatosVehiculo.Items(Rows2).Cells(2).Text)
+                        mComando.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
+                        mComando.CommandTimeout = Variables.TimeOutCommand
+                        mComando.CommandText = MSql
+                        mComando.ExecuteNonQuery()
                     Catch
                         mTransac.Rollback()
                         Conexion.Close()
                         Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=106&ref=" + DatosVehiculo.Items(Rows2).Cells(2).Text + "&error=" + Err.Description + "&sql=" + MSql)
                     End Try
                     Try
-                        mHoja.CommandTimeout = Variables.TimeOutCommand
-                        mHoja.CommandText = "Select @@IDENTITY as ident"
-                        MReader = mHoja.ExecuteReader
+                        mComando.CommandTimeout = Variables.TimeOutCommand
+                        mComando.CommandText = "Select @@IDENTITY as ident"
+                        MReader = mComando.ExecuteReader
                         MReader.Read()
-                        MdeptoConductor = MReader("ident")
+                        MdeptoVehiculo = MReader("ident")
                     Catch
                         mTransac.Rollback()
                         Conexion.Close()
@@ -709,23 +709,23 @@ Siguiente:
             'Insertamos los Identificadores
             Try
                 MSql = "Insert Into TIdentificadores (Identificador, TipoIden, TLocalizacionID, NumProp, Firma) Values (@Identificador, 0, 0, 0, @Firma)"
-                mHoja.Parameters.Clear()
-                mHoja.Parameters.AddWithValue("@Identificador", DatosVehiculo.Items(Rows2).Cells(0).Text)
-                mHoja.Parameters.AddWithValue("@Firma", DatosVehiculo.Items(Rows2).Cells(1).Text)
-                mHoja.CommandTimeout = Variables.TimeOutCommand
-                mHoja.CommandText = MSql
-                mHoja.ExecuteNonQuery()
+                mComando.Parameters.Clear()
+                mComando.Parameters.AddWithValue("@Identificador", DatosVehiculo.Items(Rows2).Cells(0).Text)
+                mComando.Parameters.AddWithValue("@Firma", DatosVehiculo.Items(Rows2).Cells(1).Text)
+                mComando.CommandTimeout = Variables.TimeOutCommand
+                mComando.CommandText = MSql
+                mComando.ExecuteNonQuery()
             Catch
                 CResultadosIden.Items.Add("Identificador ya Existe: " + DatosVehiculo.Items(Rows2).Cells(0).Text)
             End Try
             'Localizamos el Identificador
             Try
                 MSql = "Select * From TIdentificadores Where TLocalizacionId in (0, 1) and Identificador=@Identificador"
-                mHoja.Parameters.Clear()
-                mHoja.Parameters.AddWithValue("@Identificador", DatosVehiculo.Items(Rows2).Cells(0).Text)
-                mHoja.CommandTimeout = Variables.TimeOutCommand
-                mHoja.CommandText = MSql
-                MReader = mHoja.ExecuteReader
+                mComando.Parameters.Clear()
+                mComando.Parameters.AddWithValue("@Identificador", DatosVehiculo.Items(Rows2).Cells(0).Text)
+                mComando.CommandTimeout = Variables.TimeOutCommand
+                mComando.CommandText = MSql
+                MReader = mComando.ExecuteReader
                 MReader.Read()
                 MSql = MReader("Identificador")
                 MReader.Close()
@@ -740,27 +740,27 @@ Siguiente:
                             "@FechaCaducidad, @UnidadDeSaldo, " + _
                             "@TipoSaldo, @DiasAut, " + _
                             "@DiasAutSem, @HorasAut)"
-                    mHoja.Parameters.Clear()
-                    mHoja.Parameters.AddWithValue("@Identificador", DatosVehiculo.Items(Rows2).Cells(0).Text)
-                    mHoja.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
-                    mHoja.Parameters.AddWithValue("@NumDepto", MdeptoConductor)
-                    mHoja.Parameters.AddWithValue("@Placas", TextoCelda(DatosVehiculo.Items(Rows2).Cells(4).Text))
-                    mHoja.Parameters.AddWithValue("@Descripcion", TextoCelda(DatosVehiculo.Items(Rows2).Cells(3).Text))
-                    mHoja.Parameters.AddWithValue("@CargaMax", DatosVehiculo.Items(Rows2).Cells(5).Text)
-                    mHoja.Parameters.AddWithValue("@CreditoMax", DatosVehiculo.Items(Rows2).Cells(6).Text)
-                    mHoja.Parameters.AddWithValue("@EstadoOper", DatosVehiculo.Items(Rows2).Cells(7).Text)
-                    mHoja.Parameters.AddWithValue("@CargaMaxPeriodo", DatosVehiculo.Items(Rows2).Cells(8).Text)
-                    mHoja.Parameters.AddWithValue("@TipoPeriodo", DatosVehiculo.Items(Rows2).Cells(9).Text)
-                    mHoja.Parameters.AddWithValue("@SecDespacho", DatosVehiculo.Items(Rows2).Cells(10).Text)
-                    mHoja.Parameters.AddWithValue("@FechaCaducidad", IIf(TextoCelda(DatosVehiculo.Items(Rows2).Cells(11).Text).Trim() = "", DBNull.Value, DatosVehiculo.Items(Rows2).Cells(11).Text))
-                    mHoja.Parameters.AddWithValue("@UnidadDeSaldo", DatosVehiculo.Items(Rows2).Cells(12).Text)
-                    mHoja.Parameters.AddWithValue("@TipoSaldo", DatosVehiculo.Items(Rows2).Cells(13).Text)
-                    mHoja.Parameters.AddWithValue("@DiasAut", TextoCelda(DatosVehiculo.Items(Rows2).Cells(14).Text))
-                    mHoja.Parameters.AddWithValue("@DiasAutSem", TextoCelda(DatosVehiculo.Items(Rows2).Cells(15).Text))
-                    mHoja.Parameters.AddWithValue("@HorasAut", TextoCelda(DatosVehiculo.Items(Rows2).Cells(16).Text))
-                    mHoja.CommandTimeout = Variables.TimeOutCommand
-                    mHoja.CommandText = MSql
-                    mHoja.ExecuteNonQuery()
+                    mComando.Parameters.Clear()
+                    mComando.Parameters.AddWithValue("@Identificador", DatosVehiculo.Items(Rows2).Cells(0).Text)
+                    mComando.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
+                    mComando.Parameters.AddWithValue("@NumDepto", MdeptoVehiculo)
+                    mComando.Parameters.AddWithValue("@Placas", TextoCelda(DatosVehiculo.Items(Rows2).Cells(4).Text))
+                    mComando.Parameters.AddWithValue("@Descripcion", TextoCelda(DatosVehiculo.Items(Rows2).Cells(3).Text))
+                    mComando.Parameters.AddWithValue("@CargaMax", DatosVehiculo.Items(Rows2).Cells(5).Text)
+                    mComando.Parameters.AddWithValue("@CreditoMax", DatosVehiculo.Items(Rows2).Cells(6).Text)
+                    mComando.Parameters.AddWithValue("@EstadoOper", DatosVehiculo.Items(Rows2).Cells(7).Text)
+                    mComando.Parameters.AddWithValue("@CargaMaxPeriodo", DatosVehiculo.Items(Rows2).Cells(8).Text)
+                    mComando.Parameters.AddWithValue("@TipoPeriodo", DatosVehiculo.Items(Rows2).Cells(9).Text)
+                    mComando.Parameters.AddWithValue("@SecDespacho", DatosVehiculo.Items(Rows2).Cells(10).Text)
+                    mComando.Parameters.AddWithValue("@FechaCaducidad", IIf(TextoCelda(DatosVehiculo.Items(Rows2).Cells(11).Text).Trim() = "", DBNull.Value, DatosVehiculo.Items(Rows2).Cells(11).Text))
+                    mComando.Parameters.AddWithValue("@UnidadDeSaldo", DatosVehiculo.Items(Rows2).Cells(12).Text)
+                    mComando.Parameters.AddWithValue("@TipoSaldo", DatosVehiculo.Items(Rows2).Cells(13).Text)
+                    mComando.Parameters.AddWithValue("@DiasAut", TextoCelda(DatosVehiculo.Items(Rows2).Cells(14).Text))
+                    mComando.Parameters.AddWithValue("@DiasAutSem", TextoCelda(DatosVehiculo.Items(Rows2).Cells(15).Text))
+                    mComando.Parameters.AddWithValue("@HorasAut", TextoCelda(DatosVehiculo.Items(Rows2).Cells(16).Text))
+                    mComando.CommandTimeout = Variables.TimeOutCommand
+                    mComando.CommandText = MSql
+                    mComando.ExecuteNonQuery()
                 Catch
                     CResultadosVehi.Items.Add("No se pudo Importar el Vehiculo: " + DatosVehiculo.Items(Rows2).Cells(4).Text + ", error al tratar de Insertarlo" & Err.Description & MSql)
                     GoTo Siguiente2
@@ -769,9 +769,9 @@ Siguiente:
                 'Capturamos el numero del Vehiculo
                 Dim CNumProp As Integer
                 Try
-                    mHoja.CommandTimeout = Variables.TimeOutCommand
-                    mHoja.CommandText = "Select @@IDENTITY as ident"
-                    MReader = mHoja.ExecuteReader
+                    mComando.CommandTimeout = Variables.TimeOutCommand
+                    mComando.CommandText = "Select @@IDENTITY as ident"
+                    MReader = mComando.ExecuteReader
                     MReader.Read()
                     CNumProp = MReader("ident")
                 Catch
@@ -781,12 +781,12 @@ Siguiente:
                 'Asignamos el Identificador al Vehiculo
                 Try
                     MSql = "Update TIdentificadores Set TLocalizacionId = 6 , NumProp = @NumProp Where Identificador = @Identificador and  Identificador <> '0000000000000000'"
-                    mHoja.Parameters.Clear()
-                    mHoja.Parameters.AddWithValue("@NumProp", CNumProp)
-                    mHoja.Parameters.AddWithValue("@Identificador", DatosVehiculo.Items(Rows2).Cells(0).Text)
-                    mHoja.CommandTimeout = Variables.TimeOutCommand
-                    mHoja.CommandText = MSql
-                    mHoja.ExecuteNonQuery()
+                    mComando.Parameters.Clear()
+                    mComando.Parameters.AddWithValue("@NumProp", CNumProp)
+                    mComando.Parameters.AddWithValue("@Identificador", DatosVehiculo.Items(Rows2).Cells(0).Text)
+                    mComando.CommandTimeout = Variables.TimeOutCommand
+                    mComando.CommandText = MSql
+                    mComando.ExecuteNonQuery()
                 Catch
                     CResultadosIden.Items.Add("No se pudo Asignar el Identificador al Vehiculo " + DatosVehiculo.Items(Rows2).Cells(4).Text)
                 End Try
@@ -797,12 +797,12 @@ Siguiente:
                     Try
                         MSql = "Insert Into TProductosAut (TipoRegistro, NumRegistro, Producto) " & _
                         "Values ('v', @NumRegistro, @Producto)"
-                        mHoja.Parameters.Clear()
-                        mHoja.Parameters.AddWithValue("@NumRegistro", CNumProp)
-                        mHoja.Parameters.AddWithValue("@Producto", Tipos(TipoP))
-                        mHoja.CommandTimeout = Variables.TimeOutCommand
-                        mHoja.CommandText = MSql
-                        mHoja.ExecuteNonQuery()
+                        mComando.Parameters.Clear()
+                        mComando.Parameters.AddWithValue("@NumRegistro", CNumProp)
+                        mComando.Parameters.AddWithValue("@Producto", Tipos(TipoP))
+                        mComando.CommandTimeout = Variables.TimeOutCommand
+                        mComando.CommandText = MSql
+                        mComando.ExecuteNonQuery()
                     Catch
                     End Try
                 Next
@@ -879,7 +879,7 @@ Siguiente2:
             Case 1  'Se concatenan los identificadores duplicados hasta que no haya repetidos
                 BtnFinalizar.Enabled = True
                 Dim Conexion As SqlConnection = Nothing
-                Dim mHoja As New SqlCommand
+                Dim mComando As New SqlCommand
                 Dim MReader As SqlDataReader = Nothing
                 Dim MSql As String = ""
                 Dim ConexionS As String = Application.Item("Conexion")
@@ -887,32 +887,32 @@ Siguiente2:
                 Try
                     Conexion = New SqlConnection(ConexionS)
                     Conexion.Open()
-                    mHoja.Connection = Conexion
+                    mComando.Connection = Conexion
                 Catch
                     Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application.Item("BD") + ", Servidor: " + Application.Item("Servidor") + "&error=" + Err.Description + "&sql=")
                 End Try
                 While flagTerminar = False
                     CIDEN.Text = Matematicas.Aleatorio(100, 999)
                     Try
-                        mHoja.Parameters.Clear()
+                        mComando.Parameters.Clear()
                         If Not LRazonSocial.Enabled Then
                             MSql = "Select " & vbTab & "RazonSocial=(" &
                                        "Select NumEmpresa From TEmpresas Where RazonSocial=@RazonSocial) "
-                            mHoja.Parameters.AddWithValue("@RazonSocial", LRazonSocial.Text.Trim & CIDEN.Text)
+                            mComando.Parameters.AddWithValue("@RazonSocial", LRazonSocial.Text.Trim & CIDEN.Text)
                         End If
                         If Not LSiglas.Enabled Then
                             If MSql <> "" Then : MSql = MSql & "," : Else : MSql = "Select " : End If
                             MSql = MSql & " Siglas=(Select NumEmpresa From TEmpresas Where Siglas=@Siglas) "
-                            mHoja.Parameters.AddWithValue("@Siglas", LSiglas.Text.Trim & CIDEN.Text)
+                            mComando.Parameters.AddWithValue("@Siglas", LSiglas.Text.Trim & CIDEN.Text)
                         End If
                         If Not LRFC.Enabled Then
                             If MSql <> "" Then : MSql = MSql & "," : Else : MSql = "Select " : End If
                             MSql = MSql & " RFC=(Select NumEmpresa From TEmpresas Where RFC=@RFC) "
-                            mHoja.Parameters.AddWithValue("@RFC", LRFC.Text.Trim & CIDEN.Text)
+                            mComando.Parameters.AddWithValue("@RFC", LRFC.Text.Trim & CIDEN.Text)
                         End If
-                        mHoja.CommandTimeout = Variables.TimeOutCommand
-                        mHoja.CommandText = MSql
-                        MReader = mHoja.ExecuteReader
+                        mComando.CommandTimeout = Variables.TimeOutCommand
+                        mComando.CommandText = MSql
+                        MReader = mComando.ExecuteReader
                         MReader.Read()
                         If Not LRazonSocial.Enabled Then
                             If IsNumeric(MReader("RazonSocial")) Then

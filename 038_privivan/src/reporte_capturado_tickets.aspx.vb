@@ -15,7 +15,7 @@ Partial Class gasolinera_operacion_ventascombustibles_reporte_capturado_tickets
         Dim ds As New DataSet
         Dim MiComando As String = ""
         Dim ConnStr As String = Application("Conexion")
-        Dim Error_Renamed As Exception
+        Dim ex As Exception
         Dim FechaI As String
         Dim FechaF As String
         Dim Usuario As Integer
@@ -42,7 +42,7 @@ Partial Class gasolinera_operacion_ventascombustibles_reporte_capturado_tickets
             Dr.Read()
             LUsuario.Text = Dr.Item("SobreNombre")
             Dr.Close()
-        Catch Error_Renamed
+        Catch ex
             If Dr IsNot Nothing Then Dr.Close()
             If Conn IsNot Nothing Then Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))

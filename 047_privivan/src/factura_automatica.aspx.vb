@@ -552,19 +552,19 @@ Public Class factura_automatica
 
         ' Se hacen llamadas a los procedimientos que hacen de la factura con cargos a las empresas
 
-        Dim nuevo As Boolean
+        Dim EnviarCorreo As Boolean
         Dim tipoImpresoraDestinoFacturas As Integer
 
         FE = False
 
-        nuevo = False
+        EnviarCorreo = False
 
         tipoImpresoraDestinoFacturas = controlFacturacionElectronica.DameValor()
 
         If tipoImpresoraDestinoFacturas = 2 Then
-            nuevo = True
+            EnviarCorreo = True
         Else
-            nuevo = False
+            EnviarCorreo = False
         End If
 
         Try
@@ -631,7 +631,7 @@ Public Class factura_automatica
         '**************************************************************************************
 
 
-        urlPDF = Facturas.ImprimirFactura(Str_BD, CInt(CNumFactura.Text), CInt(CNumSerie.Text), CDbl(CIVA.Text), CType(CFechaEmision.Value, Date), True, Application("BD_FEC"), nuevo, FE)
+        urlPDF = Facturas.ImprimirFactura(Str_BD, CInt(CNumFactura.Text), CInt(CNumSerie.Text), CDbl(CIVA.Text), CType(CFechaEmision.Value, Date), True, Application("BD_FEC"), EnviarCorreo, FE)
 
 
         CNumFactura.Text = CDbl(CNumFactura.Text) + 1
@@ -665,7 +665,6 @@ Public Class factura_automatica
         Dim Data As SqlDataReader = Nothing
         Dim trans As SqlTransaction = Nothing
         Dim strSql As String
-        Dim view As DataView
 
         strSql = ""
         Str_BD = Application("Conexion")
@@ -836,7 +835,7 @@ DateAndTime.Month(CFechaFinal.Value) And DateAndTime.Day(CFechaFinal.Value) <> 3
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=2&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSql))
             End Try
             While Data.Read()
-                Titulo = Titulo + FormatNumber(Data.Item("Volumen")).ToString + " Litros de " + Data.Item("Descripcion") + " ($" + FormatNumber(Data.Item("Precio")).ToString + ")<br />"
+                Titulo = Titulo + FormatNumber(Data.Item("Volumen")) + " Litros de " + Data.Item("Descripcion") + " ($" + FormatNumber(Data.Item("Precio")) + ")<br />"
             End While
             Data.Close()
 
@@ -884,9 +883,7 @@ DateAndTime.Month(CFechaFinal.Value) And DateAndTime.Day(CFechaFinal.Value) <> 3
         conn.Close()
         conn = Nothing
 
-        view = New DataView(tabla)
-
-        CreateDataSource = view
+        CreateDataSource = New DataView(tabla)
 
     End Function
 

@@ -532,13 +532,13 @@ Public Partial Class factura_tickets
             If Not ChkComentarios.Checked Then           'Comentarios es el Concepto de la Factura
                 Sql = "Insert Into TArticulosFactura " &
                       "(NumFactura, NumSerie, Volumen, Descripcion, Precio, Monto, IEPS, TotalIEPS, TotalIVA) " &
-                      "Values (" & CNumFactura.Text & ", " & CNumSerie.Text & "," & Volumen.ToString & ",'" &
-                      Descripcion & "'," & Precio.ToString & "," & Monto.ToString & ", " & IEPS.ToString & ", " & TotalIEPS.ToString & ", " & TotalIVA.ToString & ")"
+                      "Values (" & CNumFactura.Text & ", " & CNumSerie.Text & "," & Volumen & ",'" &
+                      Descripcion & "'," & Precio & "," & Monto & ", " & IEPS.ToString & ", " & TotalIEPS.ToString & ", " & TotalIVA.ToString & ")"
 
                 If Descripcion.ToUpper.IndexOf("MAGNA") >= 0 Or Descripcion.ToUpper.IndexOf("PREMIUM") >= 0 Or Descripcion.ToUpper.IndexOf("DIESEL") >= 0 Then
-                    Comentario = Comentario & FormatNumber(Volumen).ToString & " Litros de " & Trim(Descripcion) & " (" & FormatCurrency(Precio) & ") "
+                    Comentario = Comentario & FormatNumber(Volumen) & " Litros de " & Trim(Descripcion) & " (" & FormatCurrency(Precio) & ") "
                 Else
-                    Comentario = Comentario & FormatNumber(Volumen).ToString & " " & Trim(Descripcion) & " (" & FormatCurrency(Precio) & ") "
+                    Comentario = Comentario & FormatNumber(Volumen) & " " & Trim(Descripcion) & " (" & FormatCurrency(Precio) & ") "
 
                 End If
                 Try
@@ -624,17 +624,17 @@ Public Partial Class factura_tickets
         Dim ResFacturaCopia As String
         Dim ResFactura As String = ""
         NombreArchivoFacturaElectronica = ""
-        Dim FacturaElectronica As Boolean
+        Dim EnviarCorreo As Boolean
 
         CarpetaEnFE_PDF = String.Format("{0}{1}", CDate(CFechaEmision.Value).Year.ToString, CDate(CFechaEmision.Value).Month.ToString.PadLeft(2, "0"c))
         tipoImpresoraDestinoFacturas = controlFacturacionElectronica.DameValor
         If tipoImpresoraDestinoFacturas = 2 Then
-            FacturaElectronica = True
+            EnviarCorreo = True
         Else
-            FacturaElectronica = False
+            EnviarCorreo = False
         End If
 
-        ResFacturaCopia = Facturas.ImprimirFactura(Con, CNumFactura.Text, CNumSerie.Text, CIVA.Text, CDate(CFechaEmision.Value), True, Application("BD_FEC"), FacturaElectronica, False)
+        ResFacturaCopia = Facturas.ImprimirFactura(Con, CNumFactura.Text, CNumSerie.Text, CIVA.Text, CDate(CFechaEmision.Value), True, Application("BD_FEC"), EnviarCorreo, False)
         Try
 
             Select Case ResFacturaCopia
@@ -843,7 +843,7 @@ Public Partial Class factura_tickets
         Dim Data As DataSet
         Dim I As Integer
         Dim Sql As String = ""
-        Dim CadaMenu As String = ""
+        Dim TicketsMalos As String = ""
 
         Try
             Conn = New SqlClient.SqlConnection(Con)
@@ -884,8 +884,8 @@ Public Partial Class factura_tickets
 
         'Llenar los Motivos del rechazo
         For I = 0 To DatosTicketsMalos.Items.Count - 1
-            If CadaMenu <> "" Then CadaMenu = CadaMenu & ","
-            CadaMenu = CadaMenu & DatosTicketsMalos.Items(I).Cells(1).Text
+            If TicketsMalos <> "" Then TicketsMalos = TicketsMalos & ","
+            TicketsMalos = TicketsMalos & DatosTicketsMalos.Items(I).Cells(1).Text
             'Verificar si el Ticket Caduco
             If CDate(DatosTicketsMalos.Items(I).Cells(7).Text) < CDate(CFechaCaducidad.Text) Then
                 DatosTicketsMalos.Items(I).Cells(8).Text = "Ticket Caducado"
@@ -914,7 +914,7 @@ Public Partial Class factura_tickets
         Next
 
         'Llenar la lista de los que no se Encontraron
-        NoEncontrados(TicketsIn, TicketsEncontrados, CadaMenu)
+        NoEncontrados(TicketsIn, TicketsEncontrados, TicketsMalos)
 
         CFoliosEncontrados.Text = TicketsEncontrados
 
@@ -1045,11 +1045,7 @@ Public Partial Class factura_tickets
 
     Protected Sub CambioTipoPago()
 
-        Dim cad As String
-
-        cad = CTipoPago.SelectedItem.Text.ToString.Trim.ToUpper
-
-        If cad = "EFECTIVO" Then
+        If CTipoPago.SelectedItem.Text.Trim.ToUpper = "EFECTIVO" Then
             'Ocultar
             lblNumCtaPago.Visible = False
             txtNumCtaPago.Visible = False

@@ -73,12 +73,12 @@ Public Class entrada_salida_exhibidor
             Response.Redirect(Application.Item("PaginaError") & "?back=-1&err=1100&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
-        Dim v As New privivan.ClassSelvoto
+        Dim Selvoto As New privivan.ClassSelvoto
 
-        Select Case v.Permiso(Application.Item("Conexion"), Session("idenvalidar"), Enumeraciones.Privilegio.ManejoProductos)
+        Select Case Selvoto.Permiso(Application.Item("Conexion"), Session("idenvalidar"), Enumeraciones.Privilegio.ManejoProductos)
             Case 0 : Response.Redirect(Application.Item("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application.Item("BD") & ", Servidor: " & Application.Item("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1 : Session.Item("mensaje1") = "Usuario no tiene Privilegios" : Session.Item("mensaje2") = "Privilegio Denegado: Entrada Salida de Producto" : Session.Item("mensaje3") = "Opcion: Manejo de Productos" : Response.Redirect("/privivan/selvoto.aspx?mensaje=1")
-            Case 1 : LUsuario.Text = v.SobreNombre : CNumUsuario.Text = v.NumUsuario
+            Case 1 : LUsuario.Text = Selvoto.SobreNombre : CNumUsuario.Text = Selvoto.NumUsuario
             Case 2 : Session.Item("mensaje1") = "Usuario Suspendido" : Session.Item("mensaje2") = "Pongase en Contacto con" : Session.Item("mensaje3") = "el Administrador del Sistema" : Session.Item("mensaje4") = "" : Response.Redirect("/privivan/selvoto.aspx?mensaje=1")
         End Select
 

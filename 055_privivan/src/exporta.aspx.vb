@@ -79,14 +79,14 @@ Partial Class exporta
         ' names go into the query text; TEXTO items are layout of the text line and are left out.
         Dim Columnas As New List(Of String)
         For Each Elemento As String In Split(Replace(Formato, "[", ""), "/]")
-            Dim Datos3 As String() = Split(Elemento, ",")
-            If Datos3.Length < 3 Then Continue For
-            Dim Desc As String() = Split(Trim(Datos3(0)), ".")
+            Dim DatosCampos As String() = Split(Elemento, ",")
+            If DatosCampos.Length < 3 Then Continue For
+            Dim Desc As String() = Split(Trim(DatosCampos(0)), ".")
             If Desc.Length <> 2 Then Continue For
             Dim Tabla As String = TablaDe(UCase(Trim(Desc(0))))
             Dim Campo As String = Trim(Desc(1))
             If Tabla = "" OrElse Not Regex.IsMatch(Campo, "^[A-Za-z_][A-Za-z0-9_]*$") Then Continue For
-            Campos.Add(New String() {Trim(Desc(0)) & "." & Campo, CStr(Val(Datos3(1))), CStr(Val(Datos3(2)))})
+            Campos.Add(New String() {Trim(Desc(0)) & "." & Campo, CStr(Val(DatosCampos(1))), CStr(Val(DatosCampos(2)))})
             Columnas.Add(Tabla & "." & Campo & " as C" & (Campos.Count - 1).ToString)
         Next
         If Campos.Count = 0 Then

@@ -127,8 +127,8 @@ Partial Class reporte_gasolinera
         MesFE = CInt(Request("MesFE"))
         Dim SepararCargosdeConsumos As Integer
         SepararCargosdeConsumos = CInt(Request("SepararCargosdeConsumos"))
-        Dim numdespachadores As String
-        numdespachadores = Request("Usuarios")
+        Dim Usuarios As String
+        Usuarios = Request("Usuarios")
         DESCBitacora = "*" + Request("DescripcionBitacora") + "*"
         'Corregir Parametros
         NumEmpresa1 = Request("NumEmpresa")
@@ -766,7 +766,7 @@ Partial Class reporte_gasolinera
                 'NumVehiculo2   NumVehiculo2 
                 AgregarParametro(NumVehiculo2, "NumVehiculo2", False)
                 'Usuarios   Usuarios
-                If numdespachadores = "" Then
+                If Usuarios = "" Then
                     Parametro = New CrystalDecisions.Shared.ParameterField
                     Parametro.ParameterFieldName = "Usuarios"
                     For i = 0 To 200
@@ -776,7 +776,7 @@ Partial Class reporte_gasolinera
                 Else
                     Parametro = New CrystalDecisions.Shared.ParameterField
                     Parametro.ParameterFieldName = "Usuarios"
-                    Temp1 = Split(numdespachadores, ",")
+                    Temp1 = Split(Usuarios, ",")
                     For i = 0 To UBound(Temp1)
                         AgregarParametro(CInt(Temp1(i)), "Usuarios", True)
 

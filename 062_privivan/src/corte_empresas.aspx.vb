@@ -39,9 +39,9 @@ Partial Public Class corte_empresas
         End Try
 
         'Permiso
-        Dim rsPermiso As New ClassSelvoto
+        Dim Selvoto As New ClassSelvoto
         ' Only case 1 fills the user fields. Cases 0, -1 and 2 redirect away.
-        Select Case rsPermiso.Permiso(Application("Conexion"), Session("idenvalidar"), 107)
+        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 107)
             Case 0
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & QuitarCambioDeLinea(Err.Description))
             Case -1
@@ -51,9 +51,9 @@ Partial Public Class corte_empresas
                 Session("mensaje4") = ""
                 Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
             Case 1
-                LUsuario.Text = rsPermiso.SobreNombre
+                LUsuario.Text = Selvoto.SobreNombre
                 ' CNumUsuario feeds @NumUsuario in AjustarSaldo and in the log entries.
-                CNumUsuario.Text = rsPermiso.NumUsuario
+                CNumUsuario.Text = Selvoto.NumUsuario
             Case 2
                 Session("mensaje1") = "Usuario Suspendido"
                 Session("mensaje2") = "Pongase en Contacto con"

@@ -78,12 +78,12 @@ Partial Public Class listar_marcar_desmarcar
     Protected Sub DoDataBind(ByVal Sql As String)
         Dim Conexion As System.Data.SqlClient.SqlConnection = Nothing
         Dim Adaptador As System.Data.SqlClient.SqlDataAdapter = Nothing
-        Dim BaseLID As String
+        Dim CadenaConexion As String
         
-        BaseLID = Application("Conexion")
+        CadenaConexion = Application("Conexion")
 
         Try
-            Conexion = new System.Data.SqlClient.SqlConnection(BaseLID)
+            Conexion = new System.Data.SqlClient.SqlConnection(CadenaConexion)
             Conexion.Open()
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))

@@ -111,7 +111,7 @@ namespace privivan
                 String SqlEjecutar = "";
                 SqlCommand ComConcadenas = new SqlCommand();
                 SqlConnection Conexion = null;
-                SqlDataReader RUsuarios = null;
+                SqlDataReader RFormato = null;
                 String Formato;
                 int I;
                 //SE CREA LA SENTENCIA
@@ -144,12 +144,12 @@ namespace privivan
                     ComConcadenas.CommandTimeout = global::privivan.Variables.TimeOutCommand;
                     ComConcadenas.CommandText = SqlEjecutar;
 
-                    RUsuarios = ComConcadenas.ExecuteReader();
-                    RUsuarios.Read();
+                    RFormato = ComConcadenas.ExecuteReader();
+                    RFormato.Read();
 
-                    CNombre.Text = Microsoft.VisualBasic.Strings.Trim(Convert.ToString(RUsuarios["Nombre"]));
-                    Formato = Microsoft.VisualBasic.Strings.Trim(Convert.ToString(RUsuarios["Formato"]));
-                    RUsuarios.Close();
+                    CNombre.Text = Microsoft.VisualBasic.Strings.Trim(Convert.ToString(RFormato["Nombre"]));
+                    Formato = Microsoft.VisualBasic.Strings.Trim(Convert.ToString(RFormato["Formato"]));
+                    RFormato.Close();
 
                 }
                 catch (Exception ex)
@@ -182,7 +182,7 @@ namespace privivan
                 }
                 finally
                 {
-                    RUsuarios.Close();
+                    RFormato.Close();
                     Conexion.Close();
                     Conexion = null;
                 }
@@ -256,7 +256,7 @@ namespace privivan
                     RRegistros.Close();
                 }
             }
-            catch (Exception ex52)
+            catch (Exception ex)
             {
                 Transaccion.Rollback();
                 Response.Redirect(Convert.ToString(Application["PaginaError"]) + "?back=-1&err=244&ref=" + CNumUsuario.Text + "&error=" + Codificar.QuitarCambioDeLinea(Microsoft.VisualBasic.Information.Err().Description, SqlEjecutar));
@@ -267,7 +267,7 @@ namespace privivan
                 ComConcadenas.CommandText = SqlEjecutarBit;
                 ComConcadenas.ExecuteNonQuery();
             }
-            catch (Exception ex53)
+            catch (Exception ex)
             {
                 Transaccion.Rollback();
                 Response.Redirect(Convert.ToString(Application["PaginaError"]) + "?back=-1&err=118&ref=Modificar Usuario: " + CNombre.Text + "&error=" + Codificar.QuitarCambioDeLinea(Microsoft.VisualBasic.Information.Err().Description, SqlEjecutar));
@@ -276,7 +276,7 @@ namespace privivan
             {
                 Transaccion.Commit();
             }
-            catch (Exception ex54)
+            catch (Exception ex)
             {
                 Transaccion.Rollback();
                 Response.Redirect(Convert.ToString(Application["PaginaError"]) + "?back=-1&err=149&error=" + Codificar.QuitarCambioDeLinea(Microsoft.VisualBasic.Information.Err().Description, SqlEjecutar));

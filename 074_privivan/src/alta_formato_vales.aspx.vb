@@ -84,19 +84,19 @@ Public Class alta_formato_vales
     ''' Fills the element grid with every row of TElementosFact.
     ''' </summary>
     Protected Sub DoDataBind()
-        Dim ConexionRenovacion As String
+        Dim CadConexion As String
         Dim Conn As SqlClient.SqlConnection = Nothing
         Dim Adaptador2 As SqlDataAdapter = Nothing
         Dim DatSet As Data.DataSet
         Dim Coleccion As SqlDataReader = Nothing
         Dim ConsultaSQL As String
         Dim Comm As SqlCommand = New SqlCommand
-        ConexionRenovacion = Application("Conexion")
+        CadConexion = Application("Conexion")
 
         ConsultaSQL = ""
 
         Try
-            Conn = New SqlConnection(ConexionRenovacion)
+            Conn = New SqlConnection(CadConexion)
             Conn.Open()
             Comm.Connection = Conn
         Catch
@@ -132,7 +132,7 @@ Public Class alta_formato_vales
     ''' list.
     ''' </summary>
     Private Sub BtnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAceptar.Click
-        Dim ConexionRenovacion As String
+        Dim CadConexion As String
         Dim Conn As SqlClient.SqlConnection = Nothing
         Dim Comm As New SqlClient.SqlCommand
         Dim PosRenglon As Integer
@@ -142,11 +142,11 @@ Public Class alta_formato_vales
         Dim i As Integer
         Dim Posicion, Columna, Renglon, Tamano, Alineacion As Integer
 
-        ConexionRenovacion = Application("Conexion")
+        CadConexion = Application("Conexion")
         ConsultaSQL = ""
 
         Try
-            Conn = New SqlClient.SqlConnection(ConexionRenovacion)
+            Conn = New SqlClient.SqlConnection(CadConexion)
             Conn.Open()
             ' One transaction covers the header, the positions and the log entry, so they commit
             ' together.

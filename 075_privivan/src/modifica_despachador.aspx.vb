@@ -122,7 +122,7 @@ Partial Public Class modifica_despachador
                 CCreditoMax.Text = Trim(Var_Reader.Item("CreditoMax"))
                 CSaldo.Text = FormatCurrency(Var_Reader.Item("Saldo"), 2)
                 CCargaMax.Text = Var_Reader.Item("CargaMax")
-                CFechaCaducidad.Value = FormatDateTime(CDate(Var_Reader.Item("FechaCaducidad")), 2)
+                CFechaCaducidad.Value = FormatDateTime(CDate(Var_Reader.Item("FechaCaducidad")), DateFormat.ShortDate)
                 CEstadoOperANT.Text = Trim(Var_Reader.Item("EstadoOper"))
 
                 If CTipoVenta.Visible Then
@@ -407,9 +407,9 @@ Partial Public Class modifica_despachador
         End Try
         'Actualiza la tabla de productos autorizados para las terminales activas
         'Let's first insert the products that are authorized
-        Dim Var_ProductosAntStr, Var_ProductosAntArr As String
+        Dim Var_ProductosAutStr, Var_ProductosAntArr As String
         Dim Var_ParametrosProd As String = ""
-        Var_ProductosAntStr = New String("")
+        Var_ProductosAutStr = New String("")
         Var_ProductosAntArr = New String("")
 
         If Request("ProductosAut") <> "" Then
@@ -441,10 +441,10 @@ Partial Public Class modifica_despachador
                         Response.Redirect(Application("PaginaError") + "?back=-1&err=1190&ref=" + Var_ProductosAut.GetValue(Var_i).ToString + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Var_Instruccion))
                     End Try
                 End If
-                If Var_ProductosAntStr <> "" Then
-                    Var_ProductosAntStr = Var_ProductosAntStr & ","
+                If Var_ProductosAutStr <> "" Then
+                    Var_ProductosAutStr = Var_ProductosAutStr & ","
                 End If
-                Var_ProductosAntStr = Var_ProductosAntStr & Var_ProductosAut.GetValue(Var_i).ToString
+                Var_ProductosAutStr = Var_ProductosAutStr & Var_ProductosAut.GetValue(Var_i).ToString
                 If Var_ParametrosProd <> "" Then
                     Var_ParametrosProd = Var_ParametrosProd & ","
                 End If
@@ -469,7 +469,7 @@ Partial Public Class modifica_despachador
             Catch
                 Var_Transaction.Rollback()
                 Var_Conexion.Close()
-                Response.Redirect(Application("PaginaError") + "?back=-1&err=209&ref=" + Var_ProductosAntStr.ToString + "&ref2=" + CNumDespachador.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Var_Instruccion))
+                Response.Redirect(Application("PaginaError") + "?back=-1&err=209&ref=" + Var_ProductosAutStr + "&ref2=" + CNumDespachador.Text + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Var_Instruccion))
             End Try
         End If
         Var_DR.Close()
@@ -505,7 +505,7 @@ Partial Public Class modifica_despachador
 
         'Direccion de la pagina cuando acaba---------------------
         Select Case Request("tipo")
-            Case CStr(3)    '3 - Del catalogo de Gasolinera
+            Case "3"    '3 - Del catalogo de Gasolinera
                 Response.Redirect("/privivan/gasolinera/consultas/identificadores/identificadores.aspx")
             Case Else
                 Response.Redirect("/privivan/despachadores/listar_despachadores.aspx?opcion=22&idenvalidar=" & idenvalidar.Value & "&NumDespachador=" & CNumDespachador.Text)

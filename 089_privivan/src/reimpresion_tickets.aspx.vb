@@ -340,11 +340,11 @@ Public Class reimpresion_tickets
     End Sub
 
     Protected Sub DoDataBind(ByVal Sql As String, Optional ByVal Parametros As Hashtable = Nothing)
-        Dim adcommand As SqlClient.SqlDataAdapter
-        Dim dscommand As DataSet
+        Dim AdaptadorDatos As SqlClient.SqlDataAdapter
+        Dim ds As DataSet
         Dim myConnection As SqlClient.SqlConnection = Nothing
 
-        adcommand = Nothing
+        AdaptadorDatos = Nothing
         Dim Conexion As String = Application.Item("Conexion")
 
         Try
@@ -356,11 +356,11 @@ Public Class reimpresion_tickets
 
 
         Try
-            adcommand = New SqlClient.SqlDataAdapter(Sql, myConnection)
-            AgregarParametros(adcommand.SelectCommand, Parametros)
-            dscommand = New DataSet()
-            adcommand.Fill(dscommand, "TMovs")
-            DatosTickets.DataSource = dscommand.Tables("TMovs").DefaultView
+            AdaptadorDatos = New SqlClient.SqlDataAdapter(Sql, myConnection)
+            AgregarParametros(AdaptadorDatos.SelectCommand, Parametros)
+            ds = New DataSet()
+            AdaptadorDatos.Fill(ds, "TMovs")
+            DatosTickets.DataSource = ds.Tables("TMovs").DefaultView
             DatosTickets.DataBind()
         Catch
             Response.Redirect(Application.Item("PaginaError") + "?back=-2&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
@@ -466,11 +466,11 @@ Public Class reimpresion_tickets
     End Sub
 
     Protected Sub DoDataBindDespPos(ByVal DespPos As String, ByVal Sql As String, Optional ByVal Parametros As Hashtable = Nothing)
-        Dim adcommand As SqlClient.SqlDataAdapter
-        Dim dscommand As DataSet
+        Dim AdaptadorDatos As SqlClient.SqlDataAdapter
+        Dim ds As DataSet
         Dim myConnection As SqlClient.SqlConnection = Nothing
 
-        adcommand = Nothing
+        AdaptadorDatos = Nothing
         Dim Conexion As String = Application.Item("Conexion")
 
         Try
@@ -483,11 +483,11 @@ Public Class reimpresion_tickets
         Try
             Select Case DespPos
                 Case "DESP"
-                    adcommand = New SqlClient.SqlDataAdapter(Sql, myConnection)
-                    AgregarParametros(adcommand.SelectCommand, Parametros)
-                    dscommand = New DataSet()
-                    adcommand.Fill(dscommand, "TDespPos")
-                    DatosDespachador.DataSource = dscommand.Tables("TDespPos").DefaultView
+                    AdaptadorDatos = New SqlClient.SqlDataAdapter(Sql, myConnection)
+                    AgregarParametros(AdaptadorDatos.SelectCommand, Parametros)
+                    ds = New DataSet()
+                    AdaptadorDatos.Fill(ds, "TDespPos")
+                    DatosDespachador.DataSource = ds.Tables("TDespPos").DefaultView
                     DatosDespachador.DataBind()
                     Dim i As Integer
                     For i = 0 To DatosDespachador.Items.Count - 1
@@ -498,11 +498,11 @@ Public Class reimpresion_tickets
                         End If
                     Next
                 Case "POS"
-                    adcommand = New SqlClient.SqlDataAdapter(Sql, myConnection)
-                    AgregarParametros(adcommand.SelectCommand, Parametros)
-                    dscommand = New DataSet()
-                    adcommand.Fill(dscommand, "TDespPos")
-                    DatosPosCarga.DataSource = dscommand.Tables("TDespPos").DefaultView
+                    AdaptadorDatos = New SqlClient.SqlDataAdapter(Sql, myConnection)
+                    AgregarParametros(AdaptadorDatos.SelectCommand, Parametros)
+                    ds = New DataSet()
+                    AdaptadorDatos.Fill(ds, "TDespPos")
+                    DatosPosCarga.DataSource = ds.Tables("TDespPos").DefaultView
                     DatosPosCarga.DataBind()
             End Select
         Catch

@@ -103,7 +103,7 @@ Public Class listar_usuarios
 
     Protected Sub DoDataBind(ByVal Sql As String)
 
-        Dim command As SqlDataAdapter = Nothing
+        Dim AdaptadorDatos As SqlDataAdapter = Nothing
         Dim ds As DataSet = Nothing
         Dim objconexion As SqlConnection = Nothing
         Dim CadenaConexion As String = Application("Conexion")
@@ -117,9 +117,9 @@ Public Class listar_usuarios
 
         Try
             'IMPORTANT - Always use a try-catch when doing database cobmmands
-            command = New SqlDataAdapter(Sql, objconexion)
+            AdaptadorDatos = New SqlDataAdapter(Sql, objconexion)
             ds = New DataSet()
-            command.Fill(ds, "TUsuarios")
+            AdaptadorDatos.Fill(ds, "TUsuarios")
 
             'bind the dataset to the right widget for display.
             DatosUsuario.DataSource = ds.Tables("TUsuarios").DefaultView

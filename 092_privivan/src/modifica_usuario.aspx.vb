@@ -74,8 +74,8 @@ Public Class modifica_usuario
         CNumUsuario.Text = Request("NumUsuario")
 
 
-        Dim tComponente As New ClassSelvoto
-        Select Case tComponente.Permiso(Application("Conexion"), Session("idenvalidar"), 42)
+        Dim Selvoto As New ClassSelvoto
+        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 42)
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1
@@ -84,8 +84,8 @@ Public Class modifica_usuario
                 Session("mensaje3") = "Opcion: Editar Usuario"
                 Response.Redirect("/privivan/selvoto.asp?mensaje=1")
             Case 1
-                LUsuario.Text = tComponente.SobreNombre
-                CNumUsuarioMaster.Text = tComponente.NumUsuario
+                LUsuario.Text = Selvoto.SobreNombre
+                CNumUsuarioMaster.Text = Selvoto.NumUsuario
             Case 2
                 Session("mensaje1") = "Usuario Suspendido"
                 Session("mensaje2") = "Pongase en Contacto con"
@@ -549,7 +549,7 @@ Public Class modifica_usuario
             Catch
                 tra.Rollback()
                 conn.Close()
-                Response.Redirect(Application("PaginaError") + "?back=-1&err=211&ref=" + cadena1.ToString + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
+                Response.Redirect(Application("PaginaError") + "?back=-1&err=211&ref=" + cadena1 + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSQL))
             End Try
         End If
 

@@ -541,7 +541,7 @@ Partial Public Class factura_rapida
         End If
 
         Dim i As Integer
-        Dim CantidadProducto As System.Array
+        Dim CamposProducto As System.Array
 
         For i = 0 To DatosFactura.Items.Count - 2
             Cantidad = CType(DatosFactura.Items(i).FindControl("LCantidad"), Label).Text
@@ -563,11 +563,11 @@ Partial Public Class factura_rapida
                 Try
                     If CVales.Text = "2" Then
                         'Dividir Producto y Precio
-                        CantidadProducto = Split(CProductoX.SelectedItem.Value.ToString(), "#")
-                        Cantidad = Monto / CantidadProducto(2)
+                        CamposProducto = Split(CProductoX.SelectedItem.Value.ToString(), "#")
+                        Cantidad = Monto / CamposProducto(2)
                         Producto = CProductoX.SelectedItem.Text
-                        PrecioFact = CantidadProducto(2)
-                        IEPSFact = CDbl(CantidadProducto(3))
+                        PrecioFact = CamposProducto(2)
+                        IEPSFact = CDbl(CamposProducto(3))
 
                         If IEPSFact > 0 Then
                             TotalIEPS = Cantidad * IEPSFact
@@ -581,10 +581,10 @@ Partial Public Class factura_rapida
                             "(NumFactura, NumSerie, Volumen, Descripcion, Precio, Monto, IEPS, TotalIEPS, TotalIVA) " & _
                             "Values (" & CNumFactura.Text & ", " & _
                             CNumSerie.Text & "," & _
-                            Cantidad.ToString() & "," & _
+                            Cantidad & "," & _
                             "@Descripcion," & _
                             PrecioFact & "," & _
-                            Monto.ToString() & ", " & _
+                            Monto & ", " & _
                             IEPSFact.ToString() & ", " & _
                             TotalIEPS.ToString() & ", " & _
                             TotalIVA.ToString() & ")"
@@ -631,10 +631,10 @@ Partial Public Class factura_rapida
                 TipoPago & "'," & _
                 SaldoFinal.ToString() & "," & _
                 SaldoActual.ToString() & "," & _
-                Monto.ToString() & "," & _
+                Monto & "," & _
                 DatosFactura.Items(i).Cells(5).Text & "," & _
-                Cantidad.ToString() & ", " & _
-                Replace(FormatNumber(PrecioFact, 2), ",", "").ToString() & ", " & _
+                Cantidad & ", " & _
+                Replace(FormatNumber(PrecioFact, 2), ",", "") & ", " & _
                 CNumFactura.Text & "," & _
                 CNumSerie.Text & ", " & _
                 IEPSFact.ToString() & ")"
@@ -808,7 +808,7 @@ Partial Public Class factura_rapida
         Dim PrecioUnitario, Cantidad, _
         PrecioReal, TotalIEPS, TotalIVA, IEPSFact As Double
 
-        Dim CantidadProducto As System.Array
+        Dim CamposProducto As System.Array
         Dim Producto As String
         Dim TipoProducto, CodigoProducto As Integer
         Dim FolioInicial As Integer
@@ -872,8 +872,8 @@ Partial Public Class factura_rapida
             Producto = ""
 
             'Checar el Nuevo Producto Agregado
-            CantidadProducto = Split(Trim(CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CProducto"), DropDownList).SelectedItem.Value.ToString()), "#")
-            CodigoProducto = CantidadProducto(0)
+            CamposProducto = Split(Trim(CType(DatosFactura.Items(DatosFactura.Items.Count - 1).FindControl("CProducto"), DropDownList).SelectedItem.Value.ToString()), "#")
+            CodigoProducto = CamposProducto(0)
 
             For Vuelta = 0 To (CPrecioFact.Items.Count - 1)
                 If CDbl(CPrecioFact.Items(Vuelta).Cells(0).Text) = CodigoProducto Then
@@ -1492,7 +1492,7 @@ CrearRowVacio:
         Dim TipoPago As String
         Dim CBD As SqlConnection
 
-        TipoPago = CTipoPago.SelectedItem.Text.ToString().Trim().ToUpper()
+        TipoPago = CTipoPago.SelectedItem.Text.Trim().ToUpper()
 
 
         If TipoPago = "EFECTIVO" Then

@@ -55,7 +55,7 @@ Partial Public Class detalles_cortes
 
     Protected Sub DoDataBind(ByVal Editar As Boolean, ByVal NumItemEditar As Integer)
         Dim Conn As SqlClient.SqlConnection = Nothing
-        Dim IDataAdapter As SqlClient.SqlDataAdapter
+        Dim AdaptadorDatos As SqlClient.SqlDataAdapter
         Dim Icommand As New SqlClient.SqlCommand
         Dim Ds As DataSet
         Dim i As Integer
@@ -76,9 +76,9 @@ Partial Public Class detalles_cortes
         Try
             Sql = "Select NumDetalleCorteTurno, Descripcion = LTrim(RTrim(Descripcion)), Movimientos=(Select Top 1 NumDetalleCorteTurno From TCortesTurnoDetalles Where NumDetalleCorteTurno = TDetallesCortesTurno.NumDetalleCorteTurno) From TDetallesCortesTurno Where NumDetalleCorteTurno > 1 " & _
                 " Order by Descripcion"
-            IDataAdapter = New SqlClient.SqlDataAdapter(Sql, Conn)
+            AdaptadorDatos = New SqlClient.SqlDataAdapter(Sql, Conn)
             Ds = New DataSet()
-            IDataAdapter.Fill(Ds, "TDetallesCortesTurno")
+            AdaptadorDatos.Fill(Ds, "TDetallesCortesTurno")
             DatosDetallesCortes.DataSource = Ds.Tables("TDetallesCortesTurno").DefaultView
             DatosDetallesCortes.DataBind()
         Catch
