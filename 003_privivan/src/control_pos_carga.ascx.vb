@@ -100,11 +100,11 @@ Partial Class controles_control_pos_carga
                 ' Two decimals, group commas removed, left-padded to 7 characters, e.g. 12.5
                 ' becomes "0012.50". Indexes 0-3 are whole digits, 4 is the point and 5-6 are
                 ' decimals. Amounts of 10000 or more give 8 characters and shift every position.
-                imgMonto = FormatNumber(Rs("Monto"), 2).Replace(",", "").ToString.PadLeft(7, "0").ToCharArray
+                imgMonto = FormatNumber(Rs("Monto"), 2).Replace(",", "").PadLeft(7, "0").ToCharArray
                 ' Padded to 5, e.g. 21.9 becomes "21.90". Indexes 0-1 are whole digits, 2 is the
                 ' point and 3-4 are decimals.
-                imgPrecio = FormatNumber(Rs("Precio"), 2).Replace(",", "").ToString.PadLeft(5, "0").ToCharArray
-                imgVolumen = FormatNumber(Rs("Volumen"), 2).Replace(",", "").ToString.PadLeft(7, "0").ToCharArray
+                imgPrecio = FormatNumber(Rs("Precio"), 2).Replace(",", "").PadLeft(5, "0").ToCharArray
+                imgVolumen = FormatNumber(Rs("Volumen"), 2).Replace(",", "").PadLeft(7, "0").ToCharArray
 
                 ' Only fuel codes 1-3 set a background. Any other code leaves the previous one.
                 Select Case Rs("Producto").ToString.Trim

@@ -41,7 +41,6 @@ Public Class despachadoresenPC
             Dim cmd As New SqlClient.SqlCommand
             Dim rdr As SqlClient.SqlDataReader = Nothing
             Dim FuenteDatos As String = ""
-            Dim PaginaError As String
             Dim Conexion As String = Application("Conexion")
 
             Try
@@ -64,8 +63,7 @@ Public Class despachadoresenPC
                     LadoGasolinera.Text = "A"
                 End If
             Catch ex As Exception
-                PaginaError = Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + QuitarCambioDeLinea(Err.Description, FuenteDatos)
-                Response.Redirect(PaginaError)
+                Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + QuitarCambioDeLinea(Err.Description, FuenteDatos))
             Finally
                 cnn.Close()
             End Try
@@ -80,7 +78,6 @@ Public Class despachadoresenPC
         Dim cmd As New SqlClient.SqlCommand
         Dim rdr As SqlClient.SqlDataReader = Nothing
         Dim FuenteDatos As String = ""
-        Dim PaginaError As String
         Dim Conexion As String = Application("Conexion")
 
         Try
@@ -134,8 +131,7 @@ Public Class despachadoresenPC
             dlPosCargas.DataBind()
 
         Catch ex As Exception
-            PaginaError = Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + QuitarCambioDeLinea(Err.Description, "")
-            Response.Redirect(PaginaError)
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + QuitarCambioDeLinea(Err.Description, ""))
         Finally
             cnn.Close()
         End Try

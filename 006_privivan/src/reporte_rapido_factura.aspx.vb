@@ -67,7 +67,7 @@ Public Class reporte_rapido_factura
         Try
             Comm.Parameters.Clear()
             Sql = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @NumEmpresa"
-            Comm.Parameters.AddWithValue("@NumEmpresa", NumEmpresa.ToString)
+            Comm.Parameters.AddWithValue("@NumEmpresa", NumEmpresa)
             Comm.CommandTimeout = Variables.TimeOutCommand
             Comm.CommandText = Sql
             Reader = Comm.ExecuteReader

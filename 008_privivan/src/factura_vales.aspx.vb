@@ -508,9 +508,9 @@ Partial Public Class factura_vales
 
             If Not ChkComentarios.Checked Then
                 If Me.DatosFactura.Items(Counter).Cells(9).Text = "1" Then
-                    DDescripcion = DDescripcion & FormatNumber(Cantidad, ).ToString & " Litros de " & Trim(Producto) & " (" & FormatNumber(Precio, 2) & ") "
+                    DDescripcion = DDescripcion & FormatNumber(Cantidad, ) & " Litros de " & Trim(Producto) & " (" & FormatNumber(Precio, 2) & ") "
                 Else
-                    DDescripcion = DDescripcion & FormatNumber(Cantidad, ).ToString & " " & Trim(Producto) & " (" & FormatNumber(Precio, 2) & ") "
+                    DDescripcion = DDescripcion & FormatNumber(Cantidad, ) & " " & Trim(Producto) & " (" & FormatNumber(Precio, 2) & ") "
                 End If
                 Try
                     If CVales.Text = "2" Then
@@ -525,8 +525,8 @@ Partial Public Class factura_vales
                         IVADesglosado = (CDbl(Monto) - ImporteDesglosado) / (1 + CDbl(CIVA.Text) / 100) * (CDbl(CIVA.Text) / 100)
                     End If
                     MiSQL = "Insert Into TArticulosFactura (NumFactura, NumSerie, Volumen, Descripcion, Precio, Monto, IEPS, TotalIEPS, TotalIVA) " _
-                        & "Values (@NumFactura, @NumSerie," & Cantidad.ToString & ",@Descripcion," _
-                        & Precio & "," & Monto.ToString & ", " & IEPS.ToString & ", " & ImporteDesglosado.ToString & ", " & IVADesglosado.ToString & ")"
+                        & "Values (@NumFactura, @NumSerie," & Cantidad & ",@Descripcion," _
+                        & Precio & "," & Monto & ", " & IEPS.ToString & ", " & ImporteDesglosado.ToString & ", " & IVADesglosado.ToString & ")"
                     CMDLocal.CommandTimeout = Global.privivan.Variables.TimeOutCommand
                     CMDLocal.CommandText = MiSQL
                     CMDLocal.Parameters.Clear()
@@ -577,10 +577,10 @@ Partial Public Class factura_vales
                     & "GetDate(),'Venta Mostrador " & MsgFactura & "'," _
                     & TotalParcial.ToString & "," _
                     & SaldoAnterior.ToString & "," _
-                    & Monto.ToString & "," _
+                    & Monto & "," _
                     & Me.DatosFactura.Items(Counter).Cells(8).Text & "," _
-                    & Cantidad.ToString & ", " _
-                    & Replace(FormatNumber(Precio, 2), ",", "").ToString & ", " _
+                    & Cantidad & ", " _
+                    & Replace(FormatNumber(Precio, 2), ",", "") & ", " _
                     & "@NumFactura," _
                     & "@NumSerie, " _
                     & IEPS.ToString & ")"
@@ -1234,7 +1234,7 @@ FilaVacia:
         CambioTipoPago()
     End Sub
     Protected Sub CambioTipoPago()
-        Dim sTipoPago As String = CTipoPago.SelectedItem.Text.ToString.Trim.ToUpper
+        Dim sTipoPago As String = CTipoPago.SelectedItem.Text.Trim.ToUpper
         If sTipoPago = "EFECTIVO" Then
             lblNumCtaPago.Visible = False
             txtNumCtaPago.Visible = False

@@ -217,7 +217,7 @@ Public Class corte_turno
             CTotalTurno.Text = CAbonosParciales.Text
         Catch
             CAbonosParciales.Text = "0"
-            CTotalTurno.Text = CStr(0)
+            CTotalTurno.Text = "0"
         Finally
             If dr IsNot Nothing Then dr.Close()
         End Try
@@ -233,7 +233,7 @@ Public Class corte_turno
             CTotalContado.Text = dr("Monto")
         Catch
             LTotalEfectivo.Text = FormatCurrency(0, 2)
-            CTotalContado.Text = CStr(0)
+            CTotalContado.Text = "0"
         Finally
             If dr IsNot Nothing Then dr.Close()
             cn.Close()

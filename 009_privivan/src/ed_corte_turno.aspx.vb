@@ -21,7 +21,6 @@ Partial Public Class ed_corte_turno
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Introducir aquí el código de usuario para inicializar la página
-        Dim Permiso As Integer
 
         Try
             ' This has to run before the permission check, because Permiso reads
@@ -38,9 +37,7 @@ Partial Public Class ed_corte_turno
         ' Result codes are 0 for a database error, -1 for no privilege, 1 for allowed and 2 for a
         ' suspended user. Any other value skips every redirect and the page loads without the user
         ' fields.
-        Permiso = ClassSelvoto.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
-
-        Select Case Permiso
+        Select Case ClassSelvoto.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1

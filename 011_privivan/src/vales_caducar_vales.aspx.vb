@@ -16,9 +16,8 @@ Public Class vales_caducar_vales
         End Try
         Dim SelvotoLocal As New ClassSelvoto
         ' Runs after the identifier is stored in Session, which this check reads.
-        Dim UsuarioAutorizado As Integer = SelvotoLocal.Permiso(Application("Conexion"), Session("idenvalidar"), 137)
         ' Any value other than 0, -1, 1 or 2 falls through and the page loads without user data.
-        Select Case UsuarioAutorizado
+        Select Case SelvotoLocal.Permiso(Application("Conexion"), Session("idenvalidar"), 137)
             Case 0
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1 'el usuario no esta autorizado a entrar a esta opcion del Sistema

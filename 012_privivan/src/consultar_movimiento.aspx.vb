@@ -76,8 +76,8 @@ Public Class consultar_movimiento
             End If
 
             Resultado = "00 Monto=" & Math.Round(Dr.Item("Monto"), 2).ToString & ":::"
-            Resultado &= "Volumen=" & FormatNumber(Dr.Item("Volumen"), 2).ToString & ":::"
-            Resultado &= "Fecha=" & Fechas.FechaHora(Dr.Item("Fecha")).ToString & ":::"
+            Resultado &= "Volumen=" & FormatNumber(Dr.Item("Volumen"), 2) & ":::"
+            Resultado &= "Fecha=" & Fechas.FechaHora(Dr.Item("Fecha")) & ":::"
 
             Resultado &= "DescProducto=" & Dr.Item("DescProducto").ToString & ":::"
             Resultado &= "Producto=" & Dr.Item("Producto").ToString & ":::"

@@ -350,9 +350,7 @@ End Sub
 ''' page stays as it is.
 ''' </summary>
 Private Sub BtnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCerrar.Click
-  Dim sParam As String = Request("tipobusqueda")
-
-  Select Case sParam
+  Select Case Request("tipobusqueda")
     Case "1"
       Response.Redirect("/privivan/facturacion/mantenimiento_facturas/listar_facturas.aspx?NumEmpresa=" & Request("NumEmpresa"))
     Case "2"

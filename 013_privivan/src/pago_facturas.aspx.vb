@@ -207,9 +207,7 @@ Partial Public Class pago_facturas
     End Sub
 
     Private Sub BtnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) 'REGRESAR
-        Dim Resultado As String
-        Resultado = Request("tipobusqueda")
-        Select Case Resultado
+        Select Case Request("tipobusqueda")
             Case "1"
                 Response.Redirect("/privivan/facturacion/mantenimiento_facturas/listar_facturas.aspx?NumEmpresa=" & Request("NumEmpresa"))
             Case "2"
@@ -350,9 +348,7 @@ Partial Public Class pago_facturas
 
     Protected Sub RegresarPantallaAnterior()
 
-        Dim Resultado As String
-        Resultado = Request("tipobusqueda")
-        Select Case Resultado
+        Select Case Request("tipobusqueda")
             Case "1"
                 Response.Redirect("/privivan/facturacion/mantenimiento_facturas/listar_facturas.aspx?NumEmpresa=" & Request("NumEmpresa"))
             Case "2"

@@ -35,9 +35,7 @@ Partial Class listar_procesos
         Dim Permisos As New ClassSelvoto
         ' Permission 91 result codes: 0 sends to the error page, -1 means no privilege, 1 is
         ' allowed, 2 means the user is suspended.
-        Dim Result = Permisos.Permiso(Application("Conexion"), Session("idenvalidar"), 91)
-
-        Select Case Result
+        Select Case Permisos.Permiso(Application("Conexion"), Session("idenvalidar"), 91)
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1

@@ -26,11 +26,9 @@ Public Class listar_despachadores_iniciar_corte_masivo
         End Try
 
         Dim permiso As New ClassSelvoto
-        Dim Resultado As Integer
         ' Permission 53 returns 0 on a database error, -1 without the privilege, 1 when granted
         ' and 2 when the user is suspended; any other value falls through and the page renders.
-        Resultado = permiso.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
-        Select Case Resultado
+        Select Case permiso.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
             Case 0
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1

@@ -197,11 +197,7 @@ Partial Public Class Cancelar_Factura_Vales
     End Sub
 
     Private Sub BtnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim tipobusqueda As String
-
-        tipobusqueda = Request("tipobusqueda")
-
-        Select Case tipobusqueda
+        Select Case Request("tipobusqueda")
             Case "1"
                 Response.Redirect("/privivan/facturacion/mantenimiento_facturas/listar_facturas.aspx?NumEmpresa=" & Request("NumEmpresa"))
             Case "2"
@@ -217,7 +213,6 @@ Partial Public Class Cancelar_Factura_Vales
         Dim Connector As String
         Dim oDatareader As SqlDataReader = Nothing
         Dim oTrans As SqlTransaction = Nothing
-        Dim tipobusqueda As String
         Dim fechahora As String
         Dim cancelarvendidos As Integer
         Dim cancelarrecibidos As Integer
@@ -285,9 +280,7 @@ Partial Public Class Cancelar_Factura_Vales
             Facturas.CancelarFacturaElectronica(Connector, CNumFactura.Text, CNumSerie.Text)
         End If
 
-        tipobusqueda = Request("tipobusqueda")
-
-        Select Case tipobusqueda
+        Select Case Request("tipobusqueda")
             Case "1"
                 Response.Redirect("/privivan/facturacion/mantenimiento_facturas/listar_facturas.aspx?NumEmpresa=" & Request("NumEmpresa"))
             Case "2"
@@ -299,11 +292,7 @@ Partial Public Class Cancelar_Factura_Vales
     End Sub
 
     Private Sub BtnSalir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSalir.Click
-        Dim tipobusqueda As String
-
-        tipobusqueda = Request("tipobusqueda")
-
-        Select Case tipobusqueda
+        Select Case Request("tipobusqueda")
             Case "1"
                 Response.Redirect("/privivan/facturacion/mantenimiento_facturas/listar_facturas.aspx?NumEmpresa=" & Request("NumEmpresa"))
             Case "2"

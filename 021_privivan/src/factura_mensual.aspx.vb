@@ -39,7 +39,6 @@ Partial Class factura_mensual
         Comando = New SqlCommand
         
         Dim rstInfo As SqlDataReader = Nothing
-        ' Pasos
         Dim Sql As String = ""
         
         Dim strConexion As String = Application("Conexion")

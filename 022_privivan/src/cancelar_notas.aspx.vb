@@ -243,7 +243,7 @@ Public Class cancelar_notas
             Operacion = "Select NumMov, Volumen, Precio, Fecha, Monto, SecDespacho, TipoMov, NumDespachador, NumEmpresa, NumConductor, NumVehiculo, " & _
                         " Producto = (Select Descripcion From TProductos Where Producto = TMovs.Producto) " & _
                         "From TMovs Where NumMov = @NumMov and Producto in (Select Producto From TProductos Where Tipo = 0)  and Cancelado = 0 "
-            cmd.Parameters.AddWithValue("@NumMov", NumMov.ToString)
+            cmd.Parameters.AddWithValue("@NumMov", NumMov)
             cmd.CommandTimeout = TimeOutCommand
             cmd.CommandText = Operacion
 

@@ -15,10 +15,9 @@ Partial Class facturacion_mantenimiento_facturas_Nota_Credito
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Dim ClaseSelvoto As New PriviVan.ClassSelvoto
-        Dim PermisoUsuario, NumUsuario As Integer
+        Dim NumUsuario As Integer
 
-        PermisoUsuario = ClaseSelvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 154)
-        Select Case PermisoUsuario
+        Select Case ClaseSelvoto.Permiso(Application("Conexion"), Session("idenvalidar"), 154)
             Case 0
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1
@@ -516,8 +515,7 @@ Redireccionar:
             Next
         End If
 
-        Dim dv As New DataView(dt)
-        Return dv
+        Return New DataView(dt)
 
     End Function
 

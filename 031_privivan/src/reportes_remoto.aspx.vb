@@ -604,33 +604,33 @@ Partial Class reportes_remoto
                     Case 1
                         If Condicion_reporte1.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte1.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte1.DameValorParametro.ToString)
-                            If Condicion_reporte1.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
-                                Session("FechaInicial") = Condicion_reporte1.DameValorParametro.ToString
-                            ElseIf Condicion_reporte1.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
-                                Session("FechaFinal") = Condicion_reporte1.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte1.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte1.DameValorParametro)
+                            If Condicion_reporte1.DameNombreColumna.ToUpper = "FECHAINICIAL" Then
+                                Session("FechaInicial") = Condicion_reporte1.DameValorParametro
+                            ElseIf Condicion_reporte1.DameNombreColumna.ToUpper = "FECHAFINAL" Then
+                                Session("FechaFinal") = Condicion_reporte1.DameValorParametro
                             End If
                         End If
 
                     Case 2
                         If Condicion_reporte2.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte2.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte2.DameValorParametro.ToString)
-                            If Condicion_reporte2.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
-                                Session("FechaInicial") = Condicion_reporte2.DameValorParametro.ToString
-                            ElseIf Condicion_reporte2.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
-                                Session("FechaFinal") = Condicion_reporte2.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte2.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte2.DameValorParametro)
+                            If Condicion_reporte2.DameNombreColumna.ToUpper = "FECHAINICIAL" Then
+                                Session("FechaInicial") = Condicion_reporte2.DameValorParametro
+                            ElseIf Condicion_reporte2.DameNombreColumna.ToUpper = "FECHAFINAL" Then
+                                Session("FechaFinal") = Condicion_reporte2.DameValorParametro
                             End If
                         End If
 
                     Case 3
                         If Condicion_reporte3.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte3.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte3.DameValorParametro.ToString)
-                            If Condicion_reporte3.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
-                                Session("FechaInicial") = Condicion_reporte3.DameValorParametro.ToString
-                            ElseIf Condicion_reporte3.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
-                                Session("FechaFinal") = Condicion_reporte3.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte3.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte3.DameValorParametro)
+                            If Condicion_reporte3.DameNombreColumna.ToUpper = "FECHAINICIAL" Then
+                                Session("FechaInicial") = Condicion_reporte3.DameValorParametro
+                            ElseIf Condicion_reporte3.DameNombreColumna.ToUpper = "FECHAFINAL" Then
+                                Session("FechaFinal") = Condicion_reporte3.DameValorParametro
                             End If
 
                         End If
@@ -638,11 +638,11 @@ Partial Class reportes_remoto
                     Case 4
                         If Condicion_reporte4.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte4.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte4.DameValorParametro.ToString)
-                            If Condicion_reporte4.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
-                                Session("FechaInicial") = Condicion_reporte4.DameValorParametro.ToString
-                            ElseIf Condicion_reporte4.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
-                                Session("FechaFinal") = Condicion_reporte4.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte4.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte4.DameValorParametro)
+                            If Condicion_reporte4.DameNombreColumna.ToUpper = "FECHAINICIAL" Then
+                                Session("FechaInicial") = Condicion_reporte4.DameValorParametro
+                            ElseIf Condicion_reporte4.DameNombreColumna.ToUpper = "FECHAFINAL" Then
+                                Session("FechaFinal") = Condicion_reporte4.DameValorParametro
                             End If
 
                         End If
@@ -650,11 +650,11 @@ Partial Class reportes_remoto
                     Case 5
                         If Condicion_reporte5.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte5.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte5.DameValorParametro.ToString)
-                            If Condicion_reporte5.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
-                                Session("FechaInicial") = Condicion_reporte5.DameValorParametro.ToString
-                            ElseIf Condicion_reporte5.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
-                                Session("FechaFinal") = Condicion_reporte5.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte5.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte5.DameValorParametro)
+                            If Condicion_reporte5.DameNombreColumna.ToUpper = "FECHAINICIAL" Then
+                                Session("FechaInicial") = Condicion_reporte5.DameValorParametro
+                            ElseIf Condicion_reporte5.DameNombreColumna.ToUpper = "FECHAFINAL" Then
+                                Session("FechaFinal") = Condicion_reporte5.DameValorParametro
                             End If
 
                         End If
@@ -662,11 +662,11 @@ Partial Class reportes_remoto
                     Case 6
                         If Condicion_reporte6.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte6.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte6.DameValorParametro.ToString)
-                            If Condicion_reporte6.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
-                                Session("FechaInicial") = Condicion_reporte6.DameValorParametro.ToString
-                            ElseIf Condicion_reporte6.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
-                                Session("FechaFinal") = Condicion_reporte6.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte6.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte6.DameValorParametro)
+                            If Condicion_reporte6.DameNombreColumna.ToUpper = "FECHAINICIAL" Then
+                                Session("FechaInicial") = Condicion_reporte6.DameValorParametro
+                            ElseIf Condicion_reporte6.DameNombreColumna.ToUpper = "FECHAFINAL" Then
+                                Session("FechaFinal") = Condicion_reporte6.DameValorParametro
                             End If
 
                         End If
@@ -674,11 +674,11 @@ Partial Class reportes_remoto
                     Case 7
                         If Condicion_reporte7.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte7.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte7.DameValorParametro.ToString)
-                            If Condicion_reporte7.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
-                                Session("FechaInicial") = Condicion_reporte7.DameValorParametro.ToString
-                            ElseIf Condicion_reporte7.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
-                                Session("FechaFinal") = Condicion_reporte7.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte7.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte7.DameValorParametro)
+                            If Condicion_reporte7.DameNombreColumna.ToUpper = "FECHAINICIAL" Then
+                                Session("FechaInicial") = Condicion_reporte7.DameValorParametro
+                            ElseIf Condicion_reporte7.DameNombreColumna.ToUpper = "FECHAFINAL" Then
+                                Session("FechaFinal") = Condicion_reporte7.DameValorParametro
                             End If
 
                         End If
@@ -686,11 +686,11 @@ Partial Class reportes_remoto
                     Case 8
                         If Condicion_reporte8.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte8.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte8.DameValorParametro.ToString)
-                            If Condicion_reporte8.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
-                                Session("FechaInicial") = Condicion_reporte8.DameValorParametro.ToString
-                            ElseIf Condicion_reporte8.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
-                                Session("FechaFinal") = Condicion_reporte8.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte8.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte8.DameValorParametro)
+                            If Condicion_reporte8.DameNombreColumna.ToUpper = "FECHAINICIAL" Then
+                                Session("FechaInicial") = Condicion_reporte8.DameValorParametro
+                            ElseIf Condicion_reporte8.DameNombreColumna.ToUpper = "FECHAFINAL" Then
+                                Session("FechaFinal") = Condicion_reporte8.DameValorParametro
                             End If
 
                         End If
@@ -698,11 +698,11 @@ Partial Class reportes_remoto
                     Case 9
                         If Condicion_reporte9.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte9.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte9.DameValorParametro.ToString)
-                            If Condicion_reporte9.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
-                                Session("FechaInicial") = Condicion_reporte9.DameValorParametro.ToString
-                            ElseIf Condicion_reporte9.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
-                                Session("FechaFinal") = Condicion_reporte9.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte9.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte9.DameValorParametro)
+                            If Condicion_reporte9.DameNombreColumna.ToUpper = "FECHAINICIAL" Then
+                                Session("FechaInicial") = Condicion_reporte9.DameValorParametro
+                            ElseIf Condicion_reporte9.DameNombreColumna.ToUpper = "FECHAFINAL" Then
+                                Session("FechaFinal") = Condicion_reporte9.DameValorParametro
                             End If
 
                         End If
@@ -710,11 +710,11 @@ Partial Class reportes_remoto
                     Case 10
                         If Condicion_reporte10.Visible = True Then
                             If Condiciones <> "" Then Condiciones &= "&"
-                            Condiciones &= Condicion_reporte10.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte10.DameValorParametro.ToString)
-                            If Condicion_reporte10.DameNombreColumna.ToString.ToUpper = "FECHAINICIAL" Then
-                                Session("FechaInicial") = Condicion_reporte10.DameValorParametro.ToString
-                            ElseIf Condicion_reporte10.DameNombreColumna.ToString.ToUpper = "FECHAFINAL" Then
-                                Session("FechaFinal") = Condicion_reporte10.DameValorParametro.ToString
+                            Condiciones &= Condicion_reporte10.DameNombreColumna & "=" & HttpUtility.UrlEncode(Condicion_reporte10.DameValorParametro)
+                            If Condicion_reporte10.DameNombreColumna.ToUpper = "FECHAINICIAL" Then
+                                Session("FechaInicial") = Condicion_reporte10.DameValorParametro
+                            ElseIf Condicion_reporte10.DameNombreColumna.ToUpper = "FECHAFINAL" Then
+                                Session("FechaFinal") = Condicion_reporte10.DameValorParametro
                             End If
 
                         End If

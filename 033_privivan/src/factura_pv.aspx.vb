@@ -411,8 +411,7 @@ Public Class factura_pv
             dt.Rows.Add(dr)
         End If
 
-        Dim dv As New DataView(dt)
-        Return dv
+        Return New DataView(dt)
     End Function
 
     Public Function CreateDataSourceAUX() As ICollection
@@ -525,8 +524,7 @@ Public Class factura_pv
             dt.Rows.Add(dr)
         End If
 
-        Dim dv As New DataView(dt)
-        Return dv
+        Return New DataView(dt)
     End Function
 
 
@@ -815,8 +813,7 @@ Public Class factura_pv
             End If
         Next
 
-        Dim dv As New DataView(dt)
-        Return dv
+        Return New DataView(dt)
     End Function
     Private Function CreateDataSourceEliminarAux(ByVal ID As Integer) As ICollection
         Dim dt As New DataTable
@@ -856,8 +853,7 @@ Public Class factura_pv
             End If
         Next
 
-        Dim dv As New DataView(dt)
-        Return dv
+        Return New DataView(dt)
     End Function
 
     Protected Function RefreshDatos() As ICollection
@@ -895,8 +891,7 @@ Public Class factura_pv
             dr(11) = DatosFactura.Items(i).Cells(12).Text
             dt.Rows.Add(dr)
         Next
-        Dim dv As New DataView(dt)
-        Return dv
+        Return New DataView(dt)
     End Function
 
 
@@ -935,8 +930,7 @@ Public Class factura_pv
             dr(11) = DatosFacturaAUX.Items(i).Cells(12).Text
             dt.Rows.Add(dr)
         Next
-        Dim dv As New DataView(dt)
-        Return dv
+        Return New DataView(dt)
     End Function
 
     Protected Function TicketIn(ByVal Tickets As String, ByVal Ticket As String) As Boolean
@@ -1080,9 +1074,9 @@ Public Class factura_pv
                 TotalIEPS = CDbl(DatosFactura.Items(i).Cells(10).Text)
                 TotalIVA = CDbl(DatosFactura.Items(i).Cells(11).Text)
                 If DatosFactura.Items(i).Cells(7).Text <> "0" Then
-                    Concepto = Concepto & FormatNumber(Cantidad, , , , ).ToString & " Litros de " & Trim(Descripcion) & " (" & Precio & ") "
+                    Concepto = Concepto & FormatNumber(Cantidad, , , , ) & " Litros de " & Trim(Descripcion) & " (" & Precio & ") "
                 Else
-                    Concepto = Concepto & FormatNumber(Cantidad, , , , ).ToString & " " & Trim(Descripcion) & " (" & Precio & ") "
+                    Concepto = Concepto & FormatNumber(Cantidad, , , , ) & " " & Trim(Descripcion) & " (" & Precio & ") "
                 End If
                 Try
                     Sql = "Insert Into TArticulosFactura (NumFactura, NumSerie, Volumen, Descripcion, Precio, Monto, IEPS, TotalIEPS, TotalIVA) Values (@NumFactura, @NumSerie," & Cantidad & ",@Descripcion," & Precio & "," & Monto & ", " & IEPS.ToString & ", " & TotalIEPS.ToString & ", " & TotalIVA.ToString & ")"
@@ -1246,7 +1240,7 @@ Public Class factura_pv
     End Sub
 
     Protected Sub CambioTipoPago()
-        Dim TextoTPago As String = CTipoPago.SelectedItem.Text.ToString.Trim.ToUpper
+        Dim TextoTPago As String = CTipoPago.SelectedItem.Text.Trim.ToUpper
         If TextoTPago = "EFECTIVO" Then
             lblNumCtaPago.Visible = False
             txtNumCtaPago.Visible = False

@@ -243,7 +243,7 @@ Public Class ventas_basadas_tickets_centro
                     DatosEmpresa.Items(i).ForeColor = Color.Red
                 End If
 
-                Dim status As String = Codificar.StringGetWebPage("http://" & Trim(DatosEmpresa.Items(i).Cells(9).Text) & "/centro/verificar_centro.aspx?NumCentro=" & Trim(DatosEmpresa.Items(i).Cells(8).Text), "3000")
+                Dim status As String = Codificar.StringGetWebPage("http://" & Trim(DatosEmpresa.Items(i).Cells(9).Text) & "/centro/verificar_centro.aspx?NumCentro=" & Trim(DatosEmpresa.Items(i).Cells(8).Text), 3000)
                 If status = "OK" Then
                     DatosEmpresa.Items(i).Cells(5).Text = "Ok"
                     DatosEmpresa.Items(i).Cells(5).ForeColor = Color.Green

@@ -28,11 +28,9 @@ Public Class alta_centro
             Response.Redirect(Application("PaginaError") & "?back=-1&err=1100&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
-        Dim num As Int32
         Dim objUser As New ClassSelvoto
-        num = objUser.Permiso(Application("Conexion"), Session("idenvalidar"), 112)
 
-        Select Case num
+        Select Case objUser.Permiso(Application("Conexion"), Session("idenvalidar"), 112)
             Case 0
                 'Error General
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))

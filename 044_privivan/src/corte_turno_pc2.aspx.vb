@@ -43,11 +43,9 @@ Partial Class corte_turno_pc2
             Dim StrSql As String = ""
             Dim StrConn As String = Application("Conexion")
             Dim Trans As SqlTransaction = Nothing
-            Dim FechaActual As Date
 
             FechaInicial = ""
-            FechaActual = Now
-            FechaFinal = FechaActual.ToString("dd-MM-yyyy HH:mm:ss")
+            FechaFinal = Now.ToString("dd-MM-yyyy HH:mm:ss")
             NumEs = 0
             '-------------------------Inicio de Transaccion----------------------------------------
             Try
@@ -120,9 +118,7 @@ Partial Class corte_turno_pc2
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, StrSql))
             End Try
 
-            Dim curDate As DateTime = DateTime.Now
-            Dim format As String = "MMM ddd d HH:mm yyyy"
-            Console.WriteLine(curDate.ToString(format))
+            Console.WriteLine(DateTime.Now.ToString("MMM ddd d HH:mm yyyy"))
             Try
                 StrSql = "Set DateFormat dmy " & _
                             "Exec dbo.CorteTurnoPC @NumEs, @NumUsuario, @Descripcion, @FechaFinal"

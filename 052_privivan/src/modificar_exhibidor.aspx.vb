@@ -275,7 +275,7 @@ Partial Public Class exhibidor_productos
             Catch
                 objTran.Rollback()
                 objConnection.Close()
-                Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & strCadena.ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, strsql))
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & strCadena & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, strsql))
             End Try
         End If
         objDataReader.Close()

@@ -81,8 +81,7 @@ Partial Public Class alta_usuario_centro2
                 CNumCentro.DataBind()
                 dtrReader.Close()
 
-                Dim li As New ListItem("Seleccione un Centro", "0")
-                CNumCentro.Items.Insert(0, li)
+                CNumCentro.Items.Insert(0, New ListItem("Seleccione un Centro", "0"))
 
             Catch
                 conn.Close()

@@ -29,10 +29,9 @@ Partial Public Class listar_empresas_vehiculo
         End Try
 
         Dim Selvoto As New ClassSelvoto
-        Dim Permiso As Integer = Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), CInt(Request("opcion")))
         ' 0 means the check itself failed, -1 means no privilege for this opcion, 1 means granted
         ' and 2 means the user is suspended.
-        Select Case Permiso
+        Select Case Selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), CInt(Request("opcion")))
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1

@@ -176,7 +176,6 @@ Public Class reporte_especial
     End Sub
 
     Public Sub DataTableATextoTabulado(ByVal pDataTable As DataTable, ByVal vFileName As String)
-        Dim vRuta As String
         Dim vNombreArchivo As String
 
         FileOpen(1, vFileName, OpenMode.Output, OpenAccess.Default, OpenShare.Default, -1)
@@ -202,9 +201,8 @@ Public Class reporte_especial
         Next
 
         FileClose(1)
-        vRuta = vFileName
         vNombreArchivo = Path.GetFileName(vFileName)
-        lblArchivoTXT.Text = vRuta
+        lblArchivoTXT.Text = vFileName
         lblArchivoTXT0.Text = vNombreArchivo
     End Sub
 

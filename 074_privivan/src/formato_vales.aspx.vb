@@ -269,7 +269,7 @@ Public Class formato_vales
                 If CadenaElementosSinAgregar <> "" Then
                     CadenaElementosSinAgregar = CadenaElementosSinAgregar & ","
                 End If
-                CadenaElementosSinAgregar = CadenaElementosSinAgregar & DatosElementosVale.Items(Renglon).Cells(0).Text.ToString
+                CadenaElementosSinAgregar = CadenaElementosSinAgregar & DatosElementosVale.Items(Renglon).Cells(0).Text
             End If
         Next
 

@@ -187,18 +187,18 @@ Partial Class importar_empresas
                 LCiudad = Trim(DatosEmpresas.Items(k).Cells(4).Text)
                 ' Assigning the text to an Integer throws when it is not numeric, and the outer
                 ' Catch then reports the row as failed.
-                LEstado = Trim(BuscaEstado(CadenaConexion, DatosEmpresas.Items(k).Cells(5).Text)).ToString
+                LEstado = Trim(BuscaEstado(CadenaConexion, DatosEmpresas.Items(k).Cells(5).Text))
                 Try
                     ' A postal code that is not numeric becomes 0 instead of failing the row. For
                     ' example, "abc" gives 0.
-                    LCP = Trim(DatosEmpresas.Items(k).Cells(6).Text).ToString
+                    LCP = Trim(DatosEmpresas.Items(k).Cells(6).Text)
                 Catch
                     LCP = 0
                 End Try
                 LTelefono = Trim(DatosEmpresas.Items(k).Cells(7).Text)
                 LFax = Trim(DatosEmpresas.Items(k).Cells(8).Text)
                 LRFC = Trim(DatosEmpresas.Items(k).Cells(9).Text)
-                LTipo = Trim(BuscaTipoEmpresa(CadenaConexion, DatosEmpresas.Items(k).Cells(10).Text)).ToString
+                LTipo = Trim(BuscaTipoEmpresa(CadenaConexion, DatosEmpresas.Items(k).Cells(10).Text))
 
 
                 '############ Verifica que no Existan ambas empresas ##################
@@ -397,10 +397,9 @@ Partial Class importar_empresas
         sr.Close()
 
         'construye el DataView a regresar.
-        Dim DV As New DataView(Tabla)
         ' The DataView is returned as ICollection so it can be bound directly as the grid's
         ' DataSource.
-        CreateDataSource = DV
+        CreateDataSource = New DataView(Tabla)
 
     End Function
 

@@ -326,8 +326,7 @@ Public Class reporte_personalizado
                             oParameterDiscreteValue.Value = Request(ParametroSQL(i))
                             oParameterValues.Add(oParameterDiscreteValue)
 
-                            Dim curParam As ParameterField = crReportDocument.ParameterFields.Find("@" & ParametroSQL(i), "")
-                            If Not curParam Is Nothing Then
+                            If Not crReportDocument.ParameterFields.Find("@" & ParametroSQL(i), "") Is Nothing Then
                                 crReportDocument.ParameterFields.Item("@" & ParametroSQL(i)).CurrentValues = oParameterValues
                             Else
                                 lblEjecutar.Text = "Parametro Invalido: @" & ParametroSQL(i) & "<br />No pertenece a el reporte " & RPT
@@ -505,8 +504,7 @@ Salir:
             Parametros(x) = New Parametros
             Parametros(x).Nombre = Valores(x)
             Try
-                Dim Valor As Date = Date.Parse(Request.Item(Valores(x)))
-                Parametros(x).Valor = Valor
+                Parametros(x).Valor = Date.Parse(Request.Item(Valores(x)))
                 Parametros(x).Tipo = SqlDbType.DateTime
             Catch
                 Try
@@ -521,8 +519,7 @@ Salir:
                         Parametros(x).Tipo = SqlDbType.Float
                     End If
                 Catch
-                    Dim Valor As String = Request.Item(Valores(x))
-                    Parametros(x).Valor = Valor
+                    Parametros(x).Valor = Request.Item(Valores(x))
                     Parametros(x).Tipo = SqlDbType.VarChar
                 End Try
             End Try

@@ -881,306 +881,306 @@ Partial Public Class reportes_personalizados
                     Case 1
                         If Condicion_reporte1.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte1.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte1.DameValorParametro.ToString)
+                            ParametrosTemp += Condicion_reporte1.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte1.DameValorParametro)
                             ' A name that contains both FECHA and INICIAL is saved as
                             ' FechaInicial. Otherwise, one that contains FECHA and FINAL is saved
                             ' as FechaFinal. A name with FECHA, INICIAL and FINAL counts only as
                             ' the initial date. InStr returns 0 when the text is absent. Change
                             ' uses these values as the next defaults.
-                            If InStr(Condicion_reporte1.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte1.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte1.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte1.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte1.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte1.DameValorParametro.ToString
+                            If InStr(Condicion_reporte1.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte1.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte1.DameValorParametro
+                            ElseIf InStr(Condicion_reporte1.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte1.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte1.DameValorParametro
                             End If
                         End If
                     Case 2
                         If Condicion_reporte2.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte2.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte2.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte2.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte2.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte2.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte2.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte2.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte2.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte2.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte2.DameValorParametro)
+                            If InStr(Condicion_reporte2.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte2.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte2.DameValorParametro
+                            ElseIf InStr(Condicion_reporte2.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte2.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte2.DameValorParametro
                             End If
                         End If
                     Case 3
                         If Condicion_reporte3.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte3.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte3.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte3.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte3.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte3.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte3.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte3.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte3.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte3.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte3.DameValorParametro)
+                            If InStr(Condicion_reporte3.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte3.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte3.DameValorParametro
+                            ElseIf InStr(Condicion_reporte3.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte3.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte3.DameValorParametro
                             End If
                         End If
                     Case 4
                         If Condicion_reporte4.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte4.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte4.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte4.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte4.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte4.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte4.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte4.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte4.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte4.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte4.DameValorParametro)
+                            If InStr(Condicion_reporte4.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte4.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte4.DameValorParametro
+                            ElseIf InStr(Condicion_reporte4.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte4.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte4.DameValorParametro
                             End If
                         End If
                     Case 5
                         If Condicion_reporte5.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte5.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte5.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte5.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte5.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte5.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte5.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte5.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte5.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte5.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte5.DameValorParametro)
+                            If InStr(Condicion_reporte5.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte5.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte5.DameValorParametro
+                            ElseIf InStr(Condicion_reporte5.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte5.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte5.DameValorParametro
                             End If
                         End If
                     Case 6
                         If Condicion_reporte6.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte6.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte6.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte6.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte6.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte6.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte6.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte6.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte6.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte6.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte6.DameValorParametro)
+                            If InStr(Condicion_reporte6.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte6.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte6.DameValorParametro
+                            ElseIf InStr(Condicion_reporte6.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte6.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte6.DameValorParametro
                             End If
                         End If
                     Case 7
                         If Condicion_reporte7.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte7.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte7.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte7.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte7.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte7.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte7.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte7.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte7.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte7.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte7.DameValorParametro)
+                            If InStr(Condicion_reporte7.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte7.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte7.DameValorParametro
+                            ElseIf InStr(Condicion_reporte7.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte7.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte7.DameValorParametro
                             End If
                         End If
                     Case 8
                         If Condicion_reporte8.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte8.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte8.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte8.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte8.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte8.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte8.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte8.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte8.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte8.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte8.DameValorParametro)
+                            If InStr(Condicion_reporte8.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte8.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte8.DameValorParametro
+                            ElseIf InStr(Condicion_reporte8.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte8.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte8.DameValorParametro
                             End If
                         End If
                     Case 9
                         If Condicion_reporte9.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte9.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte9.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte9.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte9.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte9.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte9.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte9.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte9.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte9.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte9.DameValorParametro)
+                            If InStr(Condicion_reporte9.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte9.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte9.DameValorParametro
+                            ElseIf InStr(Condicion_reporte9.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte9.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte9.DameValorParametro
                             End If
                         End If
                     Case 10
                         If Condicion_reporte10.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte10.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte10.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte10.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte10.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte10.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte10.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte10.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte10.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte10.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte10.DameValorParametro)
+                            If InStr(Condicion_reporte10.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte10.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte10.DameValorParametro
+                            ElseIf InStr(Condicion_reporte10.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte10.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte10.DameValorParametro
                             End If
                         End If
                     Case 11
                         If Condicion_reporte11.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte11.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte11.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte11.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte11.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte11.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte11.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte11.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte11.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte11.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte11.DameValorParametro)
+                            If InStr(Condicion_reporte11.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte11.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte11.DameValorParametro
+                            ElseIf InStr(Condicion_reporte11.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte11.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte11.DameValorParametro
                             End If
                         End If
                     Case 12
                         If Condicion_reporte12.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte12.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte12.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte12.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte12.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte12.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte12.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte12.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte12.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte12.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte12.DameValorParametro)
+                            If InStr(Condicion_reporte12.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte12.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte12.DameValorParametro
+                            ElseIf InStr(Condicion_reporte12.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte12.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte12.DameValorParametro
                             End If
                         End If
                     Case 13
                         If Condicion_reporte13.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte13.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte13.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte13.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte13.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte13.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte13.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte13.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte13.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte13.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte13.DameValorParametro)
+                            If InStr(Condicion_reporte13.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte13.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte13.DameValorParametro
+                            ElseIf InStr(Condicion_reporte13.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte13.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte13.DameValorParametro
                             End If
                         End If
                     Case 14
                         If Condicion_reporte14.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte14.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte14.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte14.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte14.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte14.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte14.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte14.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte14.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte14.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte14.DameValorParametro)
+                            If InStr(Condicion_reporte14.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte14.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte14.DameValorParametro
+                            ElseIf InStr(Condicion_reporte14.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte14.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte14.DameValorParametro
                             End If
                         End If
                     Case 15
                         If Condicion_reporte15.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte15.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte15.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte15.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte15.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte15.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte15.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte15.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte15.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte15.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte15.DameValorParametro)
+                            If InStr(Condicion_reporte15.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte15.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte15.DameValorParametro
+                            ElseIf InStr(Condicion_reporte15.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte15.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte15.DameValorParametro
                             End If
                         End If
                     Case 16
                         If Condicion_reporte16.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte16.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte16.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte16.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte16.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte16.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte16.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte16.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte16.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte16.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte16.DameValorParametro)
+                            If InStr(Condicion_reporte16.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte16.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte16.DameValorParametro
+                            ElseIf InStr(Condicion_reporte16.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte16.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte16.DameValorParametro
                             End If
                         End If
                     Case 17
                         If Condicion_reporte17.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte17.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte17.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte17.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte17.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte17.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte17.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte17.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte17.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte17.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte17.DameValorParametro)
+                            If InStr(Condicion_reporte17.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte17.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte17.DameValorParametro
+                            ElseIf InStr(Condicion_reporte17.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte17.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte17.DameValorParametro
                             End If
                         End If
                     Case 18
                         If Condicion_reporte18.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte18.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte18.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte18.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte18.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte18.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte18.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte18.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte18.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte18.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte18.DameValorParametro)
+                            If InStr(Condicion_reporte18.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte18.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte18.DameValorParametro
+                            ElseIf InStr(Condicion_reporte18.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte18.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte18.DameValorParametro
                             End If
                         End If
                     Case 19
                         If Condicion_reporte19.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte19.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte19.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte19.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte19.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte19.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte19.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte19.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte19.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte19.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte19.DameValorParametro)
+                            If InStr(Condicion_reporte19.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte19.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte19.DameValorParametro
+                            ElseIf InStr(Condicion_reporte19.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte19.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte19.DameValorParametro
                             End If
                         End If
                     Case 20
                         If Condicion_reporte20.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte20.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte20.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte20.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte20.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte20.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte20.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte20.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte20.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte20.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte20.DameValorParametro)
+                            If InStr(Condicion_reporte20.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte20.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte20.DameValorParametro
+                            ElseIf InStr(Condicion_reporte20.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte20.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte20.DameValorParametro
                             End If
                         End If
                     Case 21
                         If Condicion_reporte21.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte21.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte21.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte21.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte21.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte21.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte21.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte21.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte21.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte21.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte21.DameValorParametro)
+                            If InStr(Condicion_reporte21.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte21.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte21.DameValorParametro
+                            ElseIf InStr(Condicion_reporte21.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte21.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte21.DameValorParametro
                             End If
                         End If
                     Case 22
                         If Condicion_reporte22.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte22.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte22.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte22.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte22.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte22.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte22.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte22.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte22.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte22.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte22.DameValorParametro)
+                            If InStr(Condicion_reporte22.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte22.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte22.DameValorParametro
+                            ElseIf InStr(Condicion_reporte22.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte22.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte22.DameValorParametro
                             End If
                         End If
                     Case 23
                         If Condicion_reporte23.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte23.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte23.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte23.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte23.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte23.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte23.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte23.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte23.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte23.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte23.DameValorParametro)
+                            If InStr(Condicion_reporte23.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte23.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte23.DameValorParametro
+                            ElseIf InStr(Condicion_reporte23.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte23.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte23.DameValorParametro
                             End If
                         End If
                     Case 24
                         If Condicion_reporte24.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte24.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte24.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte24.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte24.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte24.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte24.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte24.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte24.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte24.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte24.DameValorParametro)
+                            If InStr(Condicion_reporte24.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte24.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte24.DameValorParametro
+                            ElseIf InStr(Condicion_reporte24.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte24.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte24.DameValorParametro
                             End If
                         End If
                     Case 25
                         If Condicion_reporte25.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte25.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte25.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte25.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte25.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte25.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte25.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte25.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte25.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte25.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte25.DameValorParametro)
+                            If InStr(Condicion_reporte25.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte25.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte25.DameValorParametro
+                            ElseIf InStr(Condicion_reporte25.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte25.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte25.DameValorParametro
                             End If
                         End If
                     Case 26
                         If Condicion_reporte26.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte26.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte26.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte26.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte26.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte26.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte26.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte26.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte26.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte26.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte26.DameValorParametro)
+                            If InStr(Condicion_reporte26.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte26.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte26.DameValorParametro
+                            ElseIf InStr(Condicion_reporte26.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte26.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte26.DameValorParametro
                             End If
                         End If
                     Case 27
                         If Condicion_reporte27.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte27.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte27.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte27.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte27.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte27.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte27.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte27.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte27.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte27.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte27.DameValorParametro)
+                            If InStr(Condicion_reporte27.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte27.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte27.DameValorParametro
+                            ElseIf InStr(Condicion_reporte27.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte27.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte27.DameValorParametro
                             End If
                         End If
                     Case 28
                         If Condicion_reporte28.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte28.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte28.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte28.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte28.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte28.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte28.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte28.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte28.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte28.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte28.DameValorParametro)
+                            If InStr(Condicion_reporte28.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte28.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte28.DameValorParametro
+                            ElseIf InStr(Condicion_reporte28.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte28.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte28.DameValorParametro
                             End If
                         End If
                     Case 29
                         If Condicion_reporte29.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte29.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte29.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte29.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte29.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte29.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte29.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte29.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte29.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte29.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte29.DameValorParametro)
+                            If InStr(Condicion_reporte29.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte29.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte29.DameValorParametro
+                            ElseIf InStr(Condicion_reporte29.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte29.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte29.DameValorParametro
                             End If
                         End If
                     Case 30
                         If Condicion_reporte30.Visible Then
                             If ParametrosTemp <> "" Then ParametrosTemp += "&"
-                            ParametrosTemp += Condicion_reporte30.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte30.DameValorParametro.ToString)
-                            If InStr(Condicion_reporte30.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte30.DameNombreColumna.ToString.ToUpper, "INICIAL") > 0 Then
-                                Session("FechaInicial") = Condicion_reporte30.DameValorParametro.ToString
-                            ElseIf InStr(Condicion_reporte30.DameNombreColumna.ToString.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte30.DameNombreColumna.ToString.ToUpper, "FINAL") > 0 Then
-                                Session("FechaFinal") = Condicion_reporte30.DameValorParametro.ToString
+                            ParametrosTemp += Condicion_reporte30.DameNombreColumna + "=" + System.Web.HttpUtility.UrlEncode(Condicion_reporte30.DameValorParametro)
+                            If InStr(Condicion_reporte30.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte30.DameNombreColumna.ToUpper, "INICIAL") > 0 Then
+                                Session("FechaInicial") = Condicion_reporte30.DameValorParametro
+                            ElseIf InStr(Condicion_reporte30.DameNombreColumna.ToUpper, "FECHA") > 0 And InStr(Condicion_reporte30.DameNombreColumna.ToUpper, "FINAL") > 0 Then
+                                Session("FechaFinal") = Condicion_reporte30.DameValorParametro
                             End If
                         End If
                 End Select
