@@ -797,66 +797,66 @@ Namespace Global.ASP
             strconexion = Application("Conexion")
             Dim cadena As String
             cadena = ""
-            Dim Cortes As String
-            Cortes = ""
-            Dim bCorteCaja As Boolean = False
-            Dim bconsultartransacciones As Boolean = False
-            Dim bautoservicio As Boolean = False
-            Dim bCentrosSelvoto As Boolean = False
-            Dim bCobros As Boolean = False
-            Dim bmanualmente As Boolean = False
-            Dim bconsultasSVentas As Boolean = False
-            Dim breimpresion As Boolean = False
-            Dim bcobrosEmpresas As Boolean = False
-            Dim bConsultarEmpresas As Boolean = False
-            Dim bconsultarConsumos As Boolean = False
-            Dim bcobrosRetroact As Boolean = False
-            Dim bAdmArt As Boolean = False
-            Dim bManualCliente As Boolean = False
-            Dim bConsultarIdentCombustible As Boolean = False
-            Dim bManualFactura As Boolean = False
-            Dim bMetodoDePago As Boolean = False
-            Dim bCancelarMP As Boolean = False
-            Dim bRegPrecio As Boolean = False
-            Dim bReportesOp As Boolean = False
-            Dim bChPrecio As Boolean = False
-            Dim bModoDespacho As Boolean = False
-            Dim bConsultarCobros As Boolean = False
-            Dim bVales As Boolean = False
-            Dim bCrearVales As Boolean = False
-            Dim bImpVales As Boolean = False
-            Dim bsolcomodato As Boolean = False
-            Dim bMaxMin As Boolean = False
-            Dim bReporteEfectivo As Boolean = False
-            Dim bReporteVales As Boolean = False
-            Dim bEstadosEstacion As Boolean = False
-            Dim bAddGastos As Boolean = False
-            Dim bImportacionFacturas As Boolean = False
-            Dim bautorcomodato As Boolean = False
-            Dim bImpComodato As Boolean = False
-            Dim bEstadosActuales As Boolean = False
-            Dim bModAntCombust As Boolean = False
-            Dim bCerrarVenta As Boolean = False
-            Dim bConciliacionManual As Boolean = False
-            Dim bEstadoConciliacion As Boolean = False
-            Dim bAutorizacionCtaCliente As Boolean = False
-            Dim bCentrosRemotos As Boolean = False
-            Dim bfacturaVales As Boolean = False
-            Dim bcorrecionDatos As Boolean = False
-            Dim bpagosaFactura As Boolean = False
-            Dim btransacciones As Boolean = False
-            Dim bcobrosnocorte As Boolean = False
-            Dim bcompensacion As Boolean = False
-            Dim bdespachadores As Boolean = False
-            Dim bAutorizarComodato As Boolean = False
-            Dim bcortePuntos As Boolean = False
-            Dim bcancelacionVentas As Boolean = False
-            Dim bEstaEquipo As Boolean = False
-            Dim bEstacionesRemotas As Boolean = False
-            Dim bVerAutoriza As Boolean = False
-            Dim bccliente As Boolean = False
-            Dim bhistoricodoc As Boolean = False
-            Dim o_Item As String = ""
+            Dim CortesPC As String
+            CortesPC = ""
+            Dim opcion11 As Boolean = False
+            Dim opcion12 As Boolean = False
+            Dim opcion13 As Boolean = False
+            Dim opcion14 As Boolean = False
+            Dim opcion15 As Boolean = False
+            Dim opcion31 As Boolean = False
+            Dim opcion32 As Boolean = False
+            Dim opcion93 As Boolean = False
+            Dim opcion33 As Boolean = False
+            Dim opcion34 As Boolean = False
+            Dim opcion21 As Boolean = False
+            Dim opcion22 As Boolean = False
+            Dim opcion23 As Boolean = False
+            Dim opcion24 As Boolean = False
+            Dim opcion25 As Boolean = False
+            Dim opcion41 As Boolean = False
+            Dim opcion42 As Boolean = False
+            Dim opcion43 As Boolean = False
+            Dim opcion44 As Boolean = False
+            Dim opcion95 As Boolean = False
+            Dim opcion53 As Boolean = False
+            Dim ModoDeDespacho As Boolean = False
+            Dim permitido As Boolean = False
+            Dim opcion111 As Boolean = False
+            Dim opcion112 As Boolean = False
+            Dim opcion113 As Boolean = False
+            Dim opcion114 As Boolean = False
+            Dim opcion91 As Boolean = False
+            Dim opcion101 As Boolean = False
+            Dim opcion139 As Boolean = False
+            Dim opcion65 As Boolean = False
+            Dim opcion67 As Boolean = False
+            Dim opcion107 As Boolean = False
+            Dim opcion57 As Boolean = False
+            Dim opcion59 As Boolean = False
+            Dim opcion61 As Boolean = False
+            Dim opcion63 As Boolean = False
+            Dim opcion73 As Boolean = False
+            Dim opcion75 As Boolean = False
+            Dim opcion77 As Boolean = False
+            Dim opcion79 As Boolean = False
+            Dim opcion99 As Boolean = False
+            Dim opcion133 As Boolean = False
+            Dim opcion81 As Boolean = False
+            Dim opcion83 As Boolean = False
+            Dim opcion85 As Boolean = False
+            Dim opcion87 As Boolean = False
+            Dim opcion89 As Boolean = False
+            Dim opcion130 As Boolean = False
+            Dim opcion131 As Boolean = False
+            Dim opcion135 As Boolean = False
+            Dim opcion137 As Boolean = False
+            Dim opcion69 As Boolean = False
+            Dim hayCentros As Boolean = False
+            Dim opcion127 As Boolean = False
+            Dim opcion129 As Boolean = False
+            Dim opcion150 As Boolean = False
+            Dim menuCentros As String = ""
             ' One connection and one command serve all the queries in turn. The single parameter
             ' stays attached for the later queries, which simply do not use it.
             con = New SqlConnection(strconexion)
@@ -875,132 +875,132 @@ Namespace Global.ASP
             While Dr.Read
                 Select Case Dr("opcion").ToString()
                     Case "11"
-                        bCorteCaja = True
+                        opcion11 = True
                     Case "12"
-                        bconsultartransacciones = True
+                        opcion12 = True
                     Case "13"
-                        bautoservicio = True
+                        opcion13 = True
                     Case "14"
-                        bCentrosSelvoto = True
+                        opcion14 = True
                     Case "15"
-                        bCobros = True
+                        opcion15 = True
                     Case "31"
-                        bmanualmente = True
+                        opcion31 = True
                     Case "32"
-                        bconsultasSVentas = True
+                        opcion32 = True
                     Case "93"
-                        breimpresion = True
+                        opcion93 = True
                     Case "33"
-                        bcobrosEmpresas = True
+                        opcion33 = True
                     Case "34"
-                        bConsultarEmpresas = True
+                        opcion34 = True
                     Case "21"
-                        bconsultarConsumos = True
+                        opcion21 = True
                     Case "22"
-                        bcobrosRetroact = True
+                        opcion22 = True
                     Case "23"
-                        bAdmArt = True
+                        opcion23 = True
                     Case "24"
-                        bManualCliente = True
+                        opcion24 = True
                     Case "25"
-                        bConsultarIdentCombustible = True
+                        opcion25 = True
                     Case "41"
-                        bManualFactura = True
+                        opcion41 = True
                     Case "42"
-                        bMetodoDePago = True
+                        opcion42 = True
                     Case "43"
-                        bCancelarMP = True
+                        opcion43 = True
                     Case "44"
-                        bRegPrecio = True
+                        opcion44 = True
                     Case "69"
-                        bEstaEquipo = True
+                        opcion69 = True
                     Case "95"
-                        bReportesOp = True
+                        opcion95 = True
                     Case "53"
-                        bChPrecio = True
+                        opcion53 = True
                     Case "91"
-                        bMaxMin = True
+                        opcion91 = True
                     Case "101"
-                        bReporteEfectivo = True
+                        opcion101 = True
                     Case "139"
-                        bReporteVales = True
+                        opcion139 = True
                     Case "65"
-                        bEstadosEstacion = True
+                        opcion65 = True
                     Case "67"
-                        bAddGastos = True
+                        opcion67 = True
                     Case "111"
-                        bVales = True
+                        opcion111 = True
                     Case "112"
-                        bCrearVales = True
+                        opcion112 = True
                     Case "113"
-                        bImpVales = True
+                        opcion113 = True
                     Case "114"
-                        bsolcomodato = True
+                        opcion114 = True
                     Case "57"
-                        bautorcomodato = True
+                        opcion57 = True
                     Case "59"
-                        bImpComodato = True
+                        opcion59 = True
                     Case "61"
-                        bEstadosActuales = True
+                        opcion61 = True
                     Case "63"
-                        bModAntCombust = True
+                        opcion63 = True
                     Case "73"
-                        bCerrarVenta = True
+                        opcion73 = True
                     Case "75"
-                        bConciliacionManual = True
+                        opcion75 = True
                     Case "77"
-                        bEstadoConciliacion = True
+                        opcion77 = True
                     Case "79"
-                        bAutorizacionCtaCliente = True
+                        opcion79 = True
                     Case "133"
-                        bfacturaVales = True
+                        opcion133 = True
                     Case "131"
-                        bAutorizarComodato = True
+                        opcion131 = True
                     Case "135"
-                        bcortePuntos = True
+                        opcion135 = True
                     Case "137"
-                        bcancelacionVentas = True
+                        opcion137 = True
                     Case "99"
-                        bCentrosRemotos = True
+                        opcion99 = True
                     Case "81"
-                        bcorrecionDatos = True
+                        opcion81 = True
                     Case "83"
-                        bpagosaFactura = True
+                        opcion83 = True
                     Case "85"
-                        btransacciones = True
+                        opcion85 = True
                     Case "87"
-                        bcobrosnocorte = True
+                        opcion87 = True
                     Case "89"
-                        bcompensacion = True
+                        opcion89 = True
                     Case "130"
-                        bdespachadores = True
+                        opcion130 = True
                     Case "127"
-                        bVerAutoriza = True
+                        opcion127 = True
                     Case "129"
-                        bccliente = True
+                        opcion129 = True
                     Case "150"
-                        bhistoricodoc = True
+                        opcion150 = True
                     Case "107"
-                        bImportacionFacturas = True
+                        opcion107 = True
                 End Select
             End While
             ' The reader must be closed before the same command runs the next query, because the
             ' connection carries only one open reader.
             Dr.Close()
             ' Takes the fifth character (counting from 1) of OpcionesEstacion. For example,
-            ' "0010110" gives "1" and Cortes becomes "1". A value shorter than five characters
-            ' gives "" and Cortes becomes "0".
+            ' "0010110" gives "1" and CortesPC becomes "1". A value shorter than five characters
+            ' gives "" and CortesPC becomes "0".
             cadena = "Select Top 1 Opcion = SUBSTRING(OpcionesEstacion, 5, 1) From TEstaciones Where NumEs > 0"
             cmd.CommandText = cadena
             Dr = cmd.ExecuteReader
-            ' If no station row has NumEs > 0, Cortes stays "" and Session("cortesPC") is left as
+            ' If no station row has NumEs > 0, CortesPC stays "" and Session("cortesPC") is left as
             ' it was. Neither cash-cut menu item is then written.
             While Dr.Read
                 If Dr("Opcion") = "1" Then
-                    Cortes = "1"
+                    CortesPC = "1"
                     Session("cortesPC") = "1"
                 Else
-                    Cortes = "0"
+                    CortesPC = "0"
                     Session("cortesPC") = "0"
                 End If
             End While
@@ -1040,9 +1040,9 @@ Namespace Global.ASP
                 ' enables it. With no row the flag stays False, and with several rows the last one
                 ' read wins.
                 If Dr("ModoDeDespacho") = "0" Then
-                    bModoDespacho = False
+                    ModoDeDespacho = False
                 Else
-                    bModoDespacho = True
+                    ModoDeDespacho = True
                 End If
             End While
             Dr.Close()
@@ -1055,13 +1055,13 @@ Namespace Global.ASP
             While Dr.Read
                 ' Example: Descripcion "Norte " with NumCentro 4 adds
                 ' aI("text=Norte;url=.../redirigir_a_centro.aspx?NumCentro=4;");. Any returned row
-                ' also sets bEstacionesRemotas.
-                o_Item = o_Item + "aI(""text=" + Trim(Dr("Descripcion")) + ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" + Trim(Dr("NumCentro")) + ";"");"
-                bEstacionesRemotas = True
+                ' also sets hayCentros.
+                menuCentros = menuCentros + "aI(""text=" + Trim(Dr("Descripcion")) + ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" + Trim(Dr("NumCentro")) + ";"");"
+                hayCentros = True
             End While
-            bConsultarCobros = True
-            If bEstaEquipo = False And bReportesOp = False And bconsultartransacciones = True And bChPrecio = False And bsolcomodato = True Then
-                bConsultarCobros = False
+            permitido = True
+            If opcion69 = False And opcion95 = False And opcion12 = True And opcion53 = False And opcion114 = True Then
+                permitido = False
             End If
             Finally
                 If Dr IsNot Nothing Then Dr.Close()
@@ -1072,19 +1072,19 @@ Namespace Global.ASP
             Me.WriteUTF8ResourceString(writer, 1711, 2127, False)
             writer.Write("<script language=""JavaScript"" src=""/privivan/comunes/menu.asp""></script>" & vbCrLf & "<script language=""JavaScript"">{")
             ' The Consultas entry appears only for code 129.
-            If bccliente = True Then
+            If opcion129 = True Then
                 writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;"");" & vbCrLf)
             End If
             ' Reportes always appears, even when none of its items below are written.
             writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/reportes.gif;showmenu=Reportes;text=Reportes;"");" & vbCrLf)
             ' The Facturacion entry appears only when one of these flags is set. A submenu item
             ' whose flag is not in this list is reachable only when some listed flag is also set.
-            If bhistoricodoc = True Or bCerrarVenta = True Or bAutorizacionCtaCliente = True Or bCentrosRemotos = True Or bfacturaVales = True Or bcorrecionDatos = True Or bpagosaFactura = True Or btransacciones = True Or bcobrosnocorte = True Or bcompensacion = True Then
+            If opcion150 = True Or opcion73 = True Or opcion79 = True Or opcion99 = True Or opcion133 = True Or opcion81 = True Or opcion83 = True Or opcion85 = True Or opcion87 = True Or opcion89 = True Then
                 writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/facturacion.gif;showmenu=Facturacion;text=Facturación;"");" & vbCrLf)
             End If
-            ' This list differs from the one above: it adds bConciliacionManual and
-            ' bEstadoConciliacion and leaves out bhistoricodoc, bCentrosRemotos and bfacturaVales.
-            If bCerrarVenta = True Or bConciliacionManual = True Or bEstadoConciliacion = True Or bAutorizacionCtaCliente = True Or bcorrecionDatos = True Or bpagosaFactura = True Or btransacciones = True Or bcobrosnocorte = True Or bcompensacion = True Then
+            ' This list differs from the one above: it adds opcion75 and
+            ' opcion77 and leaves out opcion150, opcion99 and opcion133.
+            If opcion73 = True Or opcion75 = True Or opcion77 = True Or opcion79 = True Or opcion81 = True Or opcion83 = True Or opcion85 = True Or opcion87 = True Or opcion89 = True Then
                 writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/facturacionempresas.gif;showmenu=Facturacion Empresas;text=Facturación Empresas;"");" & vbCrLf)
             End If
             ' Vales and Modulos always appear. The closing brace ends the main menu block, and the
@@ -1092,54 +1092,54 @@ Namespace Global.ASP
             writer.Write(vbCrLf & "aI(""showmenu=Vales;text=Vales;"");" & vbCrLf & "aI(""showmenu=Modulos;text=Modulos;"");" & vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Operacion"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
             ' The ticket, manual and mass-credit sales items need code 13. Their "a Centros"
             ' variants also need at least one center row from the query above.
-            If bautoservicio = True Then
+            If opcion13 = True Then
                 writer.Write(vbCrLf & "aI(""text=Ventas Basadas en Ticket;url=/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets.aspx;"");" & vbCrLf)
-                If bEstacionesRemotas = True Then
+                If hayCentros = True Then
                     writer.Write(vbCrLf & "aI(""text=Ventas Basadas en Ticket a Centros;url=/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1;"");" & vbCrLf)
                 End If
                 writer.Write(vbCrLf & "aI(""text=Ventas Manuales;url=/privivan/gasolinera/operacion/ventascombustibles/ventas_combustibles.aspx;"");" & vbCrLf)
-                If bEstacionesRemotas = True Then
+                If hayCentros = True Then
                     writer.Write(vbCrLf & "aI(""text=Ventas Manuales a Centros;url=/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1&M=1;"");" & vbCrLf)
                 End If
                 writer.Write(vbCrLf & "aI(""text=Abonos Masivos;url=/privivan/gasolinera/operacion/ventascombustibles/abonos_masivos.aspx;"");" & vbCrLf)
             End If
-            If bcobrosnocorte = True Then
+            If opcion87 = True Then
                 writer.Write(vbCrLf & "aI(""text=Pagos a la Cuenta;url=/privivan/gasolinera/operacion/pagocuenta/pagos_cuenta.aspx;"");" & vbCrLf)
             End If
-            If btransacciones = True Then
+            If opcion85 = True Then
                 writer.Write(vbCrLf & "aI(""text=Canc. de Pagos a la Cuenta;url=/privivan/gasolinera/operacion/pagocuenta/canc_pagos_cuenta.aspx;"");" & vbCrLf)
             End If
-            If bImportacionFacturas = True Then
+            If opcion107 = True Then
                 Me.WriteUTF8ResourceString(writer, 3838, 384, True)
             End If
-            If bAdmArt = True Then
+            If opcion23 = True Then
                 Me.WriteUTF8ResourceString(writer, 4222, 350, True)
             End If
-            ' The cash-cut item depends on the station option: Cortes "0" writes one resource
-            ' slice and Cortes "1" writes the other. When Cortes is "" neither is written.
-            If bChPrecio = True And Cortes = "0" Then
+            ' The cash-cut item depends on the station option: CortesPC "0" writes one resource
+            ' slice and CortesPC "1" writes the other. When CortesPC is "" neither is written.
+            If opcion53 = True And CortesPC = "0" Then
                 Me.WriteUTF8ResourceString(writer, 4572, 340, True)
             End If
-            If bChPrecio = True And Cortes = "1" Then
+            If opcion53 = True And CortesPC = "1" Then
                 Me.WriteUTF8ResourceString(writer, 4912, 680, True)
             End If
-            If bReporteEfectivo = True Then
+            If opcion101 = True Then
                 writer.Write(vbCrLf & "aI(""text=ReImpresion Tickets;url=/privivan/gasolinera/operacion/reimpresion_tickets/reimpresion_tickets.aspx;"");" & vbCrLf)
             End If
-            If bReporteVales = True Then
+            If opcion139 = True Then
                 writer.Write(vbCrLf & "aI(""text=Transaccion de Pago Electronico;url=/privivan/gasolinera/operacion/transaccionespagoelectronico/estatus_transacciones_pagoelectronico.aspx;"");" & vbCrLf)
             End If
-            If bVerAutoriza = True Then
+            If opcion127 = True Then
                 Me.WriteUTF8ResourceString(writer, 5592, 333, True)
             End If
-            If bEstadosEstacion = True Then
+            If opcion65 = True Then
                 writer.Write(vbCrLf & "aI(""text=Finalizar Manualmente una Venta;url=/privivan/gasolinera/operacion/manualmente/manualmente.aspx;"");" & vbCrLf)
             End If
             ' The dispatchers item needs both code 53 and dispatch mode on.
-            If bChPrecio = True And bModoDespacho Then
+            If opcion53 = True And ModoDeDespacho Then
                 writer.Write(vbCrLf & "aI(""text=Despachadores en Posiciones de Carga;url=/privivan/gasolinera/operacion/despachadoresenPC/despachadoresenPC.aspx;"");" & vbCrLf)
             End If
-            If bAddGastos = True And bAddGastos = False Then
+            If opcion67 = True And opcion67 = False Then
                 writer.Write(vbCrLf & "aI(""text=Autoservicio;url=/privivan/gasolinera/operacion/autoservicio/autoservicio.aspx?idenvalidar=")
                 writer.Write(Session("idenvalidar"))
                 writer.Write(";"");" & vbCrLf)
@@ -1147,69 +1147,69 @@ Namespace Global.ASP
             ' The Reportes items below are written without opening a menu block, so this slice
             ' must leave one open.
             Me.WriteUTF8ResourceString(writer, 5925, 1038, True)
-            If bautorcomodato = True Then
+            If opcion57 = True Then
                 writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/empresas2.gif;text=Empresa;url=/privivan/reportes/repempresas/listar_empresas.aspx;"");" & vbCrLf)
             End If
-            If bImpComodato = True Then
+            If opcion59 = True Then
                 ' The per-center links built from TCentrosSelvoto are written only here, so they
                 ' appear in Reportes only for code 59.
                 writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/estacion2.gif;text=Gasolinera;url=/privivan/reportes/repgasolinera/reportes_gasolinera.aspx;"");" & vbCrLf & "aI(""text=Credito y Debito;url=/privivan/reportes/repgasolinera/reportes_general_empresas.aspx;"");" & vbCrLf)
-                writer.Write(o_Item)
+                writer.Write(menuCentros)
                 writer.Write(vbCrLf & "aI(""text=Personalizados;url=/privivan/reportes/reportespersonalizados/reportes_personalizados.aspx;"");" & vbCrLf & "aI(""text=Especiales;url=/privivan/reportes/reportesespeciales/reportes_especiales.aspx;"");" & vbCrLf)
             End If
-            If bEstadosActuales = True Then
+            If opcion61 = True Then
                 writer.Write(vbCrLf & "aI(""text=Listados;url=/privivan/reportes/listados/listados.aspx;"");" & vbCrLf)
             End If
-            If bcancelacionVentas = True Then
+            If opcion137 = True Then
                 writer.Write(vbCrLf & "aI(""text=Vales;url=/privivan/reportes/repvales/reportes_vales.aspx;"");" & vbCrLf)
             End If
-            If bcompensacion = True Then
+            If opcion89 = True Then
                 writer.Write(vbCrLf & "aI(""image=/privivan/design/menu1/facturas.gif;text=Facturas;url=/privivan/reportes/facturas/reportes_facturas.aspx;"");" & vbCrLf)
             End If
             ' Closes the Reportes block and opens Facturacion. Each block written from here on
             ' must keep its braces balanced with the next one.
             writer.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Facturacion"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If bAutorizacionCtaCliente = True Then
+            If opcion79 = True Then
                 writer.Write(vbCrLf & "aI(""text=Factura Rapida;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=4;"");" & vbCrLf)
             End If
-            If bCentrosRemotos = True Then
+            If opcion99 = True Then
                 writer.Write(vbCrLf & "aI(""text=Factura Tickets;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=5;"");" & vbCrLf)
             End If
-            If bhistoricodoc = True Then
+            If opcion150 = True Then
                 writer.Write(vbCrLf & "aI(""text=Factura PV;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=8;"");" & vbCrLf)
             End If
             ' Code 59 also adds this item, but 59 is not in the condition that shows the
             ' Facturacion entry.
-            If bImpComodato = True Then
+            If opcion59 = True Then
                 writer.Write(vbCrLf & "aI(""text=Reporte para Factura Mensual;url=/privivan/facturacion/factura_mensual/factura_mensual.aspx;"");" & vbCrLf)
             End If
-            If bpagosaFactura = True Then
+            If opcion83 = True Then
                 writer.Write(vbCrLf & "aI(""text=ReImpresion Facturas;url=/privivan/facturacion/reimpresion/reimpresion.aspx;"");" & vbCrLf)
             End If
-            If bcobrosnocorte = True Then
+            If opcion87 = True Then
                 writer.Write(vbCrLf & vbTab & "aI(""text=Pagos a Facturas;url=/privivan/facturacion/pagosfacturas/pagos_facturas.aspx;"");" & vbCrLf)
             End If
             ' This slice is written under the widest condition in the Facturacion block: any of
             ' ten flags.
-            If bCerrarVenta = True Or bConciliacionManual = True Or bEstadoConciliacion = True Or bAutorizacionCtaCliente = True Or bCentrosRemotos = True Or bcorrecionDatos = True Or bpagosaFactura = True Or btransacciones = True Or bcobrosnocorte = True Or bcompensacion = True Then
+            If opcion73 = True Or opcion75 = True Or opcion77 = True Or opcion79 = True Or opcion99 = True Or opcion81 = True Or opcion83 = True Or opcion85 = True Or opcion87 = True Or opcion89 = True Then
                 Me.WriteUTF8ResourceString(writer, 6963, 456, True)
             End If
-            If bcorrecionDatos = True Then
+            If opcion81 = True Then
                 writer.Write(vbCrLf & "aI(""text=Modificar Facturas;url=/privivan/facturacion/modifica_facturas/modifica_facturas.aspx;"");" & vbCrLf)
             End If
             ' Closes Facturacion and opens the Facturacion Empresas block.
             writer.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Facturacion Empresas"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
-            If bEstadoConciliacion = True Then
+            If opcion77 = True Then
                 Me.WriteUTF8ResourceString(writer, 7419, 289, True)
             End If
-            If bConciliacionManual = True Then
+            If opcion75 = True Then
                 writer.Write(vbCrLf & "aI(""text=Factura Deposito;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=2;"");" & vbCrLf & "aI(""text=Factura Debito PrePagada;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=7;"");" & vbCrLf)
             End If
-            If bCerrarVenta = True Then
+            If opcion73 = True Then
                 writer.Write(vbCrLf & "aI(""text=Factura Contado;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=1;"");" & vbCrLf)
             End If
             ' Automatic invoicing shows for either code 73 or code 77.
-            If bCerrarVenta = True Or bEstadoConciliacion = True Then
+            If opcion73 = True Or opcion77 = True Then
                 writer.Write(vbCrLf & "aI(""text=Facturación Automatica;url=/privivan/facturacion/factura_automatica/factura_automatica.aspx;"");" & vbCrLf)
             End If
             ' Closes Facturacion Empresas and opens Vales. The Vales entry in the main menu is
@@ -1217,25 +1217,25 @@ Namespace Global.ASP
             writer.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Vales"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf)
             ' Consultar Vales shows for any of the four vale codes. Each of the other items checks
             ' just one of them.
-            If bAutorizarComodato = True Or bfacturaVales = True Or bcortePuntos = True Or bcancelacionVentas = True Then
+            If opcion131 = True Or opcion133 = True Or opcion135 = True Or opcion137 = True Then
                 writer.Write(vbCrLf & "aI(""text=Consultar Vales;url=/privivan/vales/consultar_vales.aspx;"");" & vbCrLf)
             End If
-            If bAutorizarComodato = True Then
+            If opcion131 = True Then
                 writer.Write(vbCrLf & "aI(""text=Crear Vales;url=/privivan/vales/crear_vales.aspx;"");" & vbCrLf)
             End If
-            If bAutorizarComodato = True Then
+            If opcion131 = True Then
                 writer.Write(vbCrLf & "aI(""text=Imprimir Vales;url=/privivan/vales/imprimir_vales.aspx;"");" & vbCrLf)
             End If
-            If bfacturaVales = True Then
+            If opcion133 = True Then
                 writer.Write(vbCrLf & "aI(""text=Factura Vales;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=9;"");" & vbCrLf)
             End If
-            If bcortePuntos = True Then
+            If opcion135 = True Then
                 writer.Write(vbCrLf & "aI(""text=Cambiar Estado de Vales;url=/privivan/vales/estado_vales.aspx;"");" & vbCrLf)
             End If
-            If bcancelacionVentas = True Then
+            If opcion137 = True Then
                 writer.Write(vbCrLf & "aI(""text=Caducar Vales;url=/privivan/vales/caducar_vales.aspx;"");" & vbCrLf)
             End If
-            If bcancelacionVentas = True Then
+            If opcion137 = True Then
                 writer.Write(vbCrLf & "aI(""text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;"");" & vbCrLf)
             End If
             writer.Write(vbCrLf & "}</script>")

@@ -12,65 +12,65 @@
     strconexion = Application("Conexion")
     Dim cadena As String
     cadena = ""
-    Dim Cortes As String
-    Cortes = ""
-    Dim bCorteCaja As Boolean = False
-    Dim bconsultartransacciones As Boolean = False
-    Dim bautoservicio As Boolean = False
-    Dim bCentrosSelvoto As Boolean = False
-    Dim bCobros As Boolean = False
-    Dim bmanualmente As Boolean = False
-    Dim bconsultasSVentas As Boolean = False
-    Dim breimpresion As Boolean = False
-    Dim bcobrosEmpresas As Boolean = False
-    Dim bConsultarEmpresas As Boolean = False
-    Dim bconsultarConsumos As Boolean = False
-    Dim bcobrosRetroact As Boolean = False
-    Dim bAdmArt As Boolean = False
-    Dim bManualCliente As Boolean = False
-    Dim bConsultarIdentCombustible As Boolean = False
-    Dim bManualFactura As Boolean = False
-    Dim bMetodoDePago As Boolean = False
-    Dim bCancelarMP As Boolean = False
-    Dim bRegPrecio As Boolean = False
-    Dim bReportesOp As Boolean = False
-    Dim bChPrecio As Boolean = False
-    Dim bModoDespacho As Boolean = False
-    Dim bConsultarCobros As Boolean = False
-    Dim bVales As Boolean = False
-    Dim bCrearVales As Boolean = False
-    Dim bImpVales As Boolean = False
-    Dim bsolcomodato As Boolean = False
-    Dim bMaxMin As Boolean = False
-    Dim bReporteEfectivo As Boolean = False
-    Dim bReporteVales As Boolean = False
-    Dim bEstadosEstacion As Boolean = False
-    Dim bAddGastos As Boolean = False
-    Dim bImportacionFacturas As Boolean = False
-    Dim bautorcomodato As Boolean = False
-    Dim bImpComodato As Boolean = False
-    Dim bEstadosActuales As Boolean = False
-    Dim bModAntCombust As Boolean = False
-    Dim bCerrarVenta As Boolean = False
-    Dim bConciliacionManual As Boolean = False
-    Dim bEstadoConciliacion As Boolean = False
-    Dim bAutorizacionCtaCliente As Boolean = False
-    Dim bCentrosRemotos As Boolean = False
-    Dim bfacturaVales As Boolean = False
-    Dim bcorrecionDatos As Boolean = False
-    Dim bpagosaFactura As Boolean = False
-    Dim btransacciones As Boolean = False
-    Dim bcobrosnocorte As Boolean = False
-    Dim bcompensacion As Boolean = False
-    Dim bdespachadores As Boolean = False
-    Dim bAutorizarComodato As Boolean = False
-    Dim bcortePuntos As Boolean = False
-    Dim bcancelacionVentas As Boolean = False
-    Dim bEstaEquipo As Boolean = False
-    Dim bEstacionesRemotas As Boolean = False
-    Dim bVerAutoriza As Boolean = False
-    Dim bccliente As Boolean = False
-    Dim bhistoricodoc As Boolean = False
+    Dim CortesPC As String
+    CortesPC = ""
+    Dim opcion11 As Boolean = False
+    Dim opcion12 As Boolean = False
+    Dim opcion13 As Boolean = False
+    Dim opcion14 As Boolean = False
+    Dim opcion15 As Boolean = False
+    Dim opcion31 As Boolean = False
+    Dim opcion32 As Boolean = False
+    Dim opcion93 As Boolean = False
+    Dim opcion33 As Boolean = False
+    Dim opcion34 As Boolean = False
+    Dim opcion21 As Boolean = False
+    Dim opcion22 As Boolean = False
+    Dim opcion23 As Boolean = False
+    Dim opcion24 As Boolean = False
+    Dim opcion25 As Boolean = False
+    Dim opcion41 As Boolean = False
+    Dim opcion42 As Boolean = False
+    Dim opcion43 As Boolean = False
+    Dim opcion44 As Boolean = False
+    Dim opcion95 As Boolean = False
+    Dim opcion53 As Boolean = False
+    Dim ModoDeDespacho As Boolean = False
+    Dim permitido As Boolean = False
+    Dim opcion111 As Boolean = False
+    Dim opcion112 As Boolean = False
+    Dim opcion113 As Boolean = False
+    Dim opcion114 As Boolean = False
+    Dim opcion91 As Boolean = False
+    Dim opcion101 As Boolean = False
+    Dim opcion139 As Boolean = False
+    Dim opcion65 As Boolean = False
+    Dim opcion67 As Boolean = False
+    Dim opcion107 As Boolean = False
+    Dim opcion57 As Boolean = False
+    Dim opcion59 As Boolean = False
+    Dim opcion61 As Boolean = False
+    Dim opcion63 As Boolean = False
+    Dim opcion73 As Boolean = False
+    Dim opcion75 As Boolean = False
+    Dim opcion77 As Boolean = False
+    Dim opcion79 As Boolean = False
+    Dim opcion99 As Boolean = False
+    Dim opcion133 As Boolean = False
+    Dim opcion81 As Boolean = False
+    Dim opcion83 As Boolean = False
+    Dim opcion85 As Boolean = False
+    Dim opcion87 As Boolean = False
+    Dim opcion89 As Boolean = False
+    Dim opcion130 As Boolean = False
+    Dim opcion131 As Boolean = False
+    Dim opcion135 As Boolean = False
+    Dim opcion137 As Boolean = False
+    Dim opcion69 As Boolean = False
+    Dim hayCentros As Boolean = False
+    Dim opcion127 As Boolean = False
+    Dim opcion129 As Boolean = False
+    Dim opcion150 As Boolean = False
     con = New SqlConnection(strconexion)
     con.Open()
     cmd.Connection = con
@@ -81,113 +81,113 @@
     While Dr.Read
         Select Case Dr("opcion")
             Case "11"
-                bCorteCaja = True
+                opcion11 = True
             Case "12"
-                bconsultartransacciones = True
+                opcion12 = True
             Case "13"
-                bautoservicio = True
+                opcion13 = True
             Case "14"
-                bCentrosSelvoto = True
+                opcion14 = True
             Case "15"
-                bCobros = True
+                opcion15 = True
             Case "31"
-                bmanualmente = True
+                opcion31 = True
             Case "32"
-                bconsultasSVentas = True
+                opcion32 = True
             Case "93"
-                breimpresion = True
+                opcion93 = True
             Case "33"
-                bcobrosEmpresas = True
+                opcion33 = True
             Case "34"
-                bConsultarEmpresas = True
+                opcion34 = True
             Case "21"
-                bconsultarConsumos = True
+                opcion21 = True
             Case "22"
-                bcobrosRetroact = True
+                opcion22 = True
             Case "23"
-                bAdmArt = True
+                opcion23 = True
             Case "24"
-                bManualCliente = True
+                opcion24 = True
             Case "25"
-                bConsultarIdentCombustible = True
+                opcion25 = True
             Case "41"
-                bManualFactura = True
+                opcion41 = True
             Case "42"
-                bMetodoDePago = True
+                opcion42 = True
             Case "43"
-                bCancelarMP = True
+                opcion43 = True
             Case "44"
-                bRegPrecio = True
+                opcion44 = True
             Case "69"
-                bEstaEquipo = True
+                opcion69 = True
             Case "95"
-                bReportesOp = True
+                opcion95 = True
             Case "53"
-                bChPrecio = True
+                opcion53 = True
             Case "91"
-                bMaxMin = True
+                opcion91 = True
             Case "101"
-                bReporteEfectivo = True
+                opcion101 = True
             Case "139"
-                bReporteVales = True
+                opcion139 = True
             Case "65"
-                bEstadosEstacion = True
+                opcion65 = True
             Case "67"
-                bAddGastos = True
+                opcion67 = True
             Case "111"
-                bVales = True
+                opcion111 = True
             Case "112"
-                bCrearVales = True
+                opcion112 = True
             Case "113"
-                bImpVales = True
+                opcion113 = True
             Case "114"
-                bsolcomodato = True
+                opcion114 = True
             Case "57"
-                bautorcomodato = True
+                opcion57 = True
             Case "59"
-                bImpComodato = True
+                opcion59 = True
             Case "61"
-                bEstadosActuales = True
+                opcion61 = True
             Case "63"
-                bModAntCombust = True
+                opcion63 = True
             Case "73"
-                bCerrarVenta = True
+                opcion73 = True
             Case "75"
-                bConciliacionManual = True
+                opcion75 = True
             Case "77"
-                bEstadoConciliacion = True
+                opcion77 = True
             Case "79"
-                bAutorizacionCtaCliente = True
+                opcion79 = True
             Case "133"
-                bfacturaVales = True
+                opcion133 = True
             Case "131"
-                bAutorizarComodato = True
+                opcion131 = True
             Case "135"
-                bcortePuntos = True
+                opcion135 = True
             Case "137"
-                bcancelacionVentas = True
+                opcion137 = True
             Case "99"
-                bCentrosRemotos = True
+                opcion99 = True
             Case "81"
-                bcorrecionDatos = True
+                opcion81 = True
             Case "83"
-                bpagosaFactura = True
+                opcion83 = True
             Case "85"
-                btransacciones = True
+                opcion85 = True
             Case "87"
-                bcobrosnocorte = True
+                opcion87 = True
             Case "89"
-                bcompensacion = True
+                opcion89 = True
             Case "130"
-                bdespachadores = True
+                opcion130 = True
             Case "127"
-                bVerAutoriza = True
+                opcion127 = True
             Case "129"
-                bccliente = True
+                opcion129 = True
             Case "150"
-                bhistoricodoc = True
+                opcion150 = True
             Case "107"
-                bImportacionFacturas = True
+                opcion107 = True
 
         End Select
     End While
@@ -197,10 +197,10 @@
     Dr = cmd.ExecuteReader
     While Dr.Read
         If Dr("Opcion") = "1" Then
-            Cortes = "1"
+            CortesPC = "1"
             Session("cortesPC") = "1"
         Else
-            Cortes = "0"
+            CortesPC = "0"
             Session("cortesPC") = "0"
         End If
     End While
@@ -231,25 +231,25 @@
     Dr = cmd.ExecuteReader
     While Dr.Read
         If Dr("ModoDeDespacho") = "0" Then
-            bModoDespacho = False
+            ModoDeDespacho = False
         Else
-            bModoDespacho = True
+            ModoDeDespacho = True
         End If
     End While
     Dr.Close()
 
 
-    Dim o_Item As String = ""
+    Dim menuCentros As String = ""
     cadena = "Select Descripcion, IPClientes, NumCentro from TCentrosSelvoto Where NumCentro > 0 and Descripcion <> 'BORRADO.'"
     cmd.CommandText = cadena
     Dr = cmd.ExecuteReader
     While Dr.Read
-        o_Item = o_Item + "aI(""text=" + Trim(Dr("Descripcion")) + ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" + Trim(Dr("NumCentro")) + ";"");"
-        bEstacionesRemotas = True
+        menuCentros = menuCentros + "aI(""text=" + Trim(Dr("Descripcion")) + ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" + Trim(Dr("NumCentro")) + ";"");"
+        hayCentros = True
     End While
-    bConsultarCobros = True
-    If bEstaEquipo = False And bReportesOp = False And bconsultartransacciones = True And bChPrecio = False And bsolcomodato = True Then
-        bConsultarCobros = False
+    permitido = True
+    If opcion69 = False And opcion95 = False And opcion12 = True And opcion53 = False And opcion114 = True Then
+        permitido = False
     End If
     Dr.Close()
     con.Close()
@@ -267,14 +267,14 @@
         orientation = "vertical";
         top = "offset=2"
         aI("showmenu=Operacion;text=Operacion;");
-<% If bccliente = True Then %>
+<% If opcion129 = True Then %>
 aI("image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;");
 <% End If %>
 aI("image=/privivan/design/menu1/reportes.gif;showmenu=Reportes;text=Reportes;");
-<% If bhistoricodoc = True Or bCerrarVenta = True Or bAutorizacionCtaCliente = True Or bCentrosRemotos = True Or bfacturaVales = True Or bcorrecionDatos = True Or bpagosaFactura = True Or btransacciones = True Or bcobrosnocorte = True Or bcompensacion = True Then %>
+<% If opcion150 = True Or opcion73 = True Or opcion79 = True Or opcion99 = True Or opcion133 = True Or opcion81 = True Or opcion83 = True Or opcion85 = True Or opcion87 = True Or opcion89 = True Then %>
 aI("image=/privivan/design/menu1/facturacion.gif;showmenu=Facturacion;text=Facturación;");
 <% End If
-   If bCerrarVenta = True Or bConciliacionManual = True Or bEstadoConciliacion = True Or bAutorizacionCtaCliente = True Or bcorrecionDatos = True Or bpagosaFactura = True Or btransacciones = True Or bcobrosnocorte = True Or bcompensacion = True Then %>
+   If opcion73 = True Or opcion75 = True Or opcion77 = True Or opcion79 = True Or opcion81 = True Or opcion83 = True Or opcion85 = True Or opcion87 = True Or opcion89 = True Then %>
 aI("image=/privivan/design/menu1/facturacionempresas.gif;showmenu=Facturacion Empresas;text=Facturación Empresas;");
 <% End If %>
 aI("showmenu=Vales;text=Vales;");
@@ -285,53 +285,53 @@ with(milonic=new menuname("Operacion")){
 margin=3;
 style=vertStyle;
 top="offset=2";
-<% If bautoservicio = True Then %>
+<% If opcion13 = True Then %>
 aI("text=Ventas Basadas en Ticket;url=/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets.aspx;");
-<%  If bEstacionesRemotas = True Then %>
+<%  If hayCentros = True Then %>
 aI("text=Ventas Basadas en Ticket a Centros;url=/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1;");
 <%  End If %>
 aI("text=Ventas Manuales;url=/privivan/gasolinera/operacion/ventascombustibles/ventas_combustibles.aspx;");
-<%  If bEstacionesRemotas = True Then %>
+<%  If hayCentros = True Then %>
 aI("text=Ventas Manuales a Centros;url=/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1&M=1;");
 <%  End If %>
 aI("text=Abonos Masivos;url=/privivan/gasolinera/operacion/ventascombustibles/abonos_masivos.aspx;");
 <% End If
-   If bcobrosnocorte = True Then %>
+   If opcion87 = True Then %>
 aI("text=Pagos a la Cuenta;url=/privivan/gasolinera/operacion/pagocuenta/pagos_cuenta.aspx;");
 <% End If
-   If btransacciones = True Then %>
+   If opcion85 = True Then %>
 aI("text=Canc. de Pagos a la Cuenta;url=/privivan/gasolinera/operacion/pagocuenta/canc_pagos_cuenta.aspx;");
 <% End If
-   If bImportacionFacturas = True Then %>
+   If opcion107 = True Then %>
             aI("text=Ventas a Centros;url=/privivan/gasolinera/operacion/ventascentrosradec/ventas_centros_red.aspx;");
 <% End If
-   If bAdmArt = True Then %>
+   If opcion23 = True Then %>
             aI("text=Finalizar Vta. Centros;url=/privivan/gasolinera/operacion/ventascentrosradec/finalizar_venta_centros.aspx;");
 <% End If
-   If bChPrecio = True And Cortes = "0" Then %>
+   If opcion53 = True And CortesPC = "0" Then %>
 
         aI("text=Corte de Caja;url=/privivan/gasolinera/consultas/cortecaja/corte_caja.aspx?idenvalidar=;");
 <% End If
-   If bChPrecio = True And Cortes = "1" Then %>
+   If opcion53 = True And CortesPC = "1" Then %>
 
         aI("text=Corte de Caja por PC;url=/privivan/gasolinera/consultas/cortecaja/corte_caja_por_pc.aspx?idenvalidar=;");
 <% End If
-   If bReporteEfectivo = True Then %>
+   If opcion101 = True Then %>
 aI("text=ReImpresion Tickets;url=/privivan/gasolinera/operacion/reimpresion_tickets/reimpresion_tickets.aspx;");
 <% End If
-   If bReporteVales = True Then %>
+   If opcion139 = True Then %>
 aI("text=Transaccion de Pago Electronico;url=/privivan/gasolinera/operacion/transaccionespagoelectronico/estatus_transacciones_pagoelectronico.aspx;");
 <% End If
-   If bVerAutoriza = True Then %>
+   If opcion127 = True Then %>
             aI("text=Consultar Identificadores;url=/privivan/gasolinera/operacion/identificadores/consultar_identificadores.aspx;");
 <% End If
-   If bEstadosEstacion = True Then %>
+   If opcion65 = True Then %>
 aI("text=Finalizar Manualmente una Venta;url=/privivan/gasolinera/operacion/manualmente/manualmente.aspx;");
 <% End If
-   If bChPrecio = True And bModoDespacho Then %>
+   If opcion53 = True And ModoDeDespacho Then %>
 aI("text=Despachadores en Posiciones de Carga;url=/privivan/gasolinera/operacion/despachadoresenPC/despachadoresenPC.aspx;");
 <% End If
-   If bAddGastos = True And bAddGastos = False Then %>
+   If opcion67 = True And opcion67 = False Then %>
 aI("text=Autoservicio;url=/privivan/gasolinera/operacion/autoservicio/autoservicio.aspx?idenvalidar=<%= Session("idenvalidar") %>;");
 <% End If %>
 
@@ -369,23 +369,23 @@ aI("text=Autoservicio;url=/privivan/gasolinera/operacion/autoservicio/autoservic
         margin = 3;
         style = vertStyle;
         top = "offset=2"
-<% If bautorcomodato = True Then %>
+<% If opcion57 = True Then %>
 aI("image=/privivan/design/menu1/empresas2.gif;text=Empresa;url=/privivan/reportes/repempresas/listar_empresas.aspx;");
 <% End If
-   If bImpComodato = True Then %>
+   If opcion59 = True Then %>
 aI("image=/privivan/design/menu1/estacion2.gif;text=Gasolinera;url=/privivan/reportes/repgasolinera/reportes_gasolinera.aspx;");
 aI("text=Credito y Debito;url=/privivan/reportes/repgasolinera/reportes_general_empresas.aspx;");
-<%= o_Item %>
+<%= menuCentros %>
 aI("text=Personalizados;url=/privivan/reportes/reportespersonalizados/reportes_personalizados.aspx;");
 aI("text=Especiales;url=/privivan/reportes/reportesespeciales/reportes_especiales.aspx;");
 <% End If
-   If bEstadosActuales = True Then %>
+   If opcion61 = True Then %>
 aI("text=Listados;url=/privivan/reportes/listados/listados.aspx;");
 <% End If
-   If bcancelacionVentas = True Then %>
+   If opcion137 = True Then %>
 aI("text=Vales;url=/privivan/reportes/repvales/reportes_vales.aspx;");
 <% End If
-   If bcompensacion = True Then %>
+   If opcion89 = True Then %>
 aI("image=/privivan/design/menu1/facturas.gif;text=Facturas;url=/privivan/reportes/facturas/reportes_facturas.aspx;");
 <% End If %>
 }
@@ -394,28 +394,28 @@ with(milonic=new menuname("Facturacion")){
 margin=3;
 style=vertStyle;
 top="offset=2";
-<% If bAutorizacionCtaCliente = True Then %>
+<% If opcion79 = True Then %>
 aI("text=Factura Rapida;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=4;");
 <% End If
-   If bCentrosRemotos = True Then %>
+   If opcion99 = True Then %>
 aI("text=Factura Tickets;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=5;");
 <% End If
-   If bhistoricodoc = True Then %>
+   If opcion150 = True Then %>
 aI("text=Factura PV;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=8;");
 <% End If
-   If bImpComodato = True Then %>
+   If opcion59 = True Then %>
 aI("text=Reporte para Factura Mensual;url=/privivan/facturacion/factura_mensual/factura_mensual.aspx;");
 <% End If
-   If bpagosaFactura = True Then %>
+   If opcion83 = True Then %>
 aI("text=ReImpresion Facturas;url=/privivan/facturacion/reimpresion/reimpresion.aspx;");
 <% End If
-   If bcobrosnocorte = True Then %>
+   If opcion87 = True Then %>
 	aI("text=Pagos a Facturas;url=/privivan/facturacion/pagosfacturas/pagos_facturas.aspx;");
 <% End If
-   If bCerrarVenta = True Or bConciliacionManual = True Or bEstadoConciliacion = True Or bAutorizacionCtaCliente = True Or bCentrosRemotos = True Or bcorrecionDatos = True Or bpagosaFactura = True Or btransacciones = True Or bcobrosnocorte = True Or bcompensacion = True Then %>
+   If opcion73 = True Or opcion75 = True Or opcion77 = True Or opcion79 = True Or opcion99 = True Or opcion81 = True Or opcion83 = True Or opcion85 = True Or opcion87 = True Or opcion89 = True Then %>
 
 <% End If
-   If bcorrecionDatos = True Then %>
+   If opcion81 = True Then %>
 aI("text=Modificar Facturas;url=/privivan/facturacion/modifica_facturas/modifica_facturas.aspx;");
 <% End If %>
 }
@@ -424,18 +424,18 @@ with(milonic=new menuname("Facturacion Empresas")){
 margin=3;
 style=vertStyle;
 top="offset=2";
-<% If bEstadoConciliacion = True Then %>
+<% If opcion77 = True Then %>
             aI("text=Factura Contado;url=/privivan/facturacion/listar_empresas_con_identificador_factura.aspx?opcion=6;");
             aI("text=Factura Mensual;url=/privivan/facturacion/listar_empresas_que_usan_identificador_facturas.aspx;");
 <% End If
-   If bConciliacionManual = True Then %>
+   If opcion75 = True Then %>
 aI("text=Factura Deposito;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=2;");
 aI("text=Factura Debito PrePagada;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=7;");
 <% End If
-   If bCerrarVenta = True Then %>
+   If opcion73 = True Then %>
 aI("text=Factura Contado;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=1;");
 <% End If
-   If bCerrarVenta = True Or bEstadoConciliacion = True Then %>
+   If opcion73 = True Or opcion77 = True Then %>
 aI("text=Facturación Automatica;url=/privivan/facturacion/factura_automatica/factura_automatica.aspx;");
 <% End If %>
 }
@@ -444,25 +444,25 @@ with(milonic=new menuname("Vales")){
 margin=3;
 style=vertStyle;
 top="offset=2";
-<% If bAutorizarComodato = True Or bfacturaVales = True Or bcortePuntos = True Or bcancelacionVentas = True Then %>
+<% If opcion131 = True Or opcion133 = True Or opcion135 = True Or opcion137 = True Then %>
 aI("text=Consultar Vales;url=/privivan/vales/consultar_vales.aspx;");
 <% End If
-   If bAutorizarComodato = True Then %>
+   If opcion131 = True Then %>
 aI("text=Crear Vales;url=/privivan/vales/crear_vales.aspx;");
 <% End If
-   If bAutorizarComodato = True Then %>
+   If opcion131 = True Then %>
 aI("text=Imprimir Vales;url=/privivan/vales/imprimir_vales.aspx;");
 <% End If
-   If bfacturaVales = True Then %>
+   If opcion133 = True Then %>
 aI("text=Factura Vales;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=9;");
 <% End If
-   If bcortePuntos = True Then %>
+   If opcion135 = True Then %>
 aI("text=Cambiar Estado de Vales;url=/privivan/vales/estado_vales.aspx;");
 <% End If
-   If bcancelacionVentas = True Then %>
+   If opcion137 = True Then %>
 aI("text=Caducar Vales;url=/privivan/vales/caducar_vales.aspx;");
 <% End If
-   If bcancelacionVentas = True Then %>
+   If opcion137 = True Then %>
 aI("text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;");
 <% End If %>
     }
