@@ -50,8 +50,7 @@ Namespace CrystalDecisions.CrystalReports.Engine
         End Sub
 
         Public Sub ExportToDisk(ByVal formatType As ExportFormatType, ByVal fileName As String)
-            Dim Contenido As Byte() = Export(formatType)
-            File.WriteAllBytes(fileName, Contenido)
+            File.WriteAllBytes(fileName, Export(formatType))
         End Sub
 
         Public Sub Close()

@@ -74,8 +74,7 @@ Module Centro
             If Ruta.EndsWith("/ws/ws_datosbasicos.asmx") OrElse Ruta.EndsWith("/ws/ws_importacionmovimientos.asmx") OrElse Ruta.EndsWith("/ws/ws_lectura.asmx") OrElse Ruta.EndsWith("/ws/ws_reportespersonalizados.asmx") Then
                 Soap(Ctx, c)
             ElseIf Ruta = "/centro/remotogas/movil_remotogas.aspx" Then
-                Dim Forma = New StreamReader(Ctx.Request.InputStream).ReadToEnd()
-                Dim Campos = System.Web.HttpUtility.ParseQueryString(Forma)
+                Dim Campos = System.Web.HttpUtility.ParseQueryString(New StreamReader(Ctx.Request.InputStream).ReadToEnd())
                 Escribir(Ctx, 200, "text/html", "<html><body>Centro: entrada remota de " & WebUtility.HtmlEncode(Campos("ad")) & " desde la estacion " & WebUtility.HtmlEncode(Campos("na")) & "</body></html>")
             ElseIf Ruta = "/centro/verificar_centro.aspx" Then
                 Escribir(Ctx, 200, "text/plain", "OK")

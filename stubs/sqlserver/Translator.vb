@@ -88,7 +88,7 @@ Public Class SqlGen
             Dim b = DirectCast(qe, BinaryQueryExpression)
             Dim first = Member(b.FirstQueryExpression, cols, targetTypes)
             Dim second = Member(b.SecondQueryExpression, New List(Of ResultColumn)(), targetTypes)
-            Dim op = Select1(b.BinaryQueryExpressionType)
+            Dim op = SetOperator(b.BinaryQueryExpressionType)
             If b.All Then op &= " ALL"
             Dim sql = first & " " & op & " " & second
             If b.OrderByClause IsNot Nothing Then
@@ -110,7 +110,7 @@ Public Class SqlGen
         Throw New SqlError("Query form " & qe.GetType().Name & " is not supported.")
     End Function
 
-    Private Shared Function Select1(t As BinaryQueryExpressionType) As String
+    Private Shared Function SetOperator(t As BinaryQueryExpressionType) As String
         Select Case t
             Case BinaryQueryExpressionType.Except : Return "EXCEPT"
             Case BinaryQueryExpressionType.Intersect : Return "INTERSECT"
@@ -731,7 +731,6 @@ Public Class SqlGen
                 Return NumericResult(ta, tb, b.BinaryExpressionType = BinaryExpressionType.Divide)
             Case TypeOf e Is ScalarSubquery
                 Dim cols As New List(Of ResultColumn)
-                Dim saved = New Dictionary(Of String, Object)(Params)
                 Try
                     Query(DirectCast(e, ScalarSubquery).QueryExpression, cols)
                 Catch ex As SqlError
