@@ -13,28 +13,28 @@
 	ms = ""
 
 	'-- banderas para los diferentes privilegios
-	Dim opc24_boo, facturacion_boo, turno_boo, opc36_boo, opc37_boo As Boolean
-	Dim opc38_boo, opc39_boo, opc107_boo, opc106_boo, opc53_boo As Boolean
-	Dim opc54_boo, opc91_boo, opc92_boo, opc105_boo, opc103_boo As Boolean
-	Dim opc104_boo, buscarcentroscreditos As Boolean
+	Dim opcion12, opcion95, turno_boo, opcion111, opcion112 As Boolean
+	Dim opcion113, opcion114, opcion91, opcion107, opcion57 As Boolean
+	Dim opcion59, opcion61, opcion63, opcion137, opcion130 As Boolean
+	Dim opcion131, opcion69 As Boolean
 
-	opc24_boo = False
-	facturacion_boo = False
+	opcion12 = False
+	opcion95 = False
 	turno_boo = False
-	opc36_boo = False
-	opc37_boo = False
-	opc38_boo = False
-	opc39_boo = False
-	opc107_boo = False
-	opc106_boo = False
-	opc53_boo = False
-	opc54_boo = False
-	opc91_boo = False
-	opc92_boo = False
-	opc105_boo = False
-	opc103_boo = False
-	opc104_boo = False
-	buscarcentroscreditos = False
+	opcion111 = False
+	opcion112 = False
+	opcion113 = False
+	opcion114 = False
+	opcion91 = False
+	opcion107 = False
+	opcion57 = False
+	opcion59 = False
+	opcion61 = False
+	opcion63 = False
+	opcion137 = False
+	opcion130 = False
+	opcion131 = False
+	opcion69 = False
 
 	conn = New SqlConnection(Connection)
 	conn.Open()
@@ -47,37 +47,37 @@
 	While rdr.Read()
 		Select Case rdr("opcion")
 			Case "12"
-				opc24_boo = True
+				opcion12 = True
 			Case "69"
-				buscarcentroscreditos = True
+				opcion69 = True
 			Case "95"
-				facturacion_boo = True
+				opcion95 = True
 			Case "91"
-				opc107_boo = True
+				opcion91 = True
 			Case "111"
-				opc36_boo = True
+				opcion111 = True
 			Case "112"
-				opc37_boo = True
+				opcion112 = True
 			Case "113"
-				opc38_boo = True
+				opcion113 = True
 			Case "114"
-				opc39_boo = True
+				opcion114 = True
 			Case "57"
-				opc53_boo = True
+				opcion57 = True
 			Case "59"
-				opc54_boo = True
+				opcion59 = True
 			Case "61"
-				opc91_boo = True
+				opcion61 = True
 			Case "63"
-				opc92_boo = True
+				opcion63 = True
 			Case "137"
-				opc105_boo = True
+				opcion137 = True
 			Case "130"
-				opc103_boo = True
+				opcion130 = True
 			Case "131"
-				opc104_boo = True
+				opcion131 = True
 			Case "107"
-				opc106_boo = True
+				opcion107 = True
 		End Select
 	End While
 	rdr.Close()
@@ -105,7 +105,7 @@ aI("text=Bitacora;url=/privivan/comunes/bitacora.aspx;");
 aI("text=SQL;url=/privivan/comunes/sql.aspx;");
 aI("text=Conexiones;url=/privivan/conexiones.aspx;");
 aI("text=Subir Archivo;url=/privivan/comunes/subir_vellaro0.aspx;");
-<%If opc107_boo Then%>
+<%If opcion91 Then%>
 aI("image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;");
 aI("text=Estacion de Servicio;url=/privivan/gasolinera/configuracion/estacionservicio/estacionservicio.aspx;");
 aI("text=Estaciones de Trabajo;url=/privivan/gasolinera/configuracion/estaciontrabajo/listar_estaciones_trabajo.aspx;");
@@ -123,7 +123,7 @@ aI("text=Favoritos;url=/privivan/gasolinera/configuracion/favoritos/favoritos_co
 aI("text=Exhibidores;url=/privivan/gasolinera/configuracion/exhibidoresproductos/listar_exhibidores.aspx;");
 aI("text=Liberar Chips;url=/privivan/gasolinera/configuracion/identificadores/liberar_chipst.aspx;");
 <%End If%>
-<%If opc92_boo Then%>
+<%If opcion63 Then%>
 aI("showmenu=Reportes;text=Reportes;");
 aI("text=Formatos de Reportes;url=/privivan/reportes/reportespersonalizados/listar_formatos_reportes.aspx;");
 aI("text=Nuevo Reporte SQL;url=/privivan/reportes/reportespersonalizados/nuevo_reporte_SQL.aspx;");
@@ -132,30 +132,30 @@ aI("text=Sincronizar Reportes;url=/privivan/reportes/reportespersonalizados/sinc
 aI("text=Formatos de Texto;url=/privivan/reportes/texto/formatos_texto/modifica_formato.aspx;");
 <%End If%>
 aI("showmenu=Centros Selvoto;text=Centros Selvoto;");
-<%If opc107_boo Then%>
+<%If opcion91 Then%>
 aI("showmenu=Facturacion;text=Facturacion;");
 aI("text=Series de Facturas;url=/privivan/facturacion/series/series_facturas_configuracion.aspx;");
 <%End If%>
-<%If opc105_boo Then%>
+<%If opcion137 Then%>
 aI("showmenu=Vales;text=Vales;");
 aI("text=Formatos de Vales;url=/privivan/vales/formatos/formatos.aspx;");
 <%End If%>
 
 aI("text=Accesos para Centros Selvoto;text=Accesos para Centros Selvoto;url=/privivan/usuarios/usuarios_rastreo_forzoso/usuarios_rastreo_forzoso.aspx")
 
-<%If opc38_boo Then%>
+<%If opcion113 Then%>
 aI("image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx;");
 <%End If%>
-<%If opc36_boo Then%>
+<%If opcion111 Then%>
 aI("image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=111;");
 <%End If%>
-<%If opc39_boo Then%>
+<%If opcion114 Then%>
 aI("image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=114;");
 <%End If%>
-<%If opc38_boo Then%>
+<%If opcion113 Then%>
 aI("image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=113;");
 <%End If%>
-<%If opc38_boo Or opc36_boo Or opc39_boo Then%>
+<%If opcion113 Or opcion111 Or opcion114 Then%>
 aI("text=Usuarios Remotos;url=/privivan/usuarios/usuarioscentro/alta_usuario_centro.aspx;");
 <%End If%>
 
@@ -163,19 +163,19 @@ aI("showmenu=SVASE;text=PVADE;")
 
 aI("submenu=SVASE;image=/privivan/design/menu1/detallesuser.gif;text=Listado de Facturas Entregadas;url=/privivan/usuarios/auditoria/listar_auditoria.aspx")
 
-<%If facturacion_boo Then%>
+<%If opcion95 Then%>
 aI("text=Transferir Departamento a otra Empresa;url=/privivan/gasolinera/administracion/transfieredepto/transfiere_depto.aspx;");
 <%End If%>
-<%If opc24_boo Then%>
+<%If opcion12 Then%>
 aI("text=Importar Empresas;url=/privivan/gasolinera/administracion/importarempresas/importar_empresas.aspx;");
 <%End If%>
-<%If opc37_boo Then%>
+<%If opcion112 Then%>
 aI("submenu=mantenimiento;text=Solicitar Reactivacion;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=112;")
 <%End If%>
-<%If opc107_boo Then%>
+<%If opcion91 Then%>
 aI("submenu=SIASIS;text=Configuraión de Generar SIAS;url=/privivan/administracion/sias_generar_configuracion/alta_configuracion_sia.aspx")
 <%End If%>
-<%If opc106_boo Then%>
+<%If opcion107 Then%>
 aI("text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;");
 aI("text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;");
 <%End If%>

@@ -15,25 +15,25 @@
         Catch
             Response.Redirect(Application("PaginaError") + "?back=-1&err=1100&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
-        Dim Grabar As Integer
+        Dim OpcionPermiso As Integer
         Select Case Request("opcion")
             Case "1"
-                Grabar = 73
+                OpcionPermiso = 73
             Case "2", "7"
-                Grabar = 75
+                OpcionPermiso = 75
             Case "3", "6"
-                Grabar = 77
+                OpcionPermiso = 77
             Case "4"
-                Grabar = 79
+                OpcionPermiso = 79
             Case "5"
-                Grabar = 99
+                OpcionPermiso = 99
             Case "8"
-                Grabar = 150
+                OpcionPermiso = 150
             Case "9"
-                Grabar = 133
+                OpcionPermiso = 133
         End Select
         Dim selvoto As New ClassSelvoto
-        Select Case selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), Grabar)
+        Select Case selvoto.Permiso(Application("Conexion"), Session("idenvalidar"), OpcionPermiso)
             Case 0
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1

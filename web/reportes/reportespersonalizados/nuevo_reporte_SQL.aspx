@@ -20,23 +20,23 @@
     Dim TConn As String = Application("Conexion")
     Dim SqlString As String = ""
     Dim TInfo As String = ""
-    Dim PuedeAnticipo As Boolean = False
-    Dim PuedeTransfiere As Boolean = False
+    Dim opcion12 As Boolean = False
+    Dim opcion95 As Boolean = False
     Dim PuedeTransfiereDepto As Boolean = False         'Opcion para transferir deptos a otra Empresa
-    Dim PuedeAlta As Boolean = False
-    Dim PuedeSelvoto As Boolean = False
-    Dim PuedeModificar As Boolean = False
-    Dim PuedeConsulta As Boolean = False
-    Dim PuedeFacturacion As Boolean = False
-    Dim PuedeMaest As Boolean = False
-    Dim PuedeReportes As Boolean = False
-    Dim PuedeConfiguracion As Boolean = False
-    Dim PuedeImportar As Boolean = False
-    Dim PuedeManej As Boolean = False
-    Dim PuedeLiquidarVales As Boolean = False           'Opcion para Liquidar Vales
-    Dim FlagOpcVales As Boolean = False
-    Dim PuedeVales As Boolean = False
-    Dim PuedeReportesFacturacion As Boolean = False     'Boolean para reportes especificos de facturacion.
+    Dim opcion111 As Boolean = False
+    Dim opcion112 As Boolean = False
+    Dim opcion113 As Boolean = False
+    Dim opcion114 As Boolean = False
+    Dim opcion91 As Boolean = False
+    Dim opcion107 As Boolean = False
+    Dim opcion57 As Boolean = False
+    Dim opcion59 As Boolean = False
+    Dim opcion61 As Boolean = False
+    Dim opcion63 As Boolean = False
+    Dim opcion137 As Boolean = False           'Opcion para Liquidar Vales
+    Dim opcion130 As Boolean = False
+    Dim opcion131 As Boolean = False
+    Dim opcion69 As Boolean = False
 
     'ASIGNACION CONEXCON SQL
     Conn = New SqlConnection(TConn)
@@ -54,89 +54,89 @@
     While (DReader.Read())
         elid = DReader.Item("opcion")
         If elid = "12" Then
-            PuedeAnticipo = True
+            opcion12 = True
         ElseIf elid = "69" Then
-            PuedeReportesFacturacion = True
+            opcion69 = True
         ElseIf elid = "95" Then
-            PuedeTransfiere = True
+            opcion95 = True
         ElseIf elid = "91" Then
-            PuedeFacturacion = True
+            opcion91 = True
         ElseIf elid = "111" Then
-            PuedeAlta = True
+            opcion111 = True
         ElseIf elid = "112" Then
-            PuedeSelvoto = True
+            opcion112 = True
         ElseIf elid = "113" Then
-            PuedeModificar = True
+            opcion113 = True
         ElseIf elid = "114" Then
-            PuedeConsulta = True
+            opcion114 = True
         ElseIf elid = "57" Then
-            PuedeReportes = True
+            opcion57 = True
         ElseIf elid = "59" Then
-            PuedeConfiguracion = True
+            opcion59 = True
         ElseIf elid = "61" Then
-            PuedeImportar = True
+            opcion61 = True
         ElseIf elid = "63" Then
-            PuedeManej = True
+            opcion63 = True
         ElseIf elid = "137" Then
-            PuedeLiquidarVales = True
+            opcion137 = True
         ElseIf elid = "130" Then
-            FlagOpcVales = True
+            opcion130 = True
         ElseIf elid = "131" Then
-            PuedeVales = True
+            opcion131 = True
         ElseIf elid = "107" Then
-            PuedeMaest = True
+            opcion107 = True
         End If
     End While
     DReader.Close()
     Conn.Close()
 
     Response.Write(contenidoTitulo)
-    If PuedeFacturacion Then %>
+    If opcion91 Then %>
 aI("image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;");
 <% End If
-    If PuedeManej Then %>
+    If opcion63 Then %>
 aI("showmenu=Reportes;text=Reportes;");
 <% End If %>
 aI("showmenu=Centros Selvoto;text=Centros Selvoto;");
-<% If PuedeFacturacion Then %>
+<% If opcion91 Then %>
 aI("showmenu=Facturacion;text=Facturacion;");
 <% End If
-    If PuedeLiquidarVales Then %>
+    If opcion137 Then %>
 aI("showmenu=Vales;text=Vales;");
 <% End If
     Response.Write(contenidoRestoMenu)
-    If PuedeModificar Then %>
+    If opcion113 Then %>
 aI("image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx;");
 <% End If
-    If PuedeAlta Then %>
+    If opcion111 Then %>
 aI("image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=111;");
 <% End If
-    If PuedeConsulta Then %>
+    If opcion114 Then %>
 aI("image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=114;");
 <% End If
-    If PuedeModificar Then %>
+    If opcion113 Then %>
 aI("image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=113;");
 <% End If
-    If PuedeModificar Or PuedeAlta Or PuedeConsulta Then %>
+    If opcion113 Or opcion111 Or opcion114 Then %>
 aI("text=Usuarios Remotos;url=/privivan/usuarios/usuarioscentro/alta_usuario_centro.aspx;");
 <% End If
     Response.Write(contenidoRestoMenu2)
-    If PuedeTransfiere Then %>
+    If opcion95 Then %>
 aI("text=Transferir Departamento a otra Empresa;url=/privivan/gasolinera/administracion/transfieredepto/transfiere_depto.aspx;");
 <% End If
-    If PuedeAnticipo Then %>
+    If opcion12 Then %>
 aI("text=Importar Empresas;url=/privivan/gasolinera/administracion/importarempresas/importar_empresas.aspx;");
 <% End If
-    If PuedeSelvoto Then
+    If opcion112 Then
         Response.Write(opcionesValesRemoto)
     End If
 
     'OPCIONES PARA EL MENU DE FACTURACION
-    If PuedeFacturacion Then
+    If opcion91 Then
         Response.Write(menuFacturacion)
     End If
 
-    If PuedeMaest Then %>
+    If opcion107 Then %>
 aI("text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;");
 aI("text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;");
 <% End If

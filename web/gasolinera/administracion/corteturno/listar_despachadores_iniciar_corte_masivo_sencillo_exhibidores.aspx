@@ -9,7 +9,7 @@ Dim cmd As New SqlCommand
 Dim rs As SqlDataReader
 Dim qry As String
 Dim conx As String
-Dim pro, cat, pre, ven, dca, dcr, coc, cph, rec, pag, capp, capr, capi, facc, facr, or1, or2, or3, prov, tras, invinicial, regalias, datcurso, repinvestrador, rempleados, repinventarios, efectivo, totales, cortes1, al1, al2, dbaja, rconjcort, rconjdesc, rins, revl, eind, rens, rconc, rexist, ded, con, com, can, lst, rin, [mod], cam, rein, rpe, refecha, rmini, cartera, abopcc As Boolean
+Dim opcion11, opcion12, opcion13, opcion14, opcion15, opcion31, opcion32, opcion93, opcion33, opcion34, opcion21, opcion22, opcion23, opcion24, opcion25, opcion41, opcion42, opcion43, opcion44, opcion69, opcion95, opcion53, opcion91, opcion101, opcion139, opcion65, opcion67, opcion111, opcion112, opcion113, opcion114, opcion57, opcion59, opcion61, opcion63, opcion73, opcion75, opcion77, opcion79, opcion133, opcion131, opcion135, opcion137, opcion99, opcion81, opcion83, opcion85, opcion87, opcion89, opcion130, opcion127, opcion129, opcion150, opcion107 As Boolean
 conx = Application.Item("Conexion")
 qry = ""
 idenvalidar=session.item("idenvalidar")
@@ -21,118 +21,118 @@ qry = "select * from Tusuarios left outer join TOpcionesAut on Tusuarios.numusua
 cmd.CommandText = qry
 cmd.Parameters.AddWithValue("@identificador", If(idenvalidar, ""))
 rs = cmd.ExecuteReader()
-pro = False : cat = False : pre = False : ven = False : dca = False : dcr = False : coc = False : cph = False : rec = False : pag = False : capp = False : capr = False : capi = False : facc = False : facr = False : or1 = False : or2 = False : or3 = False : prov = False : tras = False : invinicial = False : regalias = False : datcurso = False : repinvestrador = False : rempleados = False : repinventarios = False : efectivo = False : totales = False : cortes1 = False : al1 = False : al2 = False : dbaja = False : rconjcort = False : rconjdesc = False : rins = False : revl = False : eind = False : rens = False : rconc = False : rexist = False : ded = False : con = False : com = False : can = False : lst = False : rin = False : [mod] = False : cam = False : rein = False : rpe = False : refecha = False : rmini = False : cartera = False : abopcc = False
+opcion11 = False : opcion12 = False : opcion13 = False : opcion14 = False : opcion15 = False : opcion31 = False : opcion32 = False : opcion93 = False : opcion33 = False : opcion34 = False : opcion21 = False : opcion22 = False : opcion23 = False : opcion24 = False : opcion25 = False : opcion41 = False : opcion42 = False : opcion43 = False : opcion44 = False : opcion69 = False : opcion95 = False : opcion53 = False : opcion91 = False : opcion101 = False : opcion139 = False : opcion65 = False : opcion67 = False : opcion111 = False : opcion112 = False : opcion113 = False : opcion114 = False : opcion57 = False : opcion59 = False : opcion61 = False : opcion63 = False : opcion73 = False : opcion75 = False : opcion77 = False : opcion79 = False : opcion133 = False : opcion131 = False : opcion135 = False : opcion137 = False : opcion99 = False : opcion81 = False : opcion83 = False : opcion85 = False : opcion87 = False : opcion89 = False : opcion130 = False : opcion127 = False : opcion129 = False : opcion150 = False : opcion107 = False
 
 do while rs.read()
 Select Case rs.item("opcion") 
 Case "11"
-pro=true
+opcion11=true
 Case "12"
-cat=true
+opcion12=true
 Case "13"
-pre=true
+opcion13=true
 Case "14"
-ven=true
+opcion14=true
 Case "15"
-dca=true
+opcion15=true
 Case "31"
-dcr=true
+opcion31=true
 Case "32"
-coc=true
+opcion32=true
 Case "93"
-cph=true
+opcion93=true
 Case "33"
-rec=true
+opcion33=true
 Case "34"
-pag=true
+opcion34=true
 Case "21"
-capp=true
+opcion21=true
 Case "22"
-capr=true
+opcion22=true
 Case "23"
-capi=true
+opcion23=true
 Case "24"
-facc=true
+opcion24=true
 Case "25"
-facr=true
+opcion25=true
 Case "41"
-or1=true
+opcion41=true
 Case "42"
-or2=true
+opcion42=true
 Case "43"
-or3=true
+opcion43=true
 Case "44"
-prov=true
+opcion44=true
 Case "69"
-tras=true
+opcion69=true
 Case "95"
-invinicial=true
+opcion95=true
 Case "53"
-regalias=true
+opcion53=true
 Case "91"
-datcurso=true
+opcion91=true
 Case "101"
-repinvestrador=true
+opcion101=true
 Case "139"
-rempleados=true
+opcion139=true
 Case "65"
-repinventarios=true
+opcion65=true
 Case "67"
-efectivo=true
+opcion67=true
 Case "111"
-totales=true
+opcion111=true
 Case "112"
-cortes1=true
+opcion112=true
 Case "113"
-al1=true
+opcion113=true
 Case "114"
-al2=true
+opcion114=true
 Case "57"
-dbaja=true
+opcion57=true
 Case "59"
-rconjcort=true
+opcion59=true
 Case "61"
-rconjdesc=true
+opcion61=true
 Case "63"
-rins=true
+opcion63=true
 Case "73"
-revl=true
+opcion73=true
 Case "75"
-eind=true
+opcion75=true
 Case "77"
-rens=true
+opcion77=true
 Case "79"
-rconc=true
+opcion79=true
 Case "133"
-rexist=true
+opcion133=true
 Case "131"
-ded=true
+opcion131=true
 Case "135"
-con=true
+opcion135=true
 Case "137"
-com=true
+opcion137=true
 Case "99"
-can=true
+opcion99=true
 Case "81"
-lst=true
+opcion81=true
 Case "83"
-rin=true
+opcion83=true
 Case "85"
-[mod]=true
+opcion85=true
 Case "87"
-cam=true
+opcion87=true
 Case "89"
-rein=true
+opcion89=true
 Case "130"
-rpe=true
+opcion130=true
 Case "127"
-refecha=true
+opcion127=true
 Case "129"
-rmini=true
+opcion129=true
 Case "150"
-cartera=true
+opcion150=true
 Case "107"
-abopcc=true
+opcion107=true
 End Select
 
 loop
@@ -142,18 +142,18 @@ rs.close()
 ' SE LLENA CortesPC INDICANDO CON 1 QUE SE TIENE QUE USAR LA PAGINA DE CORTES PARA COMPUTADORA
 ' SE LLENA CortesPDT INDICANDO CON 1 QUE SE TIENE QUE USAR LA PAGINA DE CORTES PARA AGENDAS ELECTRONICAS
 qry = "Select Top 1 Opcion = SUBSTRING(OpcionesEstacion, 5, 1) From TEstaciones Where NumEs > 0"
-dim voy As String
-voy=""
+dim CortesPC As String
+CortesPC=""
 cmd.CommandText = qry
 rs= cmd.ExecuteReader()
 do while rs.read()
 'IF 5TO CARACTER DE ESTE CMPO ES UN 1 SE ESTA USANDO CORTESPC
 If rs.item("Opcion") = "1" Then
-   voy = "1"
+   CortesPC = "1"
    Session("cortesPC")= "1"
    
 Else    
-   voy = "0"
+   CortesPC = "0"
    session("cortesPC")= "0"
    
 End If
@@ -181,17 +181,17 @@ End If
 loop
 rs.close()
 
-'verificarmos el modo de facturacion.
+'verificarmos el modo de despacho.
 '1 = MODO AUTOMATICO. 
-Dim modoFact as boolean
+Dim ModoDeDespacho as boolean
 qry = "Select ModoDeDespacho = LTrim(RTrim(Valor)) From TConfiguracion Where LTrim(RTrim(Variable)) = 'ModoDeDespacho'"
 cmd.CommandText = qry
 rs = cmd.ExecuteReader()
 do while rs.read()
 	if rs("ModoDeDespacho") = "0" then
-		modoFact = false
+		ModoDeDespacho = false
 	else
-		modoFact = true
+		ModoDeDespacho = true
 	end if
 loop
 rs.close()
@@ -215,7 +215,7 @@ do while rs.read()
 Loop
 'FIN DE LA CAPTURA DE CENTROS
 existe_menu_reportes_especiales = True
-if Not tras And Not invinicial And cat And Not regalias And al2 then
+if Not opcion69 And Not opcion95 And opcion12 And Not opcion53 And opcion114 then
 	existe_menu_reportes_especiales = False
 End If
 rs.close()
@@ -242,14 +242,14 @@ response.write ("with(milonic=new menuname(""Menu1"")){")
 response.write ("alwaysvisible=1;")
 response.write ("orientation=""horizontal"";")
 response.write ("style=menuStyle;")
-If rmini Then%>
+If opcion129 Then%>
 aI("image=/privivan/design/menu1/consultas.gif;showmenu=Consultas;text=Consultas;");
 <%End If%>
 aI("image=/privivan/design/menu1/reportes.gif;showmenu=Reportes;text=Reportes;");
-<%If cartera Or revl Or rconc Or can Or rexist Or lst Or rin Or [mod] Or cam Or rein Then%>
+<%If opcion150 Or opcion73 Or opcion79 Or opcion99 Or opcion133 Or opcion81 Or opcion83 Or opcion85 Or opcion87 Or opcion89 Then%>
 aI("image=/privivan/design/menu1/facturacion.gif;showmenu=Facturacion;text=Facturación;");
 <%End If
-If revl Or eind Or rens Or rconc Or lst Or rin Or [mod] Or cam Or rein Then%>
+If opcion73 Or opcion75 Or opcion77 Or opcion79 Or opcion81 Or opcion83 Or opcion85 Or opcion87 Or opcion89 Then%>
 aI("image=/privivan/design/menu1/facturacionempresas.gif;showmenu=Facturacion Empresas;text=Facturación Empresas;");
 <%End If%>
 aI("showmenu=Vales;text=Vales;");
@@ -260,7 +260,7 @@ with(milonic=new menuname("Operacion")){
 margin=3;
 style=vertStyle;
 top="offset=2";
-<%If pre Then%>
+<%If opcion13 Then%>
 aI("text=Ventas Basadas en Ticket;url=/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets.aspx;");
 <%If llena_datos_bds Then%>
 aI("text=Ventas Basadas en Ticket a Centros;url=/privivan/gasolinera/operacion/ventascombustibles/centros_disponibles.aspx?V2=1;");
@@ -271,41 +271,41 @@ aI("text=Ventas Manuales a Centros;url=/privivan/gasolinera/operacion/ventascomb
 <%End If%>
 aI("text=Abonos Masivos;url=/privivan/gasolinera/operacion/ventascombustibles/abonos_masivos.aspx;");
 <%End If
-If cam Then%>
+If opcion87 Then%>
 aI("text=Pagos a la Cuenta;url=/privivan/gasolinera/operacion/pagocuenta/pagos_cuenta.aspx;");
 <%End If
-If [mod] Then%>
+If opcion85 Then%>
 aI("text=Canc. de Pagos a la Cuenta;url=/privivan/gasolinera/operacion/pagocuenta/canc_pagos_cuenta.aspx;");
 <%End If
-If repinvestrador Then%>
+If opcion101 Then%>
 aI("text=ReImpresion Tickets;url=/privivan/gasolinera/operacion/reimpresion_tickets/reimpresion_tickets.aspx;");
 <%End If
-If rempleados Then%>
+If opcion139 Then%>
 aI("text=Transaccion de Pago Electronico;url=/privivan/gasolinera/operacion/transaccionespagoelectronico/estatus_transacciones_pagoelectronico.aspx;");
 <%End If
-If repinventarios Then%>
+If opcion65 Then%>
 aI("text=Finalizar Manualmente una Venta;url=/privivan/gasolinera/operacion/manualmente/manualmente.aspx;");
 <%End If
-If regalias And modoFact Then%>
+If opcion53 And ModoDeDespacho Then%>
 aI("text=Despachadores en Posiciones de Carga;url=/privivan/gasolinera/operacion/despachadoresenPC/despachadoresenPC.aspx;");
 <%End If
-If dbaja Then%>
+If opcion57 Then%>
 aI("image=/privivan/design/menu1/empresas2.gif;text=Empresa;url=/privivan/reportes/repempresas/listar_empresas.aspx;");
 <%End If
-If rconjcort Then%>
+If opcion59 Then%>
 aI("image=/privivan/design/menu1/estacion2.gif;text=Gasolinera;url=/privivan/reportes/repgasolinera/reportes_gasolinera.aspx;");
 aI("text=Credito y Debito;url=/privivan/reportes/repgasolinera/reportes_general_empresas.aspx;");
 <%=access_datos_bds%>
 aI("text=Personalizados;url=/privivan/reportes/reportespersonalizados/reportes_personalizados.aspx;");
 aI("text=Especiales;url=/privivan/reportes/reportesespeciales/reportes_especiales.aspx;");
 <%End If
-If rconjdesc Then%>
+If opcion61 Then%>
 aI("text=Listados;url=/privivan/reportes/listados/listados.aspx;");
 <%End If
-If com Then%>
+If opcion137 Then%>
 aI("text=Vales;url=/privivan/reportes/repvales/reportes_vales.aspx;");
 <%End If
-If rein Then%>
+If opcion89 Then%>
 aI("image=/privivan/design/menu1/facturas.gif;text=Facturas;url=/privivan/reportes/facturas/reportes_facturas.aspx;");
 <%End If%>
 }
@@ -314,25 +314,25 @@ with(milonic=new menuname("Facturacion")){
 margin=3;
 style=vertStyle;
 top="offset=2";
-<%If rconc Then%>
+<%If opcion79 Then%>
 aI("text=Factura Rapida;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=4;");
 <%End If
-If can Then%>
+If opcion99 Then%>
 aI("text=Factura Tickets;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=5;");
 <%End If
-If cartera Then%>
+If opcion150 Then%>
 aI("text=Factura PV;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=8;");
 <%End If
-If rconjcort Then%>
+If opcion59 Then%>
 aI("text=Reporte para Factura Mensual;url=/privivan/facturacion/factura_mensual/factura_mensual.aspx;");
 <%End If
-If rin Then%>
+If opcion83 Then%>
 aI("text=ReImpresion Facturas;url=/privivan/facturacion/reimpresion/reimpresion.aspx;");
 <%End If
-If cam Then%>
+If opcion87 Then%>
 	aI("text=Pagos a Facturas;url=/privivan/facturacion/pagosfacturas/pagos_facturas.aspx;");
 <%End If
-If lst Then%>
+If opcion81 Then%>
 aI("text=Modificar Facturas;url=/privivan/facturacion/modifica_facturas/modifica_facturas.aspx;");
 <%End If%>
 }
@@ -341,14 +341,14 @@ with(milonic=new menuname("Facturacion Empresas")){
 margin=3;
 style=vertStyle;
 top="offset=2";
-<%If eind Then%>
+<%If opcion75 Then%>
 aI("text=Factura Deposito;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=2;");
 aI("text=Factura Debito PrePagada;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=7;");
 <%End If
-If revl Then%>
+If opcion73 Then%>
 aI("text=Factura Contado;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=1;");
 <%End If
-If revl Or rens Then%>
+If opcion73 Or opcion77 Then%>
 aI("text=Facturación Automatica;url=/privivan/facturacion/factura_automatica/factura_automatica.aspx;");
 <%End If%>
 }
@@ -357,25 +357,25 @@ with(milonic=new menuname("Vales")){
 margin=3;
 style=vertStyle;
 top="offset=2";
-<%If ded Or rexist Or con Or com Then%>
+<%If opcion131 Or opcion133 Or opcion135 Or opcion137 Then%>
 aI("text=Consultar Vales;url=/privivan/vales/consultar_vales.aspx;");
 <%End If
-If ded Then%>
+If opcion131 Then%>
 aI("text=Crear Vales;url=/privivan/vales/crear_vales.aspx;");
 <%End If
-If ded Then%>
+If opcion131 Then%>
 aI("text=Imprimir Vales;url=/privivan/vales/imprimir_vales.aspx;");
 <%End If
-If rexist Then%>
+If opcion133 Then%>
 aI("text=Factura Vales;url=/privivan/facturacion/listar_empresas_factura.aspx?opcion=9;");
 <%End If
-If con Then%>
+If opcion135 Then%>
 aI("text=Cambiar Estado de Vales;url=/privivan/vales/estado_vales.aspx;");
 <%End If
-If com Then%>
+If opcion137 Then%>
 aI("text=Caducar Vales;url=/privivan/vales/caducar_vales.aspx;");
 <%End If
-If com Then%>
+If opcion137 Then%>
 aI("text=Inventario de Vales;url=/privivan/comunes/abrir_pagina.htm?liga=/privivan/reportes/repvales/reporte_vales.aspx?TipoReporte=1&Detallado=0&loca=/privivan/selvoto_operacion.aspx&nomb=ReporteVales;");
 <%End If
 response.write ("}")

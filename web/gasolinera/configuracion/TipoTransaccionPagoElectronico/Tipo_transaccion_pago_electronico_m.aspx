@@ -13,21 +13,21 @@ dim sqlConx As SqlConnection
 dim dbCommand As SqlCommand
 Dim idenvalidar As String = Session("idenvalidar")
 Dim sql As String
-Dim existe, create As Boolean
-Dim inicializar, altaUnSol, consulta, autoriza As Boolean
+Dim opcion113, opcion111 As Boolean
+Dim opcion114, altaUnSol, opcion112, opcion12 As Boolean
 Dim sql2 As String
 
-Dim blnEscribir as Boolean
-Dim blnLeer as Boolean	
-Dim blnEditar as Boolean	
-Dim blnModoAngel  as Boolean
-Dim blnFacturacion  as Boolean
-Dim blnEstados  as Boolean
-Dim blnCentros as Boolean
-Dim blnEmpresas as Boolean
-Dim blnCliExt as Boolean
-Dim blnBit as Boolean
-Dim blnRestaurar As Boolean
+Dim opcion57 as Boolean
+Dim opcion59 as Boolean	
+Dim opcion61 as Boolean	
+Dim opcion69  as Boolean
+Dim opcion91  as Boolean
+Dim opcion107  as Boolean
+Dim opcion137 as Boolean
+Dim opcion130 as Boolean
+Dim opcion131 as Boolean
+Dim opcion95 as Boolean
+Dim opcion63 As Boolean
 
 sqlConx = nothing
 dbCommand = new SqlCommand
@@ -37,23 +37,23 @@ Dim conex As String = Application("Conexion")
 sql = ""
 sql2 = ""
 
-autoriza = false
-blnBit = False
+opcion12 = false
+opcion95 = False
 altaUnSol = false
-create = false
-consulta = false
-existe = False
-inicializar = false
-blnFacturacion = false
-blnEstados = False
-blnEscribir = False
-blnLeer = False
-blnEditar = False
-blnRestaurar = false
-blnCentros = False
-blnEmpresas = False
-blnCliExt = False
-blnModoAngel = false
+opcion111 = false
+opcion112 = false
+opcion113 = False
+opcion114 = false
+opcion91 = false
+opcion107 = False
+opcion57 = False
+opcion59 = False
+opcion61 = False
+opcion63 = false
+opcion137 = False
+opcion130 = False
+opcion131 = False
+opcion69 = false
 
 sqlConx = new SqlConnection(conex)
 sqlConx.Open
@@ -67,37 +67,37 @@ rs_datos = dbCommand.ExecuteReader()
 while rs_datos.Read()
     Select Case rs_datos.Item("opcion")
         Case "12"
-            autoriza = True
+            opcion12 = True
         Case "69"
-            blnModoAngel = True
+            opcion69 = True
         Case "95"
-            blnBit = true
+            opcion95 = true
         Case "91"
-            blnFacturacion = true
+            opcion91 = true
         Case "111"
-            create = true
+            opcion111 = true
         Case "112"
-            consulta = true
+            opcion112 = true
         Case "113"
-            existe = true
+            opcion113 = true
         Case "114"
-            inicializar = true
+            opcion114 = true
         Case "57"
-            blnEscribir = true
+            opcion57 = true
         Case "59"
-            blnLeer = true
+            opcion59 = true
         Case "61"
-            blnEditar = true
+            opcion61 = true
         Case "63"
-            blnRestaurar = true
+            opcion63 = true
         Case "137"
-            blnCentros = True
+            opcion137 = True
         Case "130"
-            blnEmpresas = True
+            opcion130 = True
         Case "131"
-            blnCliExt = True
+            opcion131 = True
         Case "107"
-            blnEstados = True
+            opcion107 = True
     End Select
 End While
 rs_datos.Close
@@ -108,17 +108,17 @@ sqlConx.Close
 	</div>
 </head>
 	   <script language="JavaScript">
-<% if blnFacturacion then %>
+<% if opcion91 then %>
 aI("image=/privivan/design/menu1/configuracion.gif;showmenu=Configuracion;text=Configuracion;");
 <% end if
-if blnRestaurar then %>
+if opcion63 then %>
 aI("showmenu=Reportes;text=Reportes;");
 <% end if %>
 aI("showmenu=Centros Selvoto;text=Centros Selvoto;");
-<% if blnFacturacion then %>
+<% if opcion91 then %>
 aI("showmenu=Facturacion;text=Facturacion;");
 <% end if
-if blnCentros then %>
+if opcion137 then %>
 aI("showmenu=Vales;text=Vales;");
 <% end if %>
         aI("text=Campañas;url=/privivan/gasolinera/campanas/campanas.aspx;");        
@@ -144,19 +144,19 @@ aI("text=Bloquear_Desbloquear_Cliente;url=/privivan/facturacion/bloquear_cliente
 aI("text=BloquearDesbloquearEstaciones Mantenimiento;url=/privivan/facturacion/bloquear_estaciones_mantenimiento.aspx;");
 </script>
 <script language=javascript>
-<% if existe then %>
+<% if opcion113 then %>
 aI("image=/privivan/design/menu1/Nuevo.jpg;text=Alta;url=/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx;");
 <% end if
-if create then %>
+if opcion111 then %>
 aI("image=/privivan/design/menu1/Eliminar.gif;text=Baja;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=111;");
 <% end if
-if inicializar then %>
+if opcion114 then %>
 aI("image=/privivan/design/menu1/Consultar.gif;text=Consulta;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=114;");
 <% end if
-if existe then %>
+if opcion113 then %>
 aI("image=/privivan/design/menu1/Modificar.gif;text=Modificacion;url=/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx?opcion=113;");
 <% end if
-if existe or create or inicializar then %>
+if opcion113 or opcion111 or opcion114 then %>
 aI("text=Usuarios Remotos;url=/privivan/usuarios/usuarioscentro/alta_usuario_centro.aspx;");
 <% end if %>
 aI("image=/privivan/design/menu1/Imprimir.gif;text=Impresora Centro;url=/privivan/expedidoras/impresoras_solicitud.aspx;");
@@ -168,21 +168,21 @@ aI("text=Estaciones;url=/privivan/gasolinera/codigos/estaciones/alta_estacion.as
 aI("text=Descuentos Cuota;url=/privivan/gasolinera/codigos/descuentos/alta_descuentos.aspx?opcion=312;");
 </script>
 <script language=javascript>
-<% if blnBit then %>
+<% if opcion95 then %>
 aI("text=Transferir Departamento a otra Empresa;url=/privivan/gasolinera/administracion/transfieredepto/transfiere_depto.aspx;");
 <% end if
-if autoriza then %>
+if opcion12 then %>
 aI("text=Importar Empresas;url=/privivan/gasolinera/administracion/importarempresas/importar_empresas.aspx;");
 <% end if
-if consulta then %>
+if opcion112 then %>
 		aI("text=Administracion;showmenu=Administracion;");
 		aI("text=Departamentos;showmenu=Departamentos;");
 <% end if
-if blnFacturacion then %>
+if opcion91 then %>
         aI("text=Facturacion;showmenu=Facturacion_Centros;");
         aI("text=Configuracion;showmenu=configuracion");
 <% end if
-if blnEstados then %>
+if opcion107 then %>
 aI("text=Ajuste de Saldo por Facturar;url=/privivan/facturacion/marcar_desmarcar/listar_marcar_desmarcar.aspx;");
 aI("text=Corte a Empresas de Credito;url=/privivan/facturacion/marcar_desmarcar/listar_corte_empresas.aspx;");
 <% end if %>

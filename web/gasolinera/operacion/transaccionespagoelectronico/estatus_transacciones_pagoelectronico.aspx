@@ -19,63 +19,63 @@
 
   sentencia = ""
 
-  Dim gasolinera_atencion_a_clientes As Boolean = False
-  Dim gasolinera_operacion As Boolean = False
-  Dim gasolinera_operacion_ventas As Boolean = False
-  Dim gasolinera_operacion_psicologicos As Boolean = False
-  Dim gasolinera_operacion_pagocuenta As Boolean = False
-  Dim gasolinera_catalogos As Boolean = False
-  Dim gasolinera_catalogos_administrador As Boolean = False
-  Dim gasolinera_catalogos_cliente As Boolean = False
-  Dim gasolinera_catalogos_usuario As Boolean = False
-  Dim gasolinera_catalogos_estaciones As Boolean = False
-  Dim gasolinera_corte As Boolean = False
-  Dim gasolinera_corte_cortes As Boolean = False
-  Dim gasolinera_corte_conciliaciones As Boolean = False
-  Dim gasolinera_corte_facturas As Boolean = False
-  Dim gasolinera_corte_creditos As Boolean = False
-  Dim gasolinera_contabilidad As Boolean = False
-  Dim gasolinera_contabilidad_polizas As Boolean = False
-  Dim gasolinera_contabilidad_polizas_contables As Boolean = False
-  Dim gasolinera_contabilidad_facturas As Boolean = False
-  Dim gasolinera_comunicacion_enviarkardex As Boolean = False
-  Dim gasolinera_supervision As Boolean = False
+  Dim opcion11 As Boolean = False
+  Dim opcion12 As Boolean = False
+  Dim opcion13 As Boolean = False
+  Dim opcion14 As Boolean = False
+  Dim opcion15 As Boolean = False
+  Dim opcion31 As Boolean = False
+  Dim opcion32 As Boolean = False
+  Dim opcion93 As Boolean = False
+  Dim opcion33 As Boolean = False
+  Dim opcion34 As Boolean = False
+  Dim opcion21 As Boolean = False
+  Dim opcion22 As Boolean = False
+  Dim opcion23 As Boolean = False
+  Dim opcion24 As Boolean = False
+  Dim opcion25 As Boolean = False
+  Dim opcion41 As Boolean = False
+  Dim opcion42 As Boolean = False
+  Dim opcion43 As Boolean = False
+  Dim opcion44 As Boolean = False
+  Dim opcion95 As Boolean = False
+  Dim opcion53 As Boolean = False
   Dim Despachadores_en_PC As Boolean = False
   Dim gasolinera_reportes_gendir_empresas As Boolean = False
-  Dim gasolinera_estaciones As Boolean = False
-  Dim gasolinera_estaciones_remota As Boolean = False
-  Dim gasolinera_estaciones_todas As Boolean = False
-  Dim gasolinera_estaciones_consulta As Boolean = False
-  Dim gasolinera_supervision_finalizar_ventas_de_bonos As Boolean = False
-  Dim reimpresion_tickets As Boolean = False
-  Dim transaccion_pago_electronico As Boolean = False
-  Dim gasolinera_supervision_conciliar As Boolean = False
-  Dim gasolinera_supervision_enviar_edocta As Boolean = False
-  Dim menu_autoservicio_Puntos_clave As Boolean = False
-  Dim gasolinera_reportes_emp As Boolean = False
-  Dim gasolinera_reportes_gasolinera As Boolean = False
-  Dim gasolinera_reportes_especiales As Boolean = False
-  Dim gasolinera_reportes_personalizados As Boolean = False
-  Dim gasolinera_facturacion_rapida As Boolean = False
-  Dim gasolinera_facturacion_automatica As Boolean = False
-  Dim factura_vale As Boolean = False
-  Dim gasolinera_facturacion_masiva As Boolean = False
-  Dim gasolinera_facturar As Boolean = False
-  Dim gasolinera_vales_facturar As Boolean = False
-  Dim gasolinera_facturacion_mod_facturas As Boolean = False
-  Dim gasolinera_facturacion_reimp As Boolean = False
-  Dim gasolinera_facturacion_pagos As Boolean = False
-  Dim gasolinera_reportes_fact As Boolean = False
-  Dim gasolinera_reportes_masiva As Boolean = False
-  Dim Menu_Reportes_Vales As Boolean = False
-  Dim gasolinera_vales_crear As Boolean = False
-  Dim gasolinera_vales_cambiar_estado As Boolean = False
-  Dim gasolinera_vales_inv_caducar As Boolean = False
-  Dim gasolinera_comunicacion As Boolean = False
+  Dim opcion111 As Boolean = False
+  Dim opcion112 As Boolean = False
+  Dim opcion113 As Boolean = False
+  Dim opcion114 As Boolean = False
+  Dim opcion91 As Boolean = False
+  Dim opcion101 As Boolean = False
+  Dim opcion139 As Boolean = False
+  Dim opcion65 As Boolean = False
+  Dim opcion67 As Boolean = False
+  Dim opcion107 As Boolean = False
+  Dim opcion57 As Boolean = False
+  Dim opcion59 As Boolean = False
+  Dim opcion61 As Boolean = False
+  Dim opcion63 As Boolean = False
+  Dim opcion73 As Boolean = False
+  Dim opcion75 As Boolean = False
+  Dim opcion77 As Boolean = False
+  Dim opcion79 As Boolean = False
+  Dim opcion99 As Boolean = False
+  Dim opcion133 As Boolean = False
+  Dim opcion81 As Boolean = False
+  Dim opcion83 As Boolean = False
+  Dim opcion85 As Boolean = False
+  Dim opcion87 As Boolean = False
+  Dim opcion89 As Boolean = False
+  Dim opcion130 As Boolean = False
+  Dim opcion131 As Boolean = False
+  Dim opcion135 As Boolean = False
+  Dim opcion137 As Boolean = False
+  Dim opcion69 As Boolean = False
   Dim centros_disponibles As Boolean = False
-  Dim Menu_Parcial As Boolean = False
-  Dim Menu_Consulta As Boolean = False
-  Dim consulta_vales As Boolean = False
+  Dim opcion127 As Boolean = False
+  Dim opcion129 As Boolean = False
+  Dim opcion150 As Boolean = False
 
   Conexion = New SqlConnection(BD)
   Conexion.Open()
@@ -92,113 +92,113 @@
     Dim name As Object = Rs2("opcion")
     Select Case name
      Case "11"
-          gasolinera_atencion_a_clientes = True
+          opcion11 = True
      Case "12"
-          gasolinera_operacion = True
+          opcion12 = True
      Case "13"
-          gasolinera_operacion_ventas = True
+          opcion13 = True
      Case "14"
-          gasolinera_operacion_psicologicos = True
+          opcion14 = True
      Case "15"
-          gasolinera_operacion_pagocuenta = True
+          opcion15 = True
      Case "31"
-          gasolinera_catalogos = True
+          opcion31 = True
      Case "32"
-          gasolinera_catalogos_administrador = True
+          opcion32 = True
      Case "93"
-          gasolinera_catalogos_cliente = True
+          opcion93 = True
      Case "33"
-          gasolinera_catalogos_usuario = True
+          opcion33 = True
      Case "34"
-          gasolinera_catalogos_estaciones = True
+          opcion34 = True
      Case "21"
-          gasolinera_corte = True
+          opcion21 = True
      Case "22"
-          gasolinera_corte_cortes = True
+          opcion22 = True
      Case "23"
-          gasolinera_corte_conciliaciones = True
+          opcion23 = True
      Case "24"
-          gasolinera_corte_facturas = True
+          opcion24 = True
      Case "25"
-          gasolinera_corte_creditos = True
+          opcion25 = True
      Case "41"
-          gasolinera_contabilidad = True
+          opcion41 = True
      Case "42"
-          gasolinera_contabilidad_polizas = True
+          opcion42 = True
      Case "43"
-          gasolinera_contabilidad_polizas_contables = True
+          opcion43 = True
      Case "44"
-          gasolinera_contabilidad_facturas = True
+          opcion44 = True
      Case "69"
-          gasolinera_comunicacion = True
+          opcion69 = True
      Case "95"
-          gasolinera_comunicacion_enviarkardex = True
+          opcion95 = True
      Case "53"
-          gasolinera_supervision = True
+          opcion53 = True
      Case "91"
-         gasolinera_supervision_finalizar_ventas_de_bonos = True
+         opcion91 = True
      Case "101"
-         reimpresion_tickets = True
+         opcion101 = True
      Case "139"
-         transaccion_pago_electronico = True
+         opcion139 = True
       Case "65"
-          gasolinera_supervision_conciliar = True
+          opcion65 = True
       Case "67"
-          gasolinera_supervision_enviar_edocta = True
+          opcion67 = True
      Case "111"
-          gasolinera_estaciones = True
+          opcion111 = True
      Case "112"
-          gasolinera_estaciones_remota = True
+          opcion112 = True
      Case "113"
-          gasolinera_estaciones_todas = True
+          opcion113 = True
      Case "114"
-          gasolinera_estaciones_consulta = True
+          opcion114 = True
      Case "57"
-          gasolinera_reportes_emp = True
+          opcion57 = True
      Case "59"
-          gasolinera_reportes_gasolinera = True
+          opcion59 = True
      Case "61"
-          gasolinera_reportes_especiales = True
+          opcion61 = True
      Case "63"
-          gasolinera_reportes_personalizados = True
+          opcion63 = True
      Case "73"
-          gasolinera_facturacion_rapida = True
+          opcion73 = True
      Case "75"
-          gasolinera_facturacion_automatica = True
+          opcion75 = True
      Case "77"
-          factura_vale = True
+          opcion77 = True
      Case "79"
-          gasolinera_facturacion_masiva = True
+          opcion79 = True
      Case "133"
-          gasolinera_vales_facturar = True
+          opcion133 = True
      Case "131"
-          gasolinera_vales_crear = True
+          opcion131 = True
      Case "135"
-          gasolinera_vales_cambiar_estado = True
+          opcion135 = True
      Case "137"
-          gasolinera_vales_inv_caducar = True
+          opcion137 = True
      Case "99"
-          gasolinera_facturar = True
+          opcion99 = True
      Case "81"
-          gasolinera_facturacion_mod_facturas = True
+          opcion81 = True
      Case "83"
-          gasolinera_facturacion_reimp = True
+          opcion83 = True
      Case "85"
-          gasolinera_facturacion_pagos = True
+          opcion85 = True
      Case "87"
-          gasolinera_reportes_fact = True
+          opcion87 = True
      Case "89"
-          gasolinera_reportes_masiva = True
+          opcion89 = True
      Case "130"
-          Menu_Reportes_Vales = True
+          opcion130 = True
      Case "127"
-          Menu_Parcial = True
+          opcion127 = True
      Case "129"
-          Menu_Consulta = True
+          opcion129 = True
      Case "150"
-          consulta_vales = True
+          opcion150 = True
      Case "107"
-          menu_autoservicio_Puntos_clave = True
+          opcion107 = True
     End Select
   Loop
 
@@ -274,7 +274,7 @@
 
   gasolinera_reportes_gendir_empresas = True
 
-  If Not gasolinera_comunicacion And Not gasolinera_comunicacion_enviarkardex And gasolinera_operacion And Not gasolinera_supervision And gasolinera_estaciones_consulta Then
+  If Not opcion69 And Not opcion95 And opcion12 And Not opcion53 And opcion114 Then
     gasolinera_reportes_gendir_empresas = False
   End If
 
