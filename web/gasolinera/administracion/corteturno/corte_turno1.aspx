@@ -15,7 +15,7 @@
             Response.Redirect(Application("PaginaError") & "?back=-1&err=1100&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
         Dim Clase As New ClassSelvoto
-        Select Case Clase.Permiso(Application("Conexion"), Session("idenvalidar"), 53)
+        Select Case Clase.Permiso(Application("Conexion"), Session("idenvalidar"), egPermisos.CorteTurnoE)
             Case 0
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, ""))
             Case -1
@@ -30,7 +30,7 @@
         If Page.IsPostBack Then Return
         ' Los despachadores elegidos antes (solo números) quedan a la derecha; los demás a la izquierda.
         Dim Elegidos As New List(Of Integer), Numero As Integer
-        For Each Parte As String In CStr(Request("DespAutBack") & "").Split(","c)
+        For Each Parte As String In (Request("DespAutBack") & "").Split(","c)
             If Integer.TryParse(Trim(Parte), Numero) Then Elegidos.Add(Numero)
         Next
         Dim Datos As New DataTable
