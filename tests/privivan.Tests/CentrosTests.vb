@@ -9,7 +9,7 @@ Imports Xunit
 Public Class CentrosTests
 
     Private Const Centros As String = "/privivan/gasolinera/administracion/centrosradec/"
-    Private Const PuertoCentro As String = "8735"
+    Friend Const PuertoCentro As String = "8735"
     Private Shared ReadOnly Azar As New Random
 
     Friend Shared Function Siglas() As String

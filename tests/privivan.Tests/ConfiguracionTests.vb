@@ -137,7 +137,7 @@ Public Class ConfiguracionTests
         Assert.Contains(Isla & "B", n.Html)
     End Sub
 
-    ' Un kiosco se guarda con impresora (las registra el programa de impresión de la estación: db/213), serie de
+    ' Un kiosco se guarda con impresora (las registra el programa de impresión de la estación: db/13_configuracion.sql), serie de
     ' facturas y despachador comodín: la prueba da de alta su serie y su despachador en sus páginas.
     <Fact>
     Public Sub KioscosSeAgreganListanYModifican()

@@ -133,7 +133,7 @@ Public Class FacturasTicketsTests
             Dim n = Navegador.Administrador(), Sig = CentrosTests.Siglas()
             Dim Serie = FacturasTests.AltaSerie(n, Sig, 70)
             Dim Caja = FacturasTests.EstacionConSeries(n, Serie, Serie)
-            Dim Numero = CentrosTests.AltaCentro(n, Sig, "127.0.0.1:8735")
+            Dim Numero = CentrosTests.AltaCentro(n, Sig, "127.0.0.1:" & CentrosTests.PuertoCentro)
             Dim Uno = TicketDeCredito(n, Numero), Dos = TicketDeCredito(n, Numero)
             Escoger(Caja, "Empresa " & Sig, "6")
             Assert.Contains("/facturacion/factura_credito/factura_credito_tickets.aspx?NumEmpresa=", Caja.Url)

@@ -164,7 +164,7 @@ Public Class MovimientosEmpresaTests
         Dim Centro = CentrosTests.IniciarCentro()
         Try
             Dim n = Navegador.Administrador(), Sig = CentrosTests.Siglas()
-            Dim Numero = CentrosTests.AltaCentro(n, Sig, "127.0.0.1:8735")
+            Dim Numero = CentrosTests.AltaCentro(n, Sig, "127.0.0.1:" & CentrosTests.PuertoCentro)
             Dim Ticket = CentrosTests.Ticket(n)
             Const Venta As String = "/privivan/gasolinera/operacion/ventascombustibles/ventas_basadas_tickets_centro.aspx?NumCentro="
             n.Abrir(Venta & Numero)

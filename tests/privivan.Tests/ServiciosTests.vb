@@ -173,7 +173,7 @@ Public Class ServiciosTests
         Const Tipo = "/privivan/gasolinera/configuracion/TipoTransaccionPagoElectronico/Tipo_transaccion_pago_electronico_m.aspx?TipoTransaccion=1"
         Dim n = Navegador.Administrador(), Sig = CentrosTests.Siglas()
         TiposDeTransaccion(n)
-        CentrosTests.AltaCentro(n, Sig, "127.0.0.1:8735")
+        CentrosTests.AltaCentro(n, Sig, "127.0.0.1:" & CentrosTests.PuertoCentro)
         n.Abrir(Tipo)
         Dim Empresa = Regex.Match(n.Html, "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
         n.Enviar(Campos("__EVENTTARGET", "ddNumEmpresa", "ddNumEmpresa", Empresa, "ddTipoVenta", "0"))

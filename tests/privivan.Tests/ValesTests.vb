@@ -5,7 +5,7 @@ Imports Xunit
 ' El producto de vale 11 ('VALE 100', formato 1) es el de db/11_vales.sql.
 Public Class ValesTests
 
-    ' Crea Cantidad vales del producto 10 desde el siguiente número que propone la página y devuelve el primero.
+    ' Crea Cantidad vales del producto de vale 11 desde el siguiente número que propone la página y devuelve el primero.
     Private Shared Function CrearVales(ByVal n As Navegador, ByVal Cantidad As Integer, Optional ByVal Imprimir As Boolean = True) As Integer
         n.Abrir("/privivan/vales/crear_vales.aspx")
         Dim Inicial = CInt(Regex.Match(n.Html, "value=""(\d+)"" name=""CValeInicial""").Groups(1).Value)

@@ -203,7 +203,7 @@ Public Class VentasTests
     ' por centro y folio; el mismo folio sin el centro, no. No depende del centro de stubs/centro ni del "más reciente".
     <Fact>
     Public Sub MovimientoPorFolioDelCentro()
-        Dim n = Navegador.Administrador(), Centro = CentrosTests.AltaCentro(n, CentrosTests.Siglas(), "127.0.0.1:8735")
+        Dim n = Navegador.Administrador(), Centro = CentrosTests.AltaCentro(n, CentrosTests.Siglas(), "127.0.0.1:" & CentrosTests.PuertoCentro)
         Dim Folio = New Random().Next(1000000, 9999999).ToString
         Dim Respuesta = n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/actualizar_folio_CR3.aspx?NumCentro=" & Centro & "&FolioCR=" & Folio &
                                 "&Monto=85&Fecha=14/12/2026%2010:30&Descripcion=VENTA%20CENTRO&Producto=1&Tipo=10&NumUsuario=1")
