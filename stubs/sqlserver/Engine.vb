@@ -43,7 +43,9 @@ Public Class Engine
         SyncLock _dbs
             Dim db As Database = Nothing
             If Not _dbs.TryGetValue(name, db) Then
-                db = New Database(name, Path.Combine(_folder, name & ".db"))
+                ' Database names are case-insensitive, as in SQL Server: an existing file of another case is the same database.
+                Dim file = Directory.GetFiles(_folder, "*.db").FirstOrDefault(Function(f) String.Equals(Path.GetFileNameWithoutExtension(f), name, StringComparison.OrdinalIgnoreCase))
+                db = New Database(name, If(file, Path.Combine(_folder, name & ".db")))
                 _dbs(name) = db
             End If
             Return db
