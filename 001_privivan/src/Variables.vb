@@ -4,6 +4,7 @@ Public Module Variables
 	Public UserBD As String = "SQLAdmin"
 	Public ServidorSQL As String = "127.0.0.1"
 	Public TimeOutCommand As Integer = 60
+	Public ClaveReportes As String = "<REPORTS_SERVICE_KEY>"
 
 	Public Enum Estado
 		SinCambiar = 1

@@ -42,6 +42,12 @@ Public Class WS_ReportesPersonalizados
 
 		Dim RespuestaWS As New WS_ReportesPersonalizados.RespuestaWS
 
+		If Clave <> Variables.ClaveReportes Then
+			RespuestaWS.DS = Ds
+			RespuestaWS.Respuesta = "CLAVE INCORRECTA"
+			Return RespuestaWS
+		End If
+
 		Try
 			objConn = New SqlConnection(strConexion)
 			objConn.Open()

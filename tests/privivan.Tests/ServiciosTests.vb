@@ -153,7 +153,8 @@ Public Class ServiciosTests
     Public Sub ReportePersonalizadoCorreElProcedimientoYReportesWSPideLaClaveDeLaEmpresa()
         Dim Cuerpo = "<Procedimiento>ws_ConsultarEmpresa</Procedimiento><Parametros><Parametros><Nombre>@Siglas</Nombre>" &
                      "<Valor xsi:type=""xsd:string"">NOEXISTE</Valor><Tipo>VarChar</Tipo></Parametros></Parametros>"
-        Assert.Equal("OK", Valor(SoapXml("WS_ReportesPersonalizados", "ReportePersonalizado", Cuerpo & "<Clave>x</Clave>"), "Respuesta"))
+        Assert.Equal("OK", Valor(SoapXml("WS_ReportesPersonalizados", "ReportePersonalizado", Cuerpo & "<Clave>&lt;REPORTS_SERVICE_KEY&gt;</Clave>"), "Respuesta"))
+        Assert.Equal("CLAVE INCORRECTA", Valor(SoapXml("WS_ReportesPersonalizados", "ReportePersonalizado", Cuerpo & "<Clave>x</Clave>"), "Respuesta"))
         Assert.Equal("CONTRASEÑA INCORRECTA", Valor(SoapXml("ReportesWS", "ReportePersonalizado", Cuerpo & "<RFC>NOEXISTE</RFC><Contra>x</Contra>"), "Respuesta"))
     End Sub
 
