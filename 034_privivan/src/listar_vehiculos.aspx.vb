@@ -52,6 +52,8 @@ Partial Class listar_vehiculos
                         Session("mensaje2") = "Privilegio Denegado: Suspender/Activar Vehiculo"
                         Session("mensaje3") = "Opcion: Suspender Conductor/Vehiculo"
                         Response.Redirect("/privivan/selvoto.asp?mensaje=1")
+                    Case Else
+                        Response.Redirect("/privivan/selvoto.asp?mensaje=1")
                 End Select
             Case 1  'Permiso Concedido
                 LUsuario.Text = NuevoUsuario.SobreNombre

@@ -36,8 +36,6 @@ Public Class listar_centros
                 Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + QuitarCambioDeLinea(Err.Description, ""))
             Case -1 'Privilegios
                 Session("mensaje1") = "Usuario no tiene Privilegios"
-                ' Only these three options redirect. Any other opcion falls through and the page
-                ' renders without the user label.
                 Select Case Request("opcion")
                     Case OpcionesSelvoto.DC_Baja
                         Session("mensaje2") = "Privilegio Denegado: Baja Centro Selvoto"
@@ -50,6 +48,8 @@ Public Class listar_centros
                     Case OpcionesSelvoto.DC_Cambio
                         Session("mensaje2") = "Privilegio Denegado: Modificar Centro Selvoto"
                         Session("mensaje3") = "Opcion: Editar Centro"
+                        Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
+                    Case Else
                         Response.Redirect("/privivan/selvoto_configuracion.aspx?mensaje=1")
                 End Select
             Case 1 'Continua

@@ -54,6 +54,8 @@ Public Class listar_usuarios
                         Session("mensaje2") = "Privilegio Denegado: Suspender/Activar Usuario"
                         Session("mensaje3") = "Opcion: Suspender Usuario"
                         Response.Redirect("/privivan/selvoto.asp?mensaje=1")
+                    Case Else
+                        Response.Redirect("/privivan/selvoto.asp?mensaje=1")
                 End Select
             Case 1
                 LUsuario.Text = ObjSelvoto.SobreNombre

@@ -140,6 +140,11 @@ Public Class InicioTests
         Dim Mensajes = u.Abrir("/privivan/comunes/mensajes.asp?" & Regex.Match(u.Html, "direccion=""([^""]*)""").Groups(1).Value)
         Assert.Contains("<p>Usuario no tiene Privilegios</p>", Mensajes)
         Assert.Contains("<p>Privilegio Denegado: Dispensarios</p>", Mensajes)
+        ' Las listas niegan también una opción que no es de las suyas.
+        For Each Pagina In {"/privivan/vehiculos/listar_vehiculos.aspx", "/privivan/usuarios/listar_usuarios.aspx", "/privivan/gasolinera/administracion/centrosradec/listar_centros.aspx"}
+            u.Abrir(Pagina & "?opcion=12")
+            Assert.Contains("mensaje=1", u.Url)
+        Next
     End Sub
 
     ' Imágenes de /privivan/design/ (en blanco): la pantalla de las bombas (control_pos_carga en captura_datos_extra) y el kiosco.
