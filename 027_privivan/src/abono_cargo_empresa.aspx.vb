@@ -94,6 +94,9 @@ Partial Class abono_cargo_empresa
     End Function
 
     Private Sub BtnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAceptar.Click
+        If Not Page.IsValid Then
+            Exit Sub
+        End If
         Try
             Session("adaptador") = Session("IDSession")
             Me.adaptador.Value = CStr(Session("adaptador"))

@@ -206,8 +206,9 @@ Partial Public Class modifica_empresa
                             Cmd.Parameters.AddWithValue("@Descripcion", ArrDeptos.Desripcions.GetValue(i).ToString.Trim)
                             Cmd.Parameters.AddWithValue("@CodAccesoRem", ArrDeptos.Codigos.GetValue(i).ToString)
                             Cmd.Parameters.AddWithValue("@NumDepto", ArrDeptos.Values.GetValue(i).ToString)
+                            Cmd.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
                             Cmd.CommandText = "Update TDeptos Set Descripcion = @Descripcion, " & _
-                                "CodAccesoRem = @CodAccesoRem Where NumDepto = @NumDepto"
+                                "CodAccesoRem = @CodAccesoRem Where NumDepto = @NumDepto and NumEmpresa = @NumEmpresa"
                             Cmd.ExecuteNonQuery()
                         Catch
                             Transaccion.Rollback()
@@ -250,7 +251,8 @@ Partial Public Class modifica_empresa
                             Cmd.Parameters.Clear()
                             Cmd.Parameters.AddWithValue("@IDBandaMagnetica", ArrBandas.Desripcions.GetValue(i).ToString)
                             Cmd.Parameters.AddWithValue("@NumIDBandaMagnetica", ArrBandas.Values.GetValue(i).ToString)
-                            Cmd.CommandText = "Update TIDBandaMagnetica Set IDBandaMagnetica = @IDBandaMagnetica Where NumIDBandaMagnetica = @NumIDBandaMagnetica"
+                            Cmd.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
+                            Cmd.CommandText = "Update TIDBandaMagnetica Set IDBandaMagnetica = @IDBandaMagnetica Where NumIDBandaMagnetica = @NumIDBandaMagnetica and NumEmpresa = @NumEmpresa"
                             Cmd.ExecuteNonQuery()
                         Catch
                             Transaccion.Rollback()

@@ -233,10 +233,11 @@ Partial Class ed_empresa_facturacion
         sCommand = ""
         sAccessBD = Application("Conexion")
         'Juntar las dos partes del RFC
+        Dim RFC As String
         If Len(Me.CRFC.Text) <= 12 Then
-            Me.CRFC.Text = Me.CRFC.Text & " " & Me.CRFC2.Text
+            RFC = Me.CRFC.Text & " " & Me.CRFC2.Text
         Else
-            Me.CRFC.Text = Me.CRFC.Text & Me.CRFC2.Text
+            RFC = Me.CRFC.Text & Me.CRFC2.Text
         End If
 
         '--------------------------------------------------------------------------------------------
@@ -256,7 +257,7 @@ Partial Class ed_empresa_facturacion
         cm.Parameters.AddWithValue("@NumEmpresa", Me.CNumEmpresa.Text)
         cm.Parameters.AddWithValue("@RazonSocial", Me.CRazonSocial.Text)
         cm.Parameters.AddWithValue("@Siglas", Me.CSiglas.Text)
-        cm.Parameters.AddWithValue("@RFC", Me.CRFC.Text)
+        cm.Parameters.AddWithValue("@RFC", RFC)
 
         sCommand = cm.CommandText()
         cm.CommandTimeout = Variables.TimeOutCommand
@@ -322,7 +323,7 @@ Partial Class ed_empresa_facturacion
         cm.Parameters.AddWithValue("@CodigoPostal", Me.CCodigoPostal.Text.Trim)
         cm.Parameters.AddWithValue("@Telefono", Me.CTelefono.Text.Trim)
         cm.Parameters.AddWithValue("@Fax", Me.CFax.Text.Trim)
-        cm.Parameters.AddWithValue("@RFC", Me.CRFC.Text.Trim)
+        cm.Parameters.AddWithValue("@RFC", RFC.Trim)
         cm.Parameters.AddWithValue("@CURP", Me.CCURP.Text.Trim)
         cm.Parameters.AddWithValue("@email", Me.CEmail.Text.Trim)
         cm.Parameters.AddWithValue("@CodAccesoRem", Me.CCodAccesoRem.Text.Trim)
@@ -377,10 +378,11 @@ Partial Class ed_empresa_facturacion
                     Try
                         cm.CommandTimeout = Variables.TimeOutCommand
                         cm.CommandText = "Update TIDBandaMagnetica Set IDBandaMagnetica = @IDBandaMagnetica" & _
-                                         " Where NumIDBandaMagnetica = @NumIDBandaMagnetica"
+                                         " Where NumIDBandaMagnetica = @NumIDBandaMagnetica and NumEmpresa = @NumEmpresa"
                         cm.Parameters.Clear()
                         cm.Parameters.AddWithValue("@IDBandaMagnetica", Arr.Desripcions.GetValue(j).ToString)
                         cm.Parameters.AddWithValue("@NumIDBandaMagnetica", Arr.Values.GetValue(j).ToString)
+                        cm.Parameters.AddWithValue("@NumEmpresa", Me.CNumEmpresa.Text)
                         cm.ExecuteNonQuery()
                     Catch
                         tran.Rollback()

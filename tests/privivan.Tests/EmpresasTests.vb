@@ -9,9 +9,9 @@ Public Class EmpresasTests
     End Function
 
     ' Alta por alta_empresa.aspx (tipo crédito, un departamento "General" de la página).
-    Private Shared Sub Alta(ByVal n As Navegador, ByVal Sig As String, Optional ByVal Tipo As String = "1")
+    Private Shared Sub Alta(ByVal n As Navegador, ByVal Sig As String, Optional ByVal Tipo As String = "1", Optional ByVal Nombre As String = "Empresa ")
         n.Abrir("/privivan/empresas/alta_empresa.aspx")
-        n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", "Empresa " & Sig}, {"CSiglas", Sig},
+        n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", Nombre & Sig}, {"CSiglas", Sig},
                  {"CRFC", "R" & Sig & "01"}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", Tipo}}, "BtnAceptar")
     End Sub
 
@@ -26,11 +26,12 @@ Public Class EmpresasTests
     <Fact>
     Public Sub AltaDeEmpresaApareceEnLaListaYNoRepiteSiglas()
         Dim n = Navegador.Administrador(), Sig = Siglas()
-        Alta(n, Sig)
+        Alta(n, Sig, Nombre:="Hijos & Empresa ")
         Elegir(n, 15, Sig)
         Assert.Contains("consulta_empresa.aspx?NumEmpresa=", n.Url)
-        Alta(n, Sig)
+        Alta(n, Sig, Nombre:="Hijos & Empresa ")
         Assert.Contains("err=1&", n.Url)
+        Assert.Contains("Razón Social: Hijos &amp; Empresa " & Sig, n.Html)
     End Sub
 
     <Fact>
@@ -40,6 +41,9 @@ Public Class EmpresasTests
         Elegir(n, 13, Sig)
         Assert.Contains("abono_cargo_empresa.aspx", n.Url)
         n.Enviar(New Dictionary(Of String, String) From {{"TipoMovimiento", "1"}, {"CMonto", "150"}, {"CDescripcion", "Cargo"}}, "BtnAceptar")
+        Assert.Contains("-$150.00", n.Html)
+        ' Un monto fuera del rango de REMonto no se aplica aunque la forma llegue sin la validación del navegador.
+        n.Enviar(New Dictionary(Of String, String) From {{"TipoMovimiento", "1"}, {"CMonto", "-150"}, {"CDescripcion", "Cargo"}}, "BtnAceptar")
         Assert.Contains("-$150.00", n.Html)
         n.Enviar(New Dictionary(Of String, String) From {{"TipoMovimiento", "0"}, {"CMonto", "100"}, {"CDescripcion", "Abono"}, {"ChkImprimir", "on"}}, "BtnAceptar")
         Assert.Contains("-$50.00", n.Html)
@@ -60,6 +64,29 @@ Public Class EmpresasTests
         Elegir(n, 12, Sig)
         Assert.Contains("Calle Nueva 12", n.Html)
         Assert.Contains(">Taller<", n.Html)
+    End Sub
+
+    ' Departamentos y bandas enviados con los números de otra empresa no cambian los de esa empresa, ni en la
+    ' modificación de empresas ni en la de facturación.
+    <Fact>
+    Public Sub ModificarNoCambiaDepartamentosNiBandasDeOtraEmpresa()
+        Dim n = Navegador.Administrador(), Sig = Siglas(), Otra = Siglas()
+        Alta(n, Sig) : Alta(n, Otra)
+        Elegir(n, 12, Otra)
+        Dim DeptoOtra = Text.RegularExpressions.Regex.Match(n.Html, "value=""(\d+)#General#").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"CRFC2", "AB1"}, {"Deptos", DeptoOtra & "#General#0#0#"}, {"IDBandasMagneticas", "-1#B" & Otra & "#0#0#0"}}, "BtnAceptar")
+        Dim BandaOtra = Text.RegularExpressions.Regex.Match(Elegir(n, 12, Otra), "value=""(\d+)#B" & Otra & "#").Groups(1).Value
+        Elegir(n, 12, Sig)
+        Dim NumEmpresa = Text.RegularExpressions.Regex.Match(n.Url, "NumEmpresa=(\d+)").Groups(1).Value
+        Dim Depto = Text.RegularExpressions.Regex.Match(n.Html, "value=""(\d+)#General#").Groups(1).Value
+        n.Enviar(New Dictionary(Of String, String) From {{"CRFC2", "AB1"}, {"Deptos", Depto & "#General#0#0#," & DeptoOtra & "#Ajeno#0#0#"},
+                 {"IDBandasMagneticas", BandaOtra & "#Ajena#0#0#0"}}, "BtnAceptar")
+        n.Abrir("/privivan/facturacion/ed_empresa_facturacion.aspx?opcion=4&NumEmpresa=" & NumEmpresa)
+        n.Enviar(New Dictionary(Of String, String) From {{"IDBandasMagneticas", BandaOtra & "#Ajena#0#0#0"}}, "BtnAceptar")
+        Elegir(n, 12, Otra)
+        Assert.Contains(">General<", n.Html)
+        Assert.Contains(">B" & Otra & "<", n.Html)
+        Assert.DoesNotContain(">Ajen", n.Html)
     End Sub
 
     ' Un RFC de 13 caracteres (CRFC de 9 más CRFC2, unidos por un espacio; la columna es char(18) y la modificación

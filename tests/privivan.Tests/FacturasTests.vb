@@ -257,10 +257,11 @@ Public Class FacturasTests
     End Sub
 
     ' Modificación de una empresa esporádica (la de db/, desde la selección de empresas para facturar): guarda su
-    ' dirección y una banda magnética nueva; unas siglas de otra empresa no se guardan.
+    ' dirección y una banda magnética nueva; unas siglas de otra empresa no se guardan, y corregidas, se guarda la
+    ' segunda parte del RFC que se cambió.
     <Fact>
     Public Sub ModificacionDeEmpresaEsporadica()
-        Dim n = Navegador.Administrador(), Calle = "CALLE " & Unica(), Banda = New Random().Next(10000000, 99999999).ToString
+        Dim n = Navegador.Administrador(), Calle = "CALLE " & Unica(), Banda = New Random().Next(10000000, 99999999).ToString, Homoclave = New Random().Next(10000, 99999).ToString
         n.Abrir("/privivan/facturacion/listar_empresas_factura.aspx?opcion=4")
         n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", "CLIENTE ESPORADICO PRUEBA"}}, "BtnBuscar")
         Dim Fila = Regex.Match(n.Html, "CLIENTE ESPORADICO PRUEBA<(?:(?!</tr>).)*__doPostBack\(&#39;(DatosEmpresa\$ctl\d+)\$ctl00", RegexOptions.Singleline).Groups(1).Value
@@ -270,13 +271,12 @@ Public Class FacturasTests
         Assert.Matches("value=""EPR010101AA1""[^>]*name=""CRFC""", n.Html)
         n.Enviar(New Dictionary(Of String, String) From {{"CSiglas", "FLOVEH"}}, "BtnAceptar")
         Assert.Contains("SIGLAS YA EXISTE, CAMBIELA E INTENTE DE NUEVO", n.Html)
-        n.Abrir(Pagina)
-        n.Enviar(New Dictionary(Of String, String) From {{"CDireccion", Calle}, {"IDBandasMagneticas", "-1#" & Banda & "#0#0#0"}}, "BtnAceptar")
+        n.Enviar(New Dictionary(Of String, String) From {{"CSiglas", "ESPORADICO"}, {"CRFC2", Homoclave}, {"CDireccion", Calle}, {"IDBandasMagneticas", "-1#" & Banda & "#0#0#0"}}, "BtnAceptar")
         Assert.Contains("/facturacion/listar_empresas_factura.aspx?opcion=4", n.Url)
         n.Abrir(Pagina)
         Assert.Matches("value=""" & Calle & """[^>]*name=""CDireccion""", n.Html)
         Assert.Matches("<option value=""\d+#" & Banda & "#0#0#0"">" & Banda & "</option>", n.Html)
-        Assert.Matches("value=""EPR010101AA1""[^>]*name=""CRFC""(.|\n)*value=""00001""[^>]*name=""CRFC2""", n.Html)
+        Assert.Matches("value=""EPR010101AA1""[^>]*name=""CRFC""(.|\n)*value=""" & Homoclave & """[^>]*name=""CRFC2""", n.Html)
     End Sub
 
 End Class
