@@ -48,10 +48,10 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "Razón Social ya Existe"
-                Label2.Text = "Razón Social: " + Registro("RazonSocial")
+                Label2.Text = "Razón Social: " + Server.HtmlEncode(Registro("RazonSocial").ToString)
                 Label2.Font.Bold = True
-                Label3.Text = "Siglas: " + Registro("Siglas")
-                Label4.Text = "RFC: " + Registro("RFC")
+                Label3.Text = "Siglas: " + Server.HtmlEncode(Registro("Siglas").ToString)
+                Label4.Text = "RFC: " + Server.HtmlEncode(Registro("RFC").ToString)
                 Con.Close() : Con = Nothing
             Case 2 'Empresas
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
@@ -61,10 +61,10 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "Nombre Corto ya Existe"
-                Label2.Text = "Razón Social: " + Registro("RazonSocial")
-                Label3.Text = "Siglas: " + Registro("Siglas")
+                Label2.Text = "Razón Social: " + Server.HtmlEncode(Registro("RazonSocial").ToString)
+                Label3.Text = "Siglas: " + Server.HtmlEncode(Registro("Siglas").ToString)
                 Label3.Font.Bold = True
-                Label4.Text = "RFC: " + Registro("RFC")
+                Label4.Text = "RFC: " + Server.HtmlEncode(Registro("RFC").ToString)
                 Con.Close() : Con = Nothing
             Case 3 'Empresas
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
@@ -74,9 +74,9 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "RFC ya Existe"
-                Label2.Text = "Razón Social: " + Registro("RazonSocial")
-                Label3.Text = "Siglas: " + Registro("Siglas")
-                Label4.Text = "RFC: " + Registro("RFC")
+                Label2.Text = "Razón Social: " + Server.HtmlEncode(Registro("RazonSocial").ToString)
+                Label3.Text = "Siglas: " + Server.HtmlEncode(Registro("Siglas").ToString)
+                Label4.Text = "RFC: " + Server.HtmlEncode(Registro("RFC").ToString)
                 Label4.Font.Bold = True
                 Con.Close() : Con = Nothing
             Case 4 'Empresas
@@ -87,9 +87,9 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "IDBanda Magnetica ya Existe"
-                Label2.Text = "Razón Social: " + Registro("RazonSocial")
-                Label3.Text = "Siglas: " + Registro("Siglas")
-                Label4.Text = "ID Banda Magnetica: " + Registro("IDBandaMagnetica")
+                Label2.Text = "Razón Social: " + Server.HtmlEncode(Registro("RazonSocial").ToString)
+                Label3.Text = "Siglas: " + Server.HtmlEncode(Registro("Siglas").ToString)
+                Label4.Text = "ID Banda Magnetica: " + Server.HtmlEncode(Registro("IDBandaMagnetica").ToString)
                 Label4.Font.Bold = True
                 Con.Close() : Con = Nothing
 
@@ -161,9 +161,9 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Insertar el Abono a Empresa"
-                Label2.Text = "Razón Social: " + Registro("RazonSocial")
-                Label3.Text = "Siglas: " + Registro("Siglas")
-                Label4.Text = "RFC: " + Registro("RFC")
+                Label2.Text = "Razón Social: " + Server.HtmlEncode(Registro("RazonSocial").ToString)
+                Label3.Text = "Siglas: " + Server.HtmlEncode(Registro("Siglas").ToString)
+                Label4.Text = "RFC: " + Server.HtmlEncode(Registro("RFC").ToString)
                 Con.Close() : Con = Nothing
             Case 108
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
@@ -173,32 +173,32 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Insertar el Cargo a Empresa"
-                Label2.Text = "Razón Social: " + Registro("RazonSocial")
-                Label3.Text = "Siglas: " + Registro("Siglas")
-                Label4.Text = "RFC: " + Registro("RFC")
+                Label2.Text = "Razón Social: " + Server.HtmlEncode(Registro("RazonSocial").ToString)
+                Label3.Text = "Siglas: " + Server.HtmlEncode(Registro("Siglas").ToString)
+                Label4.Text = "RFC: " + Server.HtmlEncode(Registro("RFC").ToString)
                 Con.Close() : Con = Nothing
 
             Case PTmp.Abono_Despachador
-                sSQL = "Select Nombre, SobreNombre From TDespachador Where NumDesp = @ref"
+                sSQL = "Select Nombre, SobreNombre From TDespachadores Where NumDesp = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
                 Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Insertar el Abono a Despachador"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case PTmp.Cargo_Despachador
-                sSQL = "Select Nombre, SobreNombre From TDespachador Where NumDesp = @ref"
+                sSQL = "Select Nombre, SobreNombre From TDespachadores Where NumDesp = @ref"
                 Con = New SqlConnection(strconexion) : Con.Open()
                 Com = New SqlCommand(sSQL, Con)
                 Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Insertar el Cargo a Despachador"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
 
             Case 112 : Label1.Text = "No se pudo Insertar el Producto" : Label2.Text = Server.HtmlEncode(Referencia)
@@ -215,7 +215,7 @@ Public Class _error
                 Label2.Text = "Productos: "
                 While Registro.Read
                     If Label2.Text <> "Productos: " Then Label2.Text = Label2.Text + ","
-                    Label2.Text = Label2.Text + Registro("Descripcion")
+                    Label2.Text = Label2.Text + Server.HtmlEncode(Registro("Descripcion").ToString)
                 End While
                 Label1.Text = "No se pudo Insertar Producto Autorizado a la Empresa"
                 Con.Close() : Con = Nothing
@@ -231,7 +231,7 @@ Public Class _error
                 Label2.Text = "Productos: "
                 While Registro.Read
                     If Label2.Text <> "Productos: " Then Label2.Text = Label2.Text + ","
-                    Label2.Text = Label2.Text + Registro("Descripcion")
+                    Label2.Text = Label2.Text + Server.HtmlEncode(Registro("Descripcion").ToString)
                 End While
                 Label1.Text = "No se pudo Insertar Producto Autorizado al Conductor/Vehiculo"
                 Con.Close() : Con = Nothing
@@ -244,7 +244,7 @@ Public Class _error
                 Label2.Text = "Productos: "
                 While Registro.Read
                     If Label2.Text <> "Productos: " Then Label2.Text = Label2.Text + ","
-                    Label2.Text = Label2.Text + Registro("Descripcion")
+                    Label2.Text = Label2.Text + Server.HtmlEncode(Registro("Descripcion").ToString)
                 End While
                 Label1.Text = "No se pudo Insertar Producto Autorizado al Despachador"
                 Con.Close() : Con = Nothing
@@ -258,7 +258,7 @@ Public Class _error
                 Label2.Text = "Opciones: "
                 While Registro.Read
                     If Label2.Text <> "Opciones: " Then Label2.Text = Label2.Text + ","
-                    Label2.Text = Label2.Text + Registro("Descripcion")
+                    Label2.Text = Label2.Text + Server.HtmlEncode(Registro("Descripcion").ToString)
                 End While
                 Label1.Text = "No se pudo Insertar la Opcion Autorizada al Usuario"
                 Con.Close() : Con = Nothing
@@ -313,9 +313,9 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Eliminar la Empresa"
-                Label2.Text = "Razón Social: " + Registro("RazonSocial")
-                Label3.Text = "Siglas: " + Registro("Siglas")
-                Label4.Text = "RFC: " + Registro("RFC") + "<br /><br /><br />Probablemente Tenga Conductores o Vehiculos ERR200"
+                Label2.Text = "Razón Social: " + Server.HtmlEncode(Registro("RazonSocial").ToString)
+                Label3.Text = "Siglas: " + Server.HtmlEncode(Registro("Siglas").ToString)
+                Label4.Text = "RFC: " + Server.HtmlEncode(Registro("RFC").ToString) + "<br /><br /><br />Probablemente Tenga Conductores o Vehiculos ERR200"
                 Con.Close() : Con = Nothing
             Case 201
                 sSQL = "Select Nombre, SobreNombre From TConductores Where NumConductor = @ref"
@@ -325,8 +325,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Eliminar el Conductor"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Sobre Nombre: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Sobre Nombre: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 202
                 sSQL = "Select Descripcion, Placas From TVehiculos Where NumVehiculo = @ref"
@@ -336,8 +336,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Eliminar el Vehiculo"
-                Label2.Text = "Descripcion: " + Registro("Descripcion")
-                Label3.Text = "No. Economico: " + Registro("Placas")
+                Label2.Text = "Descripcion: " + Server.HtmlEncode(Registro("Descripcion").ToString)
+                Label3.Text = "No. Economico: " + Server.HtmlEncode(Registro("Placas").ToString)
                 Con.Close() : Con = Nothing
             Case 203
                 sSQL = "Select Nombre, SobreNombre From TDespachadores Where NumDesp = @ref"
@@ -347,8 +347,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Eliminar el Despachador"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Sobre Nombre: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Sobre Nombre: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 204
                 sSQL = "Select Nombre, SobreNombre From TUsuarios Where NumUsuario = @ref"
@@ -358,8 +358,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Eliminar el Usuario"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Sobre Nombre: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Sobre Nombre: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
 
             Case 206
@@ -372,7 +372,7 @@ Public Class _error
                 Label2.Text = "Productos: "
                 While Registro.Read
                     If Label2.Text <> "Productos: " Then Label2.Text = Label2.Text + ","
-                    Label2.Text = Label2.Text + Registro("Descripcion")
+                    Label2.Text = Label2.Text + Server.HtmlEncode(Registro("Descripcion").ToString)
                 End While
                 Label1.Text = "No se pudo Eliminar el Producto Autorizado a Empresa"
                 Con.Close() : Con = Nothing
@@ -387,7 +387,7 @@ Public Class _error
                 Label2.Text = "Productos: "
                 While Registro.Read
                     If Label2.Text <> "Productos: " Then Label2.Text = Label2.Text + ","
-                    Label2.Text = Label2.Text + Registro("Descripcion")
+                    Label2.Text = Label2.Text + Server.HtmlEncode(Registro("Descripcion").ToString)
                 End While
                 Label1.Text = "No se pudo Eliminar el Producto Autorizado a Conductor"
                 Con.Close() : Con = Nothing
@@ -401,7 +401,7 @@ Public Class _error
                 Label2.Text = "Productos: "
                 While Registro.Read
                     If Label2.Text <> "Productos: " Then Label2.Text = Label2.Text + ","
-                    Label2.Text = Label2.Text + Registro("Descripcion")
+                    Label2.Text = Label2.Text + Server.HtmlEncode(Registro("Descripcion").ToString)
                 End While
                 Label1.Text = "No se pudo Eliminar el Producto Autorizado a Vehiculo"
                 Con.Close() : Con = Nothing
@@ -415,7 +415,7 @@ Public Class _error
                 Label2.Text = "Productos: "
                 While Registro.Read
                     If Label2.Text <> "Productos: " Then Label2.Text = Label2.Text + ","
-                    Label2.Text = Label2.Text + Registro("Descripcion")
+                    Label2.Text = Label2.Text + Server.HtmlEncode(Registro("Descripcion").ToString)
                 End While
                 Label1.Text = "No se pudo Eliminar el Producto Autorizado a Despachador"
                 Con.Close() : Con = Nothing
@@ -431,7 +431,7 @@ Public Class _error
                 Label2.Text = "Productos: "
                 While Registro.Read
                     If Label2.Text <> "Productos: " Then Label2.Text = Label2.Text + ","
-                    Label2.Text = Label2.Text + Registro("Descripcion")
+                    Label2.Text = Label2.Text + Server.HtmlEncode(Registro("Descripcion").ToString)
                 End While
                 Label1.Text = "No se pudo Eliminar la Opcion Autorizada al Usuario"
                 Con.Close() : Con = Nothing
@@ -455,9 +455,9 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Terminar la Transaccion de Eliminar Empresa"
-                Label2.Text = "Razón Social: " + Registro("RazonSocial")
-                Label3.Text = "Siglas: " + Registro("Siglas")
-                Label4.Text = "RFC: " + Registro("RFC") + "<br /><br /><br />Probablemente Tenga Conductores o Vehiculos ERR220"
+                Label2.Text = "Razón Social: " + Server.HtmlEncode(Registro("RazonSocial").ToString)
+                Label3.Text = "Siglas: " + Server.HtmlEncode(Registro("Siglas").ToString)
+                Label4.Text = "RFC: " + Server.HtmlEncode(Registro("RFC").ToString) + "<br /><br /><br />Probablemente Tenga Conductores o Vehiculos ERR220"
                 Con.Close() : Con = Nothing
             Case 221
                 sSQL = "Select Nombre, SobreNombre From TConductores Where NumConductor = @ref"
@@ -467,8 +467,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Terminar la Transaccion de Eliminar Conductor"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Sobre Nombre: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Sobre Nombre: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 222
                 sSQL = "Select Descripcion, Placas From TVehiculos Where NumVehiculo= @ref"
@@ -478,8 +478,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Terminar la Transaccion de Eliminar Vehiculo"
-                Label2.Text = "Descripcion: " + Registro("Descripcion")
-                Label3.Text = "No. Economico: " + Registro("Placas")
+                Label2.Text = "Descripcion: " + Server.HtmlEncode(Registro("Descripcion").ToString)
+                Label3.Text = "No. Economico: " + Server.HtmlEncode(Registro("Placas").ToString)
                 Con.Close() : Con = Nothing
             Case 223
                 sSQL = "Select Nombre, SobreNombre From TDespachadores Where NumDesp = @ref"
@@ -489,8 +489,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Terminar la Transaccion de Eliminar Despachador"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Sobre Nombre: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Sobre Nombre: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 224
                 sSQL = "Select Nombre, SobreNombre From TUsuarios Where NumUsuario = @ref"
@@ -500,8 +500,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Terminar la Transaccion de Eliminar Usuario"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Sobre Nombre: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Sobre Nombre: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 225
                 Label1.Text = "No se pudo Terminar la Transaccion de Eliminar Cambio de Precio"
@@ -515,9 +515,9 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Modificar la Empresa"
-                Label2.Text = "Razón Social: " + Registro("RazonSocial")
-                Label3.Text = "Siglas: " + Registro("Siglas")
-                Label4.Text = "RFC: " + Registro("RFC")
+                Label2.Text = "Razón Social: " + Server.HtmlEncode(Registro("RazonSocial").ToString)
+                Label3.Text = "Siglas: " + Server.HtmlEncode(Registro("Siglas").ToString)
+                Label4.Text = "RFC: " + Server.HtmlEncode(Registro("RFC").ToString)
                 Con.Close() : Con = Nothing
             Case 241
                 sSQL = "Select Nombre, SobreNombre From TConductores Where NumConductor = @ref"
@@ -527,8 +527,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Modificar el Conductor"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 242
                 sSQL = "Select Descripcion, Placas From TVehiculos Where NumVehiculo = @ref"
@@ -538,8 +538,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Modificar el Vehiculo"
-                Label2.Text = "Descripcion: " + Registro("Descripcion")
-                Label3.Text = "No. Economico: " + Registro("Placas")
+                Label2.Text = "Descripcion: " + Server.HtmlEncode(Registro("Descripcion").ToString)
+                Label3.Text = "No. Economico: " + Server.HtmlEncode(Registro("Placas").ToString)
                 Con.Close() : Con = Nothing
             Case 243
                 sSQL = "Select Nombre, SobreNombre From TDespachadores Where NumDesp = @ref"
@@ -549,8 +549,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Modificar el Despachador"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 244
                 sSQL = "Select Nombre, SobreNombre From TUsuarios Where NumUsuario= @ref"
@@ -560,8 +560,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Modificar el Usuario"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 245 : Label1.Text = "No se pudo Modificar el Departamento" : Label2.Text = "Departamento: " & Server.HtmlEncode(Referencia)
             Case 251 : Label1.Text = "No se pudo Modificar el Producto" : Label2.Text = "Producto: " & Server.HtmlEncode(Referencia)
@@ -576,9 +576,9 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Suspender la Empresa"
-                Label2.Text = "Razón Social: " + Registro("RazonSocial")
-                Label3.Text = "Siglas: " + Registro("Siglas")
-                Label4.Text = "RFC: " + Registro("RFC")
+                Label2.Text = "Razón Social: " + Server.HtmlEncode(Registro("RazonSocial").ToString)
+                Label3.Text = "Siglas: " + Server.HtmlEncode(Registro("Siglas").ToString)
+                Label4.Text = "RFC: " + Server.HtmlEncode(Registro("RFC").ToString)
                 Con.Close() : Con = Nothing
             Case 271
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
@@ -588,9 +588,9 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Activar la Empresa"
-                Label2.Text = "Razón Social: " + Registro("RazonSocial")
-                Label3.Text = "Siglas: " + Registro("Siglas")
-                Label4.Text = "RFC: " + Registro("RFC")
+                Label2.Text = "Razón Social: " + Server.HtmlEncode(Registro("RazonSocial").ToString)
+                Label3.Text = "Siglas: " + Server.HtmlEncode(Registro("Siglas").ToString)
+                Label4.Text = "RFC: " + Server.HtmlEncode(Registro("RFC").ToString)
                 Con.Close() : Con = Nothing
             Case 272
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
@@ -600,9 +600,9 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Suspender la Empresa"
-                Label2.Text = "Razón Social: " + Registro("RazonSocial")
-                Label3.Text = "Siglas: " + Registro("Siglas")
-                Label4.Text = "RFC: " + Registro("RFC")
+                Label2.Text = "Razón Social: " + Server.HtmlEncode(Registro("RazonSocial").ToString)
+                Label3.Text = "Siglas: " + Server.HtmlEncode(Registro("Siglas").ToString)
+                Label4.Text = "RFC: " + Server.HtmlEncode(Registro("RFC").ToString)
                 Con.Close() : Con = Nothing
             Case 273
                 sSQL = "Select RazonSocial, Siglas, RFC From TEmpresas Where NumEmpresa = @ref"
@@ -612,9 +612,9 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Activar la Empresa"
-                Label2.Text = "Razón Social: " + Registro("RazonSocial")
-                Label3.Text = "Siglas: " + Registro("Siglas")
-                Label4.Text = "RFC: " + Registro("RFC")
+                Label2.Text = "Razón Social: " + Server.HtmlEncode(Registro("RazonSocial").ToString)
+                Label3.Text = "Siglas: " + Server.HtmlEncode(Registro("Siglas").ToString)
+                Label4.Text = "RFC: " + Server.HtmlEncode(Registro("RFC").ToString)
                 Con.Close() : Con = Nothing
             Case 274
                 sSQL = "Select Nombre, SobreNombre From TConductores Where NumConductor = @ref"
@@ -624,8 +624,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Suspender el Conductor"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 275
                 sSQL = "Select Nombre, SobreNombre From TConductores Where NumConductor = @ref"
@@ -635,8 +635,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Activar el Conductor"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 276
                 sSQL = "Select Nombre, SobreNombre From TConductores Where NumConductor = @ref"
@@ -646,8 +646,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Suspender el Conductor"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 277
                 sSQL = "Select Nombre, SobreNombre From TConductores Where NumConductor = @ref"
@@ -657,8 +657,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Activar el Conductor"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 278
                 sSQL = "Select Descripcion, Placas From TVehiculos Where NumVehiculo = @ref"
@@ -668,8 +668,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Suspender el Vehiculo"
-                Label2.Text = "Descripcion: " + Registro("Descripcion")
-                Label3.Text = "Placas: " + Registro("Placas")
+                Label2.Text = "Descripcion: " + Server.HtmlEncode(Registro("Descripcion").ToString)
+                Label3.Text = "Placas: " + Server.HtmlEncode(Registro("Placas").ToString)
                 Con.Close() : Con = Nothing
             Case 279
                 sSQL = "Select Descripcion, Placas From TVehiculos Where NumVehiculo = @ref"
@@ -679,8 +679,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Activar el Vehiculo"
-                Label2.Text = "Descripcion: " + Registro("Descripcion")
-                Label3.Text = "Placas: " + Registro("Placas")
+                Label2.Text = "Descripcion: " + Server.HtmlEncode(Registro("Descripcion").ToString)
+                Label3.Text = "Placas: " + Server.HtmlEncode(Registro("Placas").ToString)
                 Con.Close() : Con = Nothing
             Case 280
                 sSQL = "Select Descripcion, Placas From TVehiculos Where NumVehiculo = @ref"
@@ -690,8 +690,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Suspender el Vehiculo"
-                Label2.Text = "Descripcion: " + Registro("Descripcion")
-                Label3.Text = "Placas: " + Registro("Placas")
+                Label2.Text = "Descripcion: " + Server.HtmlEncode(Registro("Descripcion").ToString)
+                Label3.Text = "Placas: " + Server.HtmlEncode(Registro("Placas").ToString)
                 Con.Close() : Con = Nothing
             Case 281
                 sSQL = "Select Descripcion, Placas From TVehiculos Where NumVehiculo = @ref"
@@ -701,8 +701,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Activar el Vehiculo"
-                Label2.Text = "Descripcion: " + Registro("Descripcion")
-                Label3.Text = "Placas: " + Registro("Placas")
+                Label2.Text = "Descripcion: " + Server.HtmlEncode(Registro("Descripcion").ToString)
+                Label3.Text = "Placas: " + Server.HtmlEncode(Registro("Placas").ToString)
                 Con.Close() : Con = Nothing
             Case 282
                 sSQL = "Select Nombre, SobreNombre From TDespachadores Where NumDesp = @ref"
@@ -712,8 +712,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Suspender el Despachador"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 283
                 sSQL = "Select Nombre, SobreNombre From TDespachadores Where NumDesp = @ref"
@@ -723,8 +723,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Activar el Despachador"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 284
                 sSQL = "Select Nombre, SobreNombre From TDespachadores Where NumDesp = @ref"
@@ -734,8 +734,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Suspender el Despachador"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 285
                 sSQL = "Select Nombre, SobreNombre From TDespachadores Where NumDesp = @ref"
@@ -745,8 +745,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Activar el Despachador"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 286
                 sSQL = "Select Nombre, SobreNombre From TUsuarios Where NumUsuario = @ref"
@@ -756,8 +756,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Suspender el Usuario"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 287
                 sSQL = "Select Nombre, SobreNombre From TUsuarios Where NumUsuario = @ref"
@@ -767,8 +767,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo Activar el Usuario"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 288
                 sSQL = "Select Nombre, SobreNombre From TUsuarios Where NumUsuario = @ref"
@@ -778,8 +778,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Suspender el Usuario"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
             Case 289
                 sSQL = "Select Nombre, SobreNombre From TUsuarios Where NumUsuario = @ref"
@@ -789,8 +789,8 @@ Public Class _error
                 Registro = Com.ExecuteReader
                 Registro.Read()
                 Label1.Text = "No se pudo terminar la Transaccion de Activar el Usuario"
-                Label2.Text = "Nombre: " + Registro("Nombre")
-                Label3.Text = "Nombre Corto: " + Registro("SobreNombre")
+                Label2.Text = "Nombre: " + Server.HtmlEncode(Registro("Nombre").ToString)
+                Label3.Text = "Nombre Corto: " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                 Con.Close() : Con = Nothing
 
                 '-----------Errores Identificadores----------------------------------------
@@ -804,7 +804,7 @@ Public Class _error
                     Com.Parameters.AddWithValue("@ref", Referencia)
                     Registro = Com.ExecuteReader
                     Registro.Read()
-                    Label3.Text = "Nombre Conductor: " + Registro("Nombre") + ", " + Registro("SobreNombre")
+                    Label3.Text = "Nombre Conductor: " + Server.HtmlEncode(Registro("Nombre").ToString) + ", " + Server.HtmlEncode(Registro("SobreNombre").ToString)
                     Registro.Close() : Con.Close() : Con = Nothing
                 Catch
                     Label3.Text = "Identificador No Existe"
@@ -816,7 +816,7 @@ Public Class _error
                     Com.Parameters.AddWithValue("@ref", Referencia)
                     Registro = Com.ExecuteReader
                     Registro.Read()
-                    Label3.Text = "Vehiculo: " + Registro("Descripcion") + "," + Registro("Placas")
+                    Label3.Text = "Vehiculo: " + Server.HtmlEncode(Registro("Descripcion").ToString) + "," + Server.HtmlEncode(Registro("Placas").ToString)
                     Registro.Close() : Con.Close() : Con = Nothing
                 Catch
                 End Try
@@ -827,7 +827,7 @@ Public Class _error
                     Com.Parameters.AddWithValue("@ref", Referencia)
                     Registro = Com.ExecuteReader
                     Registro.Read()
-                    Label3.Text = "Despachador: " + Registro("Nombre") + "," + Registro("SobreNombre")
+                    Label3.Text = "Despachador: " + Server.HtmlEncode(Registro("Nombre").ToString) + "," + Server.HtmlEncode(Registro("SobreNombre").ToString)
                     Registro.Close() : Con.Close() : Con = Nothing
                 Catch
                 End Try
@@ -838,7 +838,7 @@ Public Class _error
                     Com.Parameters.AddWithValue("@ref", Referencia)
                     Registro = Com.ExecuteReader
                     Registro.Read()
-                    Label3.Text = "Usuario: " + Registro("Nombre") + "," + Registro("SobreNombre")
+                    Label3.Text = "Usuario: " + Server.HtmlEncode(Registro("Nombre").ToString) + "," + Server.HtmlEncode(Registro("SobreNombre").ToString)
                     Registro.Close() : Con.Close() : Con = Nothing
                 Catch
                 End Try

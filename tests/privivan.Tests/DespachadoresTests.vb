@@ -64,6 +64,8 @@ Public Class DespachadoresTests
         n.Enviar(New Dictionary(Of String, String) From {{"CMonto", "120.50"}, {"CDescripcion", "FALTANTE"}, {"TipoMovimiento", "2"}}, "BtnAceptar")
         Assert.Contains("<span id=""CSaldo"">$379.50</span>", n.Html)
         Assert.Contains("No se Encontraron los Datos del Despachador", n.Abrir("/privivan/despachadores/abono_cargo_despachador.aspx?NumDespachador=999"))
+        ' Un abono que no se pudo insertar va a la página de error (110) con el despachador.
+        Assert.Contains("Nombre Corto: DESP1", n.Abrir("/privivan/comunes/error.aspx?back=-1&err=110&ref=1"))
         Elegir(n, 21, "ELSA NAVA")
     End Sub
 
