@@ -1091,7 +1091,7 @@ Namespace ASP
             rs = cmd.ExecuteReader()
             'Este cliclo es para obtener los centros existentes en el Concentrador
             While rs.Read()
-                menu_centros = menu_centros & "aI(""text=" & Trim(CStr(rs("Descripcion"))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(CStr(rs("NumCentro"))) & ";"");"
+                menu_centros = menu_centros & "aI(""text=" & System.Web.HttpUtility.JavaScriptStringEncode(Trim(CStr(rs("Descripcion")))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(CStr(rs("NumCentro"))) & ";"");"
                 centros = True
             End While
 

@@ -80,9 +80,11 @@ Public Class CentrosTests
         AltaCentro(n, Otra, "127.0.0.1:" & PuertoCentro)
         Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
         Elegir(n, 113, Sig)
-        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "CENTRO " & Sig & " B"}}, "BtnAceptar")
+        n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "CENTRO " & Sig & " ""B"""}}, "BtnAceptar")
         Assert.Contains("listar_centros.aspx?opcion=113", n.Url)
-        Assert.Contains("CENTRO " & Sig & " B", n.Html)
+        Assert.Contains("CENTRO " & Sig & " ""B""", n.Html)
+        ' Los menús llevan la descripción como texto de su guion.
+        Assert.Contains("aI(""text=CENTRO " & Sig & " \""B\"";", n.Abrir("/privivan/comunes/menu_arriba_operacion.aspx"))
         ' Con saldo distinto de cero (cargo en la empresa) no se cambia la empresa del centro.
         n.Abrir("/privivan/empresas/listar_empresas.aspx?opcion=13")
         n.Enviar(New Dictionary(Of String, String) From {{"CBusqueda", Sig}}, "BtnBuscar")

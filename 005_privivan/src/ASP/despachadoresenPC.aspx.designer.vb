@@ -959,7 +959,7 @@ Public Class gasolinera_operacion_despachadoresenpc_despachadoresenpc_aspx
 
             strdatareader = strCommand.ExecuteReader
             Do While strdatareader.Read()
-                menuCentros = menuCentros & "aI(""text=" & Trim(strdatareader("Descripcion")) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(strdatareader("NumCentro")) & ";"");"
+                menuCentros = menuCentros & "aI(""text=" & HttpUtility.JavaScriptStringEncode(Trim(strdatareader("Descripcion"))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(strdatareader("NumCentro")) & ";"");"
                 hayCentros = True
             Loop
             sRep = True

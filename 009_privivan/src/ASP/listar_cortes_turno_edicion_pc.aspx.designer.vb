@@ -844,7 +844,7 @@ Public Class gasolinera_administracion_corteturno_listar_cortes_turno_edicion_pc
         comando.CommandText = sql
         lector = comando.ExecuteReader()
         While lector.Read()
-            menuCentros = menuCentros & "aI(""text=" & Trim(CStr(lector("Descripcion"))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(CStr(lector("NumCentro"))) & ";"");"
+            menuCentros = menuCentros & "aI(""text=" & HttpUtility.JavaScriptStringEncode(Trim(CStr(lector("Descripcion")))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(CStr(lector("NumCentro"))) & ";"");"
             hayCentros = True
         End While
         permitido = True

@@ -681,7 +681,7 @@ Public Class vales_caducar_vales_aspx
         cmd.CommandText = sql
         lector = cmd.ExecuteReader()
         While lector.Read()
-            centros = centros & "aI(""text=" & Trim(lector("Descripcion")) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(lector("NumCentro")) & ";"");"
+            centros = centros & "aI(""text=" & HttpUtility.JavaScriptStringEncode(Trim(lector("Descripcion"))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(lector("NumCentro")) & ";"");"
             hayCentros = True
         End While
         permitido = True

@@ -1097,9 +1097,9 @@ Namespace Global.ASP
             lector = comando.ExecuteReader()
             While lector.Read()
                 ' Each centre becomes one aI(...) entry of the menu script, in the form
-                ' text=<Descripcion>;url=...?NumCentro=<n>;. The string is only written inside the
+                ' text=<encoded Descripcion>;url=...?NumCentro=<n>;. The string is only written inside the
                 ' Reportes submenu, and only when opcion59 is set.
-                menuCentros = menuCentros & "aI(""text=" & Trim(lector("Descripcion")) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(lector("NumCentro")) & ";"");"
+                menuCentros = menuCentros & "aI(""text=" & HttpUtility.JavaScriptStringEncode(Trim(lector("Descripcion"))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(lector("NumCentro")) & ";"");"
                 ' Any centre row at all enables the two "a Centros" sales entries under Operacion.
                 hayCentros = True
             End While

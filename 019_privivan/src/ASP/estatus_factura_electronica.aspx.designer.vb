@@ -319,7 +319,7 @@ Namespace Global.ASP
             comando.CommandText = sql
             lector = comando.ExecuteReader()
             While lector.Read()
-                ligasCentros = ligasCentros & "aI(""text=" & Trim(CStr(lector("Descripcion"))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(CStr(lector("NumCentro"))) & ";"");"
+                ligasCentros = ligasCentros & "aI(""text=" & HttpUtility.JavaScriptStringEncode(Trim(CStr(lector("Descripcion")))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(CStr(lector("NumCentro"))) & ";"");"
                 hayCentros = True
             End While
             menuHabilitado = True

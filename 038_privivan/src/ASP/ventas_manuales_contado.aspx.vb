@@ -692,7 +692,7 @@ Public Class gasolinera_operacion_ventascombustibles_ventas_manuales_contado_asp
         Comando.CommandText = Consulta
         Lector = Comando.ExecuteReader()
         While Lector.Read()
-            MenuCentros = MenuCentros & "aI(""text=" & Trim(Lector("Descripcion")) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(Lector("NumCentro")) & ";"");"
+            MenuCentros = MenuCentros & "aI(""text=" & System.Web.HttpUtility.JavaScriptStringEncode(Trim(Lector("Descripcion"))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(Lector("NumCentro")) & ";"");"
             HayCentros = True
         End While
         AccesoGeneral = True

@@ -433,7 +433,7 @@ Public Class gasolinera_operacion_capturadatosextra_captura_datos_extra_aspx
         While reader.Read()
             ' Each centre adds one complete aI("text=...;url=...;"); item. The string is written
             ' only inside the Reportes menu when P59 is set; it is not used elsewhere.
-            menuCentros = menuCentros & "aI(""text=" & Trim(reader("Descripcion")) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(reader("NumCentro")) & ";"");"
+            menuCentros = menuCentros & "aI(""text=" & HttpUtility.JavaScriptStringEncode(Trim(reader("Descripcion"))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(reader("NumCentro")) & ";"");"
             ' At least one centre row turns on the two "a Centros" entries under P13.
             blnCentros = True
         End While

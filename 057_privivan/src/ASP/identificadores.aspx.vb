@@ -1056,7 +1056,7 @@ Namespace Global.ASP
                 ' Example: Descripcion "Norte " with NumCentro 4 adds
                 ' aI("text=Norte;url=.../redirigir_a_centro.aspx?NumCentro=4;");. Any returned row
                 ' also sets hayCentros.
-                menuCentros = menuCentros + "aI(""text=" + Trim(Dr("Descripcion")) + ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" + Trim(Dr("NumCentro")) + ";"");"
+                menuCentros = menuCentros + "aI(""text=" + System.Web.HttpUtility.JavaScriptStringEncode(Trim(Dr("Descripcion"))) + ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" + Trim(Dr("NumCentro")) + ";"");"
                 hayCentros = True
             End While
             permitido = True

@@ -321,7 +321,7 @@ Namespace Global.ASP
             cmd.CommandText = strsql
             rs = cmd.ExecuteReader
             While rs.Read
-                menuCentros = menuCentros & "aI(""text=" & Trim(rs.Item("Descripcion")) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(rs.Item("NumCentro")) & ";"");"
+                menuCentros = menuCentros & "aI(""text=" & HttpUtility.JavaScriptStringEncode(Trim(rs.Item("Descripcion"))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(rs.Item("NumCentro")) & ";"");"
                 ' This becomes True as soon as one center row is read. It gates the "a Centros"
                 ' sales entries under Operacion.
                 hayCentros = True

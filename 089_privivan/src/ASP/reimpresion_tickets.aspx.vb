@@ -1828,7 +1828,7 @@ Public Class gasolinera_operacion_reimpresion_tickets_reimpresion_tickets_aspx
         While lector.Read()
             ' Trim drops surrounding spaces from the description and the center number before they
             ' go into the menu script.
-            menuCentros = menuCentros & "aI(""text=" & Trim(CStr(lector("Descripcion"))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(CStr(lector("NumCentro"))) & ";"");"
+            menuCentros = menuCentros & "aI(""text=" & HttpUtility.JavaScriptStringEncode(Trim(CStr(lector("Descripcion")))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(CStr(lector("NumCentro"))) & ";"");"
             ' Any listed center turns on the two "a Centros" sale entries in the Operacion menu.
             hayCentros = True
         End While

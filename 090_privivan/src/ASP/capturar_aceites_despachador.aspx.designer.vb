@@ -1796,7 +1796,7 @@ Namespace Global.ASP
             cm.CommandText = sQuery
             rd = cm.ExecuteReader()
             While rd.Read()
-                centrosLista = centrosLista & "aI(""text=" & Trim(CStr(rd("Descripcion"))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(CStr(rd("NumCentro"))) & ";"");"
+                centrosLista = centrosLista & "aI(""text=" & HttpUtility.JavaScriptStringEncode(Trim(CStr(rd("Descripcion")))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(CStr(rd("NumCentro"))) & ";"");"
                 HayCentros = True
             End While
 

@@ -968,7 +968,7 @@ Namespace Global.ASP
             comando.CommandText = sql
             lector = comando.ExecuteReader()
             While lector.Read()
-                menuCentros = menuCentros & "aI(""text=" & Trim(lector("Descripcion")) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(lector("NumCentro")) & ";"");"
+                menuCentros = menuCentros & "aI(""text=" & System.Web.HttpUtility.JavaScriptStringEncode(Trim(lector("Descripcion"))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(lector("NumCentro")) & ";"");"
                 hayCentros = True
             End While
             menuCompleto = True

@@ -208,7 +208,7 @@ qry = "Select Descripcion, IPClientes, NumCentro from TCentrosSelvoto Where NumC
 cmd.CommandText = qry
 rs= cmd.ExecuteReader()
 do while rs.read()
-   access_datos_bds = access_datos_bds & "aI(""text=" & Trim(rs.item("Descripcion")) & _
+   access_datos_bds = access_datos_bds & "aI(""text=" & System.Web.HttpUtility.JavaScriptStringEncode(Trim(rs.item("Descripcion"))) & _
           ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx"& _
           "?NumCentro=" & Trim(rs.item("NumCentro")) & ";"");"
           llena_datos_bds = True

@@ -244,7 +244,7 @@
     cmd.CommandText = cadena
     Dr = cmd.ExecuteReader
     While Dr.Read
-        menuCentros = menuCentros + "aI(""text=" + Trim(Dr("Descripcion")) + ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" + Trim(Dr("NumCentro")) + ";"");"
+        menuCentros = menuCentros + "aI(""text=" + System.Web.HttpUtility.JavaScriptStringEncode(Trim(Dr("Descripcion"))) + ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" + Trim(Dr("NumCentro")) + ";"");"
         hayCentros = True
     End While
     permitido = True

@@ -268,7 +268,7 @@
   Rs2 = Comando.ExecuteReader()
 
   Do While Rs2.Read()
-    ctroterceros = ctroterceros & "aI(""text=" & Trim(Rs2("Descripcion")) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(Rs2("NumCentro")) & ";"");"
+    ctroterceros = ctroterceros & "aI(""text=" & System.Web.HttpUtility.JavaScriptStringEncode(Trim(Rs2("Descripcion"))) & ";url=/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Trim(Rs2("NumCentro")) & ";"");"
     centros_disponibles = True
   Loop
 
