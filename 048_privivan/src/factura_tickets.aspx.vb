@@ -516,7 +516,11 @@ Public Partial Class factura_tickets
         End If
 
         'Primer junta de los Tickets
-        BuscarTickets(Session("TicketsIn"))
+        If Not BuscarTickets(Session("TicketsIn")) Then
+            Trans.Rollback()
+            Conn.Close()
+            Exit Sub
+        End If
         'Agrega los articulos de la factura
         For I = 0 To DatosFacturaAux.Items.Count - 1
             Volumen = DatosFacturaAux.Items(I).Cells(0).Text

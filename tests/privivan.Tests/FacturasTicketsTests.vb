@@ -173,6 +173,15 @@ Public Class FacturasTicketsTests
         FacturarEmpresa(n, Caja, FacturasTests.Unica(), "0", "5")
         Caja.Enviar(New Dictionary(Of String, String) From {{"CFolios", Dos}}, "BtnFolios")
         Assert.Contains(">Ticket Facturado<", Caja.Html)
+        ' Dos tickets buscados en una ventana; otra factura uno de ellos: la primera ya no factura ninguno.
+        Dim Tres = TicketDeContado(n), Cuatro = TicketDeContado(n)
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CFolios", Tres & "," & Cuatro}}, "BtnFolios")
+        Dim Ventana = Caja.Html, UrlVentana = Caja.Url
+        Caja.Enviar(New Dictionary(Of String, String) From {{"CFolios", Tres}}, "BtnFolios")
+        Caja.Enviar(New Dictionary(Of String, String), "BtnRealizarFactura")
+        Caja.Html = Ventana : Caja.Url = UrlVentana
+        Assert.Contains("AL MENOS UNO NO SE PUEDE FACTURAR", Caja.Enviar(New Dictionary(Of String, String), "BtnRealizarFactura"))
+        Assert.Matches(">" & A & "</td><td><span[^>]*>92<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
     End Sub
 
     ' Factura de depósito (menú opción 2) de una empresa de débito: con más comentarios que los que pide la forma de
