@@ -217,7 +217,7 @@ Partial Class reporte_empresa
 
                 Dim ArchivoTexto As Object
                 Dim FSO As Object
-                Dim Archivo As String = "/privivan/temporales/MovimientosEmpresa.txt"
+                Dim Archivo As String = "/privivan/temporales/MovimientosEmpresa_" & Guid.NewGuid().ToString("N") & ".txt"
                 Dim Cadena, Formato As String
                 Dim ArrayFormato As Array
                 Dim DatosCampos, DescCampo, Datos As Array 'Declacion de Arrays de lectura.
@@ -311,8 +311,8 @@ Partial Class reporte_empresa
                 LTAbonos.Text = FormatCurrency(Abonos, 2)
                 LTConsumos.Text = FormatCurrency(Consumos, 2)
                 LTVentas.Text = FormatCurrency(Ventas, 2)
-                LTMovimientos.Text = FormatCurrency(Abonos - (Consumos + Ventas), 2)
-                LTConsumosT.Text = FormatCurrency(Consumos + Ventas, 2)
+                LTMovimientos.Text = FormatCurrency(Abonos - Consumos, 2)
+                LTConsumosT.Text = FormatCurrency(Consumos, 2)
 
                 Dim ConexionEXE As SqlConnection = Nothing 'Conexion con la Base de Datos
                 Dim comandoEXE As New SqlCommand  'Defino Comando de la conexion

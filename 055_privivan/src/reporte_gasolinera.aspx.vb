@@ -193,7 +193,7 @@ Partial Class reporte_gasolinera
                         Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ""))
                     End Try
 
-                    sPath = "/privivan/temporales/MovimientosGasolinera.txt"
+                    sPath = "/privivan/temporales/MovimientosGasolinera_" & Guid.NewGuid().ToString("N") & ".txt"
 
                     fs = CreateObject("Scripting.FileSystemObject")
 

@@ -463,7 +463,7 @@ Salir:
     Private Sub LinkTexto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LinkTexto.Click
         Dim i As Integer
         Dim z As Integer
-        Dim Archivo As String = "/privivan/temporales/MovimientosGasolinera.txt"
+        Dim Archivo As String = "/privivan/temporales/MovimientosGasolinera_" & Guid.NewGuid().ToString("N") & ".txt"
 
         'Se escribe el archivo de MOVIMIENTOS
         Dim fso

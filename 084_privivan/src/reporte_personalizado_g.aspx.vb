@@ -9,6 +9,7 @@ Partial Class reportes_reportespersonalizados_reporte_personalizado_g
     Public Parametros As New ParameterFields
     Public Parametro As New ParameterField
     Public myDiscreteValue As New ParameterDiscreteValue
+    Protected NombrePDF As String = "Reporte_Personalizado_G_" & Guid.NewGuid().ToString("N") & ".pdf"
 
     Private Sub Page_Load(sender As Object, e As System.EventArgs) Handles Me.Load
 
@@ -16,8 +17,8 @@ Partial Class reportes_reportespersonalizados_reporte_personalizado_g
         ' cached copy of the page.
         Response.Cache.SetCacheability(HttpCacheability.NoCache)
 
-        ' The report is built and exported only on the first request; postbacks reuse whatever PDF
-        ' is already on disk.
+        ' The report is built and exported only on the first request; a postback exports nothing, so
+        ' its object tag names a PDF that was never written.
         If Not Page.IsPostBack Then
             LlenarReporte("Grid")
         End If
@@ -185,9 +186,9 @@ Partial Class reportes_reportespersonalizados_reporte_personalizado_g
         MyReport.Load(Server.MapPath("/privivan/reportes/reportespersonalizados/" & RutaRPT))
         MyReport.SetDataSource(DS)
 
-        ' The page's object tag loads /privivan/temporales/Reporte_Personalizado_G.pdf, so this
-        ' file name must stay the same.
-        MyReport.ExportToDisk(ExportFormatType.PortableDocFormat, Server.MapPath(Application("FolderFacturas")) & "\Reporte_Personalizado_G.pdf")
+        ' The page's object tag loads /privivan/temporales/ & NombrePDF, a name of this request
+        ' only, so two users' reports never share a file.
+        MyReport.ExportToDisk(ExportFormatType.PortableDocFormat, Server.MapPath(Application("FolderFacturas")) & "\" & NombrePDF)
 
         Finally
             MyReport.Close()

@@ -81,8 +81,9 @@ Partial Class reporte_corte_turno_pc
         DetallesDesp = Request.Item("DetallesDesp")
         Detalles = Request.Item("Detalles")
 
+        Dim NombrePDF As String = "corte_turno_pc_" & Guid.NewGuid().ToString("N") & ".pdf"
         Dim RutaPDF As String
-        RutaPDF = Server.MapPath("/privivan/temporales/") & "corte_turno_pc.pdf"
+        RutaPDF = Server.MapPath("/privivan/temporales/") & NombrePDF
         Dim RutaReporte As String
         If (Request.Item("ImprimirCompleto") = "1") Then
             RutaReporte = Server.MapPath("/privivan/gasolinera/administracion/corteturno/") & "corte_turno_pc.rpt"
@@ -110,7 +111,7 @@ Partial Class reporte_corte_turno_pc
                 rptDocument.ExportToDisk(CrystalDecisions.Shared.ExportFormatType.PortableDocFormat, RutaPDF)
                 rptDocument.Close()
                 rptDocument = Nothing
-                lblEjecutar.Text = "<script>location='/privivan/temporales/corte_turno_pc.pdf';</script>"
+                lblEjecutar.Text = "<script>location='/privivan/temporales/" & NombrePDF & "';</script>"
 
             Catch ex As Exception
                 lblEjecutar.Text = ex.Message & "<br />El reporte requiere los parametros:"

@@ -61,8 +61,10 @@ Public Class ReportesTests
         n.Enviar(New Dictionary(Of String, String) From {{"CProcedimiento", Proc}, {"CProcedimientoDetalle", "CREATE PROCEDURE dbo." & Proc & " (@FechaInicial datetime, @FechaFinal datetime)AS" & vbCrLf &
                  "Select TEmpresas.Siglas as x, Sum(TMovs.Monto) as y Into dbo.TMovsReportes From TMovs, TEmpresas Where TMovs.NumEmpresa = TEmpresas.NumEmpresa and TMovs.TipoMov = 1 and TMovs.Fecha Between @FechaInicial and @FechaFinal Group by TEmpresas.Siglas"}}, "BtnAceptar")
         n.Abrir(Personalizados & "reportes_personalizados.aspx")
-        Assert.Contains("Reporte_Personalizado_G.pdf", n.Abrir(Personalizados & "reporte_personalizado_g.aspx?TipoReporte=1&FECHAINICIAL=" & Hoy & "&FECHAFINAL=" & Hoy & "%2023:59"))
-        Assert.Contains(Sig, n.Abrir("/privivan/temporales/Reporte_Personalizado_G.pdf"))
+        Dim Pdf = Function() Regex.Match(n.Abrir(Personalizados & "reporte_personalizado_g.aspx?TipoReporte=1&FECHAINICIAL=" & Hoy & "&FECHAFINAL=" & Hoy & "%2023:59"), "data='(/privivan/temporales/Reporte_Personalizado_G_\w+\.pdf)'").Groups(1).Value
+        Dim Primero = Pdf()
+        Assert.Contains(Sig, n.Abrir(Primero))
+        Assert.NotEqual(Primero, Pdf())
     End Sub
 
     ' Sincronizar: los formatos SQL y sus procedimientos pasan a otra base; la segunda vista los lista allá.
@@ -126,13 +128,14 @@ Public Class ReportesTests
         Assert.Contains("Relacion_Creditos.rpt", n.Abrir("/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoReporte=5&FechaHasta=" & Hoy))
     End Sub
 
-    ' Ventas por empresas en archivo de texto: la página escribe MovimientosGasolinera.txt (con el FileSystemObject del
-    ' programa) y lo pasa a su programa de archivos.
+    ' Ventas por empresas en archivo de texto: la página escribe un MovimientosGasolinera_*.txt propio (con el FileSystemObject
+    ' del programa) y lo pasa a su programa de archivos.
     <Fact>
     Public Sub ReporteDeGasolineraEnArchivoDeTexto()
         Dim n = Navegador.Administrador(), Hoy = Date.Today.ToString("dd/MM/yyyy")
-        Assert.Contains("wfm.dll/Archivo?archivo=", n.Abrir("/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoReporte=0&Archivo=1&FechaInicial=" & Hoy & "&FechaFinal=" & Hoy & "%2023:59"))
-        Assert.Contains("Fecha              ,Folio  ,Vehiculo", n.Abrir("/privivan/temporales/MovimientosGasolinera.txt"))
+        Dim Descarga = Regex.Match(n.Abrir("/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoReporte=0&Archivo=1&FechaInicial=" & Hoy & "&FechaFinal=" & Hoy & "%2023:59"), "location='([^']+)'").Groups(1).Value
+        Assert.Contains("wfm.dll/Archivo?archivo=", Descarga)
+        Assert.Contains("Fecha              ,Folio  ,Vehiculo", n.Abrir(Descarga))
     End Sub
 
     ' Reportes de empresa: el de cargos pasa sus totales al reporte; el de movimientos para Excel los muestra en la página.
@@ -148,6 +151,12 @@ Public Class ReportesTests
         Html = n.Abrir(Reporte & "13")
         Assert.Contains("Empresa " & Sig, Html)
         Assert.Matches("Cargo</td><td>[\d.]+</td><td>150", Html)
+        ' Las ventas de productos de FLOORI (empresa 4 de db/, el 01/06/2025) cuentan una vez en los consumos y los movimientos.
+        Html = n.Abrir(Reporte.Replace("NumEmpresa=" & Num, "NumEmpresa=4").Replace(Hoy, "01/06/2025") & "13")
+        Dim Valor = Function(Id As String) Decimal.Parse(Regex.Match(Html, "id=""" & Id & """[^>]*>([^<]*)<").Groups(1).Value.Replace("$", "").Replace(",", ""), Globalization.CultureInfo.InvariantCulture)
+        Assert.NotEqual(0D, Valor("LTVentas"))
+        Assert.Equal(Valor("LTConsumos"), Valor("LTConsumosT"))
+        Assert.Equal(Valor("LTAbonos") - Valor("LTConsumos"), Valor("LTMovimientos"))
         ' La exportación a texto (10) toma el tipo de cada campo de su formato de syscolumns / systypes; el archivo se descarga.
         Dim Archivo = Regex.Match(n.Abrir(Reporte & "10&NumFormato=1&TipoMovTexto=1"), "location='(/privivan/radecexe/wfm\.dll/Archivo\?archivo=[^']+)'").Groups(1).Value
         Assert.Contains(Date.Today.ToString("yyyy-MM-dd"), n.Abrir(Archivo))

@@ -54,7 +54,7 @@ Namespace Global.ASP
                 "                width='800px' " & vbCrLf & _
                 "                id='objPDF' " & vbCrLf & _
                 "                type='application/pdf' " & vbCrLf & _
-                "                data='/privivan/temporales/Reporte_Personalizado_G.pdf'>" & vbCrLf & _
+                "                data='/privivan/temporales/" & NombrePDF & "'>" & vbCrLf & _
                 "            </object>" & vbCrLf & _
                 "        </div> " & vbCrLf & _
                 "    "))
