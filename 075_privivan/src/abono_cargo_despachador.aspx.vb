@@ -117,6 +117,9 @@ Partial Public Class abono_cargo_despachador
     End Sub
 
     Private Sub BtnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAceptar.Click
+        If Not Page.IsValid Then
+            Exit Sub
+        End If
         'variables de conexion Local*****
         Dim Comando As Data.SqlClient.SqlCommand
         Dim Conexion As SqlConnection = Nothing

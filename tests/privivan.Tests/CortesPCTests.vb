@@ -178,6 +178,8 @@ Public Class CortesPCTests
         Dim D = EnTurno(n, "4000000000000025", "LAURA MEZA")(0)
         n.Abrir("/privivan/despachadores/abono_cargo_despachador.aspx?NumDespachador=" & D)
         n.Enviar(Campos("CMonto", "75", "CDescripcion", "FALTANTE", "TipoMovimiento", "2"), "BtnAceptar")
+        ' Un monto fuera del rango de REMonto no se aplica aunque la forma llegue sin la validación del navegador.
+        n.Enviar(Campos("CMonto", "-75", "CDescripcion", "FALTANTE", "TipoMovimiento", "2"), "BtnAceptar")
         n.Abrir(Corte & "corte_turno1.aspx")
         Assert.Contains("Seleccione los despachadores", n.Enviar(Campos(), "BtnSiguiente"))
         n.Enviar(Campos("DespAut", D), "BtnSiguiente")
