@@ -70,8 +70,9 @@ Public Class CortesPCTests
         Dim Ventana = Regex.Match(n.Enviar(Campos("__EVENTTARGET", Imprimir, "ChkImprimirSimplificado", "on")), "window.open\('([^']+)'").Groups(1).Value
         Assert.Contains("reporte_corte_turno_pc.aspx?ImprimirCompleto=1&NumEs=1&NumCorteTurno=", Ventana)
         Dim Pdf = Function() Regex.Match(New Navegador().Abrir(Ventana), "location='(/privivan/temporales/corte_turno_pc_\w+\.pdf)'").Groups(1).Value
-        Assert.NotEqual("", Pdf())
-        Assert.NotEqual(Pdf(), Pdf())
+        Dim Primero = Pdf()
+        Assert.NotEqual("", Primero)
+        Assert.NotEqual(Primero, Pdf())
         n.Abrir(Lista)
         Dim Cerrar = Regex.Matches(Renglon(n.Html, "CORTE PC IMPRIMIR").Value, "__doPostBack\(&#39;([^&]+)&#39;")(1).Groups(1).Value
         n.Enviar(Campos("__EVENTTARGET", Cerrar))
