@@ -78,11 +78,13 @@ Public Module Facturas
             dr.Read()
             SerieElectronica = dr("SerieElectronica")
         Catch ex As Exception
+            cn.Close()
             ImprimirFactura = "0"
             Exit Function
         End Try
         dr.Close()
         dr = Nothing
+        cn.Close()
         cn = Nothing
 
         ' A non-electronic series is reported as "ERROR", and nothing is printed.
@@ -360,6 +362,7 @@ Public Module Facturas
                         ' throws. The result still starts with "00", followed by the error text
                         ' and the query.
                         ImprimirFacturaElectronica = "00 " + Err.Description + " " + Q
+                        cn.Close()
                     End Try
                     Exit Function
                 ElseIf dr("Estado") = 3 Or dr("Estado") = 5 Or dr("Estado") = 7 Or dr("Estado") = 9 Then
@@ -379,6 +382,7 @@ Public Module Facturas
                         Exit Function
                     Catch
                         ImprimirFacturaElectronica = "01 Error WS e: " + Err.Description
+                        cn.Close()
                         Exit Function
                     End Try
                 End If
@@ -437,6 +441,7 @@ Public Module Facturas
             ReImprimirFacturaElectronica = "00 " & NombreArchivo & ".pdf"
         Catch
             ReImprimirFacturaElectronica = "00 " + Err.Description + " " + Q
+            cn.Close()
         End Try
     End Function
 
@@ -474,6 +479,7 @@ Public Module Facturas
             cm.ExecuteNonQuery()
         Catch ex As Exception
             EscribirENBitacora(ex.Message + " SQL:" + Q)
+            cn.Close()
             CancelarFacturaElectronica = "1"
             Exit Function
         End Try
@@ -488,6 +494,7 @@ Public Module Facturas
             dr.Close()
         Catch ex As Exception
             EscribirENBitacora(ex.Message + " SQL:" + Q)
+            cn.Close()
             CancelarFacturaElectronica = "2"
             Exit Function
         End Try
@@ -506,6 +513,7 @@ Public Module Facturas
                 ' 3, the first poll already returns "OK".
                 If dr("Estado") <> 0 Then
                     Inicio = DateAdd(DateInterval.Minute, -1, Now)
+                    cn.Close()
                     CancelarFacturaElectronica = "OK"
                     Exit Function
                 End If
@@ -513,10 +521,12 @@ Public Module Facturas
                 System.Threading.Thread.Sleep(500)
             Catch ex As Exception
                 EscribirENBitacora(ex.Message + " SQL:" + Q)
+                cn.Close()
                 CancelarFacturaElectronica = "1"
                 Exit Function
             End Try
         Loop
+        cn.Close()
         ' This is the timeout result, returned exactly as spelled here.
         CancelarFacturaElectronica = "unknokw"
     End Function
@@ -586,6 +596,8 @@ Public Module Facturas
             dr.Close()
 
         Catch
+            cn.Close()
+            hcn.Close()
             ImprimirVale = "1"
             Exit Function
         End Try

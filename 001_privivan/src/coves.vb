@@ -58,6 +58,7 @@ Public Module coves
             Nombre = Folder + ClavePemex + NumEs.ToString + Concepto + Fecha + ".txt"
             Res.Close()
         Catch ex As Exception
+            Conn.Close()
             Return "-1"
         End Try
 
@@ -82,6 +83,7 @@ Public Module coves
 
             Res.Close()
         Catch ex As Exception
+            Conn.Close()
             Return "-1"
         End Try
 
@@ -98,13 +100,14 @@ Public Module coves
                 Res.Close()
                 Archivo.close()
             Catch ex As Exception
+                Conn.Close()
                 Return "-1"
             End Try
         Else
             Archivo.close()
         End If
 
-
+        Conn.Close()
         Return "1"
 
     End Function

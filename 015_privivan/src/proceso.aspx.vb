@@ -204,6 +204,7 @@ Public Class proceso
             ' Response.Redirect ends the request, so after this rollback the audit insert and
             ' Commit never run.
             tran.Rollback()
+            cnProceso.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=130&error=" + _
             Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
 
@@ -221,6 +222,7 @@ Public Class proceso
 
         Catch Exc As Exception
             tran.Rollback()
+            cnProceso.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         End Try
 
@@ -293,6 +295,7 @@ Public Class proceso
             cmdProceso.ExecuteNonQuery()
         Catch
             tran.Rollback()
+            cnProceso.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=130&error=" + _
             Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
 
@@ -312,6 +315,7 @@ Public Class proceso
 
         Catch Exc As Exception
             tran.Rollback()
+            cnProceso.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         End Try
 

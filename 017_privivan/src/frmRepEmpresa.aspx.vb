@@ -614,6 +614,7 @@ Partial Class reporte_empresa
             Case "ES"
                 Tabla = "TEstaciones"
             Case "TEXTO"
+                ConexionEXE.Close()
                 Select Case Campo
                     Case "ESPACIO"
                         Consult = "'" & Space(Largo) & "'"

@@ -329,16 +329,22 @@ Partial Public Class alta_empresa
         If IsNumeric(dataRead("RazonSocial")) Then
             Dim NumEmpresaExistente As String = dataRead("Razonsocial")
             dataRead.Close()
+            transaction.Rollback()
+            myConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=1&ref=" & NumEmpresaExistente & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
         End If
         If IsNumeric(dataRead("Siglas")) Then
             Dim NumEmpresaExistente As String = dataRead("Siglas")
             dataRead.Close()
+            transaction.Rollback()
+            myConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=2&ref=" & NumEmpresaExistente & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
         End If
         If IsNumeric(dataRead("RFC")) Then
             Dim NumEmpresaExistente As String = dataRead("RFC")
             dataRead.Close()
+            transaction.Rollback()
+            myConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=3&ref=" & NumEmpresaExistente & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
         End If
         dataRead.Close()
@@ -422,6 +428,7 @@ Partial Public Class alta_empresa
 
         Catch
             transaction.Rollback()
+            myConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=101&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
         End Try
 
@@ -439,6 +446,7 @@ Partial Public Class alta_empresa
             dataRead.Close()
         Catch
             transaction.Rollback()
+            myConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=1001&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
         End Try
 
@@ -461,6 +469,7 @@ Partial Public Class alta_empresa
 
         Catch
             transaction.Rollback()
+            myConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=106&ref=" & ListaDeptos.Desripcions.GetValue(ListaDiv1Id).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
         End Try
 
@@ -483,6 +492,7 @@ Partial Public Class alta_empresa
 
         Catch
             transaction.Rollback()
+            myConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & ListaBandas.Desripcions.GetValue(ListaDiv2Id).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
         End Try
 
@@ -501,6 +511,7 @@ Partial Public Class alta_empresa
             Next
         Catch
             transaction.Rollback()
+            myConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=117&ref=" & ProductosAut.Items(ListaDiv1Id).Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
         End Try
 
@@ -518,6 +529,7 @@ Partial Public Class alta_empresa
             cmdSelect.ExecuteNonQuery()
         Catch
             transaction.Rollback()
+            myConnection.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=118&ref=Alta de Empresa: " & CRazonSocial.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, sql))
         End Try
 

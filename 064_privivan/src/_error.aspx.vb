@@ -808,6 +808,7 @@ Public Class _error
                     Registro.Close() : Con.Close() : Con = Nothing
                 Catch
                     Label3.Text = "Identificador No Existe"
+                    If Con IsNot Nothing Then Con.Close()
                 End Try
                 Try
                     sSQL = "Select Descripcion, Placas From TVehiculos Where Identificador = @ref"
@@ -819,6 +820,7 @@ Public Class _error
                     Label3.Text = "Vehiculo: " + Server.HtmlEncode(Registro("Descripcion").ToString) + "," + Server.HtmlEncode(Registro("Placas").ToString)
                     Registro.Close() : Con.Close() : Con = Nothing
                 Catch
+                    If Con IsNot Nothing Then Con.Close()
                 End Try
                 Try
                     sSQL = "Select Nombre, SobreNombre From TDespachadores Where Identificador = @ref"
@@ -830,6 +832,7 @@ Public Class _error
                     Label3.Text = "Despachador: " + Server.HtmlEncode(Registro("Nombre").ToString) + "," + Server.HtmlEncode(Registro("SobreNombre").ToString)
                     Registro.Close() : Con.Close() : Con = Nothing
                 Catch
+                    If Con IsNot Nothing Then Con.Close()
                 End Try
                 Try
                     sSQL = "Select Nombre, SobreNombre From TUsuarios Where Identificador = @ref"
@@ -841,6 +844,7 @@ Public Class _error
                     Label3.Text = "Usuario: " + Server.HtmlEncode(Registro("Nombre").ToString) + "," + Server.HtmlEncode(Registro("SobreNombre").ToString)
                     Registro.Close() : Con.Close() : Con = Nothing
                 Catch
+                    If Con IsNot Nothing Then Con.Close()
                 End Try
             Case 370 : Label1.Text = "No se pudo Asignar el Identificador al Conductor" : Label2.Text = "Identificador: " & Server.HtmlEncode(Referencia)
             Case 371 : Label1.Text = "No se pudo Asignar el Identificador al Vehiculo" : Label2.Text = "Identificador: " & Server.HtmlEncode(Referencia)

@@ -176,6 +176,7 @@ Public Class alta_formato_vales
         Catch
             ' Roll back before redirecting, since the redirect ends the request.
             Transaccion.Rollback()
+            Conn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=130&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ConsultaSQL))
         End Try
 
@@ -230,6 +231,7 @@ Public Class alta_formato_vales
                     Comm.ExecuteNonQuery()
                 Catch
                     Transaccion.Rollback()
+                    Conn.Close()
                     Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, ConsultaSQL))
                 End Try
             End If
