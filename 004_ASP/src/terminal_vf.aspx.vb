@@ -63,6 +63,7 @@ Partial Class gasolinera_configuracion_vf_terminal_vf
                 CTipoTerminal.DataBind()
                 Trec.Close()
             Catch objError As Exception
+                Tcon.close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tsql))
             End Try
             '***** Leer tipos de Transaccion 
@@ -75,6 +76,7 @@ Partial Class gasolinera_configuracion_vf_terminal_vf
                 CTipoTransaccion.DataBind()
                 Trec.Close()
             Catch objError As Exception
+                Tcon.close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tsql))
             End Try
             '****Leer Terminal
@@ -144,6 +146,7 @@ Partial Class gasolinera_configuracion_vf_terminal_vf
                 Next
                 Trec.Close()
             Catch objError As Exception
+                Tcon.close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tsql))
             End Try
             Tcon.close()
@@ -171,6 +174,7 @@ Partial Class gasolinera_configuracion_vf_terminal_vf
             Tcmd.Connection = Tcon
             Tcmd.Transaction = Ttrn
         Catch objError As Exception
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=0&ref=Base Datos: " & Application("BD") & ", Servidor: " & Application("Servidor") & "&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, ""))
         End Try
         '****Actualizar Terminal
         Try
@@ -198,6 +202,7 @@ Partial Class gasolinera_configuracion_vf_terminal_vf
             Tcmd.ExecuteNonQuery()
         Catch objError As Exception
             Ttrn.Rollback()
+            Tcon.close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tsql))
         End Try
         '***** Insertar en bitacora
@@ -211,6 +216,7 @@ Partial Class gasolinera_configuracion_vf_terminal_vf
             Tcmd.ExecuteNonQuery()
         Catch objError As Exception
             Ttrn.Rollback()
+            Tcon.close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=118&ref=Alta de Posicion de Carga&error=" & privivan.Codificar.QuitarCambioDeLinea(Err.Description, Tsql))
         End Try
         Try

@@ -130,6 +130,7 @@ Partial Class alta_exhibidor_productos
             Cm.Connection = Cn
             Cm.Transaction = Tr
         Catch
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=0&ref=Base Datos: " + Application("BD") + ", Servidor: " + Application("Servidor") + "&error=" + QuitarCambioDeLinea(Err.Description, ""))
         End Try
 
         Try
