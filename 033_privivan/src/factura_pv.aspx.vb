@@ -615,14 +615,17 @@ Public Class factura_pv
                     Case "0", "2", "3"
                         If Tipo = "0" And CProductos.Text = "False" Then
                             Mensaje.alert("Usuario no tiene Autorizado a Facturar Productos")
+                            Conn.Close()
                             Return False
                         End If
                         If Tipo = "2" And CVales.Text = "False" Then
                             Mensaje.alert("Usuario no tiene Autorizado a Facturar Vales")
+                            Conn.Close()
                             Return False
                         End If
                         If Tipo = "3" And CServicios.Text = "False" Then
                             Mensaje.alert("Usuario no tiene Autorizado a Facturar Servicios")
+                            Conn.Close()
                             Return False
                         End If
                         CNumMov.Text = "0"
@@ -636,6 +639,7 @@ Public Class factura_pv
                     Case "1"
                         If CCombustibles.Text = "False" Then
                             Mensaje.alert("Usuario no tiene Autorizado a Combustibles")
+                            Conn.Close()
                             Return False
                         End If
                         CNumMov.Text = "0"
@@ -650,10 +654,12 @@ Public Class factura_pv
 
                         CProducto.Text = Dr("Producto")
                         CTipoProducto.Text = Tipo.ToString
+                        Conn.Close()
                         Return True
                 End Select
 
                 Dr.Close()
+                Conn.Close()
 
                 Return True
 
@@ -951,7 +957,7 @@ Public Class factura_pv
         A = Split(QuitarTickets, ",")
         'replace
         For i = 0 To UBound(A)
-            Tickets = Replace(Tickets, Trim(A(i)), "")
+            Tickets = Replace("," & Tickets & ",", "," & Trim(A(i)) & ",", ",")
         Next
         A = Split(Tickets, ",")
         'limpieza
