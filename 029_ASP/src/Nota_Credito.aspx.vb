@@ -520,7 +520,7 @@ Redireccionar:
     End Function
 
     ''' <summary>
-    ''' Builds the credit note from the items of the applied invoice at 100 percent, sends it, and
+    ''' Builds the credit note from the items of the parent invoice at 100 percent, sends it, and
     ''' waits for its stamped response.
     ''' </summary>
     Protected Function GenerarNotaCredito(ByVal NumFacturaPadre As Integer, ByVal NumSeriePadre As Integer, ByVal NumFacturaAplicada As Integer, ByVal NumSerieAplicada As Integer, ByVal NumUsuario As Integer) As factFacturas.RespuestaTransaccion
@@ -534,8 +534,8 @@ Redireccionar:
         Dim Concepto As String = ""
 
         Dim objFactFactura As New factFacturas.factFactura
-        ' The lookup uses the applied invoice, which is 0/0 when there was no debt.
-        objFactFactura = objFactura.BuscarFacturaE(NumFacturaAplicada, NumSerieAplicada, Application("Conexion"))
+        ' The lookup uses the parent invoice; the applied one is 0/0 when there was no debt.
+        objFactFactura = objFactura.BuscarFacturaE(NumFacturaPadre, NumSeriePadre, Application("Conexion"))
 
         ' Binding the grid is how the item values are read below. Its template must define
         ' lblDescripcion, lblIEPS, lblImporteReal, lblPrecioReal, lblTotalIEPS, lblTotalIVA and
