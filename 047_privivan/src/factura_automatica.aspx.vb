@@ -516,7 +516,7 @@ Public Class factura_automatica
             Try
                 strSql = "Insert Into TArticulosFactura " + _
                         "(NumFactura, NumSerie, Volumen, Descripcion, Precio, Monto, IEPS, TotalIEPS, TotalIVA) Values " + _
-                       "(" + CNumFactura.Text + ", " + CNumSerie.Text + "," + DataGridAux.Items(I).Cells(0).Text + ",'" + DataGridAux.Items(I).Cells(1).Text + "'," + DataGridAux.Items(I).Cells(2).Text + "," + DataGridAux.Items(I).Cells(3).Text + ", " + DataGridAux.Items(I).Cells(4).Text + ", " + DataGridAux.Items(I).Cells(5).Text + ", " + DataGridAux.Items(I).Cells(6).Text + ")"
+                       "(" + CNumFactura.Text + ", " + CNumSerie.Text + "," + DataGridAux.Items(I).Cells(0).Text + ",@Descripcion," + DataGridAux.Items(I).Cells(2).Text + "," + DataGridAux.Items(I).Cells(3).Text + ", " + DataGridAux.Items(I).Cells(4).Text + ", " + DataGridAux.Items(I).Cells(5).Text + ", " + DataGridAux.Items(I).Cells(6).Text + ")"
 
 
                 Titulo += FormatNumber(DataGridAux.Items(I).Cells(0).Text) & " Litros de " & Trim(DataGridAux.Items(I).Cells(1).Text) & " (" & FormatCurrency(DataGridAux.Items(I).Cells(2).Text) & ") "
@@ -524,10 +524,13 @@ Public Class factura_automatica
 
                 Comm.CommandTimeout = Variables.TimeOutCommand
                 Comm.CommandText = strSql
+                Comm.Parameters.Clear()
+                Comm.Parameters.AddWithValue("@Descripcion", DataGridAux.Items(I).Cells(1).Text)
                 Comm.ExecuteNonQuery()
 
             Catch
                 trans.Rollback()
+                Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSql))
             End Try
         Next
 
@@ -614,6 +617,7 @@ Public Class factura_automatica
             Comm.ExecuteNonQuery()
         Catch
             trans.Rollback()
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, strSql))
         End Try
         '********************************* ********************************************************************
 
