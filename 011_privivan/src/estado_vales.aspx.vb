@@ -315,8 +315,14 @@ Partial Public Class estado_vales
         ' The first two characters are the voucher type and the rest is the number, so "071234"
         ' gives TipoVale 7 and NumVale 1234. Leading zeros are lost in the Integer conversion, and
         ' non-digits make it throw.
-        NumVale = CodigoBarras.Substring(2, CodigoBarras.Length - 2)
-        Dim TipoVale As Integer = CodigoBarras.Substring(0, 2)
+        Dim TipoVale As Integer
+        Try
+            NumVale = CodigoBarras.Substring(2, CodigoBarras.Length - 2)
+            TipoVale = CodigoBarras.Substring(0, 2)
+        Catch
+            BuscarVale(CodigoBarras, PonerleFocusA)
+            Return
+        End Try
         Try 'Abrimos la conexion a la Base de Datos
             Conexion = New SqlClient.SqlConnection(Cnn)
             Conexion.Open()

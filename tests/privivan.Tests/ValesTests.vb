@@ -78,6 +78,8 @@ Public Class ValesTests
         Assert.Contains("id=""LEstadoVale"">RECIBIDO<", Cambiar(n, "5", Inicial))
         Assert.Contains("no se encuentra en Transito", Cambiar(n, "1", Inicial + 1))
         Assert.Equal("IMPRESO", Estado(n, Inicial + 1))
+        n.Abrir("/privivan/vales/estado_vales.aspx")
+        Assert.Contains("NO SE ENCONTRO EL VALE", n.Enviar(New Dictionary(Of String, String) From {{"RadioEstadoVale", "1"}, {"CCodigoBarras", "1"}}, "BtnBuscarPorTeclado"))
     End Sub
 
     <Fact>
