@@ -59,6 +59,9 @@ Partial Public Class redirigir_a_centro
                 Session("al") = "http://" + dr.Item("IPClientes").ToString.Trim() + "/centro/remotogas/movil_remotogas.aspx"
                 Session("ad") = Session.Item("idenvalidar")
             Catch
+                If dr IsNot Nothing Then dr.Close()
+                conn.Close()
+                Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, consulta))
             Finally
                 ' Both queries share one connection, and it allows only one open reader, so this
                 ' reader must be closed before the next ExecuteReader.
@@ -75,9 +78,11 @@ Partial Public Class redirigir_a_centro
                 dr.Read()
                 Session("na") = dr.Item("NumEs")
             Catch
+                Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, consulta))
             Finally
                 If dr IsNot Nothing Then dr.Close()
-                ' The connection is closed only here, after both queries that share it.
+                ' Unless the centre lookup failed, the connection is closed only here, after both
+                ' queries that share it.
                 conn.Close()
                 conn = Nothing
             End Try

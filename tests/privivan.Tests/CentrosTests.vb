@@ -128,6 +128,10 @@ Public Class CentrosTests
         n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=" & Numero)
         Assert.Contains("action=""http://127.0.0.1:" & PuertoCentro & "/centro/remotogas/movil_remotogas.aspx""", n.Html)
         Assert.Contains("value=""1000000000000001"" name=""ad""", n.Html)
+        ' Un centro que no existe lleva a la página de error, no al centro anterior.
+        n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/redirigir_a_centro.aspx?NumCentro=99999")
+        Assert.Contains("err=-1", n.Url)
+        Assert.DoesNotContain("movil_remotogas.aspx", n.Html)
     End Sub
 
     <Fact>
