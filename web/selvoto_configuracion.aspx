@@ -45,7 +45,7 @@
 	rdr = cmd.ExecuteReader()
 
 	While rdr.Read()
-		Select Case rdr("opcion")
+		Select Case Convert.ToString(rdr("opcion"))
 			Case "12"
 				opcion12 = True
 			Case "69"

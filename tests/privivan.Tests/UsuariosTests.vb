@@ -42,6 +42,12 @@ Public Class UsuariosTests
         Dim b = Entra("0000000000001481", "3000000000000002", "CAJA 14A").Abrir("/privivan/selvoto.asp")
         Assert.Contains("listar_usuarios.aspx?opcion=44", b)
         Assert.DoesNotContain("listar_usuarios.aspx?opcion=41", b)
+        ' Sin ninguna opción entra con los menús de operación y de configuración.
+        Assert.Contains("Alta de Usuario Nombre: GINA SIETE", AltaUsuario(n, "3000000000000007", "GINA SIETE", ""))
+        Dim g = Entra("0000000000001481", "3000000000000007", "CAJA 14A")
+        Assert.EndsWith("/privivan/selvoto_operacion.aspx", New Uri(g.Url).AbsolutePath)
+        Assert.Contains("showmenu=Operacion", g.Html)
+        Assert.Contains("text=Detalles del Usuario", g.Abrir("/privivan/selvoto_configuracion.aspx"))
     End Sub
 
     ' Un navegador manda sólo las opciones elegidas: el subm() de la forma, que elige todas las autorizadas, corre dentro

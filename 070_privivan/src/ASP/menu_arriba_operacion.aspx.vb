@@ -112,6 +112,7 @@ Namespace Global.ASP
 
             'abrir conexion
             Dim sqlConn = New SqlConnection(ConnStr)
+            Try
             sqlConn.Open()
             cmd.Connection = sqlConn
 
@@ -135,7 +136,7 @@ Namespace Global.ASP
             ' not listed below are ignored.
             While rs.Read
 
-                Select Case rs.Item("opcion")
+                Select Case Convert.ToString(rs.Item("opcion"))
                     Case "11"
                         opcion11 = True
                     Case "12"
@@ -494,6 +495,9 @@ Namespace Global.ASP
             End If
             ' This closing resource span must stay last, after the Vales block.
             __w.Write(vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Consultas"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf & vbCrLf & "aI(""text=Movimientos;url=/privivan/gasolinera/consultas/movimientos/selvoto_movimientos.aspx;"");" & vbCrLf & "aI(""text=Monitor de Movimientos;url=/privivan/gasolinera/consultas/movimientos/movimientos_visual.aspx;"");" & vbCrLf & "aI(""text=Movimiento;url=/privivan/gasolinera/consultas/movimientos/selvoto_movimiento.aspx;"");" & vbCrLf & "aI(""text=Identificadores;url=/privivan/gasolinera/consultas/identificadores/identificadores.aspx;"");" & vbCrLf & vbCrLf & "}" & vbCrLf & vbCrLf & "with(milonic=new menuname(""Modulos"")){" & vbCrLf & "margin=3;" & vbCrLf & "style=vertStyle;" & vbCrLf & "top=""offset=2"";" & vbCrLf & vbCrLf & "aI(""text=Catalogos;url=/privivan/selvoto.asp;"");" & vbCrLf & "aI(""text=Configuracion;url=/privivan/selvoto_configuracion.aspx;"");" & vbCrLf & vbCrLf & "}" & vbCrLf)
+            Finally
+            sqlConn.Close()
+            End Try
         End Sub
 
         <DebuggerNonUserCode()>
