@@ -61,8 +61,7 @@ Public Class FacturacionPeriodicaTests
         ' Una venta de ayer de un producto con apóstrofo en su descripción es un renglón más de la factura.
         UsuariosTests.Consola(n)
         n.Enviar(New Dictionary(Of String, String) From {{"CSQL", "Insert Into TProductos (Codigo, Descripcion, Precio, PrecioFact) " &
-                 "Values ('" & A & "', 'D''ORO " & A & "', 100, 100)"}, {"BtnPlay.x", "1"}, {"BtnPlay.y", "1"}})
-        n.Enviar(New Dictionary(Of String, String) From {{"CSQL", "Insert Into TMovs (NumEs, NumEmpresa, TipoMov, Producto, Precio, Volumen, Monto, FechaFact) " &
+                 "Values ('" & A & "', 'D''ORO " & A & "', 100, 100) Insert Into TMovs (NumEs, NumEmpresa, TipoMov, Producto, Precio, Volumen, Monto, FechaFact) " &
                  "Select 1, NumEmpresa, 3, (Select Producto From TProductos Where Codigo = '" & A & "'), 100, 1, 100, GetDate() - 1 From TEmpresas Where Siglas = '" & A & "'"}, {"BtnPlay.x", "1"}, {"BtnPlay.y", "1"}})
         c.Enviar(New Dictionary(Of String, String) From {{Fila, "on"}}, "BtnRealizarFacturas")
         Assert.Contains("Facturas realizadas", c.Html)
