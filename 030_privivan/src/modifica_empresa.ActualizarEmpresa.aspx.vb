@@ -81,19 +81,23 @@ Partial Public Class modifica_empresa
             If IsNumeric(Rs("RazonSocial")) Then
                 Datos = Rs("Razonsocial")
                 Rs.Close()
+                Conn.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=1&ref=" & Datos & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End If
             If IsNumeric(Rs("Siglas")) Then
                 Datos = Rs("Siglas")
                 Rs.Close()
+                Conn.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=2&ref=" & Datos & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End If
             If IsNumeric(Rs("RFC")) Then
                 Datos = Rs("RFC")
                 Rs.Close()
+                Conn.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=3&ref=" & Datos & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End If
             If (CTipoEmpresa.SelectedItem.Value = 0 Or CTipoEmpresa.SelectedItem.Value = 3) And Math.Round(Double.Parse(CCreditoMaximo.Text)) <> 0 Then
+                Conn.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=No se puede Dar de alta la Empresa de Efectivo o Esporadica si el Credito Maximo es diferente de CERO")
             End If
             If Rs("TipoEmpresa") <> CTipoEmpresa.SelectedItem.Value And Math.Abs(Rs("Saldo")) > 1 And CBanderaCambioTipoEmpresa.Text <> "SI" Then
@@ -168,6 +172,7 @@ Partial Public Class modifica_empresa
                 Cmd.ExecuteNonQuery()
             Catch
                 Transaccion.Rollback()
+                Conn.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=240&ref=" & CNumEmpresa.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
             'Modifica los Departamentos
@@ -184,7 +189,13 @@ Partial Public Class modifica_empresa
                 Cmd.Parameters.Clear()
                 Cmd.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
                 Cmd.CommandText = "Delete TDeptos Where NumDepto Not In (" & CadenaDeptos & ") and NumEmpresa = @NumEmpresa and (Select Count(*) From TMovs Where NumEmpresa = TDeptos.NumEmpresa and NumDepto = TDeptos.NumDepto) = 0 "
-                Cmd.ExecuteNonQuery()
+                Try
+                    Cmd.ExecuteNonQuery()
+                Catch
+                    Transaccion.Rollback()
+                    Conn.Close()
+                    Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & CNumEmpresa.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Cmd.CommandText))
+                End Try
                 For i = 0 To ArrDeptos.Values.Length - 1
                     If ArrDeptos.Values.GetValue(i) = -1 Then
                         Try
@@ -197,6 +208,7 @@ Partial Public Class modifica_empresa
                             Cmd.ExecuteNonQuery()
                         Catch
                             Transaccion.Rollback()
+                            Conn.Close()
                             Response.Redirect(Application("PaginaError") & "?back=-1&err=106&ref=" & ArrDeptos.Desripcions.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                         End Try
                     Else
@@ -212,6 +224,7 @@ Partial Public Class modifica_empresa
                             Cmd.ExecuteNonQuery()
                         Catch
                             Transaccion.Rollback()
+                            Conn.Close()
                             Response.Redirect(Application("PaginaError") & "?back=-1&err=245&ref=" & ArrDeptos.Desripcions.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                         End Try
                     End If
@@ -231,7 +244,13 @@ Partial Public Class modifica_empresa
                 Cmd.Parameters.Clear()
                 Cmd.Parameters.AddWithValue("@NumEmpresa", CNumEmpresa.Text)
                 Cmd.CommandText = "Delete TIDBandaMagnetica Where NumIDBandaMagnetica Not In (" & CadenaBandas & ") and NumEmpresa = @NumEmpresa"
-                Cmd.ExecuteNonQuery()
+                Try
+                    Cmd.ExecuteNonQuery()
+                Catch
+                    Transaccion.Rollback()
+                    Conn.Close()
+                    Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & CNumEmpresa.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Cmd.CommandText))
+                End Try
                 For i = 0 To ArrBandas.Values.Length - 1
                     If ArrBandas.Values.GetValue(i) = -1 Then
                         Try
@@ -243,6 +262,7 @@ Partial Public Class modifica_empresa
                             Cmd.ExecuteNonQuery()
                         Catch
                             Transaccion.Rollback()
+                            Conn.Close()
                             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & ArrBandas.Desripcions.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                         End Try
                     Else
@@ -256,6 +276,7 @@ Partial Public Class modifica_empresa
                             Cmd.ExecuteNonQuery()
                         Catch
                             Transaccion.Rollback()
+                            Conn.Close()
                             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & ArrBandas.Desripcions.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                         End Try
                     End If
@@ -269,6 +290,7 @@ Partial Public Class modifica_empresa
                     Cmd.ExecuteNonQuery()
                 Catch
                     Transaccion.Rollback()
+                    Conn.Close()
                     Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=" & ArrBandas.Desripcions.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                 End Try
             End If
@@ -302,6 +324,7 @@ Partial Public Class modifica_empresa
                             Cmd.ExecuteNonQuery()
                         Catch
                             Transaccion.Rollback()
+                            Conn.Close()
                             Response.Redirect(Application("PaginaError") & "?back=-1&err=117&ref=" & ArrProdsAut.GetValue(i).ToString & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                         End Try
                     End If
@@ -324,6 +347,7 @@ Partial Public Class modifica_empresa
                     Cmd.ExecuteNonQuery()
                 Catch
                     Transaccion.Rollback()
+                    Conn.Close()
                     Response.Redirect(Application("PaginaError") & "?back=-1&err=206&ref=1&ref2=" & CNumEmpresa.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                 End Try
             Else
@@ -341,6 +365,7 @@ Partial Public Class modifica_empresa
                     Cmd.ExecuteNonQuery()
                 Catch
                     Transaccion.Rollback()
+                    Conn.Close()
                     Response.Redirect(Application("PaginaError") & "?back=-1&err=206&ref=" & CadenaDeptos & "&ref2=" & CNumEmpresa.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                 End Try
             End If
@@ -359,6 +384,7 @@ Partial Public Class modifica_empresa
                 Cmd.ExecuteNonQuery()
             Catch
                 Transaccion.Rollback()
+                Conn.Close()
                 Response.Redirect(Application("PaginaError") & "?back=-1&err=118&ref=Modificar Empresa: " & CRazonSocial.Text & "&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
             Try

@@ -147,6 +147,7 @@ Partial Class alta_exhibidor_productos
             ' Response.Redirect ends the request here, so none of the later inserts or the commit
             ' runs after a rollback.
             Tr.Rollback()
+            Cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -181,6 +182,7 @@ Partial Class alta_exhibidor_productos
 
         Catch
             Tr.Rollback()
+            Cn.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=" + resultado.GetValue(i).ToString + "&error=" + QuitarCambioDeLinea(Err.Description, Sql))
 
         End Try

@@ -57,6 +57,7 @@ Partial Public Class Reporte_Rapido_Remoto
             Dr.Close()
             '---------------------------------------------------------------------------------
         Catch
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=160&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         End Try
 
@@ -83,6 +84,7 @@ Partial Public Class Reporte_Rapido_Remoto
             '---------------------------------------------------------------------------------
 
         Catch
+            Conexion.Close()
             Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&error=" & Codificar.QuitarCambioDeLinea(Err.Description, Consulta))
         Finally
             Dr.Close()

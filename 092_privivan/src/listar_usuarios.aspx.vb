@@ -236,6 +236,9 @@ Public Class listar_usuarios
             SobreNombre = Drdr("SobreNombre")
             Drdr.Close()
         Catch
+            If Not Drdr Is Nothing Then Drdr.Close()
+            AppTrans.Rollback()
+            objconexion.Close()
             Response.Redirect(Application("PaginaError") + "?err=164&ref=" + CNumUsuario.Text + "&error=" + QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -246,6 +249,8 @@ Public Class listar_usuarios
             objCommand.CommandText = Sql
             objCommand.ExecuteNonQuery()
         Catch
+            AppTrans.Rollback()
+            objconexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=201&ref=" + CNumUsuario.Text + "&error=" + QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -257,6 +262,8 @@ Public Class listar_usuarios
             objCommand.CommandText = Sql
             objCommand.ExecuteNonQuery()
         Catch
+            AppTrans.Rollback()
+            objconexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=374&ref2=" + CLocalizacion.Value + "&error=" + QuitarCambioDeLinea(Err.Description, Sql))
         End Try
         'Insertamos la bitacora
@@ -267,6 +274,8 @@ Public Class listar_usuarios
             objCommand.CommandText = Sql
             objCommand.ExecuteNonQuery()
         Catch
+            AppTrans.Rollback()
+            objconexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-2&err=118&ref=Baja de Usuario: " + nombre + "&error=" + QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 
@@ -320,6 +329,7 @@ Public Class listar_usuarios
             Mensaje.alert("Operacion Completada con Exito")
         Catch
             AppTrans.Rollback()
+            objconexion.Close()
             Response.Redirect(Application("PaginaError") + "?back=-1&err=" + Codigo.ToString + "&ref=" + CNumUsuario.Text + "&error=" + QuitarCambioDeLinea(Err.Description, Sql))
         End Try
 

@@ -70,6 +70,12 @@ Public Class UsuariosTests
         n.Abrir("/privivan/comunes/bitacora.aspx")
         Dim Bitacora = n.Enviar(Campos("CFechaInicial", "01/01/2000", "CHoraInicial", "0000", "CFechaFinal", "31/12/2099", "CHoraFinal", "2359", "txtDescripcion", "CARLOS TRES"), "BtnTodas")
         Assert.Matches("Susp de usaurio:CARLOS TRES</td><td>ADMIN<", Bitacora)
+        ' Una localización que no es número hace fallar la baja después del Delete: se deshace y el usuario sigue en la lista.
+        n.Abrir("/privivan/usuarios/listar_usuarios.aspx?opcion=41")
+        n.Enviar(Campos("CBusqueda2", "CARLOS TRES"), "BtnBuscarUsuario")
+        n.Enviar(Campos("CLocalizacion", "x"), "DatosUsuario$ctl02$ctl00")
+        n.Abrir("/privivan/usuarios/listar_usuarios.aspx?opcion=41")
+        Assert.Contains(">CARLOS TRES<", n.Enviar(Campos("CBusqueda2", "CARLOS TRES"), "BtnBuscarUsuario"))
         ' Baja: la tarjeta vuelve a la existencia y sirve para otro usuario.
         n.Abrir("/privivan/usuarios/listar_usuarios.aspx?opcion=41")
         n.Enviar(Campos("CBusqueda2", "CARLOS TRES"), "BtnBuscarUsuario")
