@@ -97,6 +97,7 @@ Partial Public Class factura_vales
             CNumEs.Text = CStr(RsLocal("NumEs"))
             RsLocal.Close()
         Catch ex As Exception
+            If RsLocal IsNot Nothing Then RsLocal.Close()
         End Try
         If Not Page.IsPostBack Then
             controlFacturacionElectronica.Cambiar(False)

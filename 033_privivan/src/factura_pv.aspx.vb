@@ -203,6 +203,7 @@ Public Class factura_pv
                 CNumEs.Text = Dr("NumEs")
                 Dr.Close()
             Catch
+                Dr.Close()
             End Try
 
             Try
@@ -336,6 +337,7 @@ Public Class factura_pv
         Dim Agregar As Boolean = True
 
         Session.Item("ID") = DatosFactura.Items.Count.ToString
+        If DatosFactura.Items.Count > 0 Then Session.Item("ID") = (CInt(DatosFactura.Items(DatosFactura.Items.Count - 1).Cells(12).Text) + 1).ToString
 
         For j = 0 To DatosFactura.Items.Count - 1
             If Trim(CProducto.Text) = Trim(DatosFactura.Items(j).Cells(6).Text) And CDbl(CPrecio.Text) = CDbl(Trim(Replace(Replace(DatosFactura.Items(j).Cells(3).Text, "$", ""), ",", ""))) And CDbl(CIEPS.Text) = CDbl(DatosFactura.Items(j).Cells(9).Text) Then
@@ -355,7 +357,7 @@ Public Class factura_pv
                     dr(10) = CDbl(DatosFactura.Items(j).Cells(11).Text) + CDbl(CImporte.Text) / (1 + CDbl(CIVA.Text) / 100) * (CDbl(CIVA.Text) / 100)  'toTAL IVA
                     dr(11) = DatosFactura.Items(j).Cells(12).Text  'ID 
                     dt.Rows.Add(dr)
-                    Session.Item("ID") = j.ToString
+                    Session.Item("ID") = DatosFactura.Items(j).Cells(12).Text
                 ElseIf CDbl(CPrecio.Text) = CDbl(DatosFactura.Items(j).Cells(3).Text) Then
                     dr = dt.NewRow
                     dr(0) = DatosFactura.Items(j).Cells(0).Text  'Codigo
@@ -372,7 +374,7 @@ Public Class factura_pv
                     dr(11) = DatosFactura.Items(j).Cells(12).Text  'ID 
                     CTicketsAgregados.Text = CTicketsAgregados.Text & "," & CNumMov.Text
                     dt.Rows.Add(dr)
-                    Session.Item("ID") = j.ToString
+                    Session.Item("ID") = DatosFactura.Items(j).Cells(12).Text
                 Else
                     Agregar = True
                 End If
@@ -1027,6 +1029,7 @@ Public Class factura_pv
                     Comm.ExecuteNonQuery()
                 Catch ex As Exception
                     CmdTx.Rollback()
+                    Conn.Close()
                     Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                 End Try
 
@@ -1034,6 +1037,8 @@ Public Class factura_pv
 
             CIVA.Text = DameIVA(CType(Application("Conexion"), String), CDate(LFechaEmision.Text))
             If CInt(CIVA.Text) < 0 Then
+                CmdTx.Rollback()
+                Conn.Close()
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea("No se pudo obtener el valor del IVA", ""))
             End If
 
@@ -1055,6 +1060,9 @@ Public Class factura_pv
                 SaldoAnt = Saldo
                 Dr.Close()
             Catch
+                If Dr IsNot Nothing Then Dr.Close()
+                CmdTx.Rollback()
+                Conn.Close()
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
 
@@ -1095,6 +1103,7 @@ Public Class factura_pv
                     Comm.ExecuteNonQuery()
                 Catch
                     CmdTx.Rollback()
+                    Conn.Close()
                     Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                 End Try
             Next
@@ -1122,6 +1131,7 @@ Public Class factura_pv
                         Comm.ExecuteNonQuery()
                     Catch
                         CmdTx.Rollback()
+                        Conn.Close()
                         Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                     End Try
                 Else
@@ -1135,6 +1145,7 @@ Public Class factura_pv
                         Comm.ExecuteNonQuery()
                     Catch
                         CmdTx.Rollback()
+                        Conn.Close()
                         Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=914&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
                     End Try
                 End If
@@ -1166,6 +1177,7 @@ Public Class factura_pv
                 Comm.ExecuteNonQuery()
             Catch
                 CmdTx.Rollback()
+                Conn.Close()
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&ref=No se Pudo Insertar la Factura Rapida&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
 
@@ -1173,6 +1185,7 @@ Public Class factura_pv
                 CmdTx.Commit()
             Catch
                 CmdTx.Rollback()
+                Conn.Close()
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=502&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
 
@@ -1213,6 +1226,7 @@ Public Class factura_pv
                         GenerarArchivoFactura(nombrearchivoFE, Trim(CDescripcionSerie.Text), ResultadoImpresion, Request.ServerVariables("REMOTE_ADDR"))
                 End Select
             Catch
+                Conn.Close()
                 Response.Redirect(Application.Item("PaginaError") + "?back=-1&err=-1&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Sql))
             End Try
 

@@ -173,6 +173,7 @@ Public Class factura_automatica
             CNumEs.Text = Data.Item("NumEs")
             Data.Close()
         Catch
+            Data.Close()
         End Try
         If Not Page.IsPostBack Then
             BtnRealizarFacturas.Attributes.Add("onclick", "javascript:this.value='ESPERE.....';this.style.backgroundColor='red';")
