@@ -287,7 +287,7 @@ Public Module Identificador
             'Verifica que la conexion este disponible
             If datStream.CanWrite And datStream.CanRead Then
                 ' Se envia la peticion al Adaptador
-                sndpkg = System.Text.Encoding.ASCII.GetBytes(Chr(Peticion.Length - 1) & Peticion, 0, Peticion.Length)
+                sndpkg = System.Text.Encoding.ASCII.GetBytes(Chr(Peticion.Length - 1) & Peticion, 0, Peticion.Length + 1)
                 datStream.Write(sndpkg, 0, sndpkg.Length)
                 ' Espera a la respues del adaptados
                 Dim Parte2(sockEnvio.ReceiveBufferSize) As Byte

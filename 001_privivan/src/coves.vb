@@ -70,10 +70,6 @@ Public Module coves
             ' Sql1 must continue the select after the quoted prefix and return a column named
             ' Movimiento; dmy reads its date literals as day/month/year.
             Sql = "Set DateFormat dmy Select '" + Inicia1 + RFC + "|" + ClavePemex + "|'+ " + Sql1
-            ' The sales query text goes first in the file, between blank lines.
-            Archivo.writeLine()
-            Archivo.writeLine(Sql)
-            Archivo.writeLine()
             Comm.CommandText = Sql
 
             Res = Comm.ExecuteReader

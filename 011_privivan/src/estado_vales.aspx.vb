@@ -344,6 +344,7 @@ Partial Public Class estado_vales
         ' An option must be selected, because SelectedItem is Nothing otherwise. Each procedure
         ' returns a Respuesta column, and anything other than "OK" shows that case's message.
         ' Success shows no message of its own.
+        Try
         Select Case RadioEstadoVale.SelectedItem.Value
             Case Is = "1"
                 ''Obtenemos los valores       
@@ -451,6 +452,12 @@ Partial Public Class estado_vales
                     PanelError.Visible = True
                 End If
         End Select
+        Catch
+            ' A procedure that fails, a date it cannot read or no Respuesta row ends here: the
+            ' connection is closed before the error page.
+            Conexion.Close()
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&ref=&error=" + Codificar.QuitarCambioDeLinea(Err.Description, Cmd))
+        End Try
 
         Conexion.Close()
         Conexion = Nothing

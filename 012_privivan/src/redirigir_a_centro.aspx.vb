@@ -88,8 +88,8 @@ Partial Public Class redirigir_a_centro
             End Try
 
             '---establece el valor del "re"
-            PosicionHttp = InStr(UCase(Request.Url.ToString()), "HTTP://")
-            Session("re") = "http://" + Mid(Request.Url.ToString(), PosicionHttp + 7, InStr(UCase(Mid(Request.Url.ToString(), PosicionHttp + 7)), "/") - 1) + "/privivan/selvoto_operacion.aspx"
+            PosicionHttp = InStr(UCase(Request.Url.ToString()), "://")
+            Session("re") = Left(Request.Url.ToString(), PosicionHttp + 2) + Mid(Request.Url.ToString(), PosicionHttp + 3, InStr(UCase(Mid(Request.Url.ToString(), PosicionHttp + 3)), "/") - 1) + "/privivan/selvoto_operacion.aspx"
         End If
     End Sub
 End Class

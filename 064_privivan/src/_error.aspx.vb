@@ -443,7 +443,7 @@ Public Class _error
                 Com.Parameters.AddWithValue("@ref", Referencia)
                 Registro = Com.ExecuteReader
                 Registro.Read()
-                Label2.Text = "NumCambioDePrecio: " + Registro("NumCambioDePrecio")
+                Label2.Text = "NumCambioDePrecio: " + Registro("NumCambioDePrecio").ToString
                 Label3.Text = "Fecha de Ejecucion: " + Registro("FechaDeEjecucion")
                 Label1.Text = "No se pudo Eliminar el Cambio de Precio"
                 Con.Close() : Con = Nothing

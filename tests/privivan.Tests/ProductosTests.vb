@@ -59,6 +59,10 @@ Public Class ProductosTests
         n.Enviar(Campos("CPrecio", "20", "CClavePemex", "7"), "BtnGuardar")
         n.Abrir(Productos & "consulta_productos.aspx?Producto=" & p)
         Assert.Equal("20.0000", Texto(n, "LPrecio"))
+        ' Un cambio de precio que no se pudo eliminar va a la página de error (212) con su número.
+        UsuariosTests.Consola(n)
+        n.Enviar(Campos("CSQL", "Insert Into TCambiosDePrecio (NumCambioDePrecio, FechaDeEjecucion) Values (7, GetDate())", "BtnPlay.x", "1", "BtnPlay.y", "1"))
+        Assert.Contains(">NumCambioDePrecio: 7<", n.Abrir("/privivan/comunes/error.aspx?back=-1&err=212&ref=7"))
     End Sub
 
     <Fact>

@@ -36,7 +36,18 @@ Public Class ValesTests
     <Fact>
     Public Sub CrearValesLosImprimeYNoRepiteUnRango()
         Dim n = Navegador.Administrador()
+        ' La petición de impresión va al adaptador (puerto 8001) de la máquina que pidió la página: su largo sin el "?" y "IMPRIMIR.<serie>?".
+        Dim Adaptador As New System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 8001)
+        Adaptador.Start()
+        Dim Peticion = System.Threading.Tasks.Task.Run(Function()
+                                                           Using Cliente = Adaptador.AcceptTcpClient(), Leido As New System.IO.MemoryStream
+                                                               Cliente.GetStream().CopyTo(Leido)
+                                                               Return System.Text.Encoding.ASCII.GetString(Leido.ToArray())
+                                                           End Using
+                                                       End Function)
         Dim Inicial = CrearVales(n, 3)
+        Adaptador.Stop()
+        Assert.Equal(Chr(17) & "IMPRIMIR.VALE 100?", Peticion.Result)
         Assert.EndsWith("/privivan/selvoto_operacion.aspx", New Uri(n.Url).AbsolutePath)
         Assert.Equal("IMPRESO", Estado(n, Inicial + 2))
         n.Abrir("/privivan/vales/crear_vales.aspx")
@@ -80,6 +91,10 @@ Public Class ValesTests
         Assert.Equal("IMPRESO", Estado(n, Inicial + 1))
         n.Abrir("/privivan/vales/estado_vales.aspx")
         Assert.Contains("NO SE ENCONTRO EL VALE", n.Enviar(New Dictionary(Of String, String) From {{"RadioEstadoVale", "1"}, {"CCodigoBarras", "1"}}, "BtnBuscarPorTeclado"))
+        ' Una fecha que no existe va a la página de error y deja el vale como estaba.
+        Cambiar(n, "3", Inicial + 1, "31/02/2026")
+        Assert.Contains("error.aspx?back=-1&err=-1", n.Url)
+        Assert.Equal("IMPRESO", Estado(n, Inicial + 1))
     End Sub
 
     <Fact>
