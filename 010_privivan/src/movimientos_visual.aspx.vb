@@ -60,7 +60,7 @@ Partial Public Class movimientos_visual
 
         If Not Page.IsPostBack Then
             Dim Sql As String = ""
-            Sql = " if exists (select * from dbo.sysobjects where id = object_id(N'[dbo].[TMovsConsulta]') and OBJECTPROPERTY(id, N'IsUserTable') = 1) drop table [dbo].[TMovsConsulta] Select Top 8 NumMov, NumMovFact, NumPosCarga, SecDespacho, Volumen, Monto, Fecha, FechaFact, TipoMov, NumEmpresa, NumVehiculo, NumConductor, NumDespachador, NumUsuario, NumFactura, NumSerie, Producto, FechaIni, Precio, NumCentro into dbo.TMovsConsulta From TMovs Order By Fecha Desc  "
+            Sql = " if object_id(N'tempdb..#TMovsConsulta') is not null drop table #TMovsConsulta Select Top 8 NumMov, NumMovFact, NumPosCarga, SecDespacho, Volumen, Monto, Fecha, FechaFact, TipoMov, NumEmpresa, NumVehiculo, NumConductor, NumDespachador, NumUsuario, NumFactura, NumSerie, Producto, FechaIni, Precio, NumCentro into #TMovsConsulta From TMovs Order By Fecha Desc  "
             Session("Sql") = Sql
             DoDataBind(Sql)
             fc_1211920461.Value = Fechas.FormatoFecha(Now(), "ymd")
@@ -159,7 +159,7 @@ Partial Public Class movimientos_visual
         End Try
 
         Try
-            Sql = "Select * From dbo.TMovsConsulta "
+            Sql = "Select * From #TMovsConsulta "
             adaptador = New SqlClient.SqlDataAdapter(Sql, Conexion)
             Dim grupo_datos As New DataSet
             adaptador.Fill(grupo_datos, "TMovs")
@@ -551,16 +551,16 @@ Partial Public Class movimientos_visual
 
         Try
             Sql = "Select NumPosCarga, FechaIni, Fecha, Volumen, Precio, Monto, " & _
-                    "Producto=(Select Descripcion From TProductos Where Producto = dbo.TMovsConsulta.Producto), " & _
-                    "Despachador=(Select SobreNombre From TDespachadores Where NumDesp = dbo.TMovsConsulta.NumDespachador), " & _
+                    "Producto=(Select Descripcion From TProductos Where Producto = TMovs.Producto), " & _
+                    "Despachador=(Select SobreNombre From TDespachadores Where NumDesp = TMovs.NumDespachador), " & _
                     "Factura = Case When NumFactura > 0 then " & _
-                                "(Select Descripcion From TSeriesFact Where NumSerie = dbo.TMovsConsulta.NumSerie)+Str(NumFactura) " & _
+                                "(Select Descripcion From TSeriesFact Where NumSerie = TMovs.NumSerie)+Str(NumFactura) " & _
                                 "Else Str(NumFactura) End, " & _
                     "EmpresaFactura = (Select RazonSocial From TEmpresas Where NumEmpresa = (Select NumEmpresa From TFacturas Where " & _
-                    "NumFactura = dbo.TMovsConsulta.NumFactura and NumSerie = dbo.TMovsConsulta.NumSerie)), " & _
-                    "NumMovAsignado = isnull((Select NumMov From TMovs as TM Where TM.NumMovFact = dbo.TMovsConsulta.NumMov), 0), " & _
-                    "EmpresaReasignado = (Select RazonSocial From TEmpresas Where NumEmpresa = (Select NumEmpresa From TMovs as TM Where TM.NumMovFact = dbo.TMovsConsulta.NumMov)) " & _
-                    "From dbo.TMovsConsulta Where NumMov = " & NumMov.ToString
+                    "NumFactura = TMovs.NumFactura and NumSerie = TMovs.NumSerie)), " & _
+                    "NumMovAsignado = isnull((Select NumMov From TMovs as TM Where TM.NumMovFact = TMovs.NumMov), 0), " & _
+                    "EmpresaReasignado = (Select RazonSocial From TEmpresas Where NumEmpresa = (Select NumEmpresa From TMovs as TM Where TM.NumMovFact = TMovs.NumMov)) " & _
+                    "From TMovs Where NumMov = " & NumMov.ToString
             ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
@@ -1117,16 +1117,16 @@ Partial Public Class movimientos_visual
 
         Try
             Sql = "Select NumPosCarga, FechaIni, Fecha, Volumen, Precio, Monto, " & _
-                  "Producto=(Select Descripcion From TProductos Where Producto = dbo.TMovsConsulta.Producto), " & _
-                  "Despachador=(Select SobreNombre From TDespachadores Where NumDesp = dbo.TMovsConsulta.NumDespachador), " & _
+                  "Producto=(Select Descripcion From TProductos Where Producto = TMovs.Producto), " & _
+                  "Despachador=(Select SobreNombre From TDespachadores Where NumDesp = TMovs.NumDespachador), " & _
                     "Factura = Case When NumFactura > 0 then " & _
-                                "(Select Descripcion From TSeriesFact Where NumSerie = dbo.TMovsConsulta.NumSerie)+Str(NumFactura) " & _
+                                "(Select Descripcion From TSeriesFact Where NumSerie = TMovs.NumSerie)+Str(NumFactura) " & _
                                 "Else Str(NumFactura) End, " & _
                     "Empresa = (Select RazonSocial From TEmpresas Where " & _
-                  "NumEmpresa = dbo.TMovsConsulta.NumEmpresa), " & _
+                  "NumEmpresa = TMovs.NumEmpresa), " & _
                   "Vehiculo = (Select Placas From TVehiculos Where " & _
-                  "NumVehiculo = dbo.TMovsConsulta.NumVehiculo) " & _
-                  "From dbo.TMovsConsulta Where NumMov = " & NumMov.ToString
+                  "NumVehiculo = TMovs.NumVehiculo) " & _
+                  "From TMovs Where NumMov = " & NumMov.ToString
             ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
@@ -1212,16 +1212,16 @@ Partial Public Class movimientos_visual
 
         Try
             Sql = "Select NumPosCarga, FechaIni, Fecha, Volumen, Precio, Monto, " & _
-                  "Producto=(Select Descripcion From TProductos Where Producto = dbo.TMovsConsulta.Producto), " & _
-                  "Despachador=(Select SobreNombre From TDespachadores Where NumDesp = dbo.TMovsConsulta.NumDespachador), " & _
+                  "Producto=(Select Descripcion From TProductos Where Producto = TMovs.Producto), " & _
+                  "Despachador=(Select SobreNombre From TDespachadores Where NumDesp = TMovs.NumDespachador), " & _
                   "Factura = Case When NumFactura > 0 then " & _
-                                "(Select Descripcion From TSeriesFact Where NumSerie = dbo.TMovsConsulta.NumSerie)+Str(NumFactura) " & _
+                                "(Select Descripcion From TSeriesFact Where NumSerie = TMovs.NumSerie)+Str(NumFactura) " & _
                                 "Else Str(NumFactura) End, " & _
                    "Empresa = (Select RazonSocial From TEmpresas Where " & _
-                  "NumEmpresa = dbo.TMovsConsulta.NumEmpresa), " & _
+                  "NumEmpresa = TMovs.NumEmpresa), " & _
                   "Conductor = (Select SobreNombre From TConductores Where " & _
-                  "NumConductor = dbo.TMovsConsulta.NumConductor) " & _
-                  "From dbo.TMovsConsulta Where NumMov = " & NumMov.ToString
+                  "NumConductor = TMovs.NumConductor) " & _
+                  "From TMovs Where NumMov = " & NumMov.ToString
             ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
@@ -1308,16 +1308,16 @@ Partial Public Class movimientos_visual
 
         Try
             Sql = "Select NumPosCarga, FechaFact, Fecha, Volumen, Precio, Monto, " & _
-                    "Producto=(Select Descripcion From TProductos Where Producto = dbo.TMovsConsulta.Producto), " & _
-                    "Despachador=(Select SobreNombre From TDespachadores Where NumDesp = dbo.TMovsConsulta.NumDespachador), " & _
+                    "Producto=(Select Descripcion From TProductos Where Producto = TMovs.Producto), " & _
+                    "Despachador=(Select SobreNombre From TDespachadores Where NumDesp = TMovs.NumDespachador), " & _
                     "Factura = Case When NumFactura > 0 then " & _
-                              "(Select Descripcion From TSeriesFact Where NumSerie = dbo.TMovsConsulta.NumSerie)+Str(NumFactura) " & _
+                              "(Select Descripcion From TSeriesFact Where NumSerie = TMovs.NumSerie)+Str(NumFactura) " & _
                               "Else Str(NumFactura) End, " & _
                     "Empresa = (Select RazonSocial From TEmpresas Where " & _
-                    "NumEmpresa = dbo.TMovsConsulta.NumEmpresa), " & _
+                    "NumEmpresa = TMovs.NumEmpresa), " & _
                     "Usuario = (Select SobreNombre From TUsuarios Where " & _
-                    "NumUsuario = dbo.TMovsConsulta.NumUsuario) " & _
-                    "From dbo.TMovsConsulta Where NumMov = " & NumMov.ToString
+                    "NumUsuario = TMovs.NumUsuario) " & _
+                    "From TMovs Where NumMov = " & NumMov.ToString
             ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
@@ -1401,18 +1401,18 @@ Partial Public Class movimientos_visual
 
         Try
             Sql = "Select NumPosCarga, FechaIni, Fecha, Volumen, Precio, Monto, " & _
-                    "Producto=(Select Descripcion From TProductos Where Producto = dbo.TMovsConsulta.Producto), " & _
-                    "Despachador=(Select SobreNombre From TDespachadores Where NumDesp = dbo.TMovsConsulta.NumDespachador), " & _
+                    "Producto=(Select Descripcion From TProductos Where Producto = TMovs.Producto), " & _
+                    "Despachador=(Select SobreNombre From TDespachadores Where NumDesp = TMovs.NumDespachador), " & _
                     "Factura = Case When NumFactura > 0 then " & _
-                                "(Select Descripcion From TSeriesFact Where NumSerie = dbo.TMovsConsulta.NumSerie)+Str(NumFactura) " & _
+                                "(Select Descripcion From TSeriesFact Where NumSerie = TMovs.NumSerie)+Str(NumFactura) " & _
                                 "Else Str(NumFactura) End, " & _
                     "Empresa = (Select RazonSocial From TEmpresas Where " & _
-                    "NumEmpresa = dbo.TMovsConsulta.NumEmpresa), " & _
+                    "NumEmpresa = TMovs.NumEmpresa), " & _
                     "CentroSelvoto = (Select Descripcion From TCentrosSelvoto Where " & _
-                    "NumCentro = dbo.TMovsConsulta.NumCentro), " & _
+                    "NumCentro = TMovs.NumCentro), " & _
                     "Despachador = (Select SobreNombre From TDespachadores Where " & _
-                    "NumDesp = dbo.TMovsConsulta.NumDespachador) " & _
-                    "From dbo.TMovsConsulta Where NumMov = " & NumMov.ToString
+                    "NumDesp = TMovs.NumDespachador) " & _
+                    "From TMovs Where NumMov = " & NumMov.ToString
             ComJMovs.CommandTimeout = Global.privivan.Variables.TimeOutCommand
             ComJMovs.CommandText = Sql
             JMovs = ComJMovs.ExecuteReader()
@@ -1600,11 +1600,11 @@ Partial Public Class movimientos_visual
     Private Sub btnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
         Dim Sql As String = ""
 
-        Sql = " if exists (select * from dbo.sysobjects where id = object_id(N'[dbo].[TMovsConsulta]') and OBJECTPROPERTY(id, N'IsUserTable') = 1) drop table [dbo].[TMovsConsulta] " & _
+        Sql = " if object_id(N'tempdb..#TMovsConsulta') is not null drop table #TMovsConsulta " & _
               "Set Dateformat dmy " & _
               "Select Top " & CInt(Trim(CNumPaginas.SelectedItem.Value)).ToString & " NumMov, NumMovFact, NumPosCarga, SecDespacho, Volumen, Monto, Fecha, FechaFact, TipoMov, " & _
               "NumEmpresa, NumCentro, NumVehiculo, NumConductor, NumDespachador, NumUsuario, " & _
-              "NumFactura, NumSerie, FechaIni, Precio, Producto into dbo.TMovsConsulta From TMovs " & _
+              "NumFactura, NumSerie, FechaIni, Precio, Producto into #TMovsConsulta From TMovs " & _
               "Where Fecha Between '" & Replace(Fechas.FormatoFecha(fc_1211920461.Value, "dmy"), "'", "''") & " " & Replace(Fechas.Hora5(CHoraInicial.Text), "'", "''") & _
               "' and '" & Replace(Fechas.FormatoFecha(fc_1211920532.Value, "dmy"), "'", "''") & " " & Replace(Fechas.Hora5(CHoraFinal.Text), "'", "''") & "' "
         If CSiglas.Text <> "" Then
@@ -1648,11 +1648,11 @@ Partial Public Class movimientos_visual
     Private Sub btnCincoMinutos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCincoMinutos.Click
 
         Dim Sql As String = ""
-        Sql = " if exists (select * from dbo.sysobjects where id = object_id(N'[dbo].[TMovsConsulta]') and OBJECTPROPERTY(id, N'IsUserTable') = 1) drop table [dbo].[TMovsConsulta] " & _
+        Sql = " if object_id(N'tempdb..#TMovsConsulta') is not null drop table #TMovsConsulta " & _
               "Set Dateformat dmy " & _
               "Select NumMov, NumMovFact, NumPosCarga, SecDespacho, Volumen, Monto, Fecha, FechaFact, TipoMov, " & _
               "NumEmpresa, NumVehiculo, NumConductor, NumDespachador, NumUsuario, " & _
-              "NumFactura, NumSerie, Producto, FechaIni, Precio, NumCentro into dbo.TMovsConsulta From TMovs " & _
+              "NumFactura, NumSerie, Producto, FechaIni, Precio, NumCentro into #TMovsConsulta From TMovs " & _
               "Where Fecha > DateAdd(minute, -30, GetDate()) " & _
               "Order By Fecha Desc  "
         Session("Sql") = Sql

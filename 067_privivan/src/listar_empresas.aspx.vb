@@ -437,7 +437,7 @@ Public Class listar_empresas
         Sql = "Declare @NumEmpresa int, @EstadoOper int " & _
             "Set @NumEmpresa = @Empresa " & _
             "Select @EstadoOper = EstadoOper From TEmpresas Where NumEmpresa= @NumEmpresa " & _
-            "Update TEmpresas Set EstadoOper = CASE WHEN EstadoOper = 0 THEN 1 ELSE 0 END " & _
+            "Update TEmpresas Set EstadoOper = CASE WHEN EstadoOper = 1 THEN 0 ELSE 1 END " & _
             "Where NumEmpresa = @NumEmpresa " & _
             "Insert Into TBitacora (NumUsuario, NumEmpresa, Descripcion) " & _
             "Values (@NumUsuario, @NumEmpresa, " & _

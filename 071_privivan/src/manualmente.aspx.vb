@@ -278,7 +278,7 @@ Partial Public Class manualmente
 
                     Dr.Read()
 
-                    If Dr("EstadoActual") <> "7" Then
+                    If Dr("EstadoActual") <> "7" AndAlso Dr("EstadoActual") <> "14" Then
 
                         Mensaje.alert("Esta Venta no esta pendiente o ya fue Finalizada")
                         Dr.Close()

@@ -118,6 +118,11 @@ Public Class EmpresasTests
         Assert.Matches("<td>\d+</td><td>0</td><td>" & Sig, n.Html)
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosEmpresa$ctl02$ctl01"}})
         Assert.Matches("<td>\d+</td><td>1</td><td>" & Sig, n.Html)
+        ' Una empresa suspendida por cargo (estado 2) se activa.
+        UsuariosTests.Consola(n)
+        n.Enviar(New Dictionary(Of String, String) From {{"CSQL", "Update TEmpresas Set EstadoOper = 2 Where Siglas = '" & Sig & "'"}, {"BtnPlay.x", "1"}, {"BtnPlay.y", "1"}})
+        Elegir(n, 14, Sig)
+        Assert.Matches("<td>\d+</td><td>1</td><td>" & Sig, n.Html)
     End Sub
 
     ' Corte de saldo a un saldo deseado mayor que el de la empresa: lo por facturar hasta la fecha queda en cero y el

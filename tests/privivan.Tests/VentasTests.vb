@@ -89,6 +89,13 @@ Public Class VentasTests
         n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosPosCarga$ctl02$ctl00"}, {"DatosPosCarga$ctl02$Cantidad", "20"}})
         Assert.DoesNotContain("POSICION 2", n.Html)
         Assert.DoesNotContain(">FLOVEH<", n.Abrir("/privivan/gasolinera/configuracion/identificadores/liberar_chipst.aspx"))
+        ' Una venta en estado 14, que la lista muestra como pendiente, también se termina a mano.
+        UsuariosTests.Consola(n)
+        n.Enviar(New Dictionary(Of String, String) From {{"CSQL", "Update TPosCarga Set EstadoActual = 14, FechaMov = GetDate() Where NumEs = 1 and NumPosCarga = 2"}, {"BtnPlay.x", "1"}, {"BtnPlay.y", "1"}})
+        n.Abrir("/privivan/gasolinera/operacion/manualmente/manualmente.aspx")
+        Assert.Contains("POSICION 2", n.Html)
+        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosPosCarga$ctl02$ctl00"}, {"DatosPosCarga$ctl02$Cantidad", "20"}})
+        Assert.DoesNotContain("POSICION 2", n.Html)
     End Sub
 
     ' La empresa 1600 del portal (db/16_remoto.sql) entra con su RFC y su código y, desde kilometraje_remoto
