@@ -391,7 +391,7 @@ Partial Class reporte_empresa
         End Select
 
         'Pasa Parametros
-        If TipoReporte <> 13 Then
+        If TipoReporte <> 13 And TipoReporte <> 10 Then
 
             Parametro.ParameterFieldName = "NumEs"
             myDiscreteValue.Value = NumEs

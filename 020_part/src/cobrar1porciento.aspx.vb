@@ -359,6 +359,10 @@ Partial Class facturacion_cobrar1porciento_cobrar1porciento
     End Function
 
     Private Sub BtnBuscarFactura_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBuscarFactura.Click
+        ' The button causes no validation, so the invoice number's range validator is checked here
+        ' before the number is converted to an Integer.
+        Rangevalidator1.Validate()
+        If Not Rangevalidator1.IsValid Then Exit Sub
 
         PanelResultadosFacturas.Visible = True
         PanelResultadosMonto.Visible = False

@@ -629,6 +629,8 @@ Public Class capturar_aceites_despachador
                 Comando.CommandText = CadenaSQL
                 Comando.ExecuteNonQuery()
             Catch
+                ConexionAsp.Close()
+                Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=ERROR AL RECIBIR EL DINERO&error=" & Codificar.QuitarCambioDeLinea(Err.Description, CadenaSQL))
             End Try
         Next
         Try
@@ -641,6 +643,8 @@ Public Class capturar_aceites_despachador
             Comando.CommandText = CadenaSQL
             Comando.ExecuteNonQuery()
         Catch
+            ConexionAsp.Close()
+            Response.Redirect(Application("PaginaError") & "?back=-1&err=-1&ref=ERROR AL RECIBIR EL DINERO, EFECTIVO&error=" & Codificar.QuitarCambioDeLinea(Err.Description, CadenaSQL))
         End Try
         Try
             Comando.Parameters.Clear()

@@ -145,6 +145,9 @@ Public Class FacturacionPeriodicaTests
         c.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "DatosFacturas$ctl02$ctl00"}})
         Assert.Contains("Factura Realizada", c.Html)
         Assert.Matches(">" & A & "800</td>(?:(?!</tr>).)*<td>801</td>", c.Html)
+        ' Un número de factura que no es número no tira la página: la lista sigue ahí.
+        c.Enviar(New Dictionary(Of String, String) From {{"CNumFacturaBuscar", "abc"}}, "BtnBuscarFactura")
+        Assert.Matches(">" & A & "800</td>", c.Html)
         Assert.Matches(">" & A & "</td><td><span[^>]*>802<", n.Abrir("/privivan/facturacion/series/series_facturas.aspx"))
     End Sub
 
