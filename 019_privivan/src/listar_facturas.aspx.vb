@@ -473,7 +473,7 @@ Partial Class listar_facturas
             & "From TFacturas " _
             & "Where NumEmpresa = " _
             & Val(Request("NumEmpresa")) _
-            & " and TipoFactura <> 5 " _
+            & " and TipoFactura <> 15 " _
             & " and NumFactura Between " _
             & Val(Me.CFacturaInicial.Text) _
             & " and " _

@@ -134,17 +134,19 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
     ''' <summary>
     ''' Finds the agency and its central-server address for the selected type. It fetches the
     ''' company and departments from that server, then lists uncancelled sales in the range for the
-    ''' chosen dependency. Any error outside the inner handlers ends up in lblMensaje.
+    ''' chosen dependency (dependency 0 for a type without the dependency list). Any error outside
+    ''' the inner handlers ends up in lblMensaje, and the connection is closed.
     ''' </summary>
     Protected Sub BtnBuscar_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnBuscar.Click
+        Dim ConnGas As SqlClient.SqlConnection = Nothing
         Try
-            Dim ConnGas As SqlClient.SqlConnection = Nothing
             Dim CmdGas As SqlClient.SqlCommand = New SqlClient.SqlCommand
             Dim DrGas As SqlClient.SqlDataReader = Nothing
             Dim tra_sql As String = ""
             Dim str_ConnGas As String = Application.Item("Conexion")
             Dim FechaInicial As String = ""
             Dim FechaFinal As String = ""
+            Dim SiglasEmpCentro As String = ""
 
             ' Builds 'date h:mm' from the 3 or 4 digit time. For example, "1745" becomes "17:45"
             ' and "930" becomes "9:30". Any length other than 4 takes only the first character as
@@ -183,6 +185,7 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
                 lblSiglas.Text = DrGas.Item("Siglas")
                 txtNumEmpresa.Text = DrGas.Item("NumEmpresa")
                 txtTipoVenta.Text = DrGas.Item("TipoVenta")
+                SiglasEmpCentro = DrGas.Item("SiglasEmpCentro")
                 DrGas.Close()
                 pnlEmpresaCentroSelvoto.Visible = True
             Catch
@@ -215,16 +218,18 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
                 LecturaCentro.Url = "http://" + lblIpClientes.Text.Trim + "/centro/ws/ws_lectura.asmx"
                 Dim Resultado As RespuestaWS_DS = New RespuestaWS_DS
 
-                ' The central server is queried by the dependency's display text, not its value.
-                ' The second call fills the department list.
-                Resultado = LecturaCentro.InfoEmpresa(ddDependenciaSiggo.SelectedItem.Text.Trim, Buscando.Empresas)
+                ' The central server is queried by the dependency's display text, not its value, or
+                ' by the type's SiglasEmpCentro when the type has no dependency list (only type 1
+                ' shows it). The second call fills the department list.
+                Dim EmpresaCentro As String = If(ddDependenciaSiggo.Visible, ddDependenciaSiggo.SelectedItem.Text.Trim, SiglasEmpCentro.Trim)
+                Resultado = LecturaCentro.InfoEmpresa(EmpresaCentro, Buscando.Empresas)
                 If Resultado.NumError = 0 Then
                     If Resultado.DS.Tables(0).Rows.Count > 0 Then
                         lblRazonSocialEmpCentro.Text = Resultado.DS.Tables(0).Rows(0).Item("RazonSocial")
                         lblSiglasEmpCentro.Text = Resultado.DS.Tables(0).Rows(0).Item("Siglas")
                     End If
                 End If
-                Resultado = LecturaCentro.InfoEmpresa(ddDependenciaSiggo.SelectedItem.Text.Trim, Buscando.Deptos)
+                Resultado = LecturaCentro.InfoEmpresa(EmpresaCentro, Buscando.Deptos)
                 If Resultado.NumError = 0 Then
                     ddNumDepto.DataSource = Resultado.DS
                     ddNumDepto.DataBind()
@@ -257,7 +262,7 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
                 CmdGas.Parameters.AddWithValue("@NumEmpresa", txtNumEmpresa.Text)
                 CmdGas.Parameters.AddWithValue("@FechaInicial", FechaInicial)
                 CmdGas.Parameters.AddWithValue("@FechaFinal", FechaFinal)
-                CmdGas.Parameters.AddWithValue("@NumDependencia", ddDependenciaSiggo.SelectedItem.Value.ToString)
+                CmdGas.Parameters.AddWithValue("@NumDependencia", If(ddDependenciaSiggo.Visible, ddDependenciaSiggo.SelectedItem.Value.ToString, "0"))
                 CmdGas.CommandTimeout = Variables.TimeOutCommand
                 CmdGas.CommandText = tra_sql
                 DrGas = CmdGas.ExecuteReader()
@@ -271,6 +276,7 @@ Partial Class gasolinera_operacion_exportarventaspagoelectronico_exportar_ventas
             End Try
         Catch ex As Exception
             lblMensaje.Text = ex.Message
+            If ConnGas IsNot Nothing Then ConnGas.Close()
         End Try
     End Sub
 

@@ -378,7 +378,7 @@ Partial Class reporte_gasolinera
             Case 11 'Ventas por Despachador y Posicion
                 Reporte = "reportesgasolinera/pos_desp.rpt"
             Case 12 'Saldos
-                If IsNumeric(TipoEmpresa) = False Then
+                If IsNumeric(TipoEmpresa) = False Or InStr(TipoEmpresa, ",") > 0 Then
                     TipoEmpresa = "3"
                 End If
 
@@ -834,7 +834,13 @@ Partial Class reporte_gasolinera
                 'EmpresaFinal   EmpresaFinal 
                 AgregarParametro(SiglasFinal, "SiglasEmpFinal", False)
                 'TipoEmpresa   TipoEmpresa 
-                AgregarParametro(CInt(TipoEmpresa), "TipoEmpresa", False)
+                Parametro = New CrystalDecisions.Shared.ParameterField
+                Parametro.ParameterFieldName = "TipoEmpresa"
+                Temp1 = Split(TipoEmpresa, ",")
+                For i = 0 To UBound(Temp1)
+                    AgregarParametro(CInt(Temp1(i)), "TipoEmpresa", True)
+                Next
+                Parametros.Add(Parametro)
             Case 27
                 'FechaInicial   FechaInicial 
                 AgregarParametro(CDate(FechaInicial), "FechaInicial", False)
@@ -882,7 +888,8 @@ Partial Class reporte_gasolinera
         Dim cursor As SqlDataReader
         Dim MySQL As String = ""
 
-        If Not Page.IsPostBack Then
+        'Los totales se calculan en cada carga, pues cada vuelta del visor pasa de nuevo los parametros al reporte; los procedimientos preparan sus tablas solo en la primera
+        If Not Page.IsPostBack OrElse Codigo <> "Procedimiento" Then
             '1. abrir conexion
             'crear objetos
             myCmd = New SqlCommand

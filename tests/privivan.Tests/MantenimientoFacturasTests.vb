@@ -59,6 +59,8 @@ Public Class MantenimientoFacturasTests
         Dim q = Liga(c, 16, "listar_facturas.aspx?NumEmpresa=" & Empresa)
         Assert.Contains("tipobusqueda=1", q)
         Assert.DoesNotContain(">PMF17-0<", c.Html)
+        ' La búsqueda de la empresa muestra también su factura de vales (tipo 5, folio 501 de db/09), como la lista inicial.
+        Assert.Contains("&tipofactura=5&", Liga(c, 501, "listar_facturas.aspx?NumEmpresa=" & Empresa))
         c.Abrir(Ruta & "pago_facturas.aspx?" & q)
         c.Enviar(New Dictionary(Of String, String) From {{"CMonto", "100"}, {"CDescripcion", "PAGO"}}, "BtnAceptar")
         Assert.Contains("listar_facturas.aspx?NumEmpresa=" & Empresa, c.Url)

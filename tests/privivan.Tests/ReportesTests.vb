@@ -123,9 +123,14 @@ Public Class ReportesTests
         Dim Antes = Total()
         EmpresaConCargo(n, "150") : EmpresaConCargo(n, "70")
         Assert.True(Total() - Antes >= 220)
+        ' Una vuelta del visor (al paginar) pasa los mismos totales al reporte.
+        Dim Cargos = Regex.Match(n.Abrir(Reporte), "TotalCargos</th><td>\$[\d,.]+<").Value
+        Assert.Contains(Cargos, n.Enviar(New Dictionary(Of String, String)))
         Dim Descarga = Regex.Match(n.Abrir(Reporte.Replace("TipoReporte=13", "TipoReporte=0&Archivo=1")), "location='([^']+)'").Groups(1).Value
         Assert.Contains("Fecha              ,Folio  ,Vehiculo", n.Abrir(Descarga))
         Assert.Contains("Relacion_Creditos.rpt", n.Abrir("/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoReporte=5&FechaHasta=" & Hoy))
+        ' Estados de cuenta (23) con la lista de tipos de empresa de siempre (1,2).
+        Assert.Contains("TipoEmpresa</th><td>1, 2<", n.Abrir("/privivan/reportes/repgasolinera/reporte_gasolinera.aspx?NumEs=1&TipoReporte=23&FechaInicial=" & Hoy & "&FechaFinal=" & Hoy & "%2023:59"))
     End Sub
 
     ' Ventas por empresas en archivo de texto: la página escribe un MovimientosGasolinera_*.txt propio (con el FileSystemObject

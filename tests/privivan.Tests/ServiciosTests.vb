@@ -204,5 +204,24 @@ Public Class ServiciosTests
         UsuariosTests.Consola(n)
         n.Enviar(Campos("CSQL", "Select Cancelado, FolioCR From TMovs Where NumEmpresa = " & Empresa, "BtnPlay.x", "1", "BtnPlay.y", "1"))
         Assert.Equal(2, Regex.Matches(n.Html, "<td>1</td><td>[1-9]\d*</td>").Count)
+        ' Un tipo sin lista de dependencias (no es el 1) busca con las siglas de su empresa en el centro y las ventas sin dependencia.
+        n.Abrir(Tipo.Replace("TipoTransaccion=1", "TipoTransaccion=0"))
+        n.Enviar(Campos("__EVENTTARGET", "ddNumEmpresa", "ddNumEmpresa", Empresa, "ddTipoVenta", "0"))
+        n.Enviar(Campos("txtDescripcion", "PAGO " & Sig, "chkExportarMovimientos", "on", "txtSiglasEmpCentro", "CENA"), "btnAlta")
+        Dim Pagina = "/privivan/gasolinera/operacion/exportarventaspagoelectronico/exportar_ventas_pago_electronico.aspx"
+        Dim Nuevo = Regex.Match(n.Abrir(Pagina), "<option value=""(\d+)"">PAGO " & Sig & "<").Groups(1).Value
+        UsuariosTests.Consola(n)
+        n.Enviar(Campos("CSQL", "Insert Into TMovs (NumEs, NumEmpresa, TipoMov, TipoVenta, Producto, Precio, Volumen, Monto, Descripcion, Fecha) Values (1, " & Empresa &
+                        ", 3, 0, 1, 20.5, 5, 333.75, '1234', getdate()) Insert Into TTransaccionesPagoElectronico (TipoTransaccion, NumMov, NumDependencia, Estado) " &
+                        "Values (" & Nuevo & ", @@IDENTITY, 0, 3)", "BtnPlay.x", "1", "BtnPlay.y", "1"))
+        n.Abrir(Pagina)
+        n.Enviar(Campos("__EVENTTARGET", "ddTipoPagoElectronico", "ddTipoPagoElectronico", Nuevo))
+        Centro = CentrosTests.IniciarCentro()
+        Try
+            Assert.Contains(">333.75", n.Enviar(Fechas, "BtnBuscar"))
+            Assert.Contains(">CLIENTE A DEL CENTRO<", n.Html)
+        Finally
+            Centro.Kill()
+        End Try
     End Sub
 End Class
