@@ -46,13 +46,18 @@ Public Class CentrosTests
         Return Tickets.Cast(Of Match).Max(Function(m) CInt(m.Groups(1).Value)).ToString
     End Function
 
-    Friend Shared Function IniciarCentro() As Process
+    ' Arranca stubs/centro en el puerto y espera a que escuche; si el centro que la prueba anterior acaba de detener
+    ' aún tiene el puerto, el nuevo sale sin escuchar y se vuelve a arrancar.
+    Friend Shared Function IniciarCentro(Optional ByVal Puerto As String = PuertoCentro) As Process
         Dim Raiz = AppContext.BaseDirectory
         Do Until File.Exists(Path.Combine(Raiz, "privivan.sln")) : Raiz = Path.GetDirectoryName(Raiz.TrimEnd("/"c)) : Loop
         Dim Carpeta = Path.Combine(Path.GetTempPath(), "centro-" & Guid.NewGuid.ToString("N"))
-        Dim p = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/centro/bin/Debug/net10.0/centro.dll") & """ " & PuertoCentro & " """ & Carpeta & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        p.StandardOutput.ReadLine()
-        Return p
+        For Intento = 1 To 20
+            Dim p = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/centro/bin/Debug/net10.0/centro.dll") & """ " & Puerto & " """ & Carpeta & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            If p.StandardOutput.ReadLine() IsNot Nothing Then Return p
+            Threading.Thread.Sleep(250)
+        Next
+        Throw New InvalidOperationException("stubs/centro no escucha en " & Puerto)
     End Function
 
     ' Cancelar de la alta de centro regresa a la configuración sin dar de alta.
@@ -102,10 +107,12 @@ Public Class CentrosTests
         Try
             Dim n = Navegador.Administrador(), Sig = Siglas(), Fuera = Siglas()
             Dim Numero = AltaCentro(n, Sig, "127.0.0.1:" & PuertoCentro)
+            ' El centro fuera de línea sale en rojo, o en amarillo si su número lleva "404" (la página lo busca en el error,
+            ' que trae la dirección).
             Dim NumFuera = AltaCentro(n, Fuera, "127.0.0.1:1")
             n.Abrir(Centros & "estado_de_centrosradec.aspx")
             Assert.Matches("<td>" & Numero & "</td><td>CENTRO " & Sig & "</td><td>[^<]*</td><td[^>]*>D</td><td>[^<]*</td><td style=""color:Green;"">Ok</td>", n.Html)
-            Assert.Matches("<td>" & NumFuera & "</td><td>CENTRO " & Fuera & "</td><td>[^<]*</td><td[^>]*>D</td><td>[^<]*</td><td style=""color:Red;"">X</td>", n.Html)
+            Assert.Matches("<td>" & NumFuera & "</td><td>CENTRO " & Fuera & "</td><td>[^<]*</td><td[^>]*>D</td><td>[^<]*</td><td style=""color:(Red|Yellow);"">X</td>", n.Html)
             Elegir(n, 111, Fuera)
             Assert.DoesNotContain("CENTRO " & Fuera, n.Html)
         Finally

@@ -179,21 +179,12 @@ Public Class ReportesTests
         Return Numero
     End Function
 
-    Private Shared Function IniciarCentro() As Process
-        Dim Raiz = AppContext.BaseDirectory
-        Do Until File.Exists(Path.Combine(Raiz, "privivan.sln")) : Raiz = Path.GetDirectoryName(Raiz.TrimEnd("/"c)) : Loop
-        Dim Centro = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/centro/bin/Debug/net10.0/centro.dll") & """ 8737 """ &
-                                   Path.Combine(Path.GetTempPath(), "centro-" & Guid.NewGuid.ToString("N")) & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Centro.StandardOutput.ReadLine()
-        Return Centro
-    End Function
-
     ' Reportes especiales: el selector abre el visor con el centro elegido; el visor pide las ventas al centro
     ' (stubs/centro en 127.0.0.1:8737, el IPClientes del centro) y muestra su reporte con las fechas.
     <Fact>
     Public Sub ReporteEspecialPideLasVentasAlCentroElegido()
         Dim n = Navegador.Administrador(), Hoy = Date.Today.ToString("dd/MM/yyyy")
-        Dim Numero = AltaCentro(n), Centro = IniciarCentro()
+        Dim Numero = AltaCentro(n), Centro = CentrosTests.IniciarCentro("8737")
         Try
             n.Abrir("/privivan/reportes/reportesespeciales/reportes_especiales.aspx")
             n.Enviar(New Dictionary(Of String, String) From {{"ddNumCentro", Numero}, {"CFechaInicial", Hoy}, {"CHoraInicial", "0000"},
@@ -213,7 +204,7 @@ Public Class ReportesTests
     <Fact>
     Public Sub ReporteEspecialExcelYTextoDesglosaLasVentasDelCentro()
         Dim n = Navegador.Administrador(), Hoy = Date.Today.ToString("dd/MM/yyyy")
-        Dim Numero = AltaCentro(n), Centro = IniciarCentro()
+        Dim Numero = AltaCentro(n), Centro = CentrosTests.IniciarCentro("8737")
         Try
             For Each Cliente In {"CLIENTE A", "CLIENTE B"}
                 n.Abrir("/privivan/gasolinera/operacion/ventascombustibles/ventas_combustibles_centro_WS.aspx?NumCentro=" & Numero)
