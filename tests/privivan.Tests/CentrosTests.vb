@@ -11,6 +11,12 @@ Public Class CentrosTests
     Private Const Centros As String = "/privivan/gasolinera/administracion/centrosradec/"
     Friend Const PuertoCentro As String = "8735"
     Private Shared ReadOnly Azar As New Random
+    ' Los números de centro ya dados en esta corrida: dos centros con el mismo número se confunden en las páginas.
+    Private Shared ReadOnly Usados As New HashSet(Of String)
+
+    Friend Shared Function NumeroDeCentro(Optional ByVal Maximo As Integer = 30000) As String
+        Do : NumeroDeCentro = Azar.Next(100, Maximo).ToString : Loop Until Usados.Add(NumeroDeCentro)
+    End Function
 
     Friend Shared Function Siglas() As String
         Return "C" & Guid.NewGuid.ToString("N").Substring(0, 7).ToUpper
@@ -23,7 +29,7 @@ Public Class CentrosTests
                  {"CRFC", "R" & Sig & "01"}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", "2"}}, "BtnAceptar")
         n.Abrir(Centros & "alta_centro.aspx")
         Dim Empresa = Regex.Match(n.Html, "<option value=""(\d+)"">Empresa " & Sig & "<").Groups(1).Value
-        Dim Numero = Azar.Next(100, Maximo).ToString
+        Dim Numero = NumeroDeCentro(Maximo)
         n.Enviar(New Dictionary(Of String, String) From {{"CDescripcion", "CENTRO " & Sig}, {"CNumCentro", Numero}, {"CIP", "127.0.0.1"},
                  {"CPuerto", PuertoCentro}, {"CIpClientes", IPClientes}, {"CNumEmpresa", Empresa}, {"CIPPrincipal", "127.0.0.1"}, {"CPrioridad", "1"}}, "BtnAceptar")
         Return Numero

@@ -179,7 +179,7 @@ Public Class VentasTests
                                    Path.Combine(Path.GetTempPath(), "centro-" & Guid.NewGuid.ToString("N")) & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Try
             Centro.StandardOutput.ReadLine()
-            Dim Sig = "T" & Guid.NewGuid.ToString("N").Substring(0, 7).ToUpper, Numero = New Random().Next(100, 30000).ToString
+            Dim Sig = "T" & Guid.NewGuid.ToString("N").Substring(0, 7).ToUpper, Numero = CentrosTests.NumeroDeCentro()
             n.Abrir("/privivan/empresas/alta_empresa.aspx")
             n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", "Empresa " & Sig}, {"CSiglas", Sig}, {"CRFC", "R" & Sig & "01"}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", "2"}}, "BtnAceptar")
             n.Abrir("/privivan/gasolinera/administracion/centrosradec/alta_centro.aspx")
