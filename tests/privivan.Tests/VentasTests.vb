@@ -1,5 +1,3 @@
-Imports System.Diagnostics
-Imports System.IO
 Imports System.Linq
 Imports System.Text.RegularExpressions
 Imports Xunit
@@ -171,14 +169,10 @@ Public Class VentasTests
     ' stubs/centro en un puerto libre de 127.0.0.1, al que apunta su IPClientes: un puerto fijo lo pueden tener otras
     ' corridas de las pruebas en la misma máquina); devuelve el folio de la nota y las siglas.
     Private Shared Function TicketACentro(ByVal n As Navegador) As String()
-        Dim Raiz = AppContext.BaseDirectory
-        Do Until File.Exists(Path.Combine(Raiz, "privivan.sln")) : Raiz = Path.GetDirectoryName(Raiz.TrimEnd("/"c)) : Loop
         Dim Libre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         Libre.Start() : Dim Puerto = CType(Libre.LocalEndpoint, Net.IPEndPoint).Port.ToString : Libre.Stop()
-        Dim Centro = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/centro/bin/Debug/net10.0/centro.dll") & """ " & Puerto & " """ &
-                                   Path.Combine(Path.GetTempPath(), "centro-" & Guid.NewGuid.ToString("N")) & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim Centro = CentrosTests.IniciarCentro(Puerto)
         Try
-            Centro.StandardOutput.ReadLine()
             Dim Sig = "T" & Guid.NewGuid.ToString("N").Substring(0, 7).ToUpper, Numero = CentrosTests.NumeroDeCentro()
             n.Abrir("/privivan/empresas/alta_empresa.aspx")
             n.Enviar(New Dictionary(Of String, String) From {{"CRazonSocial", "Empresa " & Sig}, {"CSiglas", Sig}, {"CRFC", "R" & Sig & "01"}, {"CRFC2", "AB1"}, {"CEstado", "1"}, {"CTipoEmpresa", "2"}}, "BtnAceptar")
